@@ -388,7 +388,7 @@ Partial Public Class FormJalreTra
                       MsgBoxStyle.Exclamation, _
                    "DB Driver missing")
         Finally
-            conn.Close()
+            If conn IsNot Nothing Then conn.Close()
         End Try
         conn = Nothing
         ' Aktuellen Arbeitsmodus auf "unbenutzt" setzen
@@ -410,6 +410,16 @@ Partial Public Class FormJalreTra
         ' splash stays up for the whole of Load and closes here.
         frmSplash.Close()
 
+    End Sub
+
+    ' Zeitaufwand für Programmstart messen: runs on its own background thread until the start is
+    ' done and touches no control.
+    Private Sub doApplWait()
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        Do Until initDone
+            Threading.Thread.Sleep(50)
+        Loop
+        Debug.WriteLine("JalreTra start: " & watch.ElapsedMilliseconds & " ms")
     End Sub
 
 

@@ -5,6 +5,21 @@
 ''' </summary>
 Public Class FormTopoAnalyse
 
+    Private Enum Topology
+        NotActivated = enumTOPO.TOPOOff
+        RoutingTopology = enumTOPO.TOPORouting
+        SpreadingTopology = enumTOPO.TOPOSpreading
+        WayBufferTopology = enumTOPO.TOPOPntBuffer
+        LineBufferTopology = enumTOPO.TOPOLinBuffer
+    End Enum
+    Private Enum LanguageSelection
+        GermanSelected = eLanguage.LANGUAGE_GERMAN
+        EnglishSelected = eLanguage.LANGUAGE_ENGLISH
+    End Enum
+    Private Enum QueryMode
+        Seperated = enumQUERYCOMBINE.COMBoff
+    End Enum
+
     Private Sub FormTopoAnalyse_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseEnter
         ' The shared mode follows whichever window the mouse last entered. Load and all button
         ' handlers branch on pubActiveTopo, not on this form's own Tag.
@@ -51,9 +66,9 @@ Public Class FormTopoAnalyse
         distanceunit = "km"
         ' Meter systems are also labelled km, and feet systems kft. Any other unit keeps the
         ' default km.
-        If pubCRSMainUnit = SystemUnit.Kilomter Or pubCRSMainUnit = SystemUnit.Meter Then
+        If pubCRSMainUnit = enumCRSunit.CRSdeg Or pubCRSMainUnit = enumCRSunit.CRSmeter Then
             distanceunit = "km"
-        ElseIf pubCRSMainUnit = SystemUnit.Feet Then
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
             distanceunit = "kft"
         End If
 
@@ -352,7 +367,7 @@ Public Class FormTopoAnalyse
     ''' previous value, while pubActiveData is reset in every case.
     ''' </summary>
     Private Sub ButtonElem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonElem1.Click
-        pubActiveData = Map.NotActivated
+        pubActiveData = enumDATA.AttrOff
         If pubActiveTopo = Topology.RoutingTopology Then
             pubFirst = True
         ElseIf pubActiveTopo = Topology.SpreadingTopology Then
@@ -368,7 +383,7 @@ Public Class FormTopoAnalyse
     ''' This mirrors ButtonElem1_Click, but sets pubFirst to False.
     ''' </summary>
     Private Sub ButtonElem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonElem2.Click
-        pubActiveData = Map.NotActivated
+        pubActiveData = enumDATA.AttrOff
         If pubActiveTopo = Topology.RoutingTopology Then
             pubFirst = False
         ElseIf pubActiveTopo = Topology.SpreadingTopology Then
@@ -469,7 +484,7 @@ Public Class FormTopoAnalyse
             debug = prepareRouting(dindex)
             ' Routing passes 0 here, while spreading passes the spreading direction with the same
             ' prepared graph.
-            debug = calTopoDIJKSTRA(SearchDirection.SpreadingDirection)
+            debug = calTopoDIJKSTRA(enumTOPO.TOPOSpreading)
             objgr.Clear(Color.White)
             plotall(0)
             debug = showTopoGraph(2)

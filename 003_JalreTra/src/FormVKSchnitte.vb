@@ -8,6 +8,16 @@ Imports JalreTra.ModuleDataExchange
 
 Public Class FormVKSchnitte
 
+    Private Enum vkID
+        vkBS = enumVK.ArcSection
+        vkVS = enumVK.ForwardSection
+        vkRS = enumVK.BackwardSection
+    End Enum
+    Private Enum Language
+        GERMAN = eLanguage.LANGUAGE_GERMAN
+        ENGLISH = eLanguage.LANGUAGE_ENGLISH
+    End Enum
+
     Private Sub FormVKSchnitte_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseEnter
         ' Hovering makes this dialog's Tag the active mode, so Load and Berechne, which both
         ' branch on pubActiveVK, follow whichever Schnitte dialog was entered last.
@@ -18,9 +28,9 @@ Public Class FormVKSchnitte
         Dim cunit As String = ""
 
         ' Meter and meter-minute systems both use "m". Any other unit leaves the label with "[]".
-        If pubCRSMainUnit = crsMainUnit.crsMUmeter Or pubCRSMainUnit = crsMainUnit.crsMUmeterMinutes Then
+        If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg Then
             cunit = "m"
-        ElseIf pubCRSMainUnit = crsMainUnit.crsMUfeet Then
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
             cunit = "ft"
         End If
 

@@ -911,7 +911,7 @@ Public Class FormVKroute
         DrawfontString = New System.Drawing.Font(System.Drawing.FontFamily.GenericSerif, Tsize * locFaktor)
 
         'Punktsymbol zeichnen
-        locgr.FillEllipse(locSolidBrush, scaleP.u - (Psize / 2), scaleP.v - (Psize / 2), Psize, Psize)
+        locgr.FillEllipse(locSolidBrush, CInt(scaleP.u - (Psize / 2)), CInt(scaleP.v - (Psize / 2)), Psize, Psize)
 
         'Punktnummer zeichnen
         locgr.DrawString(text, DrawfontString, locSolidBrush, scaleP.u, scaleP.v)

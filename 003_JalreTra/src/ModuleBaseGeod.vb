@@ -82,8 +82,8 @@ Module ModuleBaseGeod
         CRSinout
     End Enum
     Public Enum enumCRStyp
-        CRSproj = 1
-        CRSgeogr
+        CRStProjected = 1
+        CRStGeographic
     End Enum
     Public Enum enumCRSdatum
         CRSwgs84 = 1
@@ -113,11 +113,12 @@ Module ModuleBaseGeod
         EPSGnad83Geogr
         EPSGnad83StPl
     End Enum
-    Public Enum enumCRSproj
+    Public Enum enumCRSprojection
         CRSUTM = 1
-        CRSGK
-        CRSOSGB
-        CRSSTPL
+        CRSUTMgeneral
+        CRSossi
+        CRScssi
+        CRSvoel
     End Enum
     Public Enum enumCRSunit
         CRSdeg = 1

@@ -130,31 +130,11 @@ Partial Module ModuleDataExchange
         Dim schemaresult As Integer
         Dim crs As String
 
-        Dim s2point As ModuleBaseGeom.mgisSPOINTS2
-        Dim s3point As ModuleBaseGeom.mgisSPOINTS3
-        Dim sline As ModuleBaseGeom.mgisSLINES
-        Dim area As ModuleBaseGeom.mgisAREAS
-        Dim circle As ModuleBaseGeom.mgisCIRCLE
-        Dim cycle As ModuleBaseGeom.mgisCYCLE
         Dim plotpoint As New ModuleBaseGeom.mgisPLOTPOINTS
         Dim plotline As New ModuleBaseGeom.mgisPLOTLINES
         Dim plotarea As New ModuleBaseGeom.mgisPLOTAREAS
         Dim plottext As New ModuleBaseGeom.mgisPLOTTEXTS
         Dim plotdata As New ModuleBaseData.mgisPLOTDATA
-        Dim spalte As ModuleBaseGeom.mgisSPALTE
-        Dim cmat As ModuleVeg.mgisCMAT
-        Dim isgeom As ModuleSystS.mgisISGEOM
-        Dim iselectra As ModuleSystS.mgisIELECTRA
-        Dim ihygra As ModuleSystS.mgisIHYGRA
-        Dim ispacev As ModuleSystS.mgisISPACEV
-        Dim ithygra As ModuleSystS.mgisITHYGRA
-        Dim gpspoint As ModuleSystS.mgisPGPSPOINT
-        Dim gpsline As ModuleSystS.mgisPGPSLINE
-        Dim pcrs As ModuleBaseGeod.mgisPCRS
-        Dim bsizename As ModuleBaseData.mgisBAttributeSchemaSize
-        Dim objname As ModuleBaseData.mgisObjSchemaName
-        Dim schemasize As ModuleBaseData.mgisSchemaSize
-        Dim dschemasize As ModuleBaseData.mgisDataSchemaSize
 
 
         Dim myStringBuilder As New System.Text.StringBuilder

@@ -23,12 +23,12 @@ Module ModuleGeodFunctions
             ' Units are changed only when the in/out system is projected; geographic degrees are
             ' never scaled. UNtMeter and UNtStreckenMeter both count as meters on the main side.
             ' The pair reaches the main unit before any projection step.
-            If (pubCRSInOutUnit = enumUnit.UNtFeet And (pubCRSMainUnit = enumUnit.UNtMeter Or pubCRSMainUnit = enumUnit.UNtStreckenMeter)) Then
+            If (pubCRSInOutUnit = enumCRSunit.CRSfeet And (pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg)) Then
                 locPout = convFeet2Meter(koord1, koord2)
                 koord1 = locPout.x
                 koord2 = locPout.y
                 'Meter -> Feet
-            ElseIf (pubCRSInOutUnit = enumUnit.UNtMeter Or pubCRSInOutUnit = enumUnit.UNtStreckenMeter) And pubCRSMainUnit = enumUnit.UNtFeet Then
+            ElseIf (pubCRSInOutUnit = enumCRSunit.CRSmeter Or pubCRSInOutUnit = enumCRSunit.CRSdeg) And pubCRSMainUnit = enumCRSunit.CRSfeet Then
                 locPout = convMeter2Feet(koord1, koord2)
                 koord1 = locPout.x
                 koord2 = locPout.y
@@ -112,12 +112,12 @@ Module ModuleGeodFunctions
         If pubCRSInOutTyp = enumCRStyp.CRStProjected Then  'projekt. Koordinaten ?
             ' Only UNtMeter is matched here. UNtStreckenMeter on either side does not trigger a
             ' conversion in this direction.
-            If (pubCRSMainUnit = enumUnit.UNtFeet And pubCRSInOutUnit = enumUnit.UNtMeter) Then
+            If (pubCRSMainUnit = enumCRSunit.CRSfeet And pubCRSInOutUnit = enumCRSunit.CRSmeter) Then
                 locPout = convFeet2Meter(koord1, koord2)
                 koord1 = locPout.x
                 koord2 = locPout.y
                 'Meter -> Feet
-            ElseIf pubCRSMainUnit = enumUnit.UNtMeter And pubCRSInOutUnit = enumUnit.UNtFeet Then
+            ElseIf pubCRSMainUnit = enumCRSunit.CRSmeter And pubCRSInOutUnit = enumCRSunit.CRSfeet Then
                 locPout = convMeter2Feet(koord1, koord2)
                 koord1 = locPout.x
                 koord2 = locPout.y

@@ -3,9 +3,9 @@ Module ModuleGlobal
     ''' <summary>
     ''' Values start at 1, so a pubLanguage still at its default 0 matches no language.
     ''' </summary>
-    Public Enum enumLang
-        Deutsch = 1
-        English = 2
+    Public Enum eLanguage
+        LANGUAGE_GERMAN = 1
+        LANGUAGE_ENGLISH = 2
     End Enum
 
     Public Const noFILE As String = "*****"

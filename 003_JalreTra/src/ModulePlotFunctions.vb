@@ -1653,7 +1653,7 @@ errExit:
 
 
         Dim xf As New PdfSharp.Drawing.XFont("Verdana", 8, PdfSharp.Drawing.XFontStyle.Bold)
-        Dim xbr As New SolidBrush(Color.FromArgb(205, 205, 205))
+        Dim xbr As New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(205, 205, 205))
         ' Light grey caption in the top-left corner, drawn before the map content.
         gfx.DrawString("JalreTra.NET Graphics", xf, xbr, LL.u + 3, LL.v + 10)
 
@@ -1773,8 +1773,8 @@ errExit:
         Dim brush As PdfSharp.Drawing.XBrush
         Dim fillmode As PdfSharp.Drawing.XFillMode
         Dim pen As PdfSharp.Drawing.XPen
-        Dim pps(0 To 2) As PointF
-        Dim ppr(0 To 3) As PointF
+        Dim pps(0 To 2) As PdfSharp.Drawing.XPoint
+        Dim ppr(0 To 3) As PdfSharp.Drawing.XPoint
         Dim factor As Double ' Faktor für Abkehrung von linearer Darstellung Icon(index) gegen Ist
 
         ' Abarbeitung Layer
@@ -1786,14 +1786,14 @@ errExit:
         rgbCol.grn = pubColors(col).grn
         rgbCol.blu = pubColors(col).blu
 
-        pen = New PdfSharp.Drawing.XPen(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
 
         If psize <= 10 Then
-            brush = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+            brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
             gfx.DrawEllipse(pen, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
             gfx.DrawEllipse(brush, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
         ElseIf psize > 20 Then
-            brush = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+            brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
             fillmode = PdfSharp.Drawing.XFillMode.Winding
             If psize > 30 And psize <= 39 Then ' Dreieck-1
                 it = psize - 30
@@ -1856,12 +1856,12 @@ errExit:
                 ppr(3).Y = CInt(v + it ^ 1.25 / 2 / factor)
                 gfx.DrawPolygon(pen, ppr)
             ElseIf psize > 100 And psize <= 199 Then ' von Anderen
-                brush = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+                brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
                 ' Icons print as a fixed dot: 4^1.25 / 3, about 1.9 points.
                 gfx.DrawEllipse(pen, CInt(u - 4 ^ 1.25 / 2 / factor), CInt(v - 4 ^ 1.25 / 2 / factor), 4 ^ 1.25 / factor, 4 ^ 1.25 / factor)
                 gfx.DrawEllipse(brush, CInt(u - 4 ^ 1.25 / 2 / factor), CInt(v - 4 ^ 1.25 / 2 / factor), 4 ^ 1.25 / factor, 4 ^ 1.25 / factor)
             Else
-                brush = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+                brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
                 gfx.DrawEllipse(pen, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
                 gfx.DrawEllipse(brush, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
                 If pubLanguage = 1 Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PrintPoint") _
@@ -1901,7 +1901,7 @@ exitPrintPoint:
         rgbCol.blu = pubColors(col).blu
         factor = 3
 
-        pen = New PdfSharp.Drawing.XPen(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
 
         If lintyp = 1 Then
             pen.DashStyle = PdfSharp.Drawing.XDashStyle.Solid
@@ -1991,7 +1991,7 @@ exitPrintLine:
 
         ' Verdana Bold at twice tsize points.
         font = New PdfSharp.Drawing.XFont("Verdana", tsize * monitorskal, PdfSharp.Drawing.XFontStyle.Bold)
-        brush = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+        brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
         stringFormat = New PdfSharp.Drawing.XStringFormat
 
         If alignHor = 1 Then
@@ -2054,8 +2054,8 @@ exitPrintText:
         Dim brush As PdfSharp.Drawing.XBrush
         Dim fillmode As PdfSharp.Drawing.XFillMode
         Dim pen As PdfSharp.Drawing.XPen
-        Dim pps(0 To 2) As PointF
-        Dim ppr(0 To 3) As PointF
+        Dim pps(0 To 2) As PdfSharp.Drawing.XPoint
+        Dim ppr(0 To 3) As PdfSharp.Drawing.XPoint
 
         Dim sf As Double ' Scalefactor zu Windows-Bild-Funktionen
         Dim phi As Double ' orientElementDegree
@@ -2075,14 +2075,14 @@ exitPrintText:
         rgbCol.grn = pubColors(col).grn
         rgbCol.blu = pubColors(col).blu
 
-        pen = New PdfSharp.Drawing.XPen(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
 
         If psize <= 10 Then
-            brush = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+            brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
             gfx.DrawEllipse(pen, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
             gfx.DrawEllipse(brush, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
         ElseIf psize > 20 Then
-            brush = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+            brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
             fillmode = PdfSharp.Drawing.XFillMode.Winding
             If psize > 30 And psize <= 39 Then ' Dreieck-1
                 it = psize - 30
@@ -2176,9 +2176,11 @@ exitPrintText:
                 gfx.TranslateTransform(-sf * ww, -sf * hh)
                 gfx.RotateAtTransform(phi, scp)
                 If pubIconName(psize - 100, 0) = "1" Then bmp.MakeTransparent(Color.White)
-                Dim rectPrinter As Rectangle
-                rectPrinter = New Rectangle(0, 0, CInt(sf * h), CInt(sf * w))
-                gfx.DrawImage(bmp, rectPrinter)
+                Dim rectPrinter As PdfSharp.Drawing.XRect
+                rectPrinter = New PdfSharp.Drawing.XRect(0, 0, CInt(sf * h), CInt(sf * w))
+                Dim bmpStream As New IO.MemoryStream
+                bmp.Save(bmpStream, Drawing.Imaging.ImageFormat.Png)
+                gfx.DrawImage(PdfSharp.Drawing.XImage.FromStream(bmpStream), rectPrinter)
                 ' Undoes the four transform steps in reverse order, because gfx keeps its
                 ' transform for everything drawn after.
                 gfx.RotateAtTransform(-phi, scp)
@@ -2315,13 +2317,13 @@ exitPrintPointIcon:
         rgbCol.grn = pubColors(col).grn
         rgbCol.blu = pubColors(col).blu
 
-        pen = New PdfSharp.Drawing.XPen(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
 
         pen.DashStyle = PdfSharp.Drawing.XDashStyle.Solid
         pen.Width = 3
         gfx.DrawLine(pen, u1, v1, u2, v2)
 
-        pen.Color = Color.White
+        pen.Color = PdfSharp.Drawing.XColors.White
         Do
             If paperOrient = 0 Then
                 distSpan = CInt(Math.Round((u2 - u1) / 9))
@@ -2365,13 +2367,13 @@ exitPrintPointIcon:
         Dim math As New ModuleBaseGeom.mgisPOINTXY
         Dim scrn As New ModuleBaseGeom.mgisPOINTUV
 
-        pen = New PdfSharp.Drawing.XPen(Color.Black)
+        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColors.Black)
 
         For i As Integer = 0 To frmplot.PicturePlot.Width - 1
             For j As Integer = 0 To frmplot.PicturePlot.Height - 1
                 intensity = pubHeightGrid(i, j)
                 intensity = setThreeshold(intensity)
-                pen.Color = Color.FromArgb(intensity, intensity, intensity)
+                pen.Color = PdfSharp.Drawing.XColor.FromArgb(intensity, intensity, intensity)
                 ' Passing through map coordinates makes the shading follow the page layout and
                 ' orientation instead of the screen pixel grid.
                 math = scrn2math(i, j)

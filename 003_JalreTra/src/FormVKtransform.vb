@@ -1,0 +1,6 @@
+Public Class FormVKtransform
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+End Class
