@@ -1,0 +1,14 @@
+<TestFixture>
+Public Class StartTests
+
+    <Test>
+    Public Sub MainWindowStartsThroughItsLoad()
+        Dim main = MainWindow()
+        Assert.IsTrue(initDone)
+        Assert.IsTrue(main.Visible)
+        Assert.IsNotNull(LastMessage("Standard"))
+        Assert.AreSame(main, frmplot)
+        Assert.IsNotNull(frmstation)
+        Assert.IsFalse(frmSplash.Visible)
+    End Sub
+End Class

@@ -1,0 +1,9 @@
+#!/usr/bin/env bash
+# Builds all projects and runs the NUnit tests under Mono with a virtual display.
+set -eu
+cd "$(dirname "$0")"
+dotnet build 003_JalreTra/tests/JalreTra.Tests.vbproj -nologo -v q
+packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+cd 003_JalreTra/tests/bin/Debug/net48
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
+    mono "$packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe" JalreTra.Tests.dll --noresult "$@"
