@@ -2,7 +2,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Test helper: starts the main window once, as My.MyApplication does, answers the program's
-''' message boxes (keeping their texts) and resets the data the way File > New does.
+''' message boxes (keeping their texts) and file dialogs, and resets the data the way File > New
+''' does.
 ''' </summary>
 Public Module TestSupport
 
@@ -10,14 +11,21 @@ Public Module TestSupport
     Public Messages As New List(Of String)
     ''' <summary>Answers for the next message boxes; when empty a box is answered Yes, else OK.</summary>
     Public Answers As New Queue(Of DialogResult)
+    ''' <summary>File names for the next open/save dialogs; when empty a dialog is cancelled.</summary>
+    Public FileAnswers As New Queue(Of String)
     Private main As FormJalreTra
 
     Public Function MainWindow() As FormJalreTra
         If main Is Nothing Then
-            AddHandler Application.Idle, AddressOf AnswerBoxes
+            AddHandler Application.Idle, AddressOf AnswerDialogs
             main = New FormJalreTra
             main.Show()
             Application.DoEvents()
+            ' The program's folders lie beside its exe; under the test runner that is this folder.
+            Dim here = TestContext.CurrentContext.TestDirectory
+            pubDataDir = Path.Combine(here, "Data")
+            pubNetzDir = Path.Combine(here, "LSquNet")
+            pubIconDir = Path.Combine(here, "Icons")
         End If
         Return main
     End Function
@@ -26,6 +34,7 @@ Public Module TestSupport
     Public Sub NewProject()
         MainWindow()
         Answers.Clear()
+        FileAnswers.Clear()
         Answers.Enqueue(DialogResult.Yes)
         main.NewToolStripMenuItem.PerformClick()
         Messages.Clear()
@@ -36,17 +45,29 @@ Public Module TestSupport
         Return Messages.LastOrDefault(Function(m) m.Contains(part))
     End Function
 
-    Private Sub AnswerBoxes(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        Const flags = BindingFlags.NonPublic Or BindingFlags.Instance
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
-            Dim text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-            Messages.Add(f.Text & " | " & text)
-            Dim buttons = f.Controls.OfType(Of Button)().ToList()
-            Dim wanted As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
-            Dim b = buttons.FirstOrDefault(Function(x) x.DialogResult = wanted)
-            If b Is Nothing Then b = buttons.FirstOrDefault(Function(x) x.DialogResult = DialogResult.OK)
-            If b Is Nothing Then b = buttons.First()
-            b.PerformClick()
+            If Not f.Visible Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(f.Text & " | " & CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
+                Dim buttons = f.Controls.OfType(Of Button)().ToList()
+                Dim wanted As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
+                Dim b = buttons.FirstOrDefault(Function(x) x.DialogResult = wanted)
+                If b Is Nothing Then b = buttons.FirstOrDefault(Function(x) x.DialogResult = DialogResult.OK)
+                If b Is Nothing Then b = buttons.First()
+                b.PerformClick()
+            ElseIf f.GetType().Name = "DialogForm" Then
+                Dim dialog = f.GetType().GetField("owner", flags).GetValue(f)
+                If Not TypeOf dialog Is FileDialog Then Continue For
+                Dim field = Function(name As String) GetType(FileDialog).GetField(name, flags).GetValue(dialog)
+                If FileAnswers.Count = 0 Then
+                    CType(field("cancelButton"), Button).PerformClick()
+                Else
+                    CType(field("fileNameComboBox"), ComboBox).Text = FileAnswers.Dequeue()
+                    CType(field("openSaveButton"), Button).PerformClick()
+                End If
+            End If
         Next
     End Sub
 End Module
