@@ -228,12 +228,12 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
 
         ' create Schema
         '--------------
-        Dim frmDate As String = frm.Kin.Substring(frm.Kin.LastIndexOf("\") + 1, frm.Kin.IndexOf(".") - frm.Kin.LastIndexOf("\") - 1)
+        Dim frmDate As String = frm.Kin.Substring(frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, frm.Kin.IndexOf(".") - frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
         num = 3  'number of labels
         labelSchema(0) = CStr(num) : labelSchema(1) = "CoordNumber" : labelSchema(2) = "Time" : labelSchema(3) = "Height"
         For i = 1 To num : changePos(i) = False : changeText(i, 1) = "" : changeText(i, 2) = "" : Next
-        ' The schema is named after the coordinate file name between the last backslash and the
-        ' first dot, e.g. "C:\net\a.kin" gives "a". A dot in a folder name makes that length
+        ' The schema is named after the coordinate file name between the last path separator and
+        ' the first dot, e.g. "C:\net\a.kin" gives "a". A dot in a folder name makes that length
         ' negative and Substring throws.
         saveInfo = saveSchema(parentID, 0, frmDate, labelSchema, changePos, changeText)
         schemaID = saveInfo.classID
@@ -279,7 +279,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
                 ' already exists, the new ones are P-LSQUNET_1 and P-LSQUNET_3.
                 ImpAreaCounter = ImpAreaCounter + 1
                 ' Only slot 1 is used; each point overwrites the previous one.
-                ModuleGlobal.pubImpAreaPoints(1).ID = savePoint("P-LSQUNET_" & ImpAreaCounter, newPoint.X, newPoint.Y, pubActiveColor, 2, pubActiveLayer, True, 0)
+                ModuleGlobal.pubImpAreaPoints(1).ID = savePoint("P-LSQUNET_" & ImpAreaCounter, newPoint.X, newPoint.Y, pubActiveColor, 2, layerID, True, 0)
                 ModuleGlobal.pubImpAreaPoints(1).old = False
                 parentID = 1
                 elemID = elemID + 1

@@ -57,6 +57,24 @@ Partial Public Class FormJalreTra
 
     End Sub
 
+    Private Sub NetworkAdjustmentToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NetworkAdjustmentToolStripMenuItem.Click
+        ' activate Network Adjustment Dialogue
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveTopo = 0
+        frmnetzaus = New FormAusgleichung()
+        ' The form's Tag gives pubActiveVK again whenever the mouse enters it.
+        pubActiveVK = enumVK.NetworkAdjustment
+        frmnetzaus.Tag = pubActiveVK
+        setLanguage(0)
+
+        frmnetzaus.Show()
+
+    End Sub
+
 
     Private Sub ContourLevelsOnToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLevelsOnToolStripMenuItem.Click
         ' The contour flag is only set once contour levels have been calculated. Otherwise the
