@@ -247,7 +247,7 @@ namespace WinAppTaldelix
             {
                 if (!b.Used || b.Fest) continue;
                 if (b.Code == "la" || b.Code == "ha")
-                    if (b.P1.Idx[b.Comp] == 0) continue;   // a stochastic component of a point that is not estimated
+                    if (b.P1.Idx[b.Comp] == 0) continue;   // a later la/ha of the point has sigma 0
                 rows.Add(b);
                 if (b.Code != "hr") continue;
                 b.Or = oris.Find(x => x.St == b.P1);
@@ -516,6 +516,8 @@ namespace WinAppTaldelix
                 or.O = Norm(or.O);
                 or.S = s0 * Math.Sqrt(Q[or.Idx, or.Idx]);
             }
+            // CoordsAdj: the points with an estimated component (the new points), in .kin order,
+            // DD rows each in .kin field order (N, E / H / N, E, H); fully fixed points are left out.
             var neu = pts.FindAll(Geschaetzt);
             CoordsCnt = neu.Count;
             CoordsAdj = new double[DD * CoordsCnt + 1, 2];
@@ -553,8 +555,8 @@ namespace WinAppTaldelix
         /// <summary>Result fields of one .mot/report row: adjusted value, v in sigma units, w.</summary>
         string[] Resultat(Beob b)
         {
-            if (b.Fest) return new[] { "", "", "", T("Festpunkt (σ = 0)", "fixed (σ = 0)") };
-            if (!b.Used || !rows.Contains(b)) return new[] { "", "", "", T("nicht verwendet", "not used") };
+            if (b.Used && b.Fest) return new[] { "", "", "", T("Festpunkt (σ = 0)", "fixed (σ = 0)") };
+            if (!rows.Contains(b)) return new[] { "", "", "", T("nicht verwendet", "not used") };
             int dec = b.Winkel ? 5 : 4;
             return new[] { F(b.Winkel ? Norm(b.F) : b.F, dec), F(b.V * (b.Winkel ? FW : FM), 4), F(b.W, 2),
                            b.Rew ? T("umgewichtet", "re-weighted") : "" };
@@ -579,8 +581,7 @@ namespace WinAppTaldelix
                 {
                     Beob b = obs[j];
                     string[] r = Resultat(b);
-                    if (b.Fest) sb.Append(" F");
-                    else if (r[0] == "") sb.Append(" -");
+                    if (r[0] == "") sb.Append(b.Used && b.Fest ? " F" : " -");
                     else sb.Append(" " + r[0] + " " + r[1] + " " + r[2] + (b.Rew ? " *" : ""));
                 }
                 sb.Append("\r\n");

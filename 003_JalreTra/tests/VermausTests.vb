@@ -108,6 +108,9 @@ Public Class VermausTests
         StringAssert.StartsWith(finished, frm.RichTextBoxStatus.Text)
         Assert.AreEqual(points + 2, pubCountPoint)
         StringAssert.StartsWith("11 5100.0000 1050.0000 251.23", File.ReadAllLines(Path.Combine(dir, "net1d.kot"))(1))
+        ' without an orientation file the form names the .oot bare, so it lands in the current folder
+        Assert.IsTrue(File.Exists("lSquNet.oot"))
+        File.Delete("lSquNet.oot")
 
         ' the same net with no fixed point
         File.WriteAllText(Path.Combine(dir, "net1d.kin"), File.ReadAllText(Path.Combine(dir, "net1d.kin")).Replace(" 1" & vbCr, " 0" & vbCr))
