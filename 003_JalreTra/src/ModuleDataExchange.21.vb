@@ -69,6 +69,9 @@ Partial Module ModuleDataExchange
 
         textvalues(0) = CStr(airNr)
 
+        Dim metarServer As String = Environ("JALRETRA_METAR_SERVER")
+        If metarServer = "" Then metarServer = "ftp://tgftp.nws.noaa.gov"
+
         textstring = pubDataDir & "\ICAObiggest.txt"
         headerstring = ";"
 
@@ -88,7 +91,9 @@ Partial Module ModuleDataExchange
             values(2) = intPointsAir(1).Trim
             values(3) = intPointsAir(2).Trim
 
-            htmlPath = "ftp://tgftp.nws.noaa.gov/data/observations/metar/decoded/" _
+            ' The server is the NOAA one unless the setting JALRETRA_METAR_SERVER (environment
+            ' variable) names another, e.g. ftp://127.0.0.1:2121 for stubs/metar-ftp.
+            htmlPath = metarServer + "/data/observations/metar/decoded/" _
                                                    + values(3).Trim + ".TXT"
             Dim htmlFile As String = "NASAweatherICAO.txt"   'ICAO 
 
@@ -239,7 +244,8 @@ Partial Module ModuleDataExchange
                                     posEnd = lineread.IndexOf("hPa")
                                     assValues(5) = CStr(lineread.Substring(pos + 1, posEnd - pos - 1)).Trim + "hPa"
                                 Else
-                                    If lineread.StartsWith("Wind") Then
+                                    ' "Wind:", as "Wind" alone also takes the later "Windchill:" line.
+                                    If lineread.StartsWith("Wind:") Then
                                         pos = lineread.IndexOf(":")
                                         posEastN = lineread.IndexOf("MPH")
                                         posEastS = lineread.Length - 1
@@ -337,9 +343,11 @@ Partial Module ModuleDataExchange
                         MsgBox("Position in File " & htmlPath & " could not be read/parsed!", MsgBoxStyle.Exclamation, "Data")
                     End If
                 End If
+                ' Closed only when it was opened: FileClose(0) would close every file, the airport
+                ' list too, when the first download fails.
+                FileClose(hdrNr)
             Else
             End If
-            FileClose(hdrNr)
 
             ' The map is cleared and redrawn after every airport, so each station shows up as soon
             ' as it is stored.
