@@ -35,8 +35,8 @@ Partial Public Class FormAusgleichung
         End If
 
         'Gewichtseinheit
-        TextBoxGewichtseinheit.Text = "1000,0"
-        TextBoxRefraktion.Text = "0,13"
+        TextBoxGewichtseinheit.Text = Format(1000.0, "0.0")
+        TextBoxRefraktion.Text = Format(0.13, "0.00")
 
         'Längenmetrik
         ComboBoxMetrik.Items.Clear()
@@ -56,10 +56,10 @@ Partial Public Class FormAusgleichung
         ComboBoxWinkel.Items.Add("mgon")
         ComboBoxWinkel.SelectedIndex = 0
 
-        TextBoxVarianzfaktor.Text = "1,0"
-        TextBoxDeltaX.Text = "0,01"
+        TextBoxVarianzfaktor.Text = Format(1.0, "0.0")
+        TextBoxDeltaX.Text = Format(0.01, "0.00")
         TextBoxIterationen.Text = "1"
-        TextBoxRegeFaktor.Text = "2,0"
+        TextBoxRegeFaktor.Text = Format(2.0, "0.0")
 
         ' Koordinaten-Datei
         countKoord = 0

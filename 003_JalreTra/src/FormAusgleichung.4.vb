@@ -292,7 +292,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
 
             parentID = 1
             elemID = elemID + 1
-            succ = saveData(parentID, pubCountPoint, schemaID, vals)
+            succ = saveData(parentID, ModuleGlobal.pubImpAreaPoints(1).ID, schemaID, vals)
         Next i
         ' ===== end save coordinates as points =======
 
