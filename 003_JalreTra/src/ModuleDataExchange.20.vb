@@ -27,8 +27,8 @@ Partial Module ModuleDataExchange
         m = Round((degreeAbso - d) * 60)
 
         ' The part after the dot is whole minutes padded to two digits, not a decimal fraction.
-        ' For example 12.5 gives "12.30", -7.25 gives "-7.15" and 3.0833 gives "3.05".
-        degreeStr = CStr(sig * d) + "." + Format(m, "00")
+        ' For example 12.5 gives "12.30", -7.25 gives "-7.15", -0.5 gives "-0.30" and 3.0833 gives "3.05".
+        degreeStr = IIf(sig < 0, "-", "") + CStr(d) + "." + Format(m, "00")
 
         formatDEGdec2DEGhex = degreeStr
     End Function

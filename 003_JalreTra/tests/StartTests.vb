@@ -1,4 +1,5 @@
-<TestFixture>
+' Runs first: it reads the messages of the start, which NewProject clears.
+<TestFixture, Order(0)>
 Public Class StartTests
 
     <Test>
