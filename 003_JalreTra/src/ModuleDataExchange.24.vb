@@ -26,7 +26,7 @@ Partial Module ModuleDataExchange
         Dim indices As mgisINDICES
         Dim countP, countL, countML, countA, isIn, multiID, multiID2 As Long
         Dim normPoi(pubSizeIDref + 1) As mgisPOINTXY
-        Dim locpx(pubSizeIDref) As Long, locpo(pubSizeIDref) As Long
+        Dim locpx(pubSizeIDref + 1) As Long, locpo(pubSizeIDref) As Long
         Dim xs(), ys() As String
 
         readOpenCartoDBxml = False
