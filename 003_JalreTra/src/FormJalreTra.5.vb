@@ -57,6 +57,41 @@ Partial Public Class FormJalreTra
 
     End Sub
 
+    Private Sub FreeStationingMeasToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreeStationingMeasToolStripMenuItem.Click
+        ' activate Free Stationing Dialogue: Measurement
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveTopo = 0
+        ' Open in the other mode: closing re-creates frmstation, so Load sets up this mode.
+        If frmstation.Visible And CInt(frmstation.Tag) <> enumVK.StationingMeasure Then frmstation.Close()
+        frmstation.Tag = enumVK.StationingMeasure
+        pubActiveVK = enumVK.StationingMeasure
+        setLanguage(0)
+
+        frmstation.Show()
+
+    End Sub
+
+    Private Sub FreeStationingPlanToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreeStationingPlanToolStripMenuItem.Click
+        ' activate Free Stationing Dialogue: Stake-Out
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveTopo = 0
+        If frmstation.Visible And CInt(frmstation.Tag) <> enumVK.StationingStakeOut Then frmstation.Close()
+        frmstation.Tag = enumVK.StationingStakeOut
+        pubActiveVK = enumVK.StationingStakeOut
+        setLanguage(0)
+
+        frmstation.Show()
+
+    End Sub
+
 
     Private Sub ContourLevelsOnToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLevelsOnToolStripMenuItem.Click
         ' The contour flag is only set once contour levels have been calculated. Otherwise the

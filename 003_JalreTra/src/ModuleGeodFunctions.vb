@@ -3906,7 +3906,7 @@ Module ModuleGeodFunctions
         shY = (sumY2 - pb * sumY1 + pa * sumX1) / cnt
         scl = Sqrt(pa * pa + pb * pb)
         ' The rotation is in gon.
-        rot = Atan(pa / pb) / (PI / 200)
+        rot = Atan2(pa, pb) / (PI / 200)
         For i = 1 To N
             x2T(i) = shX + scl * y1K(i) * Sin(rot * (PI / 200)) + scl * x1K(i) * Cos(rot * (PI / 200))
             y2T(i) = shY + scl * y1K(i) * Cos(rot * (PI / 200)) - scl * x1K(i) * Sin(rot * (PI / 200))
