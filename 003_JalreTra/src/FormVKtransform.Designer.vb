@@ -386,12 +386,14 @@ Partial Class FormVKtransform
         '
         'IdSys1X
         '
+        Me.IdSys1X.DefaultCellStyle = DataGridViewCellStyle2
         Me.IdSys1X.HeaderText = "X (Rechts)"
         Me.IdSys1X.Name = "IdSys1X"
         Me.IdSys1X.Width = 95
         '
         'IdSys1Y
         '
+        Me.IdSys1Y.DefaultCellStyle = DataGridViewCellStyle2
         Me.IdSys1Y.HeaderText = "Y (Hoch)"
         Me.IdSys1Y.Name = "IdSys1Y"
         Me.IdSys1Y.Width = 95
@@ -430,18 +432,21 @@ Partial Class FormVKtransform
         '
         'MeasXorDist
         '
+        Me.MeasXorDist.DefaultCellStyle = DataGridViewCellStyle2
         Me.MeasXorDist.HeaderText = "X (Rechts)"
         Me.MeasXorDist.Name = "MeasXorDist"
         Me.MeasXorDist.Width = 95
         '
         'MeasYorDir
         '
+        Me.MeasYorDir.DefaultCellStyle = DataGridViewCellStyle2
         Me.MeasYorDir.HeaderText = "Y (Hoch)"
         Me.MeasYorDir.Name = "MeasYorDir"
         Me.MeasYorDir.Width = 95
         '
         'MeasHeight
         '
+        Me.MeasHeight.DefaultCellStyle = DataGridViewCellStyle2
         Me.MeasHeight.HeaderText = "Höhe"
         Me.MeasHeight.Name = "MeasHeight"
         Me.MeasHeight.Width = 60

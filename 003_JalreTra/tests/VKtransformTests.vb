@@ -70,7 +70,7 @@ Public Class VKtransformTests
             Dim l = toLocal(55, 55)
             Dim row = f.DataGridViewMeasPnt.Rows(0)
             Assert.AreEqual(Math.Sqrt(l.X * l.X + l.Y * l.Y), CDbl(row.Cells(4).Value), 0.0001)
-            Assert.AreEqual(Math.Atan2(l.X, l.Y) * 200 / Math.PI, CDbl(row.Cells(5).Value), 0.0001)
+            Assert.AreEqual((Math.Atan2(l.X, l.Y) * 200 / Math.PI + 400) Mod 400, CDbl(row.Cells(5).Value), 0.0001)
         Finally
             f.ButtonOK.PerformClick()
         End Try
@@ -144,6 +144,37 @@ Public Class VKtransformTests
             f.ButtonMeasPntAdd.PerformClick()
             f.ButtonCalcNewPnts.PerformClick()
             Assert.AreEqual("", Convert.ToString(f.DataGridViewMeasPnt.Rows(0).Cells(4).Value))
+        Finally
+            f.ButtonOK.PerformClick()
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub MeasuredPointsFromFileAsDistanceAndDirection()
+        MainWindow()
+        Dim file = Path.Combine(Path.GetTempPath(), "vktransform_polar.txt")
+        IO.File.WriteAllLines(file, {"7 100 100 12.5", "8 50,0 200"})
+        Dim f = openStation(MainWindow().FreeStationingMeasToolStripMenuItem)
+        Try
+            ' Station at GIS (1000, 2000), local axes parallel to the GIS axes.
+            f.ComboBoxCoordType.SelectedIndex = 1
+            For Each p In {(0.0, 1000.0, 2100.0), (100.0, 1100.0, 2000.0)}
+                f.TextBoxIdPntXsys1.Text = "100" : f.TextBoxIdPntYsys1.Text = txt(p.Item1)
+                f.TextBoxIdPntXsys2.Text = txt(p.Item2) : f.TextBoxIdPntYsys2.Text = txt(p.Item3)
+                f.ButtonIdPntAdd.PerformClick()
+            Next
+            f.ButtonCalcTrafoPar.PerformClick()
+            FileAnswers.Enqueue(file)
+            f.ButtonMeasPntLoadPick.PerformClick()
+            f.ButtonCalcNewPnts.PerformClick()
+            Dim rows = f.DataGridViewMeasPnt.Rows
+            Assert.AreEqual(2, rows.Count)
+            Assert.AreEqual("7", rows(0).Cells(0).Value)
+            Assert.AreEqual(12.5, CDbl(rows(0).Cells(3).Value))
+            Assert.AreEqual(1100.0, CDbl(rows(0).Cells(4).Value), 0.0001)
+            Assert.AreEqual(2000.0, CDbl(rows(0).Cells(5).Value), 0.0001)
+            Assert.AreEqual(1000.0, CDbl(rows(1).Cells(4).Value), 0.0001)
+            Assert.AreEqual(1950.0, CDbl(rows(1).Cells(5).Value), 0.0001)
         Finally
             f.ButtonOK.PerformClick()
         End Try
