@@ -30,7 +30,7 @@ Public Class FormIconManager
             If ext = "jpg" Or ext = "jpeg" Or ext = "gif" Or ext = "bmp" Or ext = "JPG" Or ext = "JPEG" Or ext = "GIF" Or ext = "BMP" Then
                 ' Only the file name is kept, because pubIconName stores names relative to
                 ' pubIconDir.
-                ComboBoxIconFile.Items.Add(str.Substring(str.LastIndexOf("\") + 1, str.Length - str.LastIndexOf("\") - 1))
+                ComboBoxIconFile.Items.Add(IO.Path.GetFileName(str))
             End If
         Next
 
@@ -158,7 +158,7 @@ Public Class FormIconManager
         Dim iconbitmap As Bitmap
         Dim rec As Rectangle
         Try
-            iconbitmap = New Bitmap(pubIconDir & "\" & iconfilesel)
+            iconbitmap = New Bitmap(pubIconDir & IO.Path.DirectorySeparatorChar & iconfilesel)
             ButtonSaveAssign.Enabled = True
         Catch
             If pubLanguage = 1 Then
@@ -194,7 +194,7 @@ Public Class FormIconManager
         Try
             ' The file is loaded before anything is written, so an unreadable file leaves the
             ' stored assignment unchanged.
-            iconbitmap = New Bitmap(pubIconDir & "\" & iconfilesel)
+            iconbitmap = New Bitmap(pubIconDir & IO.Path.DirectorySeparatorChar & iconfilesel)
             pubIconName(iconvert1 + iconattr - 1, 1) = iconfilesel
             If CheckBoxTransparenz.Checked = True Then
                 pubIconName(iconvert1 + iconattr - 1, 0) = "1"

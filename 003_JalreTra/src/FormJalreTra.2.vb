@@ -322,7 +322,7 @@ Partial Public Class FormJalreTra
         cfgFile = prefix & "cfg.xml"
 
         pubNetzDir = Application.StartupPath & "\LSquNet"
-        pubIconDir = Application.StartupPath & "\Icons"
+        pubIconDir = Application.StartupPath & IO.Path.DirectorySeparatorChar & "Icons"
 
         ' Zeitaufwand für Programmstart messen
         Dim staTime As System.Threading.Thread

@@ -247,6 +247,8 @@ Partial Public Class FormJalreTra
             ' --------------------------------------------------------------------------------------------------------
             ReDim pubLocationNames(pubSizeLocations)
             ReDim pubLocationCoords(pubSizeLocations)
+            ReDim pubLocationScales(pubSizeLocations)
+            pubCountLocations = 0
         Catch
             pubSizeLocations = OldSizeLocations
             If pubLanguage = 1 Then
@@ -275,7 +277,7 @@ Partial Public Class FormJalreTra
     End Sub
 
     Private Sub HTMLhelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HTMLhelpToolStripMenuItem.Click
-        Help.ShowHelp(Me, "JalreTrahelp.htm")
+        Help.ShowHelp(Me, AppDomain.CurrentDomain.BaseDirectory & "JalreTrahelp.htm")
     End Sub
 
     Private Sub MainVersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainVersionToolStripMenuItem.Click

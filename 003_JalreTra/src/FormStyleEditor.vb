@@ -760,7 +760,7 @@ Public Class FormStyleEditor
                 ' Codes 7..14 map to rows 1..8 of pubHatchName. For example, "Hatch Meadow" (code
                 ' 7) uses row 1. Image.FromFile throws if the file is missing or is not a valid
                 ' image, and it keeps the file locked while the image is alive.
-                im = System.Drawing.Image.FromFile(pubIconDir + "\" + pubHatchName(style - 6, 1))
+                im = System.Drawing.Image.FromFile(pubIconDir + IO.Path.DirectorySeparatorChar + pubHatchName(style - 6, 1))
                 br = New TextureBrush(im) : penType = New Pen(Color.FromArgb(col.red, col.grn, col.blu))
             End If
 

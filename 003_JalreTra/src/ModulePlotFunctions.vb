@@ -1030,7 +1030,7 @@ exitPlotText:
                 ' Icon n = psize - 100. Column 1 holds the file name in pubIconDir, and column 0 =
                 ' "1" makes white transparent.
                 Try
-                    bmp = New Bitmap(pubIconDir & "\" & pubIconName(psize - 100, 1))
+                    bmp = New Bitmap(pubIconDir & IO.Path.DirectorySeparatorChar & pubIconName(psize - 100, 1))
                 Catch
                     bmp = New Bitmap(21, 21)
                     bmp.SetPixel(11, 11, Color.Black)
