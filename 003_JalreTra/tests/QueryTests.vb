@@ -7,9 +7,6 @@ Imports System.Globalization
 <TestFixture>
 Public Class QueryTests
 
-    ''' <summary>Answers for the next InputBox windows; when empty an InputBox is cancelled.</summary>
-    Private Shared ReadOnly InputAnswers As New Queue(Of String)
-    Private Shared inputHooked As Boolean
     Private Shared cityCls, riverCls, lakeCls As Long
 
     Private Shared Function Tmp() As String
@@ -18,18 +15,6 @@ Public Class QueryTests
         Return dir
     End Function
 
-    ' Mono's InputBox is a plain Form with a TextBox and OK/Cancel buttons.
-    Private Shared Sub AnswerInputBoxes(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible OrElse f.GetType() IsNot GetType(Form) Then Continue For
-            Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-            If box Is Nothing Then Continue For
-            Dim wanted = DialogResult.Cancel
-            If InputAnswers.Count > 0 Then box.Text = InputAnswers.Dequeue() : wanted = DialogResult.OK
-            f.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = wanted).PerformClick()
-        Next
-    End Sub
-
     ''' <summary>
     ''' An empty map with three classes: four cities (code, name, inhabitants), a polyline of two
     ''' segments and a single line (name, length), and a lake (name, depth). Coordinates lie on
@@ -37,11 +22,6 @@ Public Class QueryTests
     ''' </summary>
     Private Shared Sub BuildMap()
         NewProject()
-        If Not inputHooked Then
-            inputHooked = True
-            AddHandler Application.Idle, AddressOf AnswerInputBoxes
-        End If
-        InputAnswers.Clear()
         cityCls = AddClass(1, "OCDB_City", "code", "name", "inhabitants")
         AddPoint(9.05, 48.1, "1001", "Alpha", "500")
         AddPoint(9.2, 48.2, "2001", "Beta", "1500")
@@ -262,7 +242,9 @@ Public Class QueryTests
             Dim lines = getActiveLines(0), points = getVisiblePoints(0)
             FileAnswers.Enqueue(file.Replace(".xml", "Lin.xml"))
             main.OCDBinToolStripMenuItem.PerformClick()
-            readOpenCartoDBxml(file.Replace(".xml", "Pnt.xml"), False)
+            FileAnswers.Enqueue(file.Replace(".xml", "Pnt.xml"))
+            Answers.Enqueue(DialogResult.No)
+            main.OCDBinToolStripMenuItem.PerformClick()
             Assert.AreEqual({lines, 2 * points}, {getActiveLines(0), getVisiblePoints(0)})
         Next
         ' degrees.minutes keep the sign of a coordinate between -1 and 0

@@ -1,5 +1,4 @@
-' Runs first: it reads the messages of the start, which NewProject clears.
-<TestFixture, Order(0)>
+<TestFixture>
 Public Class StartTests
 
     <Test>
@@ -7,7 +6,7 @@ Public Class StartTests
         Dim main = MainWindow()
         Assert.IsTrue(initDone)
         Assert.IsTrue(main.Visible)
-        Assert.IsNotNull(LastMessage("Standard"))
+        Assert.IsTrue(StartMessages.Any(Function(m) m.Contains("Standard")))
         Assert.AreSame(main, frmplot)
         Assert.IsNotNull(frmstation)
         Assert.IsFalse(frmSplash.Visible)

@@ -13,6 +13,10 @@ Public Module TestSupport
     Public Answers As New Queue(Of DialogResult)
     ''' <summary>File names for the next open/save dialogs; when empty a dialog is cancelled.</summary>
     Public FileAnswers As New Queue(Of String)
+    ''' <summary>Texts for the next InputBox windows; when empty an InputBox is cancelled.</summary>
+    Public InputAnswers As New Queue(Of String)
+    ''' <summary>The message box texts of the program's start.</summary>
+    Public StartMessages As List(Of String)
     Private main As FormJalreTra
 
     Public Function MainWindow() As FormJalreTra
@@ -21,6 +25,7 @@ Public Module TestSupport
             main = New FormJalreTra
             main.Show()
             Application.DoEvents()
+            StartMessages = Messages.ToList()
             ' The program's folders lie beside its exe; under the test runner that is this folder.
             Dim here = TestContext.CurrentContext.TestDirectory
             pubDataDir = Path.Combine(here, "Data")
@@ -35,6 +40,7 @@ Public Module TestSupport
         MainWindow()
         Answers.Clear()
         FileAnswers.Clear()
+        InputAnswers.Clear()
         Answers.Enqueue(DialogResult.Yes)
         main.NewToolStripMenuItem.PerformClick()
         Messages.Clear()
@@ -53,10 +59,15 @@ Public Module TestSupport
                 Messages.Add(f.Text & " | " & CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
                 Dim buttons = f.Controls.OfType(Of Button)().ToList()
                 Dim wanted As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
-                Dim b = buttons.FirstOrDefault(Function(x) x.DialogResult = wanted)
-                If b Is Nothing Then b = buttons.FirstOrDefault(Function(x) x.DialogResult = DialogResult.OK)
+                ' Mono's message box buttons are known by their text, not by their DialogResult.
+                Dim b = buttons.FirstOrDefault(Function(x) x.Text.Replace("&", "") = wanted.ToString())
                 If b Is Nothing Then b = buttons.First()
                 b.PerformClick()
+            ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox)().Any() Then
+                ' Mono's InputBox is a plain Form with a TextBox and OK/Cancel buttons.
+                Dim wanted = DialogResult.Cancel
+                If InputAnswers.Count > 0 Then f.Controls.OfType(Of TextBox)().First().Text = InputAnswers.Dequeue() : wanted = DialogResult.OK
+                f.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = wanted).PerformClick()
             ElseIf f.GetType().Name = "DialogForm" Then
                 Dim dialog = f.GetType().GetField("owner", flags).GetValue(f)
                 If Not TypeOf dialog Is FileDialog Then Continue For
