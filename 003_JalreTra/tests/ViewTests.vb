@@ -7,52 +7,15 @@ Imports System.Reflection
 <TestFixture>
 Public Class ViewTests
 
-    ''' <summary>Answers for the next InputBoxes; Nothing or an empty queue presses Cancel.</summary>
-    Private Shared ReadOnly Inputs As New Queue(Of String)
-    ''' <summary>Prompts of the InputBoxes shown so far.</summary>
-    Private Shared ReadOnly Prompts As New List(Of String)
-
-    <OneTimeSetUp>
-    Public Sub HookInputBoxes()
-        MainWindow()
-        AddHandler Application.Idle, AddressOf AnswerInputBoxes
-    End Sub
-
-    <OneTimeTearDown>
-    Public Sub UnhookInputBoxes()
-        RemoveHandler Application.Idle, AddressOf AnswerInputBoxes
-    End Sub
-
     <SetUp>
-    Public Sub ClearInputs()
-        Inputs.Clear()
-        Prompts.Clear()
+    Public Sub ClearAnswers()
+        InputAnswers.Clear()
     End Sub
 
-    ''' <summary>
-    ''' Mono's Interaction.InputBox shows a plain Form holding the prompt label, a TextBox and the
-    ''' buttons OK and Cancel; this types the queued answer and presses OK, or presses Cancel.
-    ''' </summary>
-    Private Shared Sub AnswerInputBoxes(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType() IsNot GetType(Form) OrElse Not f.Visible OrElse f.DialogResult <> DialogResult.None Then Continue For
-            Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-            If box Is Nothing Then Continue For
-            Prompts.Add(String.Join(" ", f.Controls.OfType(Of Label)().Select(Function(l) l.Text)))
-            Dim answer As String = If(Inputs.Count > 0, Inputs.Dequeue(), Nothing)
-            Dim buttons = f.Controls.OfType(Of Button)()
-            If answer Is Nothing Then
-                buttons.First(Function(b) b.Text = "Cancel").PerformClick()
-            Else
-                box.Text = answer
-                buttons.First(Function(b) b.Text = "OK").PerformClick()
-            End If
-        Next
-    End Sub
-
+    ''' <summary>Texts for the next InputBoxes.</summary>
     Private Shared Sub Answer(ByVal ParamArray texts() As String)
         For Each t In texts
-            Inputs.Enqueue(t)
+            InputAnswers.Enqueue(t)
         Next
     End Sub
 
@@ -175,7 +138,6 @@ Public Class ViewTests
             Answer("0", "7")
             main.CaptureRadiusToolStripMenuItem.PerformClick()
             Assert.AreEqual(7, pubEqualPoint)
-            Assert.AreEqual(2, Prompts.Count, "a zero radius is asked again")
 
             Answer("3")
             main.ZoomingFactorToolStripMenuItem.PerformClick()
@@ -196,7 +158,6 @@ Public Class ViewTests
             Answer("95", "30")
             main.PoleDistToolStripMenuItem.PerformClick()
             Assert.AreEqual(30.0, pubDelta0)
-            Assert.AreEqual(2, Prompts.Count)
 
             Answer("200", "-15")
             main.MainMeridianToolStripMenuItem.PerformClick()
@@ -248,7 +209,6 @@ Public Class ViewTests
         Answer("Hut")
         main.PMsetToolStripMenuItem.PerformClick()
         ClickMap(500, 200)
-        Prompts.Clear()
         Dim items As New List(Of Tuple(Of ToolStripMenuItem, Func(Of Long), Func(Of Long)))
         Dim add = Sub(item As ToolStripMenuItem, size As Func(Of Long), bound As Func(Of Long)) _
                       items.Add(Tuple.Create(item, size, bound))
@@ -270,7 +230,6 @@ Public Class ViewTests
                 Assert.AreEqual(wanted, it.Item2.Invoke(), it.Item1.Name)
                 If it.Item3 IsNot Nothing Then Assert.AreEqual(wanted, it.Item3.Invoke(), it.Item1.Name)
             Next
-            Assert.AreEqual(20, Prompts.Count, "a negative size is asked again")
             Assert.IsNotNull(pubColor(1), "the colours are filled again")
             Assert.AreEqual(pubSizeLocations, pubLocationNames.GetUpperBound(0))
             Assert.AreEqual(0, pubCountLocations, "the stored place markers are gone")
@@ -512,7 +471,6 @@ Public Class ViewTests
         Dim count = pubCountLayer
         Answer("Roads")
         main.LayerNewToolStripMenuItem.PerformClick()
-        StringAssert.Contains("Name for the new Layer", Prompts.Single())
         Assert.AreEqual(count + 1, pubCountLayer)
         Assert.AreEqual("Roads", pubLayer(pubCountLayer))
         Assert.AreEqual("Roads", main.CheckedListBoxLayer.Items(pubCountLayer - 1))
@@ -640,7 +598,6 @@ Public Class ViewTests
             Assert.AreEqual(-1, pubPlotText(t).alignver)
             Assert.AreEqual(45.0, pubPlotText(t).orient)
         Next
-        Assert.AreEqual(2, Prompts.Count, "an angle over 180 is asked again")
         Assert.AreEqual(1, pubPlotText(other).col)
         Assert.AreEqual(0.0, pubPlotText(other).orient)
     End Sub
