@@ -773,4 +773,44 @@ Public Class ViewTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub HeightProfileFollowsThePickedPolyline()
+        NewProject()
+        Dim main = MainWindow()
+        Window(0, 0, 100, 50)
+        Dim heights = NewClass(1, "Heights", "h")
+        SetAttributes(1, savePoint("P", 10, 10, 1, 3, 1, True, 0), heights, "100")
+        SetAttributes(1, savePoint("P", 90, 10, 1, 3, 1, True, 0), heights, "200")
+        SetAttributes(1, savePoint("P", 50, 40, 1, 3, 1, True, 0), heights, "150")
+        pubCountMultiLine += 1
+        Dim poly = pubCountMultiLine
+        Dim corner = saveLine("L", 0, 0, 20, 15, 60, 15, 1, 1, 1, True, poly, 1).eID
+        saveLine("L", corner, 0, 0, 0, 60, 30, 1, 1, 1, True, poly, 2)
+        main.HeightProfileCalcToolStripMenuItem.PerformClick()
+        Dim form = frmprofile
+        Try
+            form.ButtonPickLine.PerformClick()
+            Dim onLine = math2scrn(40, 15)
+            ClickMap(CInt(onLine.u), CInt(onLine.v))
+            Assert.AreEqual(CStr(poly), form.ButtonPickLine.Text)
+
+            form.ComboBoxClass.SelectedIndex = heights
+            form.ComboBoxAttrName.SelectedIndex = 1
+            form.ComboBoxMethode.SelectedIndex = 0
+            ' 1000 km is about 9 degrees: samples at 0, 9, ..., 36 and 40 on the first line, at 0,
+            ' 9 and 15 on the second.
+            form.TextBoxResolution.Text = "1000000"
+            form.ButtonBerechne.PerformClick()
+            Assert.AreEqual("9 Points interpolated!", form.LabelResult.Text)
+            Assert.AreEqual(100.0, pubProfileMAT.ymin, "nearest height at the start")
+            Assert.AreEqual(150.0, pubProfileMAT.ymax)
+
+            form.ButtonPickLine.PerformClick()
+            ClickMap(5, 5)
+            Assert.AreEqual("-1", form.ButtonPickLine.Text, "a miss picks no polyline")
+        Finally
+            form.Close()
+        End Try
+    End Sub
+
 End Class
