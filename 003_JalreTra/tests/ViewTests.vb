@@ -99,7 +99,7 @@ Public Class ViewTests
         NewProject()
         Dim main = MainWindow()
         Dim snap = pubEqualPoint, zoom = pubZOOMscale, pole = pubDelta0, meridian = pubLambda0
-        Dim dataDir = pubDataDir
+        Dim dataDir = pubDataDir, shown = pubShowImportElements
         Try
             pubEqualPoint = 7 : pubZOOMscale = 3 : pubDelta0 = 30.5 : pubLambda0 = -12
             pubDataDir = "/maps/data" : pubShowImportElements = True
@@ -125,7 +125,7 @@ Public Class ViewTests
             Assert.AreEqual(2, pubEqualPoint)
         Finally
             pubEqualPoint = snap : pubZOOMscale = zoom : pubDelta0 = pole : pubLambda0 = meridian
-            pubDataDir = dataDir
+            pubDataDir = dataDir : pubShowImportElements = shown
             File.Delete(pubPrefsFile)
         End Try
     End Sub
