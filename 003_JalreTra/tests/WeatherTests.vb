@@ -1,7 +1,6 @@
 ''' <summary>
-''' Cartography > Weather Viewer: the job through the handler's own functions (loadWorldBasedata,
-''' getWeatherData) against the stand-in report server stubs/metar-ftp started here, and the
-''' position rules of the report parser.
+''' Cartography > Weather Viewer: the job through its menu item against the stand-in report server
+''' stubs/metar-ftp started here, and the position rules of the report parser (getWeatherData).
 ''' </summary>
 <TestFixture>
 Public Class WeatherTests
@@ -64,9 +63,11 @@ Public Class WeatherTests
         Next
         StartServer()
 
-        Assert.IsTrue(loadWorldBasedata(0))
-        Assert.GreaterOrEqual(pubCountLine, 10)
-        Assert.IsTrue(getWeatherData(4))
+        InputAnswers.Enqueue("4")
+        MainWindow().WeatherViewerToolStripMenuItem.PerformClick()
+
+        ' The base map: coastlines and boundary lines are polylines of 70 and 19 segments.
+        Assert.GreaterOrEqual(pubCountLine, 89)
 
         Dim failed = If(pubLanguage = 1, "Herunterladen von ", "Download of ") & url & "/data/observations/metar/decoded/EHAM.TXT"
         Assert.IsNotNull(LastMessage(failed))
