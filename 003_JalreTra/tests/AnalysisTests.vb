@@ -1,0 +1,504 @@
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Map picks, measuring and area drawing (ModuleDataAnalysis, plotArea, printArea), driven like a
+''' user: a tool is chosen with the main window's own combo box, buttons and menu items, and the
+''' clicks go to its PicturePlot mouse handlers at screen positions from math2scrn.
+''' </summary>
+<TestFixture>
+Public Class AnalysisTests
+
+    <SetUp>
+    Public Sub StartMap()
+        NewProject()
+    End Sub
+
+    <TearDown>
+    Public Sub EndMap()
+        frmattr.Hide()
+        pubActiveData = 0
+        pubActiveGeoEdit = 0
+    End Sub
+
+    ' A click on the map: mouse down and up at pixel (u, v), as PicturePlot raises them.
+    Private Shared Sub ClickAt(ByVal p As ModuleBaseGeom.mgisPOINTUV, Optional ByVal button As MouseButtons = MouseButtons.Left)
+        Dim main = MainWindow()
+        Dim args As New MouseEventArgs(button, 1, p.u, p.v, 0)
+        For Each name In {"PicturePlot_MouseDown", "PicturePlot_MouseUp"}
+            main.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, New Object() {main.PicturePlot, args})
+        Next
+    End Sub
+
+    Private Shared Function Px(ByVal x As Double, ByVal y As Double) As ModuleBaseGeom.mgisPOINTUV
+        Return math2scrn(x, y)
+    End Function
+
+    ' Runs a job with the map drawn into a bitmap instead of the window, and returns the bitmap.
+    Private Shared Function Drawn(ByVal job As Action) As Bitmap
+        Dim bmp As New Bitmap(CInt(pubSCR.umax), CInt(pubSCR.vmax))
+        Dim screen = objgr
+        objgr = Graphics.FromImage(bmp)
+        Try
+            objgr.Clear(Color.White)
+            job()
+        Finally
+            objgr.Dispose()
+            objgr = screen
+        End Try
+        Return bmp
+    End Function
+
+    Private Shared Function Rgb(ByVal col As Integer) As Integer
+        Return Color.FromArgb(pubColors(col).red, pubColors(col).grn, pubColors(col).blu).ToArgb()
+    End Function
+
+    ' A metric map at 10 m a pixel, so round map positions fall on whole pixels.
+    Private Shared Sub ProjectedMap()
+        pubCRSMainTyp = 1
+        pubCRSMainUnit = 2
+        pubMAT.xmin = 0 : pubMAT.xmax = (pubSCR.umax - pubSCR.umin - 2 * pubSCR.rand) * 10
+        pubMAT.ymin = 0 : pubMAT.ymax = (pubSCR.vmax - pubSCR.vmin - 2 * pubSCR.rand) * 10
+    End Sub
+
+    ' The colours in the 3 x 3 pixels around (x, y).
+    Private Shared Function ColoursNear(ByVal bmp As Bitmap, ByVal x As Double, ByVal y As Double) As HashSet(Of Integer)
+        Dim found As New HashSet(Of Integer)
+        Dim c = Px(x, y)
+        For du = -1 To 1
+            For dv = -1 To 1
+                found.Add(bmp.GetPixel(c.u + du, c.v + dv).ToArgb())
+            Next
+        Next
+        Return found
+    End Function
+
+    ' The colours in the 9 x 9 pixels from (x, y) to the lower right.
+    Private Shared Function ColoursAt(ByVal bmp As Bitmap, ByVal x As Double, ByVal y As Double) As HashSet(Of Integer)
+        Dim found As New HashSet(Of Integer)
+        Dim c = Px(x, y)
+        For du = 0 To 8
+            For dv = 0 To 8
+                found.Add(bmp.GetPixel(c.u + du, c.v + dv).ToArgb())
+            Next
+        Next
+        Return found
+    End Function
+
+    ' A polyline with its own multiline number, saved as the polyline tool does.
+    Private Shared Function Polyline(ParamArray xy() As Double) As Long
+        Dim a, e As Long
+        pubCountMultiLine += 1
+        pubCountMultiLine2 += 1
+        a = savePoint("P", xy(0), xy(1), 1, 3, 1, False, 0)
+        For i = 2 To xy.Length - 2 Step 2
+            e = savePoint("P", xy(i), xy(i + 1), 1, 3, 1, False, 0)
+            saveLine("L", a, e, xy(i - 2), xy(i - 1), xy(i), xy(i + 1), 1, 1, 1, True, pubCountMultiLine, pubCountMultiLine2)
+            a = e
+        Next
+        Return pubCountMultiLine
+    End Function
+
+    ' An area on a closed ring of corners, saved as the area tool does; returns its index.
+    Private Shared Function Area(ByVal col As Integer, ByVal atyp As Integer, ByVal multi2 As Long, ParamArray xy() As Double) As Long
+        Dim n = xy.Length \ 2
+        Dim pIDs(n) As Long, lIDs(n) As Long
+        For i = 1 To n
+            pIDs(i) = savePoint("P", xy(2 * i - 2), xy(2 * i - 1), col, 3, 1, False, 0)
+        Next
+        For i = 1 To n
+            Dim j = i Mod n + 1
+            lIDs(i) = saveLine("L", pIDs(i), pIDs(j), 0, 0, 0, 0, col, 1, 1, False, 0, 0).line
+        Next
+        pIDs(0) = n : lIDs(0) = n
+        Return saveArea("A", pIDs, lIDs, col, atyp, 1, True, multi2, multi2)
+    End Function
+
+    Private Shared Function LinesOf(ByVal multi As Long) As List(Of Long)
+        Dim found As New List(Of Long)
+        For l As Long = 1 To pubCountLine
+            If pubPlotLine(l).activ And pubPlotLine(l).vis And pubPlotData(pubPlotLine(l).attr).multi = multi Then found.Add(l)
+        Next
+        Return found
+    End Function
+
+    Private Shared Function Number(ByVal message As String) As Double
+        Return Double.Parse(Regex.Match(message, ":\s*(-?[0-9.,]+)\s*$").Groups(1).Value)
+    End Function
+
+    ' ---- digitising ----------------------------------------------------------------------
+
+    <Test>
+    Public Sub DigitisePointDrawsIt()
+        Dim main = MainWindow()
+        main.ComboBoxDigitizer.SelectedIndex = 1
+        Dim bmp = Drawn(Sub() ClickAt(Px(10, 20)))
+
+        Assert.AreEqual(1, pubCountPoint)
+        Assert.IsTrue(pubPlotPoint(1).vis)
+        Assert.AreEqual(10, pubPlotPoint(1).x, 1)
+        Assert.AreEqual(20, pubPlotPoint(1).y, 1)
+        Assert.AreEqual(Rgb(pubActiveColor), bmp.GetPixel(Px(10, 20).u, Px(10, 20).v).ToArgb())
+        Assert.AreEqual(0, pubActiveDigitzer)
+    End Sub
+
+    <Test>
+    Public Sub DigitiseLineSnapsToAPointAndDrawsIt()
+        Dim main = MainWindow()
+        Dim old = savePoint("P_1", 40, 0, 1, 3, 1, True, 0)
+        main.ComboBoxDigitizer.SelectedIndex = 2
+        Dim target = Px(40, 0)
+        target.u += 3
+        Dim bmp = Drawn(Sub()
+                            ClickAt(Px(0, 0))
+                            ClickAt(target)
+                        End Sub)
+
+        Assert.AreEqual(1, pubCountLine)
+        Assert.AreEqual(old, pubPlotLine(1).eID, "the second click lies 3 pixels from the point")
+        Assert.AreEqual(2, pubCountPoint)
+        Assert.That(ColoursNear(bmp, 20, 0), Has.Member(Rgb(pubActiveColor)))
+    End Sub
+
+    <Test>
+    Public Sub DigitisePolylineMakesOneMultiline()
+        Dim main = MainWindow()
+        main.ComboBoxDigitizer.SelectedIndex = 3
+        ClickAt(Px(0, 0))
+        ClickAt(Px(20, 10))
+        ClickAt(Px(40, 0))
+        Dim bmp = Drawn(Sub() ClickAt(Px(40, 0), MouseButtons.Right))
+
+        Dim segments = LinesOf(pubCountMultiLine)
+        Assert.AreEqual(2, segments.Count)
+        Assert.AreEqual(pubPlotLine(segments(0)).eID, pubPlotLine(segments(1)).aID)
+        Assert.That(ColoursNear(bmp, 30, 5), Has.Member(Rgb(pubActiveColor)))
+        Assert.AreEqual(0, pubActiveDigitzer)
+    End Sub
+
+    <Test>
+    Public Sub DigitiseRectangleMakesFourSides()
+        Dim main = MainWindow()
+        main.ComboBoxDigitizer.SelectedIndex = 4
+        ClickAt(Px(0, 0))
+        Dim bmp = Drawn(Sub() ClickAt(Px(40, 30)))
+
+        Dim sides = LinesOf(pubCountMultiLine)
+        Assert.AreEqual(4, sides.Count)
+        Dim box = getMBR(2, sides(0))
+        Assert.AreEqual(0, box.xmin, 1)
+        Assert.AreEqual(40, box.xmax, 1)
+        Assert.AreEqual(30, box.ymax, 1)
+        Assert.That(ColoursNear(bmp, 40, 15), Has.Member(Rgb(pubActiveColor)))
+    End Sub
+
+    <Test>
+    Public Sub DigitiseAreaFillsItWithColourAndHatch()
+        Dim main = MainWindow()
+        main.ComboBoxColor.SelectedIndex = 1
+        main.ComboBoxAreaHatch.SelectedIndex = 5
+        main.ComboBoxDigitizer.SelectedIndex = 5
+        ClickAt(Px(0, 0))
+        ClickAt(Px(60, 0))
+        ClickAt(Px(60, 40))
+        ClickAt(Px(0, 40))
+        Dim bmp = Drawn(Sub() ClickAt(Px(0, 40), MouseButtons.Right))
+
+        Assert.AreEqual(1, pubCountArea)
+        Assert.AreEqual(4, pubPlotArea(1).pIDS(0))
+        Assert.AreEqual(5, pubPlotArea(1).atyp)
+        ' cross hatch: lines in the area colour over AntiqueWhite
+        Dim inside = ColoursAt(bmp, 30, 20)
+        Assert.That(inside, Has.Member(Rgb(2)))
+        Assert.That(inside, Has.Member(Color.AntiqueWhite.ToArgb()))
+    End Sub
+
+    ' ---- picking existing objects ---------------------------------------------------------
+
+    <Test>
+    Public Sub DeleteAnAreaByClick()
+        Dim main = MainWindow()
+        Dim a = Area(2, 0, 0, 0, 0, 60, 0, 60, 40, 0, 40)
+        main.ComboBoxDigitizer.SelectedIndex = 7
+        Answers.Enqueue(DialogResult.Yes)
+        ClickAt(Px(30, 20))
+
+        Assert.IsFalse(pubPlotArea(a).activ)
+    End Sub
+
+    <Test>
+    Public Sub ShowAttributesOfAClickedPoint()
+        Dim main = MainWindow()
+        Dim schema = saveSchema(1, 0, "Haus", {"1", "Name"}, {False, False}, New String(1, 2) {}).classID
+        pubActiveClass = schema
+        Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
+        pubPlotData(pubPlotPoint(p).attr).attr(1) = "Rathaus"
+        main.ButtonAttrShow.PerformClick()
+        ClickAt(Px(10, 20))
+
+        Assert.IsTrue(frmattr.Visible)
+        Assert.AreEqual(CStr(p), frmattr.LabelID.Text)
+        Assert.AreEqual("Haus", frmattr.LabelClass.Text)
+        Assert.AreEqual("Rathaus", frmattr.DataGridViewAttr.Rows(0).Cells(1).Value)
+    End Sub
+
+    <Test>
+    Public Sub ChangeAttributesOfAClickedPolylineAndSave()
+        Dim main = MainWindow()
+        Dim schema = saveSchema(2, 0, "Strasse", {"1", "Name"}, {False, False}, New String(1, 2) {}).classID
+        pubActiveClass = schema
+        Dim multi = Polyline(0, 0, 20, 0, 40, 10)
+        main.ButtonAttrEdit.PerformClick()
+        ClickAt(Px(10, 0))
+        frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "Hauptstrasse"
+        frmattr.ButtonSave.PerformClick()
+
+        For Each l In LinesOf(multi)
+            Assert.AreEqual("Hauptstrasse", pubPlotData(pubPlotLine(l).attr).attr(1))
+        Next
+        Assert.AreEqual(Color.Green, frmattr.ButtonSave.BackColor)
+    End Sub
+
+    <Test>
+    Public Sub CaptureAndDeleteAttributesOfAClickedArea()
+        Dim schema = saveSchema(3, 0, "Wald", {"1", "Art"}, {False, False}, New String(1, 2) {}).classID
+        Dim a = Area(3, 0, 0, 0, 0, 60, 0, 60, 40, 0, 40)
+        Dim data = pubPlotData(pubPlotArea(a).attr)
+        ' capture (Data > Attributes > capture sets mode 1)
+        pubActiveData = 1
+        ClickAt(Px(30, 20))
+        frmattr.ListBoxChangClass.SelectedIndex = CInt(schema)
+        frmattr.ButtonChangeClass.PerformClick()
+        frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "Buche"
+        frmattr.ButtonSave.PerformClick()
+        Assert.AreEqual(schema, data.cls)
+        Assert.AreEqual("Buche", data.attr(1))
+        ' delete (mode 3): the class link is removed
+        pubActiveData = 3
+        ClickAt(Px(30, 20))
+        frmattr.ListBoxChangClass.SelectedIndex = 0
+        Answers.Enqueue(DialogResult.Yes)
+        frmattr.ButtonChangeClass.PerformClick()
+        Assert.AreEqual(0, data.cls)
+    End Sub
+
+    <Test>
+    Public Sub ChangeContentAndAngleOfAClickedText()
+        Dim main = MainWindow()
+        Dim t = saveText("T", 10, 20, "alt", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
+        main.TChangeToolStripMenuItem.PerformClick()
+        InputAnswers.Enqueue("neu")
+        ClickAt(Px(10, 20))
+        Assert.AreEqual("neu", pubPlotText(t).inhalt)
+
+        main.TAngleSingleToolStripMenuItem.PerformClick()
+        Answers.Enqueue(DialogResult.Yes)
+        InputAnswers.Enqueue("45")
+        ClickAt(Px(10, 20))
+        Assert.AreEqual(45, pubPlotText(t).orient)
+    End Sub
+
+    <Test>
+    Public Sub MoveAClickedPoint()
+        Dim main = MainWindow()
+        Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
+        main.PGeometryToolStripMenuItem.PerformClick()
+        InputAnswers.Enqueue("12.5, 21.5")
+        ClickAt(Px(10, 20))
+
+        Assert.AreEqual(12.5, pubPlotPoint(p).x)
+        Assert.AreEqual(21.5, pubPlotPoint(p).y)
+        Assert.AreEqual(0, pubActiveGeoEdit)
+    End Sub
+
+    <Test>
+    Public Sub ChaikinPlusCutsTheCornersOfAClickedPolyline()
+        Dim main = MainWindow()
+        Dim old = Polyline(0, 0, 40, 0, 40, 40)
+        main.ChaikinPlusToolStripMenuItem.PerformClick()
+        Answers.Enqueue(DialogResult.Yes)
+        ClickAt(Px(20, 0))
+
+        Assert.AreEqual(0, LinesOf(old).Count)
+        Dim cut = LinesOf(pubCountMultiLine)
+        Assert.AreEqual(5, cut.Count)
+        ' 0,0 - 10,0 - 30,0 - 40,10 - 40,30 - 40,40
+        Dim p = pubPlotPoint(pubPlotLine(cut(2)).aID)
+        Assert.AreEqual(30, p.x, 0.000001)
+        Assert.AreEqual(0, p.y, 0.000001)
+    End Sub
+
+    <Test>
+    Public Sub ChaikinMinusRestoresTheCornersOfAClickedPolyline()
+        Dim main = MainWindow()
+        Dim old = Polyline(0, 0, 10, 0, 30, 0, 40, 10, 40, 30, 40, 40)
+        main.ChaikinMinusToolStripMenuItem.PerformClick()
+        Answers.Enqueue(DialogResult.Yes)
+        ClickAt(Px(20, 0))
+
+        Assert.AreEqual(0, LinesOf(old).Count)
+        Dim coarse = LinesOf(pubCountMultiLine)
+        Assert.AreEqual(2, coarse.Count)
+        Dim corner = pubPlotPoint(pubPlotLine(coarse(0)).eID)
+        Assert.AreEqual(40, corner.x, 0.000001)
+        Assert.AreEqual(0, corner.y, 0.000001)
+    End Sub
+
+    <Test>
+    Public Sub DouglasPeuckerSimplifiesAClickedPolyline()
+        Dim main = MainWindow()
+        Dim old = Polyline(0, 0, 20, 0.5, 40, 0, 60, 30)
+        main.DouglasPeuckerToolStripMenuItem.PerformClick()
+        Answers.Enqueue(DialogResult.No)
+        InputAnswers.Enqueue("1")
+        ClickAt(Px(50, 15))
+
+        Assert.AreEqual(3, LinesOf(old).Count, "the old polyline is kept")
+        Dim simple = LinesOf(pubCountMultiLine)
+        Assert.AreEqual(2, simple.Count)
+        Assert.AreEqual(40, pubPlotPoint(pubPlotLine(simple(0)).eID).x)
+    End Sub
+
+    ' ---- measuring ------------------------------------------------------------------------
+
+    <Test>
+    Public Sub MeasureDistanceByTwoClicks()
+        Dim main = MainWindow()
+        ProjectedMap()
+        main.ButtonDist.PerformClick()
+        ClickAt(Px(1000, 1000))
+        ClickAt(Px(4000, 5000))
+
+        Assert.AreEqual(5.0, Number(Messages.Last()), 0.0005)
+        Assert.AreEqual(0, pubActiveDigitzer)
+    End Sub
+
+    <Test>
+    Public Sub MeasureAreaByClicks()
+        Dim main = MainWindow()
+        ProjectedMap()
+        main.ButtonArea.PerformClick()
+        ClickAt(Px(1000, 1000))
+        ClickAt(Px(3000, 1000))
+        ClickAt(Px(3000, 4000))
+        ClickAt(Px(1000, 4000))
+        ClickAt(Px(1000, 4000), MouseButtons.Right)
+
+        Assert.AreEqual(6.0, Number(Messages.Last()), 0.0005)
+        Assert.AreEqual(0, pubDigAreaCount)
+    End Sub
+
+    ' ---- areas on screen and on paper -----------------------------------------------------
+
+    <Test>
+    Public Sub RedrawShowsAreasTopFirst()
+        Dim main = MainWindow()
+        Dim top = Area(2, 0, 0, 0, 0, 40, 0, 40, 40, 0, 40)
+        Area(3, 1, 0, 20, 20, 80, 20, 80, 60, 20, 60)
+        Dim bmp = Drawn(Sub() main.ButtonFit.PerformClick())
+
+        Assert.AreEqual(Rgb(2), bmp.GetPixel(Px(30, 30).u, Px(30, 30).v).ToArgb(), "area 1 lies on top")
+        Assert.AreEqual(Rgb(2), bmp.GetPixel(Px(10, 10).u, Px(10, 10).v).ToArgb())
+        Dim hatch = ColoursAt(bmp, 60, 50)
+        Assert.That(hatch, Has.Member(Rgb(3)))
+        Assert.That(hatch, Has.Member(Color.AntiqueWhite.ToArgb()))
+    End Sub
+
+    <Test>
+    Public Sub PrintToPdfFillsAreas()
+        Dim main = MainWindow()
+        Dim a = Area(2, 0, 0, 0, 0, 40, 0, 40, 40, 0, 40)
+        main.ButtonFit.PerformClick()
+        ' the page as printall sets it up
+        Dim doc As New PdfSharp.Pdf.PdfDocument
+        doc.Options.CompressContentStreams = False
+        Dim page = doc.AddPage()
+        Dim gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
+        Dim LL, UR As New ModuleBaseGeom.mgisPOINTUV
+        UR.u = page.Width.Point : UR.v = page.Height.Point
+        printArea(a, pubPlotArea(a).col, 0, LL, UR, gfx, 0)
+        Dim pdfFile = Path.Combine(Path.GetTempPath(), "analysis-areas.pdf")
+        doc.Save(pdfFile)
+
+        Dim pdf = IO.File.ReadAllText(pdfFile, Text.Encoding.ASCII)
+        Dim c = pubColors(2)
+        Dim fill = String.Format(Globalization.CultureInfo.InvariantCulture, "{0:0.###} {1:0.###} {2:0.###} rg", c.red / 255, c.grn / 255, c.blu / 255)
+        StringAssert.Contains(fill, pdf)
+    End Sub
+
+    ' ---- rules ----------------------------------------------------------------------------
+
+    <Test>
+    Public Sub HitsWithinTheSnapRadiusOnly()
+        Dim visible = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
+        Dim corner = savePoint("P", 50, 20, 1, 3, 1, False, 0)
+        saveLine("L", savePoint("P", 0, 0, 1, 3, 1, False, 0), savePoint("P", 40, 0, 1, 3, 1, False, 0), 0, 0, 40, 0, 1, 1, 1, True, 0, 0)
+        Dim p = Px(10, 20)
+
+        Assert.AreEqual(visible, checkPoint(p.u + 3, p.v + 4), "5 pixels away")
+        Assert.AreEqual(0, checkPoint(p.u + 4, p.v + 4), "5.7 pixels away")
+        Assert.AreEqual(corner, checkPoint(Px(50, 20).u, Px(50, 20).v), "corner points snap")
+        Assert.AreEqual(0, checkActivePoint(Px(50, 20).u, Px(50, 20).v), "but are not drawn")
+        Assert.AreEqual(0, checkPointLst(Px(50, 20).u, Px(50, 20).v)(0))
+        Dim onLine = Px(20, 0)
+        Assert.AreEqual(1, checkLine(onLine.u, onLine.v - 5).index)
+        Assert.AreEqual(0, checkLine(onLine.u, onLine.v - 7).index)
+        Assert.AreEqual(0, checkLine(Px(60, 0).u, onLine.v).index, "beyond the end")
+        pubLayerOnOff(1) = False
+        Assert.AreEqual(0, checkPoint(p.u, p.v), "layer switched off")
+        pubLayerOnOff(1) = True
+    End Sub
+
+    <Test>
+    Public Sub PointInPolygonCountsTheRingAndLeavesHoles()
+        Dim outer = Area(2, 0, 7, 0, 0, 100, 0, 100, 100, 0, 100)
+        Dim hole = Area(0, 0, 7, 40, 40, 60, 40, 60, 60, 40, 60)
+
+        Assert.IsTrue(pointInPolygon(outer, 20, 20).inPoly)
+        Assert.IsFalse(pointInPolygon(outer, 50, 50).inPoly, "in the hole")
+        Assert.IsTrue(pointInPolygon(hole, 50, 50).inPoly, "the hole as an area of its own")
+        Assert.IsTrue(pointInPolygon(outer, 100, 30).inPoly, "on the right edge")
+        Assert.IsTrue(pointInPolygon(outer, 30, 100).inPoly, "on the top edge")
+        Assert.IsTrue(pointInPolygon(outer, 40, 50).inPoly, "on the hole's edge")
+        Assert.IsFalse(pointInPolygon(outer, 101, 30).inPoly)
+        Assert.AreEqual(hole, checkArea(Px(50, 50).u, Px(50, 50).v))
+        Assert.AreEqual(outer, checkArea(Px(20, 20).u, Px(20, 20).v))
+    End Sub
+
+    <Test>
+    Public Sub DistanceAndAreaProjectedAndGeographic()
+        pubCRSMainTyp = 1
+        Assert.AreEqual(5.0, calDistInKM(0, 0, 3000, 4000), 0.000001)
+        Dim square = Area(2, 0, 0, 0, 0, 2000, 0, 2000, 3000, 0, 3000)
+        Assert.AreEqual(6.0, calAreaPolygon(square), 0.000001)
+        pubCRSMainTyp = 2
+        Assert.AreEqual(111.19444 / 2, calDistInKM(10, 60, 11, 60), 0.001)
+        Assert.AreEqual(111.19444, calDistInKM(10, 59.5, 10, 60.5), 0.001)
+        Dim cell = Area(2, 0, 0, 10, 59.5, 11, 59.5, 11, 60.5, 10, 60.5)
+        Assert.AreEqual(111.19444 ^ 2 / 2, calAreaPolygon(cell), 0.1)
+    End Sub
+
+    <Test>
+    Public Sub HullOfPoints()
+        Dim P(5) As ModuleBaseGeom.mgisPOINTXY
+        For i = 1 To 4
+            P(i).x = 5 - i : P(i).y = 2 * (5 - i)
+        Next
+        Dim hull = chainHull_2D(sortXthenY(P, 4), 4)
+        Assert.AreEqual(3, hull.count, "collinear: first, last, first")
+        Assert.AreEqual(1, hull.points(1).x)
+        Assert.AreEqual(4, hull.points(2).x)
+        Assert.AreEqual(1, hull.points(3).x)
+
+        Dim xy = {2.0, 2.0, 0.0, 0.0, 4.0, 4.0, 4.0, 0.0, 0.0, 4.0}
+        Dim Q(5) As ModuleBaseGeom.mgisPOINTXY
+        For i = 1 To 5
+            Q(i).x = xy(2 * i - 2) : Q(i).y = xy(2 * i - 1)
+        Next
+        hull = chainHull_2D(sortXthenY(Q, 5), 5)
+        Assert.AreEqual(5, hull.count, "square, closed")
+        For i = 2 To hull.count
+            Assert.Greater(isLeft(hull.points(i - 1), hull.points(i), Q(1)), 0, "counter-clockwise around the inner point")
+        Next
+    End Sub
+End Class
