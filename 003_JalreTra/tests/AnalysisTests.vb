@@ -19,6 +19,7 @@ Public Class AnalysisTests
         frmattr.Hide()
         pubActiveData = 0
         pubActiveGeoEdit = 0
+        pubLayerOnOff(1) = True
     End Sub
 
     ' A click on the map: mouse down and up at pixel (u, v), as PicturePlot raises them.
@@ -446,7 +447,6 @@ Public Class AnalysisTests
         Assert.AreEqual(0, checkLine(Px(60, 0).u, onLine.v).index, "beyond the end")
         pubLayerOnOff(1) = False
         Assert.AreEqual(0, checkPoint(p.u, p.v), "layer switched off")
-        pubLayerOnOff(1) = True
     End Sub
 
     <Test>
@@ -476,6 +476,22 @@ Public Class AnalysisTests
         Assert.AreEqual(111.19444, calDistInKM(10, 59.5, 10, 60.5), 0.001)
         Dim cell = Area(2, 0, 0, 10, 59.5, 11, 59.5, 11, 60.5, 10, 60.5)
         Assert.AreEqual(111.19444 ^ 2 / 2, calAreaPolygon(cell), 0.1)
+    End Sub
+
+    <Test>
+    Public Sub LengthCentroidAndBoxOfObjects()
+        pubCRSMainTyp = 1
+        Dim multi = Polyline(0, 0, 3000, 4000, 3000, 0)
+        Assert.AreEqual(9.0, calLengthPolyline(multi), 0.000001)
+        Dim box = getMBR(2, LinesOf(multi)(1))
+        Assert.AreEqual({0.0, 3000.0, 0.0, 4000.0}, {box.xmin, box.xmax, box.ymin, box.ymax}, "the whole polyline")
+        ' an L of a 2 x 1 and a 1 x 1 square, corners far from the origin
+        Dim ell = Area(2, 0, 0, 500000, 5000000, 500002, 5000000, 500002, 5000001, 500001, 5000001, 500001, 5000002, 500000, 5000002)
+        Dim c = getCentroid(3, ell)
+        Assert.AreEqual(500000 + 5 / 6, c.x, 0.000001)
+        Assert.AreEqual(5000000 + 5 / 6, c.y, 0.000001)
+        Dim mid = getCentroid(2, LinesOf(multi)(0))
+        Assert.AreEqual({1500.0, 2000.0}, {mid.x, mid.y})
     End Sub
 
     <Test>
