@@ -660,6 +660,196 @@ Partial Public Class FormJalreTra
 
     End Sub
 
+    Private Sub XSDImportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XSDImportToolStripMenuItem.Click
+
+        '
+        ' Aktion: XSD-Schema Import
+        '
+        Dim FileName As String = ""
+        Dim schoutput As Integer
+        '
+        frmplot.OpenFileDialog1.InitialDirectory = pubDataDir
+        frmplot.OpenFileDialog1.Filter = "*.xsd|*.xsd"
+        frmplot.OpenFileDialog1.Title = "JalreTra-Schema Input"
+        frmplot.OpenFileDialog1.FileName = FileName
+        '
+        frmplot.OpenFileDialog1.ShowDialog()
+        '
+        FileName = frmplot.OpenFileDialog1.FileName
+        If FileName = "" Then
+            Exit Sub
+        Else
+            schoutput = readXSD(FileName)
+            If schoutput = -1 Then
+                If pubLanguage = 1 Then
+                    MsgBox("Das XSD-Schema konnte nicht gelesen werden.", MsgBoxStyle.Information, "XSD-Import")
+                Else
+                    MsgBox("The XSD Schema could not be read.", MsgBoxStyle.Information, "XSD Import")
+                End If
+            Else
+                If pubLanguage = 1 Then
+                    MsgBox("Es wurden " + schoutput.ToString + " Objektarten importiert.", MsgBoxStyle.Information, "XSD-Import")
+                Else
+                    MsgBox(schoutput.ToString + " Object Classes were imported.", MsgBoxStyle.Information, "XSD Import")
+                End If
+            End If
+        End If
+
+    End Sub
+
+    Private Sub AttrCaptureToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrCaptureToolStripMenuItem.Click
+        ' Puffer die letzte aktive Funktionalität
+        Dim x As Integer = pushActiveTask(0)
+
+        pubActiveData = 1
+        LabelToolFunction.Text = pubDataEdit(pubActiveData)
+    End Sub
+
+    Private Sub AttrChangeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrChangeToolStripMenuItem.Click
+        ' Puffer die letzte aktive Funktionalität
+        Dim x As Integer = pushActiveTask(0)
+
+        pubActiveData = 2
+        LabelToolFunction.Text = pubDataEdit(pubActiveData)
+    End Sub
+
+    Private Sub AttrDeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrDeleteToolStripMenuItem.Click
+        ' Puffer die letzte aktive Funktionalität
+        Dim x As Integer = pushActiveTask(0)
+
+        pubActiveData = 3
+        LabelToolFunction.Text = pubDataEdit(pubActiveData)
+    End Sub
+
+    Private Sub AttrShowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrShowToolStripMenuItem.Click
+        ' Puffer die letzte aktive Funktionalität
+        Dim x As Integer = pushActiveTask(0)
+
+        pubActiveData = 4
+        LabelToolFunction.Text = pubDataEdit(pubActiveData)
+    End Sub
+
+    Private Sub AttrClassByLayerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrClassByLayerToolStripMenuItem.Click
+
+        '
+        ' Aktion: Objektart nach Layer
+        '
+        Dim count As Long = changeClassByLayer(pubActiveClass, pubActiveLayer)
+        If pubLanguage = 1 Then
+            MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Objektart nach Layer")
+        Else
+            MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Object Class by Layer")
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' QuickInfo shows attribute pubQuickInfoIndex of objects of the active class while the mouse
+    ''' moves over the map (showQuickInfo).
+    ''' </summary>
+    Private Sub QuickInfoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickInfoToolStripMenuItem.Click, LabelQuickInfo.Click
+        If Not pubQuickInfo Then
+            pubQuickInfo = True
+            pubQuickInfoClass = pubActiveClass
+            LabelQuickInfo.BackColor = Color.LightSeaGreen
+        Else
+            pubQuickInfo = False
+            LabelQuickInfoText.Visible = False
+            LabelQuickInfo.BackColor = Color.LightSalmon
+        End If
+    End Sub
+
+    Private Sub QuByGeometryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuByGeometryToolStripMenuItem.Click
+        ' aktive Funktionen des Digitizers und des Zooms demaktivieren
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveVK = 0
+        pubActiveTopo = 0
+
+        pubActiveQuery = 1
+        frmquery = Nothing
+        frmquery = New FormAbfrage
+        setLanguage(0)
+        frmquery.Tag = enumQUERYTYPE.QUERYgeom
+        frmquery.Show()
+    End Sub
+
+    Private Sub QuByAttributeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuByAttributeToolStripMenuItem.Click
+        ButtonAttrQuery_Click(sender, e)
+    End Sub
+
+    Private Sub TriangulationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TriangulationToolStripMenuItem.Click
+        ' Delaunay triangulation of the active class's points; the edges become lines
+        Dim nvert As Long = prepareTriang(0)
+        pubCountTriangles = Triangulate(nvert)
+        Dim count As Long = Triang2Lines(0)
+        objgr.Clear(Color.White)
+        plotall(0)
+    End Sub
+
+    Private Sub TopoCreateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopoCreateToolStripMenuItem.Click
+        Dim ok As Boolean = createTopo(0)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the topological analysis form in mode enumTOPO 1 to 4; its Tag keeps the mode for
+    ''' MouseEnter.
+    ''' </summary>
+    Private Sub openTopoAnalyse(ByVal mode As Integer)
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveVK = 0
+        pubActiveTopo = mode
+        LabelToolFunction.Text = pubTopoAnalyse(mode)
+        frmtopo = Nothing
+        frmtopo = New FormTopoAnalyse
+        frmtopo.Tag = mode
+        setLanguage(0)
+        frmtopo.Show()
+    End Sub
+
+    Private Sub RoutingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RoutingToolStripMenuItem.Click
+        openTopoAnalyse(enumTOPO.TOPORouting)
+    End Sub
+
+    Private Sub SpreadingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpreadingToolStripMenuItem.Click
+        openTopoAnalyse(enumTOPO.TOPOSpreading)
+    End Sub
+
+    Private Sub PointBufferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PointBufferToolStripMenuItem.Click
+        openTopoAnalyse(enumTOPO.TOPOPntBuffer)
+    End Sub
+
+    Private Sub LineBufferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineBufferToolStripMenuItem.Click
+        openTopoAnalyse(enumTOPO.TOPOLinBuffer)
+    End Sub
+
+    Private Sub TopoEndToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopoEndToolStripMenuItem.Click
+        pubActiveTopo = enumTOPO.TOPOOff
+        LabelToolFunction.Text = pubTopoAnalyse(pubActiveTopo)
+    End Sub
+
+    Private Sub MainSystemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainSystemToolStripMenuItem.Click
+        pubActiveCRS = enumCRS.CRSmain
+        frmrefsys = Nothing
+        frmrefsys = New FormRefSystem
+        setLanguage(0)
+        frmrefsys.Show()
+    End Sub
+
+    Private Sub ImpExpSystemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImpExpSystemToolStripMenuItem.Click
+        pubActiveCRS = enumCRS.CRSinout
+        frmrefsys = Nothing
+        frmrefsys = New FormRefSystem
+        setLanguage(0)
+        frmrefsys.Show()
+    End Sub
+
 #Region "dragWindow"
 
     Private d As ModuleBaseGeom.mgisPOINTUV

@@ -12,6 +12,26 @@ Partial Public Class FormJalreTra
 
     Inherits System.Windows.Forms.Form
 
+    Private Sub ContourLinesCalcToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLinesCalcToolStripMenuItem.Click
+        ' activate Height Contour Lines Dialogue
+        ' activate Digitizer Tool
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        ' deactivate all data access
+        pubActiveData = 0
+        pubZoomState = 0
+        ' activate the topo scale
+        pubActiveTopo = 0
+        ' Call Initiation of Contour Lines Form
+        frmcontlin = Nothing
+        frmcontlin = New FormContourLines()
+        setLanguage(0)
+
+        frmcontlin.Show()
+
+    End Sub
+
     Private Sub ContourLevelsCalcToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLevelsCalcToolStripMenuItem.Click
         ' activate Height Contour Calculation Dialogue
         ' activate Digitizer Tool
@@ -55,6 +75,78 @@ Partial Public Class FormJalreTra
 
         frmprofile.Show()
 
+    End Sub
+
+    ''' <summary>
+    ''' Opens the section form in mode enumVK 11 to 13; its Tag keeps the mode for MouseEnter.
+    ''' </summary>
+    Private Sub openVKSchnitte(ByVal mode As Integer)
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveTopo = 0
+        pubActiveVK = mode
+        frmschnitt = Nothing
+        frmschnitt = New FormVKSchnitte()
+        frmschnitt.Tag = mode
+        setLanguage(0)
+        frmschnitt.Show()
+    End Sub
+
+    Private Sub ArcSectionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ArcSectionToolStripMenuItem.Click
+        openVKSchnitte(enumVK.ArcSection)
+    End Sub
+
+    Private Sub ForwardSectionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ForwardSectionToolStripMenuItem.Click
+        openVKSchnitte(enumVK.ForwardSection)
+    End Sub
+
+    Private Sub BackwardSectionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackwardSectionToolStripMenuItem.Click
+        openVKSchnitte(enumVK.BackwardSection)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the traverse form in mode enumVK 21 or 22; its Tag keeps the mode for MouseEnter.
+    ''' </summary>
+    Private Sub openVKPolygone(ByVal mode As Integer)
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveTopo = 0
+        pubActiveVK = mode
+        frmpolygon = Nothing
+        frmpolygon = New FormVKPolygone()
+        frmpolygon.Tag = mode
+        setLanguage(0)
+        frmpolygon.Show()
+    End Sub
+
+    Private Sub TraverseOneSidedToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TraverseOneSidedToolStripMenuItem.Click
+        openVKPolygone(enumVK.TraverseOneSided)
+    End Sub
+
+    Private Sub TraverseTwoSidedToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TraverseTwoSidedToolStripMenuItem.Click
+        openVKPolygone(enumVK.TraverseTwoSided)
+    End Sub
+
+    Private Sub RouteMarkedOutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RouteMarkedOutToolStripMenuItem.Click
+        ' activate Route Design Dialogue
+        pubActiveDigitzer = 0
+        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
+        pubActiveData = 0
+        pubZoomState = 0
+        pubActiveTopo = 0
+        pubActiveVK = enumVK.RouteMarkeOutDev
+        frmvkroute = Nothing
+        frmvkroute = New FormVKroute()
+        frmvkroute.Tag = enumVK.RouteMarkeOutDev
+        setLanguage(0)
+        frmvkroute.Show()
     End Sub
 
 

@@ -508,14 +508,15 @@ Module ModuleInitStructures
 
     Sub initTopoAnalayse(ByVal arg As Integer)
         If (pubLanguage = 1) Then
-            ' Index 2 is not set here in either language.
             pubTopoAnalyse(0) = "Topo aus"
             pubTopoAnalyse(1) = "Routing"
+            pubTopoAnalyse(2) = "Ausbreitung"
             pubTopoAnalyse(3) = "Punkt-Puffer"
             pubTopoAnalyse(4) = "Linien-Puffer"
         Else
             pubTopoAnalyse(0) = "Topo off"
             pubTopoAnalyse(1) = "Routing"
+            pubTopoAnalyse(2) = "Spreading"
             pubTopoAnalyse(3) = "Point Buffer"
             pubTopoAnalyse(4) = "Line Buffer"
         End If
