@@ -341,6 +341,9 @@ Module ModuleTopoFunctions
         Return ok
     End Function
 
+    ' Point number of each vertex in pubVertex, for Triang2Lines
+    Private triangPoint() As Long
+
     '********************************************************************************
     '
     '  Vorbereitung für Delauny Triangulierung. Die Koordinaten der Punkte
@@ -356,6 +359,7 @@ Module ModuleTopoFunctions
         Dim classificationID As Long
 
         nvert = 0
+        ReDim triangPoint(pubSizeVertices)
 
         '
         ' Vorbereitung der Punkteliste für Delauny-Triangulation
@@ -370,6 +374,7 @@ Module ModuleTopoFunctions
                     nvert = nvert + 1
                     pubVertex(nvert).x = pubPlotPoint(point).x
                     pubVertex(nvert).y = pubPlotPoint(point).y
+                    triangPoint(nvert) = point
                     ' The triangulation is planar, so z is always zero here.
                     pubVertex(nvert).z = 0.0#
                 Else
@@ -716,7 +721,7 @@ Module ModuleTopoFunctions
     End Function
 
     ''' <summary>
-    ''' Vertex numbers stored in pubTriangle are used directly as point numbers in pubPlotPoint.
+    ''' Vertex numbers stored in pubTriangle are turned back into point numbers of pubPlotPoint.
     ''' Each triangle offers its three edges, and only edges for which testLine returns 0 are saved.
     ''' </summary>
     Public Function Triang2Lines(ByVal arg As Integer) As Long
@@ -734,14 +739,14 @@ Module ModuleTopoFunctions
         For triangle = 1 To pubCountTriangles
             For v = 1 To 3
                 If v = 1 Then
-                    point1 = pubTriangle(triangle).vv0
-                    point2 = pubTriangle(triangle).vv1
+                    point1 = triangPoint(pubTriangle(triangle).vv0)
+                    point2 = triangPoint(pubTriangle(triangle).vv1)
                 ElseIf v = 2 Then
-                    point1 = pubTriangle(triangle).vv1
-                    point2 = pubTriangle(triangle).vv2
+                    point1 = triangPoint(pubTriangle(triangle).vv1)
+                    point2 = triangPoint(pubTriangle(triangle).vv2)
                 ElseIf v = 3 Then
-                    point1 = pubTriangle(triangle).vv2
-                    point2 = pubTriangle(triangle).vv0
+                    point1 = triangPoint(pubTriangle(triangle).vv2)
+                    point2 = triangPoint(pubTriangle(triangle).vv0)
                 End If
                 If testLine(pubPlotPoint(point1).x, pubPlotPoint(point1).y, pubPlotPoint(point2).x, pubPlotPoint(point2).y) = 0 Then
                     ' The line counter numbers only the lines actually saved, so the names run

@@ -1,0 +1,205 @@
+Imports System.Reflection
+
+''' <summary>
+''' The main window's menu items of issue 7, each through its PerformClick, and the surveying
+''' forms' computations through their own buttons.
+''' </summary>
+<TestFixture>
+Public Class MenuTests
+
+    Private Shared ReadOnly Property DataDir As String
+        Get
+            Return Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "data", "menus"))
+        End Get
+    End Property
+
+    ''' <summary>Empty map with the classes of towns.xsd: 1 Town (points: Name, Height), 2 Road
+    ''' (lines: Class); Town is the active class.</summary>
+    Private Shared Function TownsProject() As FormJalreTra
+        NewProject()
+        Dim main = MainWindow()
+        readXSD(Path.Combine(DataDir, "towns.xsd"))
+        main.CheckedListBoxClass.SelectedIndex = 0
+        Return main
+    End Function
+
+    ''' <summary>A point of the active class with the given name attribute.</summary>
+    Private Shared Function Town(ByVal name As String, ByVal x As Double, ByVal y As Double) As Long
+        Dim p = savePoint(name, x, y, 1, 1, 1, True, 0)
+        pubPlotData(pubPlotPoint(p).attr).attr(1) = name
+        Return p
+    End Function
+
+    Private Shared Function MenuItem(ByVal main As FormJalreTra, ByVal name As String) As ToolStripMenuItem
+        Return CType(GetType(FormJalreTra).GetProperty(name & "ToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(main), ToolStripMenuItem)
+    End Function
+
+    Private Shared Sub ClickLabel(ByVal label As Label)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Four towns on a square of 1000 with side roads and the diagonal 1-3.</summary>
+    Private Shared Function RoadNetwork() As FormJalreTra
+        Dim main = TownsProject()
+        Dim p = {0L, Town("A", 0, 0), Town("B", 1000, 0), Town("C", 1000, 1000), Town("D", 0, 1000)}
+        main.CheckedListBoxClass.SelectedIndex = 1
+        For Each ab In {({1, 2}), ({2, 3}), ({3, 4}), ({4, 1}), ({1, 3})}
+            saveLine("R", p(ab(0)), p(ab(1)), 0, 0, 0, 0, 1, 1, 1, True, 0, 0)
+        Next
+        Return main
+    End Function
+
+    <Test>
+    Public Sub CreateTopologyRelatesPointsAndLines()
+        Dim main = RoadNetwork()
+        pubTopoCreated = False
+        main.TopoCreateToolStripMenuItem.PerformClick()
+        Assert.IsTrue(pubTopoCreated)
+        Assert.IsNotNull(LastMessage("10 Point-Point"))
+        Assert.AreEqual(3, pubTopoPoint(1).pIDs(0))
+        Assert.AreEqual(2, pubTopoPoint(2).lIDs(0))
+    End Sub
+
+    <TestCase("Routing", enumTOPO.TOPORouting, "Routing")>
+    <TestCase("Spreading", enumTOPO.TOPOSpreading, "Spreading")>
+    <TestCase("PointBuffer", enumTOPO.TOPOPntBuffer, "Point Buffer")>
+    <TestCase("LineBuffer", enumTOPO.TOPOLinBuffer, "Line Buffer")>
+    Public Sub TopologyItemsOpenTheAnalysisFormInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
+        Dim main = RoadNetwork()
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveTopo)
+        Assert.AreEqual(mode, CInt(frmtopo.Tag))
+        Assert.IsTrue(frmtopo.Visible)
+        Assert.AreEqual(title, frmtopo.Text)
+        Assert.AreEqual(title, main.LabelToolFunction.Text)
+        Assert.AreEqual("4", frmtopo.LabelPunkte.Text)
+        main.TopoEndToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumTOPO.TOPOOff), pubActiveTopo)
+        Assert.AreEqual("Topo off", main.LabelToolFunction.Text)
+        frmtopo.Close()
+    End Sub
+
+    <Test>
+    Public Sub ReferenceSystemsAreSetAndUsedByAnImport()
+        Dim main = MainWindow()
+        NewProject()
+        main.ImpExpSystemToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumCRS.CRSinout), pubActiveCRS)
+        Assert.AreEqual("Import/Export System", frmrefsys.Text)
+        frmrefsys.ComboBoxTyp.SelectedIndex = 1             ' geographic WGS84
+        frmrefsys.ComboBoxDatum.SelectedIndex = 0
+        frmrefsys.ButtonSave.PerformClick()
+        Assert.AreEqual(CInt(enumCRStyp.CRStGeographic), pubCRSInOutTyp)
+
+        main.MainSystemToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumCRS.CRSmain), pubActiveCRS)
+        Assert.AreEqual("Main System", frmrefsys.Text)
+        frmrefsys.ComboBoxTyp.SelectedIndex = 0             ' UTM on meridian 9, metre, WGS84
+        frmrefsys.ComboBoxProjektion.SelectedIndex = 0
+        frmrefsys.TextBoxMeridian.Text = "9"
+        frmrefsys.ComboBoxUnit.SelectedIndex = 1
+        frmrefsys.ComboBoxDatum.SelectedIndex = 0
+        frmrefsys.ButtonSave.PerformClick()
+        Assert.IsFalse(frmrefsys.Visible)
+        Assert.AreEqual(CInt(enumCRStyp.CRStProjected), pubCRSMainTyp)
+        Assert.AreEqual(9, pubCRSMainL0)
+
+        ' 9°E 45°N lies on the central meridian (zone 32)
+        FileAnswers.Enqueue(Path.Combine(DataDir, "point.kml"))
+        main.KMLinToolStripMenuItem.PerformClick()
+        Assert.AreEqual(1, pubCountPoint)
+        Assert.AreEqual(32500000.0, pubPlotPoint(1).x, 0.01)
+        Assert.AreEqual(4982950.4, pubPlotPoint(1).y, 0.1)
+        NewProject()
+    End Sub
+
+    <Test>
+    Public Sub XsdImportReadsTheSchemaClasses()
+        Dim main = MainWindow()
+        NewProject()
+        FileAnswers.Enqueue(Path.Combine(DataDir, "towns.xsd"))
+        main.XSDImportToolStripMenuItem.PerformClick()
+        Assert.IsNotNull(LastMessage("2 Object Classes were imported"))
+        Assert.AreEqual(2, pubCountSchema)
+        Assert.AreEqual("Town", pubDataSchema(1).name)
+        Assert.AreEqual(1, pubDataSchema(1).grtyp)
+        Assert.AreEqual("Height", pubDataSchema(1).aNames(2))
+        Assert.AreEqual(2, pubDataSchema(2).grtyp)
+    End Sub
+
+    <Test>
+    Public Sub AttributeItemsArmTheirPickModes()
+        Dim main = MainWindow()
+        Dim items = {main.AttrCaptureToolStripMenuItem, main.AttrChangeToolStripMenuItem, main.AttrDeleteToolStripMenuItem, main.AttrShowToolStripMenuItem}
+        For n = 1 To 4
+            pubActiveData = 0
+            items(n - 1).PerformClick()
+            Assert.AreEqual(n, pubActiveData)
+            Assert.AreEqual(pubDataEdit(n), main.LabelToolFunction.Text)
+        Next
+        pubActiveData = 0
+    End Sub
+
+    <Test>
+    Public Sub ClassByLayerGivesTheLayersObjectsTheActiveClass()
+        Dim main = TownsProject()
+        Dim p = savePoint("P", 1, 1, 1, 1, 1, True, 0)
+        main.CheckedListBoxClass.SelectedIndex = 1      ' Road, a line class: points stay
+        main.AttrClassByLayerToolStripMenuItem.PerformClick()
+        Assert.IsNotNull(LastMessage("0 Objects were changed"))
+        pubPlotData(pubPlotPoint(p).attr).cls = 0
+        main.CheckedListBoxClass.SelectedIndex = 0
+        main.AttrClassByLayerToolStripMenuItem.PerformClick()
+        Assert.IsNotNull(LastMessage("1 Objects were changed"))
+        Assert.AreEqual(1, pubPlotData(pubPlotPoint(p).attr).cls)
+    End Sub
+
+    <Test>
+    Public Sub QuickInfoTogglesFromMenuAndLabel()
+        Dim main = TownsProject()
+        pubQuickInfo = False
+        main.QuickInfoToolStripMenuItem.PerformClick()
+        Assert.IsTrue(pubQuickInfo)
+        Assert.AreEqual(1, pubQuickInfoClass)
+        Assert.AreEqual(Color.LightSeaGreen, main.LabelQuickInfo.BackColor)
+        ClickLabel(main.LabelQuickInfo)
+        Assert.IsFalse(pubQuickInfo)
+        Assert.AreEqual(Color.LightSalmon, main.LabelQuickInfo.BackColor)
+    End Sub
+
+    <TestCase("QuByGeometry", enumQUERYTYPE.QUERYgeom, "geometric Query")>
+    <TestCase("QuByAttribute", enumQUERYTYPE.QUERYattr, "attibutive Query")>
+    Public Sub QueryItemsOpenTheQueryFormInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
+        Dim main = TownsProject()
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveQuery)
+        Assert.AreEqual(mode, CInt(frmquery.Tag))
+        Assert.IsTrue(frmquery.Visible)
+        Assert.AreEqual(title, frmquery.Text)
+        frmquery.Close()
+    End Sub
+
+    <Test>
+    Public Sub TriangulationJoinsTheClassPointsByLines()
+        Dim main = TownsProject()
+        Dim other = savePoint("X", 500, 500, 1, 1, 1, True, 0)
+        pubPlotData(pubPlotPoint(other).attr).cls = 2
+        For Each xy In {({0, 0}), ({100, 0}), ({100, 100}), ({0, 100}), ({50, 50})}
+            Town("T", xy(0), xy(1))
+        Next
+        main.TriangulationToolStripMenuItem.PerformClick()
+        Assert.AreEqual(4, pubCountTriangles)
+        Assert.AreEqual(8, pubCountLine)
+        Assert.AreEqual("L_Triang_8", pubPlotLine(8).name)
+        ' every line joins two of the class's points; the centre has four of them
+        Dim centre = 0
+        For l = 1 To 8
+            Dim a = pubPlotLine(l).aID, b = pubPlotLine(l).eID
+            Assert.AreNotEqual(a, b)
+            Assert.That({a, b}, Has.None.EqualTo(other))
+            If a = 6 Or b = 6 Then centre += 1
+        Next
+        Assert.AreEqual(4, centre)
+    End Sub
+
+End Class
