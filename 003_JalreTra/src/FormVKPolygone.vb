@@ -187,11 +187,11 @@ Public Class FormVKPolygone
         If pubActiveVK = 21 Then : typed = "PZE"
         ElseIf pubActiveVK = 22 Then : typed = "PZB"
         End If
-        ' Only the rows between the first and the last listed point are saved. With 5 result rows,
-        ' Count is 6 and runde is 5, so rows 1 to 3 (0-based) are saved. With fewer than three
-        ' rows nothing is saved.
+        ' The two-sided traverse lists its start and end point too, so only the rows between them
+        ' are saved; the one-sided traverse lists new points only, and all are saved.
+        Dim first As Integer = If(pubActiveVK = 21, 1, 2)
         runde = DataGridViewNeupunkte.Rows.Count - 1
-        For i = 2 To runde - 1
+        For i = first To runde + 1 - first
             cellwert = DataGridViewNeupunkte.Rows(i - 1).Cells(0).Value
             ' The displayed text is read back, so saved values carry the three-decimal rounding
             ' and any edits made in the grid.

@@ -265,6 +265,8 @@ Public Class FormVKroute
         countElements = countElements + 1
 
         'DataView aufbereiten
+        ' Row 0 must be a real row: values written into the grid's new-row line are not kept.
+        If DataGridViewElements.Rows(0).IsNewRow Then DataGridViewElements.Rows.Insert(0, 1)
         'verwendete Werte uebernehmen
         DataGridViewElements.Item(0, 0).Value = ComboBoxEleTyp.SelectedIndex.ToString & "#" & ComboBoxEleTyp.SelectedItem
         DataGridViewElements.Item(1, 0).Value = TextBoxParam1.Text

@@ -202,4 +202,96 @@ Public Class MenuTests
         Assert.AreEqual(4, centre)
     End Sub
 
+    ' P1, (PM,) P2, the two elements, the new point; directions in gon clockwise from north (+y)
+    <TestCase("ArcSection", enumVK.ArcSection, "0;0;;;0;10", "6", "8", 4.8, 3.6, "P_VK_BS")>
+    <TestCase("ForwardSection", enumVK.ForwardSection, "0;0;;;0;10", "50", "50", 5.0, 5.0, "P_VK_VS")>
+    <TestCase("BackwardSection", enumVK.BackwardSection, "0;10;20;20;10;0", "50", "50", 0.0, 0.0, "P_VK_RS")>
+    Public Sub SectionsComputeAndSaveTheNewPoint(ByVal item As String, ByVal mode As Integer, ByVal points As String, ByVal e1 As String, ByVal e2 As String, ByVal x As Double, ByVal y As Double, ByVal name As String)
+        Dim main = TownsProject()
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveVK)
+        Assert.AreEqual(mode, CInt(frmschnitt.Tag))
+        Assert.IsTrue(frmschnitt.Visible)
+        Assert.AreEqual(mode = enumVK.BackwardSection, frmschnitt.TextBoxPMx.Visible)
+        Dim c = points.Split(";"c)
+        With frmschnitt
+            .TextBoxP1x.Text = c(0) : .TextBoxP1y.Text = c(1)
+            .TextBoxPMx.Text = c(2) : .TextBoxPMy.Text = c(3)
+            .TextBoxP2x.Text = c(4) : .TextBoxP2y.Text = c(5)
+            .TextBoxS1Alpha.Text = e1 : .TextBoxS2Beta.Text = e2
+            .ButtonBerechne.PerformClick()
+            Assert.AreEqual(x, Val(.TextBoxPNx.Text.Replace(",", ".")), 0.001)
+            Assert.AreEqual(y, Val(.TextBoxPNy.Text.Replace(",", ".")), 0.001)
+            .ButtonSave.PerformClick()
+            .Close()
+        End With
+        Assert.AreEqual(1, pubCountPoint)
+        Assert.AreEqual(name, pubPlotPoint(1).name)
+        Assert.AreEqual(x, pubPlotPoint(1).x, 0.001)
+    End Sub
+
+    ' Traverse from P1 (0,0), oriented on P0 (0,-100): north 10, then a right turn, east 10; the
+    ' two-sided one closes on PN (10,10) oriented on PN+1 (110,10) and saves its inner point only.
+    <TestCase("TraverseOneSided", enumVK.TraverseOneSided, "10;200|10;300", "0;10|10;10", "P_VK_PZE")>
+    <TestCase("TraverseTwoSided", enumVK.TraverseTwoSided, "10;200|10;300|1;200", "0;0|0;10|10;10", "P_VK_PZB")>
+    Public Sub TraversesComputeAndSaveTheirNewPoints(ByVal item As String, ByVal mode As Integer, ByVal legs As String, ByVal result As String, ByVal name As String)
+        Dim main = TownsProject()
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveVK)
+        Assert.AreEqual(mode, CInt(frmpolygon.Tag))
+        Assert.AreEqual(mode = enumVK.TraverseTwoSided, frmpolygon.TextBoxPNx.Visible)
+        With frmpolygon
+            .TextBoxP0x.Text = "0" : .TextBoxP0y.Text = "-100"
+            .TextBoxP1x.Text = "0" : .TextBoxP1y.Text = "0"
+            .TextBoxPNx.Text = "10" : .TextBoxPNy.Text = "10"
+            .TextBoxPMx.Text = "110" : .TextBoxPMy.Text = "10"
+            For Each leg In legs.Split("|"c)
+                .DataGridViewStreckenWinkel.Rows.Add(leg.Split(";"c))
+            Next
+            .ButtonBerechne.PerformClick()
+            Dim expected = result.Split("|"c)
+            For i = 0 To expected.Length - 1
+                Dim xy = expected(i).Split(";"c)
+                Assert.AreEqual(Val(xy(0)), Val(CStr(.DataGridViewNeupunkte.Rows(i).Cells(0).Value).Replace(",", ".")), 0.001)
+                Assert.AreEqual(Val(xy(1)), Val(CStr(.DataGridViewNeupunkte.Rows(i).Cells(1).Value).Replace(",", ".")), 0.001)
+            Next
+            .ButtonSave.PerformClick()
+            .Close()
+        End With
+        Dim news = If(mode = enumVK.TraverseOneSided, 2, 1)
+        Assert.AreEqual(news, pubCountPoint)
+        Assert.AreEqual(name, pubPlotPoint(1).name)
+        Assert.AreEqual(10.0, pubPlotPoint(news).y, 0.001)
+    End Sub
+
+    <Test>
+    Public Sub RouteDesignComputesItsElements()
+        Dim main = TownsProject()
+        main.RouteMarkedOutToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumVK.RouteMarkeOutDev), pubActiveVK)
+        Assert.AreEqual(CInt(enumVK.RouteMarkeOutDev), CInt(frmvkroute.Tag))
+        With frmvkroute
+            ' a straight of 100, then a right arc of radius 100 through 100 gon
+            .ComboBoxEleTyp.SelectedIndex = 0 : .TextBoxParam1.Text = "100"
+            .ButtonUebernehmen.PerformClick()
+            .ComboBoxEleTyp.SelectedIndex = 3 : .TextBoxParam1.Text = "100" : .TextBoxParam2.Text = "100"
+            .ButtonUebernehmen.PerformClick()
+            .ButtonBerechnen.PerformClick()
+            Assert.AreEqual(157.08, Val(CStr(.DataGridViewElements.Item(3, 1).Value).Replace(",", ".")), 0.001)
+            Assert.AreEqual(257.08, Val(CStr(.DataGridViewElements.Item(4, 1).Value).Replace(",", ".")), 0.001)
+            Assert.AreEqual(100.0, Val(CStr(.DataGridViewElements.Item(4, 2).Value).Replace(",", ".")), 0.001)
+            Assert.AreEqual(3, .ComboBoxPunkt1.Items.Count)
+            .Close()
+        End With
+    End Sub
+
+    <Test>
+    Public Sub ContourLinesItemOpensItsForm()
+        Dim main = TownsProject()
+        main.ContourLinesCalcToolStripMenuItem.PerformClick()
+        Assert.IsTrue(frmcontlin.Visible)
+        Assert.AreEqual(3, frmcontlin.ComboBoxFromClass.Items.Count)
+        frmcontlin.Close()
+    End Sub
+
 End Class
