@@ -1609,7 +1609,7 @@ Partial Public Class FormJalreTra
                         Puffer2.name = pubPlotPoint(ID).name & "_ID" & pubPlotPoint(ID).ID
                         frmtopo.ButtonElem2.Text = "P " & ID.ToString
                     End If
-                    ModulePlotFunctions.highlightPoint(pubFirstPoint.ID, True)
+                    ModulePlotFunctions.highlightPoint(ID, True)
 
                     frmtopo.BringToFront()
                 ElseIf ModuleGlobal.pubActiveTopo = 4 Then
@@ -1623,11 +1623,11 @@ Partial Public Class FormJalreTra
                     End If
                     If ModuleGlobal.pubFirst = True Then
                         Puffer1.index = ID2
-                        Puffer1.name = pubPlotPoint(ID2).name & "_ID" & pubPlotPoint(ID2).ID
+                        Puffer1.name = pubPlotLine(ID2).name & "_ID" & pubPlotLine(ID2).ID
                         frmtopo.ButtonElem1.Text = "L " & ID2.ToString
                     Else
                         Puffer2.index = ID2
-                        Puffer2.name = pubPlotPoint(ID2).name & "_ID" & pubPlotPoint(ID2).ID
+                        Puffer2.name = pubPlotLine(ID2).name & "_ID" & pubPlotLine(ID2).ID
                         frmtopo.ButtonElem2.Text = "L " & ID2.ToString
                     End If
                     ModulePlotFunctions.highlightLine(ID2, True, 0)

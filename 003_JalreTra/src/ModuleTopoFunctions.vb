@@ -1450,7 +1450,7 @@ Module ModuleTopoFunctions
                 stPoint = orthogs(CInt(Orte.x(point1)), CInt(Orte.y(point1)), CInt(Orte.x(point2)), CInt(Orte.y(point2)), CInt(Orte.x(point0)), CInt(Orte.y(point0)))
 
                 If (verkOp = -2 Or verkOp = -1) Then
-                    If stPoint.dist <= pufferInput.dist And _
+                    If Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                 stPoint.inAE = True Then
                         num = num + 1
                         Puffer.pIDs(point0) = True
@@ -1459,7 +1459,7 @@ Module ModuleTopoFunctions
                     End If
                 ElseIf verkOp = 1 Then
                     If Puffer.pIDs(point0) And _
-                            (stPoint.dist <= pufferInput.dist And _
+                            (Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                stPoint.inAE = True) Then
                         num = num + 1
                         Puffer.pIDs(point0) = True
@@ -1468,7 +1468,7 @@ Module ModuleTopoFunctions
                     End If
                 ElseIf verkOp = 2 Then
                     If Puffer.pIDs(point0) Or
-                            (stPoint.dist <= pufferInput.dist And
+                            (Math.Abs(stPoint.dist) <= pufferInput.dist And
                                stPoint.inAE = True) Then
                         num = num + 1
                         Puffer.pIDs(point0) = True
@@ -1611,7 +1611,7 @@ Module ModuleTopoFunctions
                 stPoint = orthogs(CInt(Orte.x(point1)), CInt(Orte.y(point1)), CInt(Orte.x(point2)), CInt(Orte.y(point2)), CInt(Orte.x(point0)), CInt(Orte.y(point0)))
 
                 If (verkOp = -2 Or verkOp = -1) Then
-                    If stPoint.dist <= pufferInput.dist And _
+                    If Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                 stPoint.inAE = True Then
                         num = num + 1
                         Puffer.pIDs(point0) = True
@@ -1620,7 +1620,7 @@ Module ModuleTopoFunctions
                     End If
                 ElseIf verkOp = 1 Then
                     If Puffer.pIDs(point0) And _
-                            (stPoint.dist <= pufferInput.dist And _
+                            (Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                stPoint.inAE = True) Then
                         num = num + 1
                         Puffer.pIDs(point0) = True
@@ -1629,7 +1629,7 @@ Module ModuleTopoFunctions
                     End If
                 ElseIf verkOp = 2 Then
                     If Puffer.pIDs(point0) Or _
-                            (stPoint.dist <= pufferInput.dist And _
+                            (Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                stPoint.inAE = True) Then
                         num = num + 1
                         Puffer.pIDs(point0) = True
@@ -1928,6 +1928,11 @@ Module ModuleTopoFunctions
             'Ausgabe der Puffer
             pidref1(1) = Puffer1.index
             pidref1(2) = Puffer2.index
+            ' A line buffer is measured from the start point of its line.
+            If topoAnalyse = 4 Then
+                pidref1(1) = pubPlotLine(Puffer1.index).aID
+                pidref1(2) = pubPlotLine(Puffer2.index).aID
+            End If
             datei = Application.StartupPath & "\Puffer.html"
             shapeString = cfgFile.Substring(0, cfgFile.LastIndexOf(".") - 3)
             toplvers = FreeFile()
