@@ -741,7 +741,8 @@ Module ModuleDataEdit
             frmattr.ListBoxChangClass.Visible = True
             frmattr.ListBoxChangClass.Items.Clear()
             n1 = pubCountSchema
-            For j = 1 To n1
+            ' Entry 0 is the "-----" schema entry, so a list index is the class number.
+            For j = 0 To n1
                 frmattr.ListBoxChangClass.Items.Add(pubGraphSign(pubDataSchema(j).grtyp) & pubDataSchema(j).name)
             Next
             frmattr.ListBoxChangClass.SelectedIndex = pubPlotData(indAttribute).cls
