@@ -48,6 +48,14 @@ Public Class MenuTests
         Return CType(GetType(FormJalreTra).GetProperty(name & "ToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(main), ToolStripMenuItem)
     End Function
 
+    ''' <summary>A left click on the map at (x, y), as PicturePlot's MouseUp gets it.</summary>
+    Private Shared Sub Pick(ByVal x As Double, ByVal y As Double)
+        Dim main = MainWindow()
+        Dim p = math2scrn(x, y)
+        pubCursorMenuActive = False
+        GetType(FormJalreTra).GetMethod("PicturePlot_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.Left, 1, CInt(p.u), CInt(p.v), 0)})
+    End Sub
+
     Private Shared Sub ClickLabel(ByVal label As Label)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
     End Sub
@@ -216,22 +224,30 @@ Public Class MenuTests
         Assert.AreEqual(4, centre)
     End Sub
 
-    ' P1, (PM,) P2, the two elements, the new point; directions in gon clockwise from north (+y)
-    <TestCase("ArcSection", enumVK.ArcSection, "0;0;;;0;10", "6", "8", 4.8, 3.6, "P_VK_BS")>
-    <TestCase("ForwardSection", enumVK.ForwardSection, "0;0;;;0;10", "50", "50", 5.0, 5.0, "P_VK_VS")>
-    <TestCase("BackwardSection", enumVK.BackwardSection, "0;10;20;20;10;0", "50", "50", 0.0, 0.0, "P_VK_RS")>
+    ' P1, (PM,) P2 picked on the map, the two elements, the new point; directions in gon
+    ' clockwise from north (+y)
+    <TestCase("ArcSection", enumVK.ArcSection, "0;0|6;8", "6", "8", 6.0, 0.0, "P_VK_BS")>
+    <TestCase("ForwardSection", enumVK.ForwardSection, "0;0|10;10", "50", "50", 10.0, 0.0, "P_VK_VS")>
+    <TestCase("BackwardSection", enumVK.BackwardSection, "0;10|20;20|10;0", "50", "50", 0.0, 0.0, "P_VK_RS")>
     Public Sub SectionsComputeAndSaveTheNewPoint(ByVal item As String, ByVal mode As Integer, ByVal points As String, ByVal e1 As String, ByVal e2 As String, ByVal x As Double, ByVal y As Double, ByVal name As String)
         Dim main = TownsProject()
+        Dim known = points.Split("|"c).Select(Function(c) c.Split(";"c).Select(Function(v) Val(v)).ToArray()).ToArray()
+        For Each xy In known
+            Town("K", xy(0), xy(1))
+        Next
+        main.ButtonFit.PerformClick()
         MenuItem(main, item).PerformClick()
         Assert.AreEqual(mode, pubActiveVK)
         Assert.AreEqual(mode, CInt(frmschnitt.Tag))
         Assert.IsTrue(frmschnitt.Visible)
         Assert.AreEqual(mode = enumVK.BackwardSection, frmschnitt.TextBoxPMx.Visible)
-        Dim c = points.Split(";"c)
         With frmschnitt
-            .TextBoxP1x.Text = c(0) : .TextBoxP1y.Text = c(1)
-            .TextBoxPMx.Text = c(2) : .TextBoxPMy.Text = c(3)
-            .TextBoxP2x.Text = c(4) : .TextBoxP2y.Text = c(5)
+            Dim buttons = If(known.Length = 3, {.ButtonPunkt1, .ButtonPunktM, .ButtonPunkt2}, {.ButtonPunkt1, .ButtonPunkt2})
+            For k = 0 To known.Length - 1
+                buttons(k).PerformClick()
+                Pick(known(k)(0), known(k)(1))
+                Assert.AreEqual("P " & (k + 1), buttons(k).Text)
+            Next
             .TextBoxS1Alpha.Text = e1 : .TextBoxS2Beta.Text = e2
             .ButtonBerechne.PerformClick()
             Assert.AreEqual(x, Val(.TextBoxPNx.Text.Replace(",", ".")), 0.001)
@@ -239,9 +255,10 @@ Public Class MenuTests
             .ButtonSave.PerformClick()
             .Close()
         End With
-        Assert.AreEqual(1, pubCountPoint)
-        Assert.AreEqual(name, pubPlotPoint(1).name)
-        Assert.AreEqual(x, pubPlotPoint(1).x, 0.001)
+        Dim n = known.Length + 1
+        Assert.AreEqual(n, pubCountPoint)
+        Assert.AreEqual(name, pubPlotPoint(n).name)
+        Assert.AreEqual(x, pubPlotPoint(n).x, 0.001)
     End Sub
 
     ' Traverse from P1 (0,0), oriented on P0 (0,-100): north 10, then a right turn, east 10; the
@@ -250,15 +267,23 @@ Public Class MenuTests
     <TestCase("TraverseTwoSided", enumVK.TraverseTwoSided, "10;200|10;300|1;200", "0;0|0;10|10;10", "P_VK_PZB")>
     Public Sub TraversesComputeAndSaveTheirNewPoints(ByVal item As String, ByVal mode As Integer, ByVal legs As String, ByVal result As String, ByVal name As String)
         Dim main = TownsProject()
+        Dim known = {({0, -100}), ({0, 0}), ({10, 10}), ({110, 10})}
+        For Each xy In known
+            Town("K", xy(0), xy(1))
+        Next
+        main.ButtonFit.PerformClick()
         MenuItem(main, item).PerformClick()
         Assert.AreEqual(mode, pubActiveVK)
         Assert.AreEqual(mode, CInt(frmpolygon.Tag))
-        Assert.AreEqual(mode = enumVK.TraverseTwoSided, frmpolygon.TextBoxPNx.Visible)
+        Dim twoSided = (mode = enumVK.TraverseTwoSided)
+        Assert.AreEqual(twoSided, frmpolygon.TextBoxPNx.Visible)
         With frmpolygon
-            .TextBoxP0x.Text = "0" : .TextBoxP0y.Text = "-100"
-            .TextBoxP1x.Text = "0" : .TextBoxP1y.Text = "0"
-            .TextBoxPNx.Text = "10" : .TextBoxPNy.Text = "10"
-            .TextBoxPMx.Text = "110" : .TextBoxPMy.Text = "10"
+            Dim buttons = If(twoSided, {.ButtonPunkt0, .ButtonPunkt1, .ButtonPunktN, .ButtonPunktM}, {.ButtonPunkt0, .ButtonPunkt1})
+            For k = 0 To buttons.Length - 1
+                buttons(k).PerformClick()
+                Pick(known(k)(0), known(k)(1))
+                Assert.AreEqual("P " & (k + 1), buttons(k).Text)
+            Next
             For Each leg In legs.Split("|"c)
                 .DataGridViewStreckenWinkel.Rows.Add(leg.Split(";"c))
             Next
@@ -272,15 +297,17 @@ Public Class MenuTests
             .ButtonSave.PerformClick()
             .Close()
         End With
-        Dim news = If(mode = enumVK.TraverseOneSided, 2, 1)
-        Assert.AreEqual(news, pubCountPoint)
-        Assert.AreEqual(name, pubPlotPoint(1).name)
-        Assert.AreEqual(10.0, pubPlotPoint(news).y, 0.001)
+        Dim news = If(twoSided, 1, 2)
+        Assert.AreEqual(4 + news, pubCountPoint)
+        Assert.AreEqual(name, pubPlotPoint(5).name)
+        Assert.AreEqual(10.0, pubPlotPoint(4 + news).y, 0.001)
     End Sub
 
     <Test>
-    Public Sub RouteDesignComputesItsElements()
+    Public Sub RouteDesignComputesAndPlacesTheRoute()
         Dim main = TownsProject()
+        Town("Q1", 1000, 1000) : Town("Q2", 1000, 1100) : Town("Q3", 1300, 1300)
+        main.ButtonFit.PerformClick()
         main.RouteMarkedOutToolStripMenuItem.PerformClick()
         Assert.AreEqual(CInt(enumVK.RouteMarkeOutDev), pubActiveVK)
         Assert.AreEqual(CInt(enumVK.RouteMarkeOutDev), CInt(frmvkroute.Tag))
@@ -295,8 +322,18 @@ Public Class MenuTests
             Assert.AreEqual(257.08, Val(CStr(.DataGridViewElements.Item(4, 1).Value).Replace(",", ".")), 0.001)
             Assert.AreEqual(100.0, Val(CStr(.DataGridViewElements.Item(4, 2).Value).Replace(",", ".")), 0.001)
             Assert.AreEqual(3, .ComboBoxPunkt1.Items.Count)
+            ' route points 0 and 1 onto the map points Q1 and Q2: the route is moved by (1000, 1000)
+            .ComboBoxPunkt1.SelectedIndex = 0 : .ComboBoxPunkt2.SelectedIndex = 1
+            .ButtonPunkt1.PerformClick() : Pick(1000, 1000)
+            .ButtonPunkt2.PerformClick() : Pick(1000, 1100)
+            .ButtonCalcTrafo.PerformClick()
+            Assert.AreEqual("Trafo successful!", .LabelCalcMeldung.Text)
             .Close()
         End With
+        Assert.AreEqual(6, pubCountPoint)
+        Assert.AreEqual("P_VK_TD3", pubPlotPoint(6).name)
+        Assert.AreEqual(1100.0, pubPlotPoint(6).x, 0.001)
+        Assert.AreEqual(1200.0, pubPlotPoint(6).y, 0.001)
     End Sub
 
     <Test>
