@@ -68,6 +68,8 @@ Public Class MenuTests
         For Each ab In {({1, 2}), ({2, 3}), ({3, 4}), ({4, 1}), ({1, 3})}
             saveLine("R", p(ab(0)), p(ab(1)), 0, 0, 0, 0, 1, 1, 1, True, 0, 0)
         Next
+        pubCRSMainTyp = enumCRStyp.CRStProjected : pubCRSMainUnit = enumCRSunit.CRSmeter
+        main.ButtonFit.PerformClick()
         Return main
     End Function
 
@@ -99,6 +101,36 @@ Public Class MenuTests
         Assert.AreEqual(CInt(enumTOPO.TOPOOff), pubActiveTopo)
         Assert.AreEqual("Topo off", main.LabelToolFunction.Text)
         frmtopo.Close()
+    End Sub
+
+    ' Picks from A (0,0) (routing: to C (1000,1000); line buffer: the diagonal A-C), the distance,
+    ' the result's points / lines / areas and its report
+    <TestCase("Routing", "0;0|1000;1000", "", "2|1.414|1.697", "Routing.html")>
+    <TestCase("Spreading", "0;0", "1.2", "2|-|-", "Spreading.html")>
+    <TestCase("PointBuffer", "0;0", "1100", "3|5|0", "Puffer.html")>
+    <TestCase("LineBuffer", "500;500", "100", "2|5|0", "Puffer.html")>
+    Public Sub TopologicalAnalysesComputeAndReport(ByVal item As String, ByVal picks As String, ByVal dist As String, ByVal result As String, ByVal report As String)
+        Dim main = RoadNetwork()
+        main.TopoCreateToolStripMenuItem.PerformClick()
+        MenuItem(main, item).PerformClick()
+        With frmtopo
+            Dim buttons = {.ButtonElem1, .ButtonElem2}
+            Dim xy = picks.Split("|"c)
+            For k = 0 To xy.Length - 1
+                buttons(k).PerformClick()
+                Pick(Val(xy(k).Split(";"c)(0)), Val(xy(k).Split(";"c)(1)))
+            Next
+            .TextBoxDistanz1.Text = dist
+            If .ComboBoxRelation1.Items.Count > 1 Then .ComboBoxRelation1.SelectedIndex = 0
+            .ButtonBerechne.PerformClick()
+            Assert.AreEqual(result, .LabelPunkte2.Text & "|" & .LabelLinien2.Text & "|" & .LabelFlaechen2.Text)
+            .Close()
+        End With
+        Dim message = LastMessage(" was created!")
+        Dim file = message.Substring(message.IndexOf(" | ") + 3).Replace(" was created!", "").Replace("\"c, Path.DirectorySeparatorChar)
+        StringAssert.EndsWith(report, file)
+        Assert.IsTrue(IO.File.Exists(file))
+        IO.File.Delete(file)
     End Sub
 
     <Test>
