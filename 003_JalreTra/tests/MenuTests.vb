@@ -195,6 +195,53 @@ Public Class MenuTests
     End Sub
 
     <Test>
+    Public Sub AttributesAreCapturedChangedDeletedAndShownByClick()
+        Dim main = TownsProject()
+        Town("A", 0, 0)
+        main.CheckedListBoxClass.SelectedIndex = 1          ' B gets no class (Road is a line class)
+        Dim b = savePoint("B", 100, 100, 1, 1, 1, True, 0)
+        main.ButtonFit.PerformClick()
+        Dim data = pubPlotData(pubPlotPoint(b).attr)
+
+        ' capture: B gets the class Town and a name
+        main.AttrCaptureToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attribute: New", frmattr.Text)
+        frmattr.ListBoxChangClass.SelectedIndex = 1
+        frmattr.ButtonChangeClass.PerformClick()
+        frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "B"
+        frmattr.ButtonSave.PerformClick()
+        Assert.AreEqual(1, data.cls)
+        Assert.AreEqual("B", data.attr(1))
+
+        ' change: the height of B
+        main.AttrChangeToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attributes: Change", frmattr.Text)
+        frmattr.DataGridViewAttr.Rows(1).Cells(1).Value = "250"
+        frmattr.ButtonSave.PerformClick()
+        Assert.AreEqual("250", data.attr(2))
+
+        ' show
+        main.AttrShowToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attribute: View", frmattr.Text)
+        Assert.AreEqual("Height", frmattr.DataGridViewAttr.Rows(1).Cells(0).Value)
+        Assert.AreEqual("250", frmattr.DataGridViewAttr.Rows(1).Cells(1).Value)
+        Assert.IsFalse(frmattr.ButtonSave.Visible)
+
+        ' delete: B loses its class again
+        main.AttrDeleteToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attribute: Delete", frmattr.Text)
+        Assert.AreEqual(1, frmattr.ListBoxChangClass.SelectedIndex)
+        frmattr.ListBoxChangClass.SelectedIndex = 0
+        frmattr.ButtonChangeClass.PerformClick()
+        Assert.AreEqual(0, data.cls)
+        frmattr.Close()
+    End Sub
+
+    <Test>
     Public Sub ClassByLayerGivesTheLayersObjectsTheActiveClass()
         Dim main = TownsProject()
         Dim p = savePoint("P", 1, 1, 1, 1, 1, True, 0)
@@ -209,13 +256,20 @@ Public Class MenuTests
     End Sub
 
     <Test>
-    Public Sub QuickInfoTogglesFromMenuAndLabel()
+    Public Sub QuickInfoShowsTheNameUnderTheMouseAndTogglesFromMenuAndLabel()
         Dim main = TownsProject()
         pubQuickInfo = False
         main.QuickInfoToolStripMenuItem.PerformClick()
         Assert.IsTrue(pubQuickInfo)
         Assert.AreEqual(1, pubQuickInfoClass)
         Assert.AreEqual(Color.LightSeaGreen, main.LabelQuickInfo.BackColor)
+        ' moving over a town shows its name
+        Town("A", 0, 0) : Town("B", 100, 100)
+        main.ButtonFit.PerformClick()
+        Dim p = math2scrn(100, 100)
+        GetType(FormJalreTra).GetMethod("PictureBoxPlot_MouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.None, 0, CInt(p.u), CInt(p.v), 0)})
+        Assert.IsTrue(main.LabelQuickInfoText.Visible)
+        Assert.AreEqual("B", main.LabelQuickInfoText.Text)
         ClickLabel(main.LabelQuickInfo)
         Assert.IsFalse(pubQuickInfo)
         Assert.AreEqual(Color.LightSalmon, main.LabelQuickInfo.BackColor)
@@ -369,12 +423,39 @@ Public Class MenuTests
     End Sub
 
     <Test>
-    Public Sub ContourLinesItemOpensItsForm()
+    Public Sub ContourLinesAreComputedIntoALineClass()
         Dim main = TownsProject()
+        ' heights rising eastwards by 1 in 10 on a grid of 400 x 400
+        For x = 0 To 400 Step 100
+            For y = 1000 To 1400 Step 100
+                Dim t = Town("H", x, y)
+                pubPlotData(pubPlotPoint(t).attr).attr(2) = (x / 10).ToString
+            Next
+        Next
         main.ContourLinesCalcToolStripMenuItem.PerformClick()
         Assert.IsTrue(frmcontlin.Visible)
-        Assert.AreEqual(3, frmcontlin.ComboBoxFromClass.Items.Count)
-        frmcontlin.Close()
+        With frmcontlin
+            .ComboBoxFromClass.SelectedIndex = 1 : .ComboBoxFromAttrName.SelectedIndex = 2
+            .ComboBoxToClass.SelectedIndex = 2 : .ComboBoxToAttrName.SelectedIndex = 1
+            .ComboBoxMethode.SelectedIndex = 1                    ' inverse distance
+            .RadioButtonStorage.Checked = True
+            .ButtonCalculate.PerformClick()
+            StringAssert.EndsWith(" Contour Lines generated!", .LabelResult.Text)
+            Assert.GreaterOrEqual(Val(.LabelResult.Text), 3)
+            .Close()
+        End With
+        ' the saved contour segments run north-south at their height
+        Dim heights As New HashSet(Of String)
+        For l = 1 To pubCountLine
+            Dim ln = pubPlotLine(l)
+            If ln.name.StartsWith("L-CONTOUR") And ln.vis Then
+                Dim h = pubPlotData(ln.attr).attr(1)
+                heights.Add(h)
+                Assert.AreEqual(2, pubPlotData(ln.attr).cls)
+                Assert.AreEqual(Val(h) * 10, pubPlotPoint(ln.aID).x, 10.0)
+            End If
+        Next
+        Assert.That(heights, [Is].SupersetOf({"10", "20", "30"}))
     End Sub
 
 End Class
