@@ -741,6 +741,7 @@ Module ModuleDataEdit
             frmattr.ListBoxChangClass.Visible = True
             frmattr.ListBoxChangClass.Items.Clear()
             n1 = pubCountSchema
+            ' Entry 0 is the "-----" schema entry, so a list index is the class number.
             For j = 0 To n1
                 frmattr.ListBoxChangClass.Items.Add(pubGraphSign(pubDataSchema(j).grtyp) & pubDataSchema(j).name)
             Next
