@@ -7,20 +7,6 @@ Imports System.Reflection
 <TestFixture>
 Public Class MenuTests
 
-    Private startMessages As List(Of String)
-
-    ' NewProject clears the message list; the start's messages are kept for the other fixtures.
-    <OneTimeSetUp>
-    Public Sub KeepStartMessages()
-        MainWindow()
-        startMessages = Messages.ToList()
-    End Sub
-
-    <OneTimeTearDown>
-    Public Sub RestoreStartMessages()
-        Messages.InsertRange(0, startMessages)
-    End Sub
-
     Private Shared ReadOnly Property DataDir As String
         Get
             Return Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "data", "menus"))
