@@ -338,9 +338,8 @@ Module ModuleGlobal
     Private Declare Sub GlobalMemoryStatus Lib "kernel32.dll" (ByRef lpBuffer As MEMORYSTATUS)
 
     Function getAvailPhysMemory(ByVal par As Integer) As Integer
-        ' kernel32's GlobalMemoryStatus does not exist under Mono; My.Computer.Info gives the
-        ' available physical memory on Windows and Linux. Integer division by 1024 twice turns
-        ' bytes into whole megabytes, rounding down: 1,610,612,736 bytes gives 1536.
+        ' Integer division by 1024 twice turns bytes into whole megabytes, rounding down:
+        ' 1,610,612,736 bytes gives 1536. My.Computer.Info works where kernel32.dll is missing.
         getAvailPhysMemory = My.Computer.Info.AvailablePhysicalMemory \ 1024 \ 1024
     End Function
     '  MENMORY STATUS for >Win2000
@@ -355,7 +354,7 @@ Module ModuleGlobal
         Dim dwAvailVirtual As Integer
     End Structure
     ''' <summary>
-    ''' Module-level buffer for GlobalMemoryStatus.
+    ''' Module-level buffer that every getAvailPhysMemory call reuses.
     ''' </summary>
     Dim m_ms As MEMORYSTATUS
 
