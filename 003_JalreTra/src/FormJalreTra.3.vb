@@ -430,7 +430,7 @@ Partial Public Class FormJalreTra
             Exit Sub
         End If
 
-        FileTo = PathTo.Substring(PathTo.LastIndexOf("\") + 1)
+        FileTo = PathTo.Substring(PathTo.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         FileTo = FileTo.Substring(0, FileTo.LastIndexOf("."))
 
         ' Only the active object class is written to the shapefile.

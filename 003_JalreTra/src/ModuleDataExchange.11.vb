@@ -665,11 +665,11 @@ Partial Module ModuleDataExchange
 
                 Next irecord 'Layer im GML-File
 
-                ' The extent and the file name (text after the last backslash) are stored only if
+                ' The extent and the file name (text after the last path separator) are stored only if
                 ' this file created new points and a slot was reserved.
                 If countpoints > 0 And Not areafname1 = "x" Then
                     'Import_Layer_Names
-                    pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+                    pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     'Import_Layer_Extents
                     pubImportExtents(pubCountImportExtents) = getImportExtent("P-GML#" & areafname1)
                 Else

@@ -113,8 +113,8 @@ Partial Module ModuleDataExchange
         Dim importAct As Integer = 1
 
         ' Takes the file name without folder and extension, e.g. "C:\data\pts.csv" gives "pts". It
-        ' needs a "." after the last "\"; otherwise the length is negative and Substring throws.
-        filNam = filename.Substring(filename.LastIndexOf("\") + 1, filename.LastIndexOf(".") - filename.LastIndexOf("\") - 1)
+        ' needs a "." after the last path separator; otherwise the length is negative and Substring throws.
+        filNam = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, filename.LastIndexOf(".") - filename.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
 
         ' Entry 0 of locAnames holds the number of attribute names.
         n = locAnames(0)
@@ -239,7 +239,7 @@ Partial Module ModuleDataExchange
         FileClose(ifile)
 
         If importPSaved > 0 And attstr <> "x" Then
-            pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+            pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
             pubImportExtents(pubCountImportExtents) = getImportExtent("P-CSV#" & attstr)
         ElseIf attstr <> "x" Then
             ' No new points were saved, so the reserved slot is released.

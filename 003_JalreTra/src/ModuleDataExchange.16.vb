@@ -48,9 +48,9 @@ Partial Module ModuleDataExchange
         Dim luref As Integer
 
         dateiname = filename
-        ' Keeps the file name between the last backslash and the first dot after it, e.g.
+        ' Keeps the file name between the last path separator and the first dot after it, e.g.
         ' "C:\gps\tour.day1.gpx" gives "tour". It names the attribute schema.
-        ablageName = filename.Substring(filename.LastIndexOf("\") + 1, filename.IndexOf(".", filename.LastIndexOf("\") + 1) - filename.LastIndexOf("\") - 1)
+        ablageName = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, filename.IndexOf(".", filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1) - filename.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
 
         'Strukturinfo vorgeben
         n = 3
@@ -342,7 +342,7 @@ Partial Module ModuleDataExchange
             ' The slot is kept only if points were read, and then gets the file name and the
             ' extent of the points with this section's prefix. Otherwise it is given back.
             If j > 0 And COMM <> "x" Then
-                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXT#" & COMM)
             Else
                 If COMM <> "x" Then
@@ -532,7 +532,7 @@ Partial Module ModuleDataExchange
             Next
 
             If j > 0 And COMM <> "x" Then
-                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXR#" & COMM)
             Else
                 If COMM <> "x" Then
@@ -645,7 +645,7 @@ Partial Module ModuleDataExchange
             Next
 
             If j > 0 And COMM <> "x" Then
-                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXW#" & COMM)
             Else
                 If COMM <> "x" Then

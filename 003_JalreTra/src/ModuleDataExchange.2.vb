@@ -157,6 +157,9 @@ Partial Module ModuleDataExchange
         frmplot.Text = "JalreTra " & filename
 
         'Projektdatei lesen: Namen der Einzeldateien
+        ' They are relative to the project's folder, the current directory after Windows' file
+        ' dialog; Mono's dialog leaves it unchanged.
+        ChDir(IO.Path.GetDirectoryName(filename))
         PlotFileID = FreeFile()
         FileOpen(PlotFileID, filename, OpenMode.Input)
         Input(PlotFileID, cfgFile)

@@ -64,7 +64,7 @@ Partial Module ModuleDataExchange
             ' Class name is the file name without folder and extension plus the class suffix. For
             ' example, "C:\data\park.kml" with "Point" gives "parkPoint". The length uses the
             ' first dot anywhere in the path, so folder names must not contain a dot.
-            filenameshort = filename.Substring(filename.LastIndexOf("\") + 1, filename.IndexOf(".") - filename.LastIndexOf("\") - 1) & klass
+            filenameshort = filename.Substring(filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1, filename.IndexOf(".") - filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) - 1) & klass
             countps = 3
             ' Element 0 holds the field count; the field names follow in 1..countps.
             schArr(0) = CStr(countps)
@@ -445,7 +445,7 @@ Partial Module ModuleDataExchange
         ' The extent is recorded only when points were created. An import that created no points
         ' gives back its reserved slot, and the "x" case never took one.
         If countpy > 0 And filenameshort <> "x" Then
-            pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+            pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1)
             pubImportExtents(pubCountImportExtents) = getImportExtent("P-KML#" & filenameshort)
         ElseIf filenameshort = "x" Then
         Else

@@ -24,8 +24,10 @@ Partial Module ModuleDataExchange
         If specCharAtts(0, pubUmlautReplChar) = True Then MsgBox("Warning: Some Attribute Names/Values contain non-compatible Characters!", MsgBoxStyle.Exclamation, "Check Umlaute")
 
         ' From here on filename has no directory part, so the index and every XML file are opened
-        ' relative to the current directory.
-        filename = filename.Substring(filename.LastIndexOf("\") + 1)
+        ' relative to the current directory: the project's folder, where Windows' file dialog
+        ' leaves it and Mono's does not.
+        ChDir(IO.Path.GetDirectoryName(filename))
+        filename = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         ' No separator is added between the base name and the suffix, so "map.pf" gives
         ' "mapcfg.xml". A name without a dot makes LastIndexOf return -1 and Substring throw,
         ' before any file is written.

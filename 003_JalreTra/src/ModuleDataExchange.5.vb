@@ -464,10 +464,10 @@ Partial Module ModuleDataExchange
                 End If
             Loop
             ' The slot is kept only if this file added at least one new point. The stored name is
-            ' the part after the last backslash; with no backslash, LastIndexOf gives -1 and the
+            ' the part after the last path separator; with none, LastIndexOf gives -1 and the
             ' whole name is kept.
             If anz1 > 0 And erg <> "x" Then
-                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+                pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 pubImportExtents(pubCountImportExtents) = getImportExtent("P-DXF#" & erg)
             ElseIf erg = "x" Then
             Else

@@ -1,0 +1,124 @@
+Imports System.Text
+
+''' <summary>
+''' The File menu's jobs (project files, exchange formats, PDF print) through the handlers the
+''' menu items call, with file dialogs, message boxes and input boxes answered as a user would.
+''' </summary>
+<TestFixture>
+Public Class FileTests
+
+    ''' <summary>Texts for the next InputBox prompts; when empty an InputBox is cancelled.</summary>
+    Private Shared ReadOnly InputAnswers As New Queue(Of String)
+    Private Shared hooked As Boolean
+    Private dir As String
+    Private main As FormJalreTra
+
+    <OneTimeSetUp>
+    Public Sub StartUp()
+        main = MainWindow()
+        If Not hooked Then AddHandler Application.Idle, AddressOf AnswerInputBoxes : hooked = True
+        dir = Path.Combine(Path.GetTempPath(), "jalretra-files-" & Process.GetCurrentProcess().Id)
+        Directory.CreateDirectory(dir)
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub CleanUp()
+        Directory.Delete(dir, True)
+    End Sub
+
+    <SetUp>
+    Public Sub EmptyMap()
+        NewProject()
+        InputAnswers.Clear()
+    End Sub
+
+    ''' <summary>Opening and saving a project leave the current directory in the project's folder.</summary>
+    <TearDown>
+    Public Sub BackHome()
+        ChDir(TestContext.CurrentContext.TestDirectory)
+    End Sub
+
+    ''' <summary>An InputBox is a plain Form with a TextBox and OK/Cancel buttons.</summary>
+    Private Shared Sub AnswerInputBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Visible OrElse f.GetType() IsNot GetType(Form) Then Continue For
+            Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+            If box Is Nothing Then Continue For
+            Dim buttons = f.Controls.OfType(Of Button)()
+            If InputAnswers.Count > 0 Then
+                box.Text = InputAnswers.Dequeue()
+                buttons.First(Function(b) b.Text = "OK").PerformClick()
+            Else
+                buttons.First(Function(b) b.Text = "Cancel").PerformClick()
+            End If
+        Next
+    End Sub
+
+    Private Function FileIn(ByVal name As String) As String
+        Return Path.Combine(dir, name)
+    End Function
+
+    ''' <summary>Runs a menu item with the given file for its dialog and answers for its boxes.</summary>
+    Private Sub Menu(ByVal item As ToolStripMenuItem, ByVal file As String, ParamArray answers() As Object)
+        FileAnswers.Enqueue(file)
+        For Each a In answers
+            If TypeOf a Is DialogResult Then TestSupport.Answers.Enqueue(a) Else InputAnswers.Enqueue(CStr(a))
+        Next
+        item.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' A small map made with the program's own functions: a point class with two attributes and
+    ''' two points, a two-segment polyline, a triangle area and a text, on layers "1" and "roads".
+    ''' </summary>
+    Private Sub BuildMap()
+        Dim names() As String = {"2", "kind", "depth"}
+        Dim bounded(2) As Boolean
+        Dim bounds(2, 2) As String
+        Dim cls = saveSchema(1, 0, "Well", names, bounded, bounds).classID
+        pubActiveClass = cls
+        savePoint("P_1", 11.5, 48.25, 2, 3, 1, True, 0)
+        saveData(1, pubCountPoint, cls, {"2", "spring", "12"})
+        savePoint("P_2", 11.75, 48.5, 3, 3, 1, True, 0)
+        saveData(1, pubCountPoint, cls, {"2", "well", "40"})
+        pubActiveClass = 0
+        saveLayer("roads")
+        pubCountMultiLine += 1 : pubCountMultiLine2 += 1
+        Dim l1 = saveLine("L_1", 0, 0, 11.0, 48.0, 11.25, 48.1, 4, 1, 2, True, pubCountMultiLine, pubCountMultiLine2)
+        saveLine("L_1", l1.eID, 0, 11.25, 48.1, 11.5, 48.0, 4, 1, 2, True, pubCountMultiLine, pubCountMultiLine2)
+        Dim p(pubSizeIDref), l(pubSizeIDref) As Long
+        Dim corners = {New PointF(12.0F, 48.0F), New PointF(12.5F, 48.0F), New PointF(12.25F, 48.5F)}
+        For i = 1 To 3
+            p(i) = savePoint("P", corners(i - 1).X, corners(i - 1).Y, 5, 3, 1, False, 0)
+        Next
+        For i = 1 To 3
+            Dim a = corners(i - 1), b = corners(i Mod 3)
+            l(i) = saveLine("L", p(i), p(i Mod 3 + 1), a.X, a.Y, b.X, b.Y, 5, 1, 1, False, 0, 0).line
+        Next
+        p(0) = 3 : l(0) = 3
+        pubCountMultiArea += 1 : pubCountMultiArea2 += 1
+        saveArea("A_1", p, l, 5, 0, 1, True, pubCountMultiArea, pubCountMultiArea2)
+        saveText("T_1", 11.6, 48.3, "Lake", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
+    End Sub
+
+    <Test>
+    Public Sub ProjectSavedAndOpenedAgain()
+        BuildMap()
+        Menu(main.SaveToolStripMenuItem, FileIn("map.minfo"))
+        Assert.IsTrue(File.Exists(FileIn("mappnt.xml")), "point part beside the project file")
+        StringAssert.StartsWith("mapcfg.xml" & vbCrLf & "mappnt.xml", File.ReadAllText(FileIn("map.minfo")))
+        NewProject()
+        Menu(main.OpenToolStripMenuItem, FileIn("map.minfo"))
+        Assert.AreEqual(8, pubCountPoint)
+        Assert.AreEqual(5, pubCountLine)
+        Assert.AreEqual(1, pubCountArea)
+        Assert.AreEqual(1, pubCountText)
+        Assert.AreEqual(1, pubCountSchema)
+        Assert.AreEqual("Well", pubDataSchema(1).name)
+        Assert.AreEqual("40", pubPlotData(pubPlotPoint(2).attr).attr(2))
+        Assert.AreEqual(48.5, pubPlotPoint(2).y, 0.000001)
+        Assert.AreEqual("Lake", pubPlotText(1).inhalt)
+        Assert.AreEqual(3, pubPlotArea(1).pIDS(0))
+        Assert.AreEqual("roads", pubLayer(pubPlotLine(1).layer))
+    End Sub
+End Class
