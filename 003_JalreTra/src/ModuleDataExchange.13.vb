@@ -332,9 +332,8 @@ Partial Module ModuleDataExchange
                 PrintLine(FOut, "                    <gml:" & DAttr & "BoundaryIs><gml:LinearRing>")
                 PrintLine(FOut, "                        <gml:coordinates>")
                 Print(FOut, "                            ")
-                ' pIDS(0) is read as the length. Points 1 to pIDS(0)-1 are written, and the entry
-                ' at index pIDS(0) is not.
-                For j = 1 To pubPlotArea(exName).pIDS(0) - 1
+                ' pIDS(0) is read as the length. Points 1 to pIDS(0) are written.
+                For j = 1 To pubPlotArea(exName).pIDS(0)
                     x1 = pubPlotArea(exName).pIDS(j)
                     XOut(1) = trafoOut(pubPlotPoint(x1).x, pubPlotPoint(x1).y)
                     Print(FOut, XOut(1).x & "*" & XOut(1).y & " ")

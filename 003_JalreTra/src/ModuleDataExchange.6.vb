@@ -444,7 +444,7 @@ Partial Module ModuleDataExchange
                 PrintLine(ihandle, "   5")
                 PrintLine(ihandle, "EF")
                 PrintLine(ihandle, " 8")
-                PrintLine(ihandle, pubLayer(pubPlotLine(Lauf).layer))
+                PrintLine(ihandle, pubLayer(pubPlotArea(Lauf).layer))
                 PrintLine(ihandle, " 66")
                 PrintLine(ihandle, "1")
                 PrintLine(ihandle, " 10")
@@ -454,10 +454,10 @@ Partial Module ModuleDataExchange
                 PrintLine(ihandle, " 30")
                 PrintLine(ihandle, "0.0")
                 PrintLine(ihandle, " 0")
-                ' Writes vertices pIDS(1) to pIDS(pIDS(0) - 1), then pIDS(1) again to close the
-                ' ring. With pIDS(0) = 5 that is points 1 to 4 plus the closing point, 5 vertices
-                ' in all. If pIDS(0) is 1 or less, only the closing vertex is written.
-                For Lauf1 = 1 To (pubPlotArea(Lauf).pIDS(0) - 1)
+                ' Writes vertices pIDS(1) to pIDS(pIDS(0)), then pIDS(1) again to close the
+                ' ring. With pIDS(0) = 4 that is points 1 to 4 plus the closing point, 5 vertices
+                ' in all. If pIDS(0) is 0, only the closing vertex is written.
+                For Lauf1 = 1 To pubPlotArea(Lauf).pIDS(0)
                     ' Element 1 of the shared pubImpAreaPoints array is overwritten as scratch
                     ' space by this export.
                     pubImpAreaPoints(1).ID = pubPlotArea(Lauf).pIDS(Lauf1)
@@ -468,7 +468,7 @@ Partial Module ModuleDataExchange
                     PrintLine(ihandle, " 5")
                     PrintLine(ihandle, "106")
                     PrintLine(ihandle, " 8")
-                    PrintLine(ihandle, pubLayer(pubPlotLine(Lauf).layer))
+                    PrintLine(ihandle, pubLayer(pubPlotArea(Lauf).layer))
                     PrintLine(ihandle, " 999")
                     PrintLine(ihandle, "Punkt " & Lauf1)
                     PrintLine(ihandle, " 10")
@@ -493,7 +493,7 @@ Partial Module ModuleDataExchange
                 PrintLine(ihandle, " 5")
                 PrintLine(ihandle, "10A")
                 PrintLine(ihandle, " 8")
-                PrintLine(ihandle, pubLayer(pubPlotLine(Lauf).layer))
+                PrintLine(ihandle, pubLayer(pubPlotArea(Lauf).layer))
                 PrintLine(ihandle, " 999")
                 PrintLine(ihandle, "Punkt " & 1 & " (Ringschluss)")
                 PrintLine(ihandle, " 10")

@@ -338,11 +338,9 @@ Module ModuleGlobal
     Private Declare Sub GlobalMemoryStatus Lib "kernel32.dll" (ByRef lpBuffer As MEMORYSTATUS)
 
     Function getAvailPhysMemory(ByVal par As Integer) As Integer
-        ' Each call overwrites the shared m_ms, so its fields must be read before the next call.
-        GlobalMemoryStatus(m_ms)
         ' Integer division by 1024 twice turns bytes into whole megabytes, rounding down:
-        ' 1,610,612,736 bytes gives 1536. The value returned is dwAvailPageFile.
-        getAvailPhysMemory = m_ms.dwAvailPageFile \ 1024 \ 1024
+        ' 1,610,612,736 bytes gives 1536. My.Computer.Info works where kernel32.dll is missing.
+        getAvailPhysMemory = My.Computer.Info.AvailablePhysicalMemory \ 1024 \ 1024
     End Function
     '  MENMORY STATUS for >Win2000
     Private Structure MEMORYSTATUS

@@ -121,4 +121,40 @@ Public Class FileTests
         Assert.AreEqual(3, pubPlotArea(1).pIDS(0))
         Assert.AreEqual("roads", pubLayer(pubPlotLine(1).layer))
     End Sub
+
+    ''' <summary>The visible points, the texts and the areas' corners as "x y" lists, rounded to 1e-5.</summary>
+    Private Function Shapes() As String
+        Dim xy = Function(x As Double, y As Double) Math.Round(x, 5) & " " & Math.Round(y, 5)
+        Dim s As New StringBuilder
+        For i = 1 To pubCountPoint
+            If pubPlotPoint(i).vis Then s.Append("P " & xy(pubPlotPoint(i).x, pubPlotPoint(i).y) & ";")
+        Next
+        For i = 1 To pubCountText
+            s.Append("T " & pubPlotText(i).inhalt & " " & xy(pubPlotText(i).x, pubPlotText(i).y) & ";")
+        Next
+        For i = 1 To pubCountArea
+            s.Append("A")
+            For j = 1 To pubPlotArea(i).pIDS(0)
+                Dim p = pubPlotPoint(pubPlotArea(i).pIDS(j))
+                s.Append(" " & xy(p.x, p.y))
+            Next
+            s.Append(";")
+        Next
+        Return s.ToString
+    End Function
+
+    <Test>
+    Public Sub DxfExportedAndImportedAgain()
+        BuildMap()
+        Dim before = Shapes()
+        Menu(main.DXFoutToolStripMenuItem, FileIn("map.dxf"))
+        StringAssert.Contains("Points: 2", LastMessage("Export Result"))
+        NewProject()
+        Menu(main.DXFinToolStripMenuItem, FileIn("map.dxf"))
+        ' The DXF reader makes areas only of 3DFACEs; the area comes back as a closed polyline.
+        StringAssert.Contains("Points: 9" & vbLf & "Lines: 5 (2)" & vbLf & "Areas: 0" & vbLf & "Textes: 1", LastMessage("Import Result").Replace(vbCr, ""))
+        Assert.AreEqual(before.Substring(0, before.IndexOf("A")), Shapes())
+        Assert.AreEqual("1 roads 1", pubLayer(pubPlotPoint(1).layer) & " " & pubLayer(pubPlotPoint(3).layer) & " " & pubLayer(pubPlotPoint(6).layer))
+        Assert.AreEqual(12.25, pubPlotPoint(8).x, 0.000001, "third corner of the area")
+    End Sub
 End Class
