@@ -77,9 +77,8 @@ Partial Module ModuleDataExchange
         countareas = 0
         countmultilines = 0
         countmultiareas = 0
-        ' imaya counts attribute records, starting after the existing pubCountData. saveData
-        ' writes to imaya - pointnumber + i. Example: with pubCountData=10 and a multipoint of 3
-        ' points, imaya becomes 13 and records 11..13 are written.
+        ' imaya counts attribute records, starting after the existing pubCountData. Example:
+        ' with pubCountData=10 and a multipoint of 3 points, imaya becomes 13.
         imaya = pubCountData
 
         ' readXSD returns -1 on failure, otherwise the number of object classes. It must run
@@ -657,8 +656,10 @@ Partial Module ModuleDataExchange
                         Next i ' Werte des GML-Layers
 
                         'save AttributeData
+                        ' saveData takes the object index: the feature's objects are the last
+                        ' pointnumber points, lines or areas.
                         For i = 1 To pointnumber
-                            saveOK = saveData(actGroup, imaya - pointnumber + i, iLayer, strparts)
+                            saveOK = saveData(actGroup, Choose(actGroup, pubCountPoint, pubCountLine, pubCountArea) - pointnumber + i, iLayer, strparts)
                         Next
 
                     End If

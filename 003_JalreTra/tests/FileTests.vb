@@ -68,24 +68,24 @@ Public Class FileTests
     End Sub
 
     ''' <summary>
-    ''' A small map made with the program's own functions: a point class with two attributes and
-    ''' two points, a two-segment polyline, a triangle area and a text, on layers "1" and "roads".
+    ''' A small map made with the program's own functions: two points of class "Well", a
+    ''' two-segment polyline of class "Road" on layer "roads", a triangle area of class "Lake" and
+    ''' a text; each class has two attributes.
     ''' </summary>
     Private Sub BuildMap()
-        Dim names() As String = {"2", "kind", "depth"}
-        Dim bounded(2) As Boolean
-        Dim bounds(2, 2) As String
-        Dim cls = saveSchema(1, 0, "Well", names, bounded, bounds).classID
-        pubActiveClass = cls
+        Dim wells = NewClass(1, "Well", "kind", "depth")
         savePoint("P_1", 11.5, 48.25, 2, 3, 1, True, 0)
-        saveData(1, pubCountPoint, cls, {"2", "spring", "12"})
+        saveData(1, pubCountPoint, wells, {"2", "spring", "12"})
         savePoint("P_2", 11.75, 48.5, 3, 3, 1, True, 0)
-        saveData(1, pubCountPoint, cls, {"2", "well", "40"})
-        pubActiveClass = 0
+        saveData(1, pubCountPoint, wells, {"2", "well", "40"})
+        Dim roads = NewClass(2, "Road", "ref", "lanes")
         saveLayer("roads")
         pubCountMultiLine += 1 : pubCountMultiLine2 += 1
         Dim l1 = saveLine("L_1", 0, 0, 11.0, 48.0, 11.25, 48.1, 4, 1, 2, True, pubCountMultiLine, pubCountMultiLine2)
-        saveLine("L_1", l1.eID, 0, 11.25, 48.1, 11.5, 48.0, 4, 1, 2, True, pubCountMultiLine, pubCountMultiLine2)
+        saveData(2, l1.line, roads, {"2", "B13", "2"})
+        Dim l2 = saveLine("L_1", l1.eID, 0, 11.25, 48.1, 11.5, 48.0, 4, 1, 2, True, pubCountMultiLine, pubCountMultiLine2)
+        saveData(2, l2.line, roads, {"2", "B13", "2"})
+        Dim lakes = NewClass(3, "Lake", "name", "area")
         Dim p(pubSizeIDref), l(pubSizeIDref) As Long
         Dim corners = {New PointF(12.0F, 48.0F), New PointF(12.5F, 48.0F), New PointF(12.25F, 48.5F)}
         For i = 1 To 3
@@ -98,27 +98,34 @@ Public Class FileTests
         p(0) = 3 : l(0) = 3
         pubCountMultiArea += 1 : pubCountMultiArea2 += 1
         saveArea("A_1", p, l, 5, 0, 1, True, pubCountMultiArea, pubCountMultiArea2)
+        saveData(3, pubCountArea, lakes, {"2", "Chiemsee", "80"})
+        pubActiveClass = 0
         saveText("T_1", 11.6, 48.3, "Lake", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
     End Sub
+
+    Private Const MapRecords = "Well spring 12|Well well 40|Road B13 2|Road B13 2|Lake Chiemsee 80"
+
+    Private Function NewClass(ByVal grtyp As Integer, ByVal name As String, ParamArray attributes() As String) As Long
+        Dim names = {CStr(attributes.Length)}.Concat(attributes).ToArray()
+        Dim bounded(attributes.Length) As Boolean
+        Dim bounds(attributes.Length, 2) As String
+        pubActiveClass = saveSchema(grtyp, 0, name, names, bounded, bounds).classID
+        Return pubActiveClass
+    End Function
 
     <Test>
     Public Sub ProjectSavedAndOpenedAgain()
         BuildMap()
+        Dim before = Shapes()
         Menu(main.SaveToolStripMenuItem, FileIn("map.minfo"))
-        Assert.IsTrue(File.Exists(FileIn("mappnt.xml")), "point part beside the project file")
         StringAssert.StartsWith("mapcfg.xml" & vbCrLf & "mappnt.xml", File.ReadAllText(FileIn("map.minfo")))
+        Assert.IsTrue(File.Exists(FileIn("mappnt.xml")), "parts beside the project file")
         NewProject()
         Menu(main.OpenToolStripMenuItem, FileIn("map.minfo"))
-        Assert.AreEqual(8, pubCountPoint)
-        Assert.AreEqual(5, pubCountLine)
-        Assert.AreEqual(1, pubCountArea)
-        Assert.AreEqual(1, pubCountText)
-        Assert.AreEqual(1, pubCountSchema)
-        Assert.AreEqual("Well", pubDataSchema(1).name)
-        Assert.AreEqual("40", pubPlotData(pubPlotPoint(2).attr).attr(2))
-        Assert.AreEqual(48.5, pubPlotPoint(2).y, 0.000001)
-        Assert.AreEqual("Lake", pubPlotText(1).inhalt)
-        Assert.AreEqual(3, pubPlotArea(1).pIDS(0))
+        Assert.AreEqual("8 5 1 1", pubCountPoint & " " & pubCountLine & " " & pubCountArea & " " & pubCountText)
+        Assert.AreEqual(before, Shapes())
+        Assert.AreEqual("Well Road Lake", String.Join(" ", pubDataSchema.Skip(1).Select(Function(c) c.name)))
+        Assert.AreEqual(MapRecords, Records())
         Assert.AreEqual("roads", pubLayer(pubPlotLine(1).layer))
     End Sub
 
@@ -143,6 +150,15 @@ Public Class FileTests
         Return s.ToString
     End Function
 
+    ''' <summary>Class name and attribute values of every visible point, line and area.</summary>
+    Private Function Records() As String
+        Dim rec = Function(attr As Long) pubDataSchema(pubPlotData(attr).cls).name & " " & String.Join(" ", pubPlotData(attr).attr.Skip(1).Take(CInt(pubPlotData(attr).attr(0))))
+        Dim all = pubPlotPoint.Skip(1).Where(Function(p) p.vis).Select(Function(p) rec(p.attr)) _
+            .Concat(pubPlotLine.Skip(1).Where(Function(l) l.vis).Select(Function(l) rec(l.attr))) _
+            .Concat(pubPlotArea.Skip(1).Where(Function(a) a.vis).Select(Function(a) rec(a.attr)))
+        Return String.Join("|", all)
+    End Function
+
     <Test>
     Public Sub DxfExportedAndImportedAgain()
         BuildMap()
@@ -156,5 +172,17 @@ Public Class FileTests
         Assert.AreEqual(before.Substring(0, before.IndexOf("A")), Shapes())
         Assert.AreEqual("1 roads 1", pubLayer(pubPlotPoint(1).layer) & " " & pubLayer(pubPlotPoint(3).layer) & " " & pubLayer(pubPlotPoint(6).layer))
         Assert.AreEqual(12.25, pubPlotPoint(8).x, 0.000001, "third corner of the area")
+    End Sub
+    <Test>
+    Public Sub Gml2ExportedAndImportedAgain()
+        BuildMap()
+        Dim before = Shapes()
+        Menu(main.GML2outToolStripMenuItem, FileIn("map.gml"))
+        Assert.IsTrue(File.Exists(FileIn("map.xsd")))
+        NewProject()
+        Menu(main.GML2inToolStripMenuItem, FileIn("map.gml"))
+        StringAssert.StartsWith("3 Object Classes", LastMessage("GML Import").Split("|"c)(1).Trim())
+        Assert.AreEqual(before.Replace("T Lake 11.6 48.3;", ""), Shapes())
+        Assert.AreEqual(MapRecords, Records())
     End Sub
 End Class
