@@ -211,7 +211,9 @@ Public Class FormGetCSV
             ' The pair is written into the blank top row, and then a new empty row is inserted at
             ' index 0, which pushes it down. Pair k therefore ends up at grid row countPairs-k+1.
             ' For example, after three adds the first pair is at row 3 and the third at row 1, and
-            ' row 0 stays free for the next add.
+            ' row 0 stays free for the next add. The grid's new-row line holds no values under
+            ' Mono, so the first pair gets an ordinary row.
+            If DataGridViewZuordnung.Rows(0).IsNewRow Then DataGridViewZuordnung.Rows.Insert(0, 1)
             DataGridViewZuordnung.Item(0, 0).Value = ListBoxCSVdaten.Items(ListBoxCSVdaten.SelectedIndex)
             DataGridViewZuordnung.Item(1, 0).Value = ListBoxAttribute.Items(ListBoxAttribute.SelectedIndex)
 

@@ -185,4 +185,45 @@ Public Class FileTests
         Assert.AreEqual(before.Replace("T Lake 11.6 48.3;", ""), Shapes())
         Assert.AreEqual(MapRecords, Records())
     End Sub
+
+    Private Function Data(ByVal name As String) As String
+        Return Path.Combine(TestContext.CurrentContext.TestDirectory, "data", "files", name)
+    End Function
+
+    ''' <summary>File > Import > CSV opens FormGetCSV; the form's prescan reads the columns.</summary>
+    Private Function CsvForm(ByVal file As String, ByVal identity As DialogResult) As FormGetCSV
+        Menu(main.CSVinToolStripMenuItem, file, identity)
+        Dim form = frmgetcsv
+        form.ComboBoxSeparator.Text = ";"
+        form.ButtonPrescan.PerformClick()
+        Return form
+    End Function
+
+    <Test>
+    Public Sub CsvPointsImportedThroughTheForm()
+        Dim form = CsvForm(Data("wells.dat"), DialogResult.No)
+        form.CheckBoxErsteZeile.Checked = True
+        form.ComboBoxClasses.SelectedIndex = 0
+        ' pairs: column "name" to attr1, "x" to X, "y" to Y
+        For i = 1 To 3
+            form.ListBoxCSVdaten.SelectedIndex = 0
+            form.ListBoxAttribute.SelectedIndex = 0
+            form.ButtonAdd.PerformClick()
+        Next
+        form.ButtonLesen.PerformClick()
+        form.Close()
+        Assert.AreEqual("2 Points imported.", form.LabelErgebnis.Text)
+        Assert.AreEqual("P 11.5 48.25;P 11.75 48.5;", Shapes())
+        Assert.AreEqual("wells A 11.5 48.25|wells B 11.75 48.5", Records())
+    End Sub
+
+
+    <Test>
+    Public Sub CsvRowWithMissingColumnStopsThePrescan()
+        Dim form = CsvForm(Data("wells-bad.dat"), DialogResult.No)
+        form.Close()
+        Assert.IsNotNull(LastMessage("Not all Rows have the same Number of Columns"))
+        Assert.AreEqual(0, form.ListBoxCSVdaten.Items.Count)
+    End Sub
+
 End Class
