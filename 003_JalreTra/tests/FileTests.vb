@@ -226,4 +226,36 @@ Public Class FileTests
         Assert.AreEqual(0, form.ListBoxCSVdaten.Items.Count)
     End Sub
 
+
+    ''' <summary>The lines' end points, each line sorted and the list sorted, rounded to 1e-5.</summary>
+    Private Function Lines(ByVal visibleOnly As Boolean) As String
+        Dim xy = Function(id As Long) Math.Round(pubPlotPoint(id).x, 5) & " " & Math.Round(pubPlotPoint(id).y, 5)
+        Return String.Join(";", pubPlotLine.Skip(1).Where(Function(l) l.vis Or Not visibleOnly) _
+            .Select(Function(l) String.Join("-", {xy(l.aID), xy(l.eID)}.OrderBy(Function(s) s))).OrderBy(Function(s) s))
+    End Function
+
+    <TestCase("1", "trk")>
+    <TestCase("2", "rte")>
+    Public Sub GpxTrackOrRouteExportedAndImportedAgain(ByVal kind As String, ByVal tag As String)
+        BuildMap()
+        ' the polyline and the area's ring become one track or route each
+        Dim before = Lines(False)
+        Menu(main.GPXoutToolStripMenuItem, FileIn("way.gpx"), kind)
+        StringAssert.Contains("<" & tag & ">", File.ReadAllText(FileIn("way.gpx")))
+        NewProject()
+        Menu(main.GPXinToolStripMenuItem, FileIn("way.gpx"), DialogResult.No)
+        Assert.AreEqual(before, Lines(True))
+        StringAssert.StartsWith("way B13 2 0|way B13 2 0|way Chiemsee 80 0", Records())
+    End Sub
+
+    <Test>
+    Public Sub GpxWaypointsExportedAndImportedAgain()
+        BuildMap()
+        Menu(main.GPXoutToolStripMenuItem, FileIn("points.gpx"), "3")
+        NewProject()
+        Menu(main.GPXinToolStripMenuItem, FileIn("points.gpx"), DialogResult.No)
+        Assert.AreEqual("P 11.5 48.25;P 11.75 48.5;", Shapes())
+        Assert.AreEqual("points spring 12 0|points well 40 0", Records())
+    End Sub
+
 End Class
