@@ -258,4 +258,28 @@ Public Class FileTests
         Assert.AreEqual("points spring 12 0|points well 40 0", Records())
     End Sub
 
+
+    <Test>
+    Public Sub KmlExportedAndImportedAgain()
+        BuildMap()
+        Dim before = Shapes()
+        Dim ways = Lines(True)
+        Menu(main.KMLoutToolStripMenuItem, FileIn("map.kml"))
+        NewProject()
+        Menu(main.KMLinToolStripMenuItem, FileIn("map.kml"), DialogResult.No)
+        Assert.AreEqual(before.Replace("T Lake 11.6 48.3;", ""), Shapes())
+        Assert.AreEqual(ways, Lines(True))
+        Assert.AreEqual("mapPoint Well/Object 1 0 |mapPoint Well/Object 2 0 |mapLine Road/Object 1 0 |mapLine Road/Object 1 0 |mapPoly Lake/Object 1 0 ", Records())
+    End Sub
+
+    <Test>
+    Public Sub IdentityCheckKeepsDuplicatesOut()
+        BuildMap()
+        Menu(main.KMLoutToolStripMenuItem, FileIn("same.kml"))
+        Dim counts = pubCountPoint & " " & pubCountLine
+        Menu(main.KMLinToolStripMenuItem, FileIn("same.kml"), DialogResult.Yes)
+        StringAssert.Contains("Points: 0", LastMessage("Import Result"))
+        Assert.AreEqual(counts, pubCountPoint & " " & pubCountLine)
+    End Sub
+
 End Class
