@@ -282,4 +282,17 @@ Public Class FileTests
         Assert.AreEqual(counts, pubCountPoint & " " & pubCountLine)
     End Sub
 
+
+    <Test>
+    Public Sub SvgMapExported()
+        BuildMap()
+        Menu(main.SVGoutToolStripMenuItem, FileIn("map.svg"), "12")
+        Dim svg = File.ReadAllText(FileIn("map.svg"))
+        StringAssert.Contains("Projection: Cylinder - Lambert", svg)
+        StringAssert.Contains("<polygon points=' 683,261 999,261 841,50 '", svg)
+        StringAssert.Contains("<polyline points='50,261 208,218 366,261", svg)
+        Assert.AreEqual(2, svg.Split({"<circle"}, StringSplitOptions.None).Length - 1)
+        StringAssert.Contains(vbLf & "Lake" & vbCrLf & "</text>", svg)
+    End Sub
+
 End Class
