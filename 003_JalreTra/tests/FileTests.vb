@@ -7,16 +7,12 @@ Imports System.Text
 <TestFixture>
 Public Class FileTests
 
-    ''' <summary>Texts for the next InputBox prompts; when empty an InputBox is cancelled.</summary>
-    Private Shared ReadOnly InputAnswers As New Queue(Of String)
-    Private Shared hooked As Boolean
     Private dir As String
     Private main As FormJalreTra
 
     <OneTimeSetUp>
     Public Sub StartUp()
         main = MainWindow()
-        If Not hooked Then AddHandler Application.Idle, AddressOf AnswerInputBoxes : hooked = True
         dir = Path.Combine(Path.GetTempPath(), "jalretra-files-" & Process.GetCurrentProcess().Id)
         Directory.CreateDirectory(dir)
     End Sub
@@ -29,29 +25,12 @@ Public Class FileTests
     <SetUp>
     Public Sub EmptyMap()
         NewProject()
-        InputAnswers.Clear()
     End Sub
 
     ''' <summary>Opening and saving a project leave the current directory in the project's folder.</summary>
     <TearDown>
     Public Sub BackHome()
         ChDir(TestContext.CurrentContext.TestDirectory)
-    End Sub
-
-    ''' <summary>An InputBox is a plain Form with a TextBox and OK/Cancel buttons.</summary>
-    Private Shared Sub AnswerInputBoxes(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible OrElse f.GetType() IsNot GetType(Form) Then Continue For
-            Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-            If box Is Nothing Then Continue For
-            Dim buttons = f.Controls.OfType(Of Button)()
-            If InputAnswers.Count > 0 Then
-                box.Text = InputAnswers.Dequeue()
-                buttons.First(Function(b) b.Text = "OK").PerformClick()
-            Else
-                buttons.First(Function(b) b.Text = "Cancel").PerformClick()
-            End If
-        Next
     End Sub
 
     Private Function FileIn(ByVal name As String) As String
@@ -293,6 +272,23 @@ Public Class FileTests
         StringAssert.Contains("<polyline points='50,261 208,218 366,261", svg)
         Assert.AreEqual(2, svg.Split({"<circle"}, StringSplitOptions.None).Length - 1)
         StringAssert.Contains(vbLf & "Lake" & vbCrLf & "</text>", svg)
+    End Sub
+
+
+    <Test>
+    Public Sub ShapefileGeometryExportedAndImportedAgain()
+        BuildMap()
+        Dim before = Shapes().Replace("T Lake 11.6 48.3;", "")
+        Dim ways = Lines(True)
+        For Each c In {"Well", "Road", "Lake"}
+            main.CheckedListBoxClass.SelectedIndex = pubDataSchema.FindIndex(Function(s) s.name = c) - 1
+            Menu(main.SHPoutToolStripMenuItem, FileIn(c & ".shp"))
+        Next
+        NewProject()
+        For Each c In {"Well", "Road", "Lake"}
+            Menu(main.SHPinToolStripMenuItem, FileIn(c & ".shp"))
+        Next
+        Assert.Fail(String.Join(vbCrLf, Messages) & vbCrLf & before & vbCrLf & Shapes() & vbCrLf & ways & vbCrLf & Lines(True))
     End Sub
 
 End Class
