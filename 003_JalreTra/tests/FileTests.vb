@@ -275,6 +275,7 @@ Public Class FileTests
     End Sub
 
 
+    ''' <summary>One shapefile per class, chosen in the class list; the attributes are the dBASE work's.</summary>
     <Test>
     Public Sub ShapefileGeometryExportedAndImportedAgain()
         BuildMap()
@@ -288,7 +289,8 @@ Public Class FileTests
         For Each c In {"Well", "Road", "Lake"}
             Menu(main.SHPinToolStripMenuItem, FileIn(c & ".shp"))
         Next
-        Assert.Fail(String.Join(vbCrLf, Messages) & vbCrLf & before & vbCrLf & Shapes() & vbCrLf & ways & vbCrLf & Lines(True))
+        Assert.AreEqual(before, Shapes())
+        Assert.AreEqual(ways, Lines(True))
     End Sub
 
 End Class
