@@ -1638,6 +1638,8 @@ errExit:
         Dim p1, p2 As New ModuleBaseGeom.mgisPOINTUV
         Dim LL, UR As New ModuleBaseGeom.mgisPOINTUV
 
+        ' Without Windows' GDI PDFsharp finds no font files by itself.
+        If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing And Environment.OSVersion.Platform = PlatformID.Unix Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New PdfFontResolver
         doc.Info.Title = "Created with JalreTra.NET using PDFsharp"
         pic = doc.AddPage()
         gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(pic)
@@ -2146,11 +2148,13 @@ exitPrintText:
             ElseIf psize > 100 And psize <= 199 Then ' von Anderen
                 If psize > 100 + CDbl(pubIconName(0, 0)) Then Exit Sub
                 Try
-                    bmp = New Bitmap(pubIconDir & "\" & pubIconName(psize - 100, 1))
+                    bmp = New Bitmap(pubIconDir & IO.Path.DirectorySeparatorChar & pubIconName(psize - 100, 1))
                 Catch
                     bmp = New Bitmap(21, 21)
                     bmp.SetPixel(11, 11, Color.Black)
                 End Try
+                ' An image without a resolution reads as 96 dpi in Windows' GDI+ and as 0 in libgdiplus.
+                If bmp.HorizontalResolution = 0 Then bmp.SetResolution(96, 96)
 
                 ' Converts pixels to points through the image's dpi, then scales by 0.75. Example:
                 ' 32 pixels at 96 dpi give 32 x 72 / 96 x 0.75 = 18 points. h holds the width and

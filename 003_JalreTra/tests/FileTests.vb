@@ -293,4 +293,33 @@ Public Class FileTests
         Assert.AreEqual(ways, Lines(True))
     End Sub
 
+
+    ''' <summary>The operators of the PDF's first page in drawing order, each with its operands.</summary>
+    Private Function PdfContent(ByVal file As String) As List(Of String)
+        Dim doc = PdfSharp.Pdf.IO.PdfReader.Open(file, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+        Dim seq = PdfSharp.Pdf.Content.ContentReader.ReadContent(doc.Pages(0))
+        Return Enumerable.Range(0, seq.Count).Select(Function(i) CType(seq(i), PdfSharp.Pdf.Content.Objects.COperator)) _
+            .Select(Function(o) o.Name & String.Concat(Enumerable.Range(0, o.Operands.Count).Select(Function(k) " " & o.Operands(k).ToString()))).ToList()
+    End Function
+
+    ''' <summary>
+    ''' Portrait and landscape: the two road segments, the point, the point icon (an image) and the
+    ''' two texts are drawn (the lake's class is switched off); landscape turns the map, so the
+    ''' road's first segment runs the other way.
+    ''' </summary>
+    <TestCase("0", 1)>
+    <TestCase("1", -1)>
+    Public Sub MapPrintedToPdf(ByVal orientation As String, ByVal eastward As Integer)
+        BuildMap()
+        pubPlotPoint(2).size = 101 ' icon 1
+        main.CheckedListBoxClass.SetItemChecked(2, False) ' areas are printArea's (map-picking work)
+        main.LimFitToolStripMenuItem.PerformClick()
+        Menu(main.PrintToolStripMenuItem, FileIn("map" & orientation & ".pdf"), orientation)
+        Dim ops = PdfContent(FileIn("map" & orientation & ".pdf"))
+        Dim count = Function(op As String) ops.Where(Function(o) o.Split(" "c)(0) = op).Count()
+        Assert.AreEqual("2 2 1 1 2", count("S") - 1 & " " & count("l") & " " & count("f") & " " & count("Do") & " " & count("Tj"), "strokes (lines, point outline), line segments, point fills, images, texts")
+        Dim first = ops.FindIndex(Function(o) o.StartsWith("m "))
+        Dim u = Function(op As String) Val(op.Split(" "c)(1))
+        Assert.AreEqual(eastward, Math.Sign(u(ops(first + 1)) - u(ops(first))))
+    End Sub
 End Class
