@@ -322,4 +322,53 @@ Public Class FileTests
         Dim u = Function(op As String) Val(op.Split(" "c)(1))
         Assert.AreEqual(eastward, Math.Sign(u(ops(first + 1)) - u(ops(first))))
     End Sub
+
+    ''' <summary>UTM zone 32 (central meridian 9°) on WGS84, in metres, as FormRefSystem sets it.</summary>
+    Private Sub Utm32(ByVal mainSystem As Boolean)
+        If mainSystem Then
+            pubCRSMainTyp = enumCRStyp.CRStProjected : pubCRSMainProj = enumCRSprojection.CRSUTM
+            pubCRSMainL0 = 9 : pubCRSMainUnit = enumCRSunit.CRSmeter
+        Else
+            pubCRSInOutTyp = enumCRStyp.CRStProjected : pubCRSInOutProj = enumCRSprojection.CRSUTM
+            pubCRSInOutL0 = 9 : pubCRSInOutUnit = enumCRSunit.CRSmeter
+        End If
+    End Sub
+
+    ''' <summary>Map in degrees, files in UTM: trafoOut projects on export, trafoIn takes it back.</summary>
+    <Test>
+    Public Sub ProjectedInOutSystemOnExportAndImport()
+        BuildMap()
+        main.LimFitToolStripMenuItem.PerformClick()
+        Utm32(False)
+        Menu(main.DXFoutToolStripMenuItem, FileIn("utm.dxf"))
+        Dim dxf = File.ReadAllLines(FileIn("utm.dxf")).Select(Function(l) l.Trim()).ToList()
+        Dim p = dxf.IndexOf("POINT")
+        Dim x = dxf.IndexOf("10", p), y = dxf.IndexOf("20", p)
+        ' 11.5° E 48.25° N in UTM zone 32: E 685579.37 m, N 5347108.78 m, the zone before the easting
+        Assert.AreEqual(32685579.37, Val(dxf(x + 1)), 0.05)
+        Assert.AreEqual(5347108.78, Val(dxf(y + 1)), 0.05)
+        NewProject()
+        Utm32(False)
+        Menu(main.DXFinToolStripMenuItem, FileIn("utm.dxf"))
+        Assert.AreEqual(11.5, pubPlotPoint(1).x, 0.0000001)
+        Assert.AreEqual(48.25, pubPlotPoint(1).y, 0.0000001)
+    End Sub
+
+    ''' <summary>Map in UTM, files in degrees: trafoOut unprojects on export, trafoIn projects again.</summary>
+    <Test>
+    Public Sub GeographicInOutSystemOnExportAndImport()
+        Utm32(True)
+        savePoint("P_1", 32685579.37, 5347108.78, 2, 3, 1, True, 0)
+        main.LimFitToolStripMenuItem.PerformClick()
+        Menu(main.KMLoutToolStripMenuItem, FileIn("geo.kml"))
+        Dim coords = XDocument.Load(FileIn("geo.kml")).Descendants("{http://www.opengis.net/kml/2.2}coordinates").First().Value.Split(","c)
+        Assert.AreEqual(11.5, Val(coords(0)), 0.000001)
+        Assert.AreEqual(48.25, Val(coords(1)), 0.000001)
+        NewProject()
+        Utm32(True)
+        Menu(main.KMLinToolStripMenuItem, FileIn("geo.kml"), DialogResult.No)
+        Assert.AreEqual(32685579.37, pubPlotPoint(1).x, 0.01)
+        Assert.AreEqual(5347108.78, pubPlotPoint(1).y, 0.01)
+    End Sub
+
 End Class
