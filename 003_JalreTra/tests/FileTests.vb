@@ -93,6 +93,20 @@ Public Class FileTests
     End Function
 
     <Test>
+    Public Sub NewProjectEmptiesTheMapOnlyOnYes()
+        BuildMap()
+        Answers.Enqueue(DialogResult.No)
+        main.NewToolStripMenuItem.PerformClick()
+        Assert.AreEqual(2, main.CheckedListBoxLayer.Items.Count)
+        Answers.Enqueue(DialogResult.Yes)
+        main.NewToolStripMenuItem.PerformClick()
+        Assert.AreEqual("0 0 0 0 0 0", String.Join(" ", pubCountPoint, pubCountLine, pubCountArea, pubCountText, pubCountData, pubCountSchema))
+        Assert.AreEqual("1", String.Join(",", main.CheckedListBoxLayer.Items.Cast(Of Object)))
+        Assert.AreEqual(0, main.CheckedListBoxClass.Items.Count)
+        Assert.AreEqual(1, pubPlotPoint.Count, "only the unused slot 0")
+    End Sub
+
+    <Test>
     Public Sub ProjectSavedAndOpenedAgain()
         BuildMap()
         Dim before = Shapes()
@@ -369,6 +383,47 @@ Public Class FileTests
         Menu(main.KMLinToolStripMenuItem, FileIn("geo.kml"), DialogResult.No)
         Assert.AreEqual(32685579.37, pubPlotPoint(1).x, 0.01)
         Assert.AreEqual(5347108.78, pubPlotPoint(1).y, 0.01)
+    End Sub
+
+
+    ''' <summary>A DXF coordinate that is no number ends the read there; what came before stays.</summary>
+    <Test>
+    Public Sub DxfBadNumberStopsTheImport()
+        BuildMap()
+        Menu(main.DXFoutToolStripMenuItem, FileIn("bad.dxf"))
+        Dim dxf = File.ReadAllLines(FileIn("bad.dxf")).ToList()
+        Dim second = dxf.FindIndex(dxf.IndexOf("POINT") + 1, Function(l) l = "POINT")
+        dxf(dxf.FindIndex(second, Function(l) l.Trim() = "10") + 1) = "eleven"
+        File.WriteAllLines(FileIn("bad.dxf"), dxf)
+        NewProject()
+        Menu(main.DXFinToolStripMenuItem, FileIn("bad.dxf"))
+        Assert.IsNotNull(LastMessage("Format weicht vom Standard ab"))
+        StringAssert.Contains("Points: 1", LastMessage("Import Result"))
+        Assert.AreEqual("P 11.5 48.25;", Shapes())
+    End Sub
+
+    ''' <summary>A broken line in an XML exchange file: the reader says so and adds no object.</summary>
+    <TestCase("gml")>
+    <TestCase("gpx")>
+    <TestCase("kml")>
+    Public Sub XmlFileWithABrokenLineIsRefused(ByVal format As String)
+        BuildMap()
+        Dim file = FileIn("broken." & format)
+        Select Case format
+            Case "gml" : Menu(main.GML2outToolStripMenuItem, file)
+            Case "gpx" : Menu(main.GPXoutToolStripMenuItem, file, "3")
+            Case "kml" : Menu(main.KMLoutToolStripMenuItem, file)
+        End Select
+        Dim text = IO.File.ReadAllText(file)
+        IO.File.WriteAllText(file, text.Remove(text.IndexOf("</"), 2)) ' the first end tag loses its "</"
+        NewProject()
+        Select Case format
+            Case "gml" : Menu(main.GML2inToolStripMenuItem, file)
+            Case "gpx" : Menu(main.GPXinToolStripMenuItem, file, DialogResult.No)
+            Case "kml" : Menu(main.KMLinToolStripMenuItem, file, DialogResult.No)
+        End Select
+        Assert.IsNotNull(LastMessage("could not be read"))
+        Assert.AreEqual(0, pubCountPoint + pubCountLine + pubCountArea)
     End Sub
 
 End Class
