@@ -92,36 +92,6 @@ Public Class FileTests
         Return pubActiveClass
     End Function
 
-    <Test>
-    Public Sub NewProjectEmptiesTheMapOnlyOnYes()
-        BuildMap()
-        Answers.Enqueue(DialogResult.No)
-        main.NewToolStripMenuItem.PerformClick()
-        Assert.AreEqual(2, main.CheckedListBoxLayer.Items.Count)
-        Answers.Enqueue(DialogResult.Yes)
-        main.NewToolStripMenuItem.PerformClick()
-        Assert.AreEqual("0 0 0 0 0 0", String.Join(" ", pubCountPoint, pubCountLine, pubCountArea, pubCountText, pubCountData, pubCountSchema))
-        Assert.AreEqual("1", String.Join(",", main.CheckedListBoxLayer.Items.Cast(Of Object)))
-        Assert.AreEqual(0, main.CheckedListBoxClass.Items.Count)
-        Assert.AreEqual(1, pubPlotPoint.Count, "only the unused slot 0")
-    End Sub
-
-    <Test>
-    Public Sub ProjectSavedAndOpenedAgain()
-        BuildMap()
-        Dim before = Shapes()
-        Menu(main.SaveToolStripMenuItem, FileIn("map.minfo"))
-        StringAssert.StartsWith("mapcfg.xml" & vbCrLf & "mappnt.xml", File.ReadAllText(FileIn("map.minfo")))
-        Assert.IsTrue(File.Exists(FileIn("mappnt.xml")), "parts beside the project file")
-        NewProject()
-        Menu(main.OpenToolStripMenuItem, FileIn("map.minfo"))
-        Assert.AreEqual("8 5 1 1", pubCountPoint & " " & pubCountLine & " " & pubCountArea & " " & pubCountText)
-        Assert.AreEqual(before, Shapes())
-        Assert.AreEqual("Well Road Lake", String.Join(" ", pubDataSchema.Skip(1).Select(Function(c) c.name)))
-        Assert.AreEqual(MapRecords, Records())
-        Assert.AreEqual("roads", pubLayer(pubPlotLine(1).layer))
-    End Sub
-
     ''' <summary>The visible points, the texts and the areas' corners as "x y" lists, rounded to 1e-5.</summary>
     Private Function Shapes() As String
         Dim xy = Function(x As Double, y As Double) Math.Round(x, 5) & " " & Math.Round(y, 5)
@@ -152,6 +122,66 @@ Public Class FileTests
         Return String.Join("|", all)
     End Function
 
+    ''' <summary>The lines' end points, each line sorted and the list sorted, rounded to 1e-5.</summary>
+    Private Function Lines(ByVal visibleOnly As Boolean) As String
+        Dim xy = Function(id As Long) Math.Round(pubPlotPoint(id).x, 5) & " " & Math.Round(pubPlotPoint(id).y, 5)
+        Return String.Join(";", pubPlotLine.Skip(1).Where(Function(l) l.vis Or Not visibleOnly) _
+            .Select(Function(l) String.Join("-", {xy(l.aID), xy(l.eID)}.OrderBy(Function(s) s))).OrderBy(Function(s) s))
+    End Function
+
+    Private Function Data(ByVal name As String) As String
+        Return Path.Combine(TestContext.CurrentContext.TestDirectory, "data", "files", name)
+    End Function
+
+    ''' <summary>The operators of the PDF's first page in drawing order, each with its operands.</summary>
+    Private Function PdfContent(ByVal file As String) As List(Of String)
+        Dim doc = PdfSharp.Pdf.IO.PdfReader.Open(file, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+        Dim seq = PdfSharp.Pdf.Content.ContentReader.ReadContent(doc.Pages(0))
+        Return Enumerable.Range(0, seq.Count).Select(Function(i) CType(seq(i), PdfSharp.Pdf.Content.Objects.COperator)) _
+            .Select(Function(o) o.Name & String.Concat(Enumerable.Range(0, o.Operands.Count).Select(Function(k) " " & o.Operands(k).ToString()))).ToList()
+    End Function
+
+    ''' <summary>UTM zone 32 (central meridian 9°) on WGS84, in metres, as FormRefSystem sets it.</summary>
+    Private Sub Utm32(ByVal mainSystem As Boolean)
+        If mainSystem Then
+            pubCRSMainTyp = enumCRStyp.CRStProjected : pubCRSMainProj = enumCRSprojection.CRSUTM
+            pubCRSMainL0 = 9 : pubCRSMainUnit = enumCRSunit.CRSmeter
+        Else
+            pubCRSInOutTyp = enumCRStyp.CRStProjected : pubCRSInOutProj = enumCRSprojection.CRSUTM
+            pubCRSInOutL0 = 9 : pubCRSInOutUnit = enumCRSunit.CRSmeter
+        End If
+    End Sub
+
+    <Test>
+    Public Sub NewProjectEmptiesTheMapOnlyOnYes()
+        BuildMap()
+        Answers.Enqueue(DialogResult.No)
+        main.NewToolStripMenuItem.PerformClick()
+        Assert.AreEqual(2, main.CheckedListBoxLayer.Items.Count)
+        Answers.Enqueue(DialogResult.Yes)
+        main.NewToolStripMenuItem.PerformClick()
+        Assert.AreEqual("0 0 0 0 0 0", String.Join(" ", pubCountPoint, pubCountLine, pubCountArea, pubCountText, pubCountData, pubCountSchema))
+        Assert.AreEqual("1", String.Join(",", main.CheckedListBoxLayer.Items.Cast(Of Object)))
+        Assert.AreEqual(0, main.CheckedListBoxClass.Items.Count)
+        Assert.AreEqual(1, pubPlotPoint.Count, "only the unused slot 0")
+    End Sub
+
+    <Test>
+    Public Sub ProjectSavedAndOpenedAgain()
+        BuildMap()
+        Dim before = Shapes()
+        Menu(main.SaveToolStripMenuItem, FileIn("map.minfo"))
+        StringAssert.StartsWith("mapcfg.xml" & vbCrLf & "mappnt.xml", File.ReadAllText(FileIn("map.minfo")))
+        Assert.IsTrue(File.Exists(FileIn("mappnt.xml")), "parts beside the project file")
+        NewProject()
+        Menu(main.OpenToolStripMenuItem, FileIn("map.minfo"))
+        Assert.AreEqual("8 5 1 1", pubCountPoint & " " & pubCountLine & " " & pubCountArea & " " & pubCountText)
+        Assert.AreEqual(before, Shapes())
+        Assert.AreEqual("Well Road Lake", String.Join(" ", pubDataSchema.Skip(1).Select(Function(c) c.name)))
+        Assert.AreEqual(MapRecords, Records())
+        Assert.AreEqual("roads", pubLayer(pubPlotLine(1).layer))
+    End Sub
+
     <Test>
     Public Sub DxfExportedAndImportedAgain()
         BuildMap()
@@ -166,6 +196,7 @@ Public Class FileTests
         Assert.AreEqual("1 roads 1", pubLayer(pubPlotPoint(1).layer) & " " & pubLayer(pubPlotPoint(3).layer) & " " & pubLayer(pubPlotPoint(6).layer))
         Assert.AreEqual(12.25, pubPlotPoint(8).x, 0.000001, "third corner of the area")
     End Sub
+
     <Test>
     Public Sub Gml2ExportedAndImportedAgain()
         BuildMap()
@@ -178,10 +209,6 @@ Public Class FileTests
         Assert.AreEqual(before.Replace("T Lake 11.6 48.3;", ""), Shapes())
         Assert.AreEqual(MapRecords, Records())
     End Sub
-
-    Private Function Data(ByVal name As String) As String
-        Return Path.Combine(TestContext.CurrentContext.TestDirectory, "data", "files", name)
-    End Function
 
     ''' <summary>File > Import > CSV opens FormGetCSV; the form's prescan reads the columns.</summary>
     Private Function CsvForm(ByVal file As String, ByVal identity As DialogResult) As FormGetCSV
@@ -210,7 +237,6 @@ Public Class FileTests
         Assert.AreEqual("wells A 11.5 48.25|wells B 11.75 48.5", Records())
     End Sub
 
-
     <Test>
     Public Sub CsvRowWithMissingColumnStopsThePrescan()
         Dim form = CsvForm(Data("wells-bad.dat"), DialogResult.No)
@@ -218,14 +244,6 @@ Public Class FileTests
         Assert.IsNotNull(LastMessage("Not all Rows have the same Number of Columns"))
         Assert.AreEqual(0, form.ListBoxCSVdaten.Items.Count)
     End Sub
-
-
-    ''' <summary>The lines' end points, each line sorted and the list sorted, rounded to 1e-5.</summary>
-    Private Function Lines(ByVal visibleOnly As Boolean) As String
-        Dim xy = Function(id As Long) Math.Round(pubPlotPoint(id).x, 5) & " " & Math.Round(pubPlotPoint(id).y, 5)
-        Return String.Join(";", pubPlotLine.Skip(1).Where(Function(l) l.vis Or Not visibleOnly) _
-            .Select(Function(l) String.Join("-", {xy(l.aID), xy(l.eID)}.OrderBy(Function(s) s))).OrderBy(Function(s) s))
-    End Function
 
     <TestCase("1", "trk")>
     <TestCase("2", "rte")>
@@ -251,7 +269,6 @@ Public Class FileTests
         Assert.AreEqual("points spring 12 0|points well 40 0", Records())
     End Sub
 
-
     <Test>
     Public Sub KmlExportedAndImportedAgain()
         BuildMap()
@@ -275,7 +292,6 @@ Public Class FileTests
         Assert.AreEqual(counts, pubCountPoint & " " & pubCountLine)
     End Sub
 
-
     <Test>
     Public Sub SvgMapExported()
         BuildMap()
@@ -287,7 +303,6 @@ Public Class FileTests
         Assert.AreEqual(2, svg.Split({"<circle"}, StringSplitOptions.None).Length - 1)
         StringAssert.Contains(vbLf & "Lake" & vbCrLf & "</text>", svg)
     End Sub
-
 
     ''' <summary>One shapefile per class, chosen in the class list; the attributes are the dBASE work's.</summary>
     <Test>
@@ -306,15 +321,6 @@ Public Class FileTests
         Assert.AreEqual(before, Shapes())
         Assert.AreEqual(ways, Lines(True))
     End Sub
-
-
-    ''' <summary>The operators of the PDF's first page in drawing order, each with its operands.</summary>
-    Private Function PdfContent(ByVal file As String) As List(Of String)
-        Dim doc = PdfSharp.Pdf.IO.PdfReader.Open(file, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
-        Dim seq = PdfSharp.Pdf.Content.ContentReader.ReadContent(doc.Pages(0))
-        Return Enumerable.Range(0, seq.Count).Select(Function(i) CType(seq(i), PdfSharp.Pdf.Content.Objects.COperator)) _
-            .Select(Function(o) o.Name & String.Concat(Enumerable.Range(0, o.Operands.Count).Select(Function(k) " " & o.Operands(k).ToString()))).ToList()
-    End Function
 
     ''' <summary>
     ''' Portrait and landscape: the two road segments, the point, the point icon (an image) and the
@@ -335,17 +341,6 @@ Public Class FileTests
         Dim first = ops.FindIndex(Function(o) o.StartsWith("m "))
         Dim u = Function(op As String) Val(op.Split(" "c)(1))
         Assert.AreEqual(eastward, Math.Sign(u(ops(first + 1)) - u(ops(first))))
-    End Sub
-
-    ''' <summary>UTM zone 32 (central meridian 9°) on WGS84, in metres, as FormRefSystem sets it.</summary>
-    Private Sub Utm32(ByVal mainSystem As Boolean)
-        If mainSystem Then
-            pubCRSMainTyp = enumCRStyp.CRStProjected : pubCRSMainProj = enumCRSprojection.CRSUTM
-            pubCRSMainL0 = 9 : pubCRSMainUnit = enumCRSunit.CRSmeter
-        Else
-            pubCRSInOutTyp = enumCRStyp.CRStProjected : pubCRSInOutProj = enumCRSprojection.CRSUTM
-            pubCRSInOutL0 = 9 : pubCRSInOutUnit = enumCRSunit.CRSmeter
-        End If
     End Sub
 
     ''' <summary>Map in degrees, files in UTM: trafoOut projects on export, trafoIn takes it back.</summary>
@@ -384,7 +379,6 @@ Public Class FileTests
         Assert.AreEqual(32685579.37, pubPlotPoint(1).x, 0.01)
         Assert.AreEqual(5347108.78, pubPlotPoint(1).y, 0.01)
     End Sub
-
 
     ''' <summary>A DXF coordinate that is no number ends the read there; what came before stays.</summary>
     <Test>
@@ -425,5 +419,4 @@ Public Class FileTests
         Assert.IsNotNull(LastMessage("could not be read"))
         Assert.AreEqual(0, pubCountPoint + pubCountLine + pubCountArea)
     End Sub
-
 End Class
