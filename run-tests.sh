@@ -2,6 +2,8 @@
 # Builds all projects and runs the NUnit tests under Mono with a virtual display.
 set -eu
 cd "$(dirname "$0")"
+make -s -C stubs/odbc-dbase
+export ODBCSYSINI="$PWD/stubs/odbc-dbase"
 dotnet build 003_JalreTra/tests/JalreTra.Tests.vbproj -nologo -v q
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 cd 003_JalreTra/tests/bin/Debug/net48

@@ -11,11 +11,11 @@ Partial Module ModuleDataExchange
     ''' </summary>
     Function saveDBaseUsingNonQuery_old(ByVal graphTyp As Integer, ByVal cls As Integer, ByVal filename As String) As Boolean
 
-        Dim folder As String = filename.Substring(0, filename.LastIndexOf("\"))
+        Dim folder As String = IO.Path.GetDirectoryName(filename)
         Dim attrName As String = ""
         Dim attrLen As Long
         Dim i As Integer
-        Dim fileNameOnly As String = filename.Substring(filename.LastIndexOf("\") + 1)
+        Dim fileNameOnly As String = IO.Path.GetFileName(filename)
 
         ' Dbq points at the folder. The CREATE TABLE below uses the file name, so the table file
         ' ends up in that folder.
@@ -169,13 +169,11 @@ Partial Module ModuleDataExchange
     ''' </summary>
     Function saveDBaseUsingNonQuery(ByVal graphTyp As Integer, ByVal cls As Integer, ByVal filename As String) As Boolean
 
-        ' filename must contain a backslash; otherwise LastIndexOf returns -1 and Substring throws
-        ' here, outside the Try, so no fallback runs.
-        Dim folder As String = filename.Substring(0, filename.LastIndexOf("\"))
+        Dim folder As String = IO.Path.GetDirectoryName(filename)
         Dim attrName As String = ""
         Dim attrLen As Long
         Dim i As Integer
-        Dim fileNameOnly As String = filename.Substring(filename.LastIndexOf("\") + 1)
+        Dim fileNameOnly As String = IO.Path.GetFileName(filename)
 
         ' The table is created in folder, which serves as the data source, with the file name as
         ' its table name.

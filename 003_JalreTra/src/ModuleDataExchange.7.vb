@@ -475,8 +475,7 @@ Partial Module ModuleDataExchange
 
         'force recognised imported points to extent
         If countPoints > 0 And Not error_kind = "x" Then
-            ' With no backslash in the name, LastIndexOf gives -1 and the whole name is kept.
-            pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
+            pubImportNames(pubCountImportExtents) = IO.Path.GetFileName(filename)
             pubImportExtents(pubCountImportExtents) = getImportExtent("P-SHP#" & error_kind)
         ElseIf error_kind = "x" Then
             ' leave pubCountImportExtents as is

@@ -29,9 +29,8 @@ Partial Module ModuleDataExchange
         Dim schemaResult As mgisSAVESCH
 
         ' Abspeichern der Attribute
-        fileloc = filename.Substring(0, filename.LastIndexOf("\"))
-        ' A path without a backslash throws before Try, so the exception reaches the caller.
-        fileName2 = filename.Substring(filename.LastIndexOf("\") + 1)
+        fileloc = IO.Path.GetDirectoryName(filename)
+        fileName2 = IO.Path.GetFileName(filename)
         connString = "Driver={Microsoft dBASE Driver (*.dbf)};DriverID=21;FIL=dBase III;Dbq=" & fileloc & ";"
 
         oCon = Nothing
@@ -180,10 +179,9 @@ Partial Module ModuleDataExchange
         Dim schemaResult As mgisSAVESCH
 
         ' Abspeichern der Attribute
-        fileloc = filename.Substring(0, filename.LastIndexOf("\"))
-        ' The folder is the data source and the file name is the table. A path without a backslash
-        ' throws before Try, so the caller gets the exception and no fallback runs.
-        fileName2 = filename.Substring(filename.LastIndexOf("\") + 1)
+        fileloc = IO.Path.GetDirectoryName(filename)
+        ' The folder is the data source and the file name is the table.
+        fileName2 = IO.Path.GetFileName(filename)
 
         connString = "Provider=VFPOLEDB;Data Source=" & fileloc & ";Exclusive=Yes;"
 

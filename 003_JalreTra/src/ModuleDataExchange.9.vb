@@ -121,11 +121,12 @@ Partial Module ModuleDataExchange
         lngRecCountPL = lngCountFeatPL * 28 + (lngCountPartsPL + lngCountFeatPL) * 8
 
         lngCountXYPA = 0
-        ' The sum runs for every geometry type but is only used in the polygon length.
+        ' The sum runs for every geometry type but is only used in the polygon length. Each ring
+        ' is written closed, its first point repeated at its end, hence the + 1.
         For ii = 1 To pubCountArea 'im Shape je äußerem Polygon AUCH die innenliegenden PolygonPunkte usw.
             X = pubPlotArea(ii).attr
             If pubPlotData(X).cls = cls And pubPlotArea(ii).activ = True Then 'Klassenselektion und Aktivst
-                lngCountXYPA = lngCountXYPA + pubPlotArea(ii).pIDS(0)
+                lngCountXYPA = lngCountXYPA + pubPlotArea(ii).pIDS(0) + 1
             End If
         Next ii
         lngCountInnerPA = lngCountPartsPA - lngCountFeatPA
@@ -357,8 +358,8 @@ Partial Module ModuleDataExchange
                     lngFIDStartAtPart(lngFIDmax) = 0
                     lngFIDStartAtPart(lngFIDlast) = lngCountParts
                     ' Start offset of this ring inside the feature's point list. Example: rings of
-                    ' 10, 6 and 5 points give offsets 0, 10, 16.
-                    lngPointsArray(lngFIDmax) = lngPointsArray(lngFIDmax - 1) + pubPlotArea(lngFIDmax - 1).pIDS(0)
+                    ' 10, 6 and 5 points, each written closed, give offsets 0, 11, 18.
+                    lngPointsArray(lngFIDmax) = lngPointsArray(lngFIDmax - 1) + pubPlotArea(lngFIDmax - 1).pIDS(0) + 1
                 Else
                     lngCountParts = 1
                     lngFIDlast = lngFIDmax
@@ -375,14 +376,14 @@ Partial Module ModuleDataExchange
                     ' rings, and 0 an inner ring.
                     If lngFIDStartAtPart(ii) = 1 Then 'Kennzeichen Innen- oder Schlaufenpolygonliniendaten
                         intCountParts = 1
-                        lngCountXY = pubPlotArea(ii).pIDS(0)
+                        lngCountXY = pubPlotArea(ii).pIDS(0) + 1
                     ElseIf lngFIDStartAtPart(ii) > 1 Then
                         intCountParts = lngFIDStartAtPart(ii)
                         lngCountXY = 0
                         ' The point total spans the following areas ii..ii+count-1, which the
                         ' first pass grouped with this one.
                         For jj = 0 To intCountParts - 1
-                            lngCountXY = lngCountXY + pubPlotArea(ii + jj).pIDS(0)
+                            lngCountXY = lngCountXY + pubPlotArea(ii + jj).pIDS(0) + 1
                         Next jj
                     ElseIf lngFIDStartAtPart(ii) = 0 Then
                         ' Inner rings write no header. Their points are appended to the record
@@ -392,8 +393,8 @@ Partial Module ModuleDataExchange
                         lngCountXY = 0
                     End If
                     ' 44 fixed bytes = 22 words, plus 2 words per part index and 8 per point.
-                    ' Example: an outer ring of 5 points with one hole of 4 gives 22 + 4 + 72 = 98
-                    ' words.
+                    ' Example: an outer ring of 5 points with one hole of 4, both closed, gives
+                    ' 22 + 4 + 88 = 114 words.
                     recordLenPA = 22 + 2 * intCountParts + lngCountXY * 8 'XY-Koordinaten
                     If intCountParts = 1 Or intCountParts > 1 Then 'Außenpolygon
                         lngFileLenShape = fsShape.Position
@@ -422,9 +423,10 @@ Partial Module ModuleDataExchange
                         ' for every area.
                         byteOrderBig = True
                     End If
-                    ' Ring points in stored order. The part offsets assume the same order.
-                    For kk = 1 To pubPlotArea(ii).pIDS(0)
-                        X = pubPlotArea(ii).pIDS(kk)
+                    ' Ring points in stored order, then the first again to close the ring. The part
+                    ' offsets assume the same order.
+                    For kk = 1 To pubPlotArea(ii).pIDS(0) + 1
+                        X = pubPlotArea(ii).pIDS(If(kk > pubPlotArea(ii).pIDS(0), 1, kk))
                         udtWGS(1) = trafoOut(pubPlotPoint(X).x, pubPlotPoint(X).y) 'Record
                         blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, byteOrderBig)
                         blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, byteOrderBig)
