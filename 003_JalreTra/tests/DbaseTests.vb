@@ -106,4 +106,37 @@ Public Class DbaseTests
         StringAssert.Contains("'lonely.dbf' not found", LastMessage("DBF in"))
         Assert.AreEqual(0, pubCountSchema)
     End Sub
+
+    ''' <summary>The texts of the text layer with the given name, sorted.</summary>
+    Private Shared Function TextsOfLayer(ByVal name As String) As List(Of String)
+        Dim layer = Enumerable.Range(1, pubCountLayer).FirstOrDefault(Function(i) pubLayer(i) = name)
+        Return Enumerable.Range(1, CInt(pubCountText)).Select(Function(i) pubPlotText(i)) _
+            .Where(Function(t) t.activ AndAlso t.layer = layer).Select(Function(t) t.inhalt).OrderBy(Function(t) t).ToList()
+    End Function
+
+    <Test>
+    Public Sub AtlasViewerLoadsItsDataAndZoomsToAChosenCountry()
+        NewProject()
+        MainWindow().AtlasViewerToolStripMenuItem.PerformClick()
+        Dim viewer = frmatlasview
+        CollectionAssert.AreEqual({"Berlin", "Bern", "Paris", "Rome", "Vienna"}, TextsOfLayer("Capitals"))
+        CollectionAssert.AreEqual({"Berlin", "Hamburg", "Milan", "Munich", "Paris", "Rome", "Vienna"}, TextsOfLayer("BigCities"))
+        Assert.AreEqual(10, TextsOfLayer("AllCities").Count)
+        CollectionAssert.Contains(TextsOfLayer("PeaksNames"), "Matterhorn")
+        CollectionAssert.Contains(TextsOfLayer("PeaksHeights"), "4478")
+        CollectionAssert.Contains(TextsOfLayer("Sanctuaries"), "Einsiedeln")
+
+        viewer.ComboBoxFeatureCateg.SelectedIndex = 0
+        CollectionAssert.AreEqual({"Austria", "France", "Germany", "Italy", "Switzerland"}, viewer.ComboBoxNameList.Items)
+        viewer.ButtonOpenQuery.PerformClick()
+        viewer.ComboBoxNameList.SelectedIndex = viewer.ComboBoxNameList.Items.IndexOf("Switzerland")
+        frmquery.ButtonQuery.PerformClick()
+        viewer.ButtonZoomToResult.PerformClick()
+
+        Assert.AreEqual("1 L: " & Format(6.0, "000.00") & "<" & Format(10.5, "000.00") & ", B: " & _
+                        Format(45.8, "00.00") & "<" & Format(47.8, "00.00"), viewer.RichTextBoxQueryResult.Text.Trim())
+        Assert.That(pubMAT.xmin <= 6.0 And pubMAT.xmax >= 10.5 And pubMAT.xmax - pubMAT.xmin < 20)
+        frmquery.Close()
+        viewer.Close()
+    End Sub
 End Class
