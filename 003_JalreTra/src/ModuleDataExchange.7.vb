@@ -475,7 +475,8 @@ Partial Module ModuleDataExchange
 
         'force recognised imported points to extent
         If countPoints > 0 And Not error_kind = "x" Then
-            pubImportNames(pubCountImportExtents) = IO.Path.GetFileName(filename)
+            ' With no backslash in the name, LastIndexOf gives -1 and the whole name is kept.
+            pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf("\") + 1)
             pubImportExtents(pubCountImportExtents) = getImportExtent("P-SHP#" & error_kind)
         ElseIf error_kind = "x" Then
             ' leave pubCountImportExtents as is
