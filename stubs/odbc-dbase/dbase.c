@@ -31,7 +31,7 @@
 #define MAXF 255
 
 typedef struct { char state[6]; char msg[600]; } Diag;
-typedef struct { char name[12]; char type; int len, dec, off; } Field;
+typedef struct { char name[12]; char type; int len, off; } Field;
 typedef struct { int nf, hdrlen, reclen; long nrec; Field f[MAXF]; } Head;
 
 typedef struct { Diag d; } Env;
@@ -150,8 +150,6 @@ static int read_head(FILE *f, Head *h)
         fd->name[11] = 0;
         fd->type = (char)toupper(b[11]);
         fd->len = b[16];
-        fd->dec = b[17];
-        if (fd->type == 'C') fd->len |= b[17] << 8, fd->dec = 0; /* long character fields */
         fd->off = off;
         off += fd->len;
         h->nf++;
@@ -219,26 +217,17 @@ static int sym(const char **p, char c)
     return 1;
 }
 
-/* a name: [..], "..", `..`, or the text up to one of the stop characters (table names may hold
- * spaces and path separators) */
+/* a name: the text up to one of the stop characters, without trailing blanks (table names
+ * may hold spaces and path separators) */
 static int name(const char **p, char *out, size_t size, const char *stop)
 {
     const char *s;
     size_t n;
     skip(p);
-    if (**p == '[' || **p == '"' || **p == '`') {
-        char close = **p == '[' ? ']' : **p;
-        s = ++*p;
-        while (**p && **p != close) (*p)++;
-        if (!**p) return 0;
-        n = (size_t)(*p - s);
-        (*p)++;
-    } else {
-        s = *p;
-        while (**p && !strchr(stop, **p)) (*p)++;
-        n = (size_t)(*p - s);
-        while (n && isspace((unsigned char)s[n - 1])) n--;
-    }
+    s = *p;
+    while (**p && !strchr(stop, **p)) (*p)++;
+    n = (size_t)(*p - s);
+    while (n && isspace((unsigned char)s[n - 1])) n--;
     if (!n || n >= size) return 0;
     memcpy(out, s, n);
     out[n] = 0;
@@ -318,106 +307,78 @@ static SQLRETURN do_create(Stmt *s, const char *sql, const char *p)
     return SQL_SUCCESS;
 }
 
-/* a literal: '...' with '' for a quote, a number, or NULL; *null tells NULL */
-static int literal(const char **p, char *out, size_t size, int *null)
+/* a text literal '...', with '' standing for a quote */
+static int literal(const char **p, char *out, size_t size)
 {
     size_t n = 0;
-    skip(p);
-    *null = 0;
-    if (**p == '\'') {
-        for ((*p)++;; (*p)++) {
-            if (!**p) return 0;
-            if (**p == '\'') {
-                if ((*p)[1] != '\'') break;
-                (*p)++;
-            }
-            if (n + 1 < size) out[n++] = **p;
+    if (!sym(p, '\'')) return 0;
+    for (;; (*p)++) {
+        if (!**p) return 0;
+        if (**p == '\'') {
+            if ((*p)[1] != '\'') break;
+            (*p)++;
         }
-        (*p)++;
-    } else if (word(p, "NULL")) {
-        *null = 1;
-    } else {
-        while (**p == '-' || **p == '+' || **p == '.' || isdigit((unsigned char)**p))
-            if (n + 1 < size) out[n++] = *(*p)++; else (*p)++;
-        if (!n) return 0;
+        if (n + 1 < size) out[n++] = **p;
     }
+    (*p)++;
     out[n] = 0;
     return 1;
 }
 
 static SQLRETURN do_insert(Stmt *s, const char *sql, const char *p)
 {
-    char path[4096], cols[MAXF][64], val[1024];
+    static char cols[MAXF][64], vals[MAXF][1024];
+    char path[4096];
     unsigned char b[32], *rec;
-    int ncol = 0, nval = 0, i, k, null;
-    long pos;
+    int ncol = 0, nval = 0, i, k;
     Head h;
     FILE *f;
-    if (!name(&p, s->table, sizeof s->table, "(") ) return syntax(s, sql);
-    if (sym(&p, '(')) {
-        do {
-            if (ncol == MAXF || !name(&p, cols[ncol++], 64, " \t\r\n,)")) return syntax(s, sql);
-        } while (sym(&p, ','));
-        if (!sym(&p, ')')) return syntax(s, sql);
-    }
-    if (!word(&p, "VALUES") || !sym(&p, '(')) return syntax(s, sql);
+    SQLRETURN r = SQL_SUCCESS;
+    if (!name(&p, s->table, sizeof s->table, "(") || !sym(&p, '(')) return syntax(s, sql);
+    do {
+        if (ncol == MAXF || !name(&p, cols[ncol++], 64, " \t\r\n,)")) return syntax(s, sql);
+    } while (sym(&p, ','));
+    if (!sym(&p, ')') || !word(&p, "VALUES") || !sym(&p, '(')) return syntax(s, sql);
+    do {
+        if (nval == MAXF || !literal(&p, vals[nval++], 1024)) return syntax(s, sql);
+    } while (sym(&p, ','));
+    if (!sym(&p, ')') || !at_end(&p)) return syntax(s, sql);
+    if (nval != ncol) return fail(&s->d, "21S01", "Number of values does not match the number of fields");
     table_path(s->dbc, s->table, path, sizeof path);
     if (!(f = fopen(path, "r+b"))) return fail(&s->d, "42S02", "Table '%s' not found", s->table);
     if (!read_head(f, &h)) {
         fclose(f);
         return fail(&s->d, "HY000", "'%s' is not a dBASE file", path);
     }
-    if (!ncol)
-        for (; ncol < h.nf; ncol++) strcpy(cols[ncol], h.f[ncol].name);
     rec = malloc(h.reclen);
     memset(rec, ' ', h.reclen);
-    do {
+    for (i = 0; i < ncol && !r; i++) {
         Field *fd = NULL;
-        size_t n;
-        if (!literal(&p, val, sizeof val, &null)) {
-            free(rec), fclose(f);
-            return syntax(s, sql);
-        }
-        if (nval >= ncol) {
-            free(rec), fclose(f);
-            return fail(&s->d, "21S01", "Number of values does not match the number of fields");
-        }
         for (k = 0; k < h.nf; k++)
-            if (!strcasecmp(h.f[k].name, cols[nval])) fd = &h.f[k];
-        if (!fd) {
-            free(rec), fclose(f);
-            return fail(&s->d, "42S22", "Unknown field '%s'", cols[nval]);
-        }
-        n = strlen(val);
-        if ((long)n > fd->len) {
-            free(rec), fclose(f);
-            return fail(&s->d, "22001", "Value '%.100s' is too long for field '%s' (%d)", val, fd->name, fd->len);
-        }
-        if (fd->type == 'N' || fd->type == 'F') memcpy(rec + fd->off + fd->len - n, val, n);
-        else memcpy(rec + fd->off, val, n);
-        nval++;
-    } while (sym(&p, ','));
-    if (!sym(&p, ')') || !at_end(&p) || nval != ncol) {
-        free(rec), fclose(f);
-        return nval != ncol ? fail(&s->d, "21S01", "Number of values does not match the number of fields")
-                            : syntax(s, sql);
+            if (!strcasecmp(h.f[k].name, cols[i])) fd = &h.f[k];
+        if (!fd) r = fail(&s->d, "42S22", "Unknown field '%s'", cols[i]);
+        else if ((int)strlen(vals[i]) > fd->len)
+            r = fail(&s->d, "22001", "Value '%.100s' is too long for field '%s' (%d)", vals[i], fd->name, fd->len);
+        else memcpy(rec + fd->off, vals[i], strlen(vals[i]));
     }
-    pos = h.hdrlen + h.nrec * h.reclen;
-    fseek(f, pos, SEEK_SET);
-    fwrite(rec, 1, h.reclen, f);
-    fputc(0x1A, f);
-    free(rec);
-    h.nrec++;
-    fseek(f, 0, SEEK_SET);
-    if (fread(b, 1, 32, f) == 32) {
-        stamp(b);
-        for (i = 0; i < 4; i++) b[4 + i] = (unsigned char)(h.nrec >> (8 * i));
+    if (!r) {
+        /* the record replaces the end-of-file mark, which follows it again */
+        fseek(f, h.hdrlen + h.nrec * h.reclen, SEEK_SET);
+        fwrite(rec, 1, h.reclen, f);
+        fputc(0x1A, f);
+        h.nrec++;
         fseek(f, 0, SEEK_SET);
-        fwrite(b, 1, 32, f);
+        if (fread(b, 1, 32, f) == 32) {
+            stamp(b);
+            for (i = 0; i < 4; i++) b[4 + i] = (unsigned char)(h.nrec >> (8 * i));
+            fseek(f, 0, SEEK_SET);
+            fwrite(b, 1, 32, f);
+        }
+        s->rowcount = 1;
     }
-    if (fclose(f)) return fail(&s->d, "HY000", "Cannot write '%s'", path);
-    s->rowcount = 1;
-    return SQL_SUCCESS;
+    free(rec);
+    if (fclose(f) && !r) r = fail(&s->d, "HY000", "Cannot write '%s'", path);
+    return r;
 }
 
 static SQLRETURN do_select(Stmt *s, const char *sql, const char *p)
