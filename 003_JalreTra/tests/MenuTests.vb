@@ -1,0 +1,459 @@
+Imports System.Reflection
+
+''' <summary>
+''' The main window's menu items of issue 7, each through its PerformClick, and the surveying
+''' forms' computations through their own buttons.
+''' </summary>
+<TestFixture>
+Public Class MenuTests
+
+    Private Shared ReadOnly Property DataDir As String
+        Get
+            Return Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "data", "menus"))
+        End Get
+    End Property
+
+    ''' <summary>Empty map with the classes of towns.xsd: 1 Town (points: Name, Height), 2 Road
+    ''' (lines: Class); Town is the active class.</summary>
+    Private Shared Function TownsProject() As FormJalreTra
+        NewProject()
+        Dim main = MainWindow()
+        readXSD(Path.Combine(DataDir, "towns.xsd"))
+        main.CheckedListBoxClass.SelectedIndex = 0
+        Return main
+    End Function
+
+    ''' <summary>A point of the active class with the given name attribute.</summary>
+    Private Shared Function Town(ByVal name As String, ByVal x As Double, ByVal y As Double) As Long
+        Dim p = savePoint(name, x, y, 1, 1, 1, True, 0)
+        pubPlotData(pubPlotPoint(p).attr).attr(1) = name
+        Return p
+    End Function
+
+    Private Shared Function MenuItem(ByVal main As FormJalreTra, ByVal name As String) As ToolStripMenuItem
+        Return CType(GetType(FormJalreTra).GetProperty(name & "ToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(main), ToolStripMenuItem)
+    End Function
+
+    ''' <summary>A left click on the map at (x, y), as PicturePlot's MouseUp gets it.</summary>
+    Private Shared Sub Pick(ByVal x As Double, ByVal y As Double)
+        Dim main = MainWindow()
+        Dim p = math2scrn(x, y)
+        pubCursorMenuActive = False
+        GetType(FormJalreTra).GetMethod("PicturePlot_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.Left, 1, CInt(p.u), CInt(p.v), 0)})
+    End Sub
+
+    Private Shared Sub ClickLabel(ByVal label As Label)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Four towns on a square of 1000 with side roads and the diagonal 1-3.</summary>
+    Private Shared Function RoadNetwork() As FormJalreTra
+        Dim main = TownsProject()
+        Dim p = {0L, Town("A", 0, 0), Town("B", 1000, 0), Town("C", 1000, 1000), Town("D", 0, 1000)}
+        main.CheckedListBoxClass.SelectedIndex = 1
+        For Each ab In {({1, 2}), ({2, 3}), ({3, 4}), ({4, 1}), ({1, 3})}
+            saveLine("R", p(ab(0)), p(ab(1)), 0, 0, 0, 0, 1, 1, 1, True, 0, 0)
+        Next
+        pubCRSMainTyp = enumCRStyp.CRStProjected : pubCRSMainUnit = enumCRSunit.CRSmeter
+        main.ButtonFit.PerformClick()
+        Return main
+    End Function
+
+    <Test>
+    Public Sub CreateTopologyRelatesPointsAndLines()
+        Dim main = RoadNetwork()
+        pubTopoCreated = False
+        main.TopoCreateToolStripMenuItem.PerformClick()
+        Assert.IsTrue(pubTopoCreated)
+        Assert.IsNotNull(LastMessage("10 Point-Point"))
+        Assert.AreEqual(3, pubTopoPoint(1).pIDs(0))
+        Assert.AreEqual(2, pubTopoPoint(2).lIDs(0))
+    End Sub
+
+    <TestCase("Routing", enumTOPO.TOPORouting, "Routing")>
+    <TestCase("Spreading", enumTOPO.TOPOSpreading, "Spreading")>
+    <TestCase("PointBuffer", enumTOPO.TOPOPntBuffer, "Point Buffer")>
+    <TestCase("LineBuffer", enumTOPO.TOPOLinBuffer, "Line Buffer")>
+    Public Sub TopologyItemsOpenTheAnalysisFormInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
+        Dim main = RoadNetwork()
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveTopo)
+        Assert.AreEqual(mode, CInt(frmtopo.Tag))
+        Assert.IsTrue(frmtopo.Visible)
+        Assert.AreEqual(title, frmtopo.Text)
+        Assert.AreEqual(title, main.LabelToolFunction.Text)
+        Assert.AreEqual("4", frmtopo.LabelPunkte.Text)
+        main.TopoEndToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumTOPO.TOPOOff), pubActiveTopo)
+        Assert.AreEqual("Topo off", main.LabelToolFunction.Text)
+        frmtopo.Close()
+    End Sub
+
+    ' Picks from A (0,0) (routing: to C (1000,1000); line buffer: the diagonal A-C), the distance,
+    ' the result's points / lines / areas and its report
+    <TestCase("Routing", "0;0|1000;1000", "", "2|1.414|1.697", "Routing.html")>
+    <TestCase("Spreading", "0;0", "1.2", "2|-|-", "Spreading.html")>
+    <TestCase("PointBuffer", "0;0", "1100", "3|5|0", "Puffer.html")>
+    <TestCase("LineBuffer", "500;500", "100", "2|5|0", "Puffer.html")>
+    Public Sub TopologicalAnalysesComputeAndReport(ByVal item As String, ByVal picks As String, ByVal dist As String, ByVal result As String, ByVal report As String)
+        Dim main = RoadNetwork()
+        main.TopoCreateToolStripMenuItem.PerformClick()
+        MenuItem(main, item).PerformClick()
+        With frmtopo
+            Dim buttons = {.ButtonElem1, .ButtonElem2}
+            Dim xy = picks.Split("|"c)
+            For k = 0 To xy.Length - 1
+                buttons(k).PerformClick()
+                Pick(Val(xy(k).Split(";"c)(0)), Val(xy(k).Split(";"c)(1)))
+            Next
+            .TextBoxDistanz1.Text = dist
+            If .ComboBoxRelation1.Items.Count > 1 Then .ComboBoxRelation1.SelectedIndex = 0
+            .ButtonBerechne.PerformClick()
+            Assert.AreEqual(result, .LabelPunkte2.Text & "|" & .LabelLinien2.Text & "|" & .LabelFlaechen2.Text)
+            .Close()
+        End With
+        Dim message = LastMessage(" was created!")
+        Dim file = message.Substring(message.IndexOf(" | ") + 3).Replace(" was created!", "").Replace("\"c, Path.DirectorySeparatorChar)
+        StringAssert.EndsWith(report, file)
+        Assert.IsTrue(IO.File.Exists(file))
+        IO.File.Delete(file)
+    End Sub
+
+    <Test>
+    Public Sub ReferenceSystemsAreSetAndUsedByAnImport()
+        Dim main = MainWindow()
+        NewProject()
+        main.ImpExpSystemToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumCRS.CRSinout), pubActiveCRS)
+        Assert.AreEqual("Import/Export System", frmrefsys.Text)
+        frmrefsys.ComboBoxTyp.SelectedIndex = 1             ' geographic WGS84
+        frmrefsys.ComboBoxDatum.SelectedIndex = 0
+        frmrefsys.ButtonSave.PerformClick()
+        Assert.AreEqual(CInt(enumCRStyp.CRStGeographic), pubCRSInOutTyp)
+
+        main.MainSystemToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumCRS.CRSmain), pubActiveCRS)
+        Assert.AreEqual("Main System", frmrefsys.Text)
+        frmrefsys.ComboBoxTyp.SelectedIndex = 0             ' UTM on meridian 9, metre, WGS84
+        frmrefsys.ComboBoxProjektion.SelectedIndex = 0
+        frmrefsys.TextBoxMeridian.Text = "9"
+        frmrefsys.ComboBoxUnit.SelectedIndex = 1
+        frmrefsys.ComboBoxDatum.SelectedIndex = 0
+        frmrefsys.ButtonSave.PerformClick()
+        Assert.IsFalse(frmrefsys.Visible)
+        Assert.AreEqual(CInt(enumCRStyp.CRStProjected), pubCRSMainTyp)
+        Assert.AreEqual(9, pubCRSMainL0)
+
+        ' 9°E 45°N lies on the central meridian (zone 32)
+        FileAnswers.Enqueue(Path.Combine(DataDir, "point.kml"))
+        main.KMLinToolStripMenuItem.PerformClick()
+        Assert.AreEqual(1, pubCountPoint)
+        Assert.AreEqual(32500000.0, pubPlotPoint(1).x, 0.01)
+        Assert.AreEqual(4982950.4, pubPlotPoint(1).y, 0.1)
+        NewProject()
+    End Sub
+
+    <Test>
+    Public Sub XsdImportReadsTheSchemaClasses()
+        Dim main = MainWindow()
+        NewProject()
+        FileAnswers.Enqueue(Path.Combine(DataDir, "towns.xsd"))
+        main.XSDImportToolStripMenuItem.PerformClick()
+        Assert.IsNotNull(LastMessage("2 Object Classes were imported"))
+        Assert.AreEqual(2, pubCountSchema)
+        Assert.AreEqual("Town", pubDataSchema(1).name)
+        Assert.AreEqual(1, pubDataSchema(1).grtyp)
+        Assert.AreEqual("Height", pubDataSchema(1).aNames(2))
+        Assert.AreEqual(2, pubDataSchema(2).grtyp)
+    End Sub
+
+    <Test>
+    Public Sub AttributeItemsArmTheirPickModes()
+        Dim main = MainWindow()
+        Dim items = {main.AttrCaptureToolStripMenuItem, main.AttrChangeToolStripMenuItem, main.AttrDeleteToolStripMenuItem, main.AttrShowToolStripMenuItem}
+        For n = 1 To 4
+            pubActiveData = 0
+            items(n - 1).PerformClick()
+            Assert.AreEqual(n, pubActiveData)
+            Assert.AreEqual(pubDataEdit(n), main.LabelToolFunction.Text)
+        Next
+        pubActiveData = 0
+    End Sub
+
+    <Test>
+    Public Sub AttributesAreCapturedChangedDeletedAndShownByClick()
+        Dim main = TownsProject()
+        Town("A", 0, 0)
+        main.CheckedListBoxClass.SelectedIndex = 1          ' B gets no class (Road is a line class)
+        Dim b = savePoint("B", 100, 100, 1, 1, 1, True, 0)
+        main.ButtonFit.PerformClick()
+        Dim data = pubPlotData(pubPlotPoint(b).attr)
+
+        ' capture: B gets the class Town and a name
+        main.AttrCaptureToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attribute: New", frmattr.Text)
+        frmattr.ListBoxChangClass.SelectedIndex = 1
+        frmattr.ButtonChangeClass.PerformClick()
+        frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "B"
+        frmattr.ButtonSave.PerformClick()
+        Assert.AreEqual(1, data.cls)
+        Assert.AreEqual("B", data.attr(1))
+
+        ' change: the height of B
+        main.AttrChangeToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attributes: Change", frmattr.Text)
+        frmattr.DataGridViewAttr.Rows(1).Cells(1).Value = "250"
+        frmattr.ButtonSave.PerformClick()
+        Assert.AreEqual("250", data.attr(2))
+
+        ' show
+        main.AttrShowToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attribute: View", frmattr.Text)
+        Assert.AreEqual("Height", frmattr.DataGridViewAttr.Rows(1).Cells(0).Value)
+        Assert.AreEqual("250", frmattr.DataGridViewAttr.Rows(1).Cells(1).Value)
+        Assert.IsFalse(frmattr.ButtonSave.Visible)
+
+        ' delete: B loses its class again
+        main.AttrDeleteToolStripMenuItem.PerformClick()
+        Pick(100, 100)
+        Assert.AreEqual("Attribute: Delete", frmattr.Text)
+        Assert.AreEqual(1, frmattr.ListBoxChangClass.SelectedIndex)
+        frmattr.ListBoxChangClass.SelectedIndex = 0
+        frmattr.ButtonChangeClass.PerformClick()
+        Assert.AreEqual(0, data.cls)
+        frmattr.Close()
+    End Sub
+
+    <Test>
+    Public Sub ClassByLayerGivesTheLayersObjectsTheActiveClass()
+        Dim main = TownsProject()
+        Dim p = savePoint("P", 1, 1, 1, 1, 1, True, 0)
+        main.CheckedListBoxClass.SelectedIndex = 1      ' Road, a line class: points stay
+        main.AttrClassByLayerToolStripMenuItem.PerformClick()
+        Assert.IsNotNull(LastMessage("0 Objects were changed"))
+        pubPlotData(pubPlotPoint(p).attr).cls = 0
+        main.CheckedListBoxClass.SelectedIndex = 0
+        main.AttrClassByLayerToolStripMenuItem.PerformClick()
+        Assert.IsNotNull(LastMessage("1 Objects were changed"))
+        Assert.AreEqual(1, pubPlotData(pubPlotPoint(p).attr).cls)
+    End Sub
+
+    <Test>
+    Public Sub QuickInfoShowsTheNameUnderTheMouseAndTogglesFromMenuAndLabel()
+        Dim main = TownsProject()
+        pubQuickInfo = False
+        main.QuickInfoToolStripMenuItem.PerformClick()
+        Assert.IsTrue(pubQuickInfo)
+        Assert.AreEqual(1, pubQuickInfoClass)
+        Assert.AreEqual(Color.LightSeaGreen, main.LabelQuickInfo.BackColor)
+        ' moving over a town shows its name
+        Town("A", 0, 0) : Town("B", 100, 100)
+        main.ButtonFit.PerformClick()
+        Dim p = math2scrn(100, 100)
+        GetType(FormJalreTra).GetMethod("PictureBoxPlot_MouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.None, 0, CInt(p.u), CInt(p.v), 0)})
+        Assert.IsTrue(main.LabelQuickInfoText.Visible)
+        Assert.AreEqual("B", main.LabelQuickInfoText.Text)
+        ClickLabel(main.LabelQuickInfo)
+        Assert.IsFalse(pubQuickInfo)
+        Assert.AreEqual(Color.LightSalmon, main.LabelQuickInfo.BackColor)
+    End Sub
+
+    <TestCase("QuByGeometry", enumQUERYTYPE.QUERYgeom, "geometric Query")>
+    <TestCase("QuByAttribute", enumQUERYTYPE.QUERYattr, "attibutive Query")>
+    Public Sub QueriesFindTheTownsInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
+        Dim main = TownsProject()
+        Town("A", 0, 1000) : Town("B", 100, 1100) : Town("C", 300, 1300)
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveQuery)
+        Assert.AreEqual(mode, CInt(frmquery.Tag))
+        Assert.IsTrue(frmquery.Visible)
+        Assert.AreEqual(title, frmquery.Text)
+        ' towns A (0,1000), B (100,1100), C (300,1300): B and C lie in the window, B has the name
+        With frmquery
+            .ComboBoxClass.SelectedIndex = 1 : .ComboBoxAttrNameSel.SelectedIndex = 1
+            If mode = enumQUERYTYPE.QUERYgeom Then
+                .TextBoxXmin.Text = "50" : .TextBoxYmin.Text = "1050" : .TextBoxXmax.Text = "400" : .TextBoxYmax.Text = "1400"
+            Else
+                .ComboBoxAttrName.SelectedIndex = 1 : .ComboBoxOperator.SelectedIndex = pubCompListOffset - 1 : .TextBoxAttrValue.Text = "B"
+            End If
+            .ButtonQuery.PerformClick()
+            Assert.AreEqual(If(mode = enumQUERYTYPE.QUERYgeom, "2", "1"), .LabelAnzahl.Text)
+            .Close()
+        End With
+    End Sub
+
+    <Test>
+    Public Sub TriangulationJoinsTheClassPointsByLines()
+        Dim main = TownsProject()
+        Dim other = savePoint("X", 500, 500, 1, 1, 1, True, 0)
+        pubPlotData(pubPlotPoint(other).attr).cls = 2
+        For Each xy In {({0, 0}), ({100, 0}), ({100, 100}), ({0, 100}), ({50, 50})}
+            Town("T", xy(0), xy(1))
+        Next
+        main.TriangulationToolStripMenuItem.PerformClick()
+        Assert.AreEqual(4, pubCountTriangles)
+        Assert.AreEqual(8, pubCountLine)
+        Assert.AreEqual("L_Triang_8", pubPlotLine(8).name)
+        ' every line joins two of the class's points; the centre has four of them
+        Dim centre = 0
+        For l = 1 To 8
+            Dim a = pubPlotLine(l).aID, b = pubPlotLine(l).eID
+            Assert.AreNotEqual(a, b)
+            Assert.That({a, b}, Has.None.EqualTo(other))
+            If a = 6 Or b = 6 Then centre += 1
+        Next
+        Assert.AreEqual(4, centre)
+    End Sub
+
+    ' P1, (PM,) P2 picked on the map, the two elements, the new point; directions in gon
+    ' clockwise from north (+y)
+    <TestCase("ArcSection", enumVK.ArcSection, "0;0|6;8", "6", "8", 6.0, 0.0, "P_VK_BS")>
+    <TestCase("ForwardSection", enumVK.ForwardSection, "0;0|10;10", "50", "50", 10.0, 0.0, "P_VK_VS")>
+    <TestCase("BackwardSection", enumVK.BackwardSection, "0;10|20;20|10;0", "50", "50", 0.0, 0.0, "P_VK_RS")>
+    Public Sub SectionsComputeAndSaveTheNewPoint(ByVal item As String, ByVal mode As Integer, ByVal points As String, ByVal e1 As String, ByVal e2 As String, ByVal x As Double, ByVal y As Double, ByVal name As String)
+        Dim main = TownsProject()
+        Dim known = points.Split("|"c).Select(Function(c) c.Split(";"c).Select(Function(v) Val(v)).ToArray()).ToArray()
+        For Each xy In known
+            Town("K", xy(0), xy(1))
+        Next
+        main.ButtonFit.PerformClick()
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveVK)
+        Assert.AreEqual(mode, CInt(frmschnitt.Tag))
+        Assert.IsTrue(frmschnitt.Visible)
+        Assert.AreEqual(mode = enumVK.BackwardSection, frmschnitt.TextBoxPMx.Visible)
+        With frmschnitt
+            Dim buttons = If(known.Length = 3, {.ButtonPunkt1, .ButtonPunktM, .ButtonPunkt2}, {.ButtonPunkt1, .ButtonPunkt2})
+            For k = 0 To known.Length - 1
+                buttons(k).PerformClick()
+                Pick(known(k)(0), known(k)(1))
+                Assert.AreEqual("P " & (k + 1), buttons(k).Text)
+            Next
+            .TextBoxS1Alpha.Text = e1 : .TextBoxS2Beta.Text = e2
+            .ButtonBerechne.PerformClick()
+            Assert.AreEqual(x, Val(.TextBoxPNx.Text.Replace(",", ".")), 0.001)
+            Assert.AreEqual(y, Val(.TextBoxPNy.Text.Replace(",", ".")), 0.001)
+            .ButtonSave.PerformClick()
+            .Close()
+        End With
+        Dim n = known.Length + 1
+        Assert.AreEqual(n, pubCountPoint)
+        Assert.AreEqual(name, pubPlotPoint(n).name)
+        Assert.AreEqual(x, pubPlotPoint(n).x, 0.001)
+    End Sub
+
+    ' Traverse from P1 (0,0), oriented on P0 (0,-100): north 10, then a right turn, east 10; the
+    ' two-sided one closes on PN (10,10) oriented on PN+1 (110,10) and saves its inner point only.
+    <TestCase("TraverseOneSided", enumVK.TraverseOneSided, "10;200|10;300", "0;10|10;10", "P_VK_PZE")>
+    <TestCase("TraverseTwoSided", enumVK.TraverseTwoSided, "10;200|10;300|1;200", "0;0|0;10|10;10", "P_VK_PZB")>
+    Public Sub TraversesComputeAndSaveTheirNewPoints(ByVal item As String, ByVal mode As Integer, ByVal legs As String, ByVal result As String, ByVal name As String)
+        Dim main = TownsProject()
+        Dim known = {({0, -100}), ({0, 0}), ({10, 10}), ({110, 10})}
+        For Each xy In known
+            Town("K", xy(0), xy(1))
+        Next
+        main.ButtonFit.PerformClick()
+        MenuItem(main, item).PerformClick()
+        Assert.AreEqual(mode, pubActiveVK)
+        Assert.AreEqual(mode, CInt(frmpolygon.Tag))
+        Dim twoSided = (mode = enumVK.TraverseTwoSided)
+        Assert.AreEqual(twoSided, frmpolygon.TextBoxPNx.Visible)
+        With frmpolygon
+            Dim buttons = If(twoSided, {.ButtonPunkt0, .ButtonPunkt1, .ButtonPunktN, .ButtonPunktM}, {.ButtonPunkt0, .ButtonPunkt1})
+            For k = 0 To buttons.Length - 1
+                buttons(k).PerformClick()
+                Pick(known(k)(0), known(k)(1))
+                Assert.AreEqual("P " & (k + 1), buttons(k).Text)
+            Next
+            For Each leg In legs.Split("|"c)
+                .DataGridViewStreckenWinkel.Rows.Add(leg.Split(";"c))
+            Next
+            .ButtonBerechne.PerformClick()
+            Dim expected = result.Split("|"c)
+            For i = 0 To expected.Length - 1
+                Dim xy = expected(i).Split(";"c)
+                Assert.AreEqual(Val(xy(0)), Val(CStr(.DataGridViewNeupunkte.Rows(i).Cells(0).Value).Replace(",", ".")), 0.001)
+                Assert.AreEqual(Val(xy(1)), Val(CStr(.DataGridViewNeupunkte.Rows(i).Cells(1).Value).Replace(",", ".")), 0.001)
+            Next
+            .ButtonSave.PerformClick()
+            .Close()
+        End With
+        Dim news = If(twoSided, 1, 2)
+        Assert.AreEqual(4 + news, pubCountPoint)
+        Assert.AreEqual(name, pubPlotPoint(5).name)
+        Assert.AreEqual(10.0, pubPlotPoint(4 + news).y, 0.001)
+    End Sub
+
+    <Test>
+    Public Sub RouteDesignComputesAndPlacesTheRoute()
+        Dim main = TownsProject()
+        Town("Q1", 1000, 1000) : Town("Q2", 1000, 1100) : Town("Q3", 1300, 1300)
+        main.ButtonFit.PerformClick()
+        main.RouteMarkedOutToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumVK.RouteMarkeOutDev), pubActiveVK)
+        Assert.AreEqual(CInt(enumVK.RouteMarkeOutDev), CInt(frmvkroute.Tag))
+        With frmvkroute
+            ' a straight of 100, then a right arc of radius 100 through 100 gon
+            .ComboBoxEleTyp.SelectedIndex = 0 : .TextBoxParam1.Text = "100"
+            .ButtonUebernehmen.PerformClick()
+            .ComboBoxEleTyp.SelectedIndex = 3 : .TextBoxParam1.Text = "100" : .TextBoxParam2.Text = "100"
+            .ButtonUebernehmen.PerformClick()
+            .ButtonBerechnen.PerformClick()
+            Assert.AreEqual(157.08, Val(CStr(.DataGridViewElements.Item(3, 1).Value).Replace(",", ".")), 0.001)
+            Assert.AreEqual(257.08, Val(CStr(.DataGridViewElements.Item(4, 1).Value).Replace(",", ".")), 0.001)
+            Assert.AreEqual(100.0, Val(CStr(.DataGridViewElements.Item(4, 2).Value).Replace(",", ".")), 0.001)
+            Assert.AreEqual(3, .ComboBoxPunkt1.Items.Count)
+            ' route points 0 and 1 onto the map points Q1 and Q2: the route is moved by (1000, 1000)
+            .ComboBoxPunkt1.SelectedIndex = 0 : .ComboBoxPunkt2.SelectedIndex = 1
+            .ButtonPunkt1.PerformClick() : Pick(1000, 1000)
+            .ButtonPunkt2.PerformClick() : Pick(1000, 1100)
+            .ButtonCalcTrafo.PerformClick()
+            Assert.AreEqual("Trafo successful!", .LabelCalcMeldung.Text)
+            .Close()
+        End With
+        Assert.AreEqual(6, pubCountPoint)
+        Assert.AreEqual("P_VK_TD3", pubPlotPoint(6).name)
+        Assert.AreEqual(1100.0, pubPlotPoint(6).x, 0.001)
+        Assert.AreEqual(1200.0, pubPlotPoint(6).y, 0.001)
+    End Sub
+
+    <Test>
+    Public Sub ContourLinesAreComputedIntoALineClass()
+        Dim main = TownsProject()
+        ' heights rising eastwards by 1 in 10 on a grid of 400 x 400
+        For x = 0 To 400 Step 100
+            For y = 1000 To 1400 Step 100
+                Dim t = Town("H", x, y)
+                pubPlotData(pubPlotPoint(t).attr).attr(2) = (x / 10).ToString
+            Next
+        Next
+        main.ContourLinesCalcToolStripMenuItem.PerformClick()
+        Assert.IsTrue(frmcontlin.Visible)
+        With frmcontlin
+            .ComboBoxFromClass.SelectedIndex = 1 : .ComboBoxFromAttrName.SelectedIndex = 2
+            .ComboBoxToClass.SelectedIndex = 2 : .ComboBoxToAttrName.SelectedIndex = 1
+            .ComboBoxMethode.SelectedIndex = 1                    ' inverse distance
+            .RadioButtonStorage.Checked = True
+            .ButtonCalculate.PerformClick()
+            StringAssert.EndsWith(" Contour Lines generated!", .LabelResult.Text)
+            Assert.GreaterOrEqual(Val(.LabelResult.Text), 3)
+            .Close()
+        End With
+        ' the saved contour segments run north-south at their height
+        Dim heights As New HashSet(Of String)
+        For l = 1 To pubCountLine
+            Dim ln = pubPlotLine(l)
+            If ln.name.StartsWith("L-CONTOUR") And ln.vis Then
+                Dim h = pubPlotData(ln.attr).attr(1)
+                heights.Add(h)
+                Assert.AreEqual(2, pubPlotData(ln.attr).cls)
+                Assert.AreEqual(Val(h) * 10, pubPlotPoint(ln.aID).x, 10.0)
+            End If
+        Next
+        Assert.That(heights, [Is].SupersetOf({"10", "20", "30"}))
+    End Sub
+
+End Class
