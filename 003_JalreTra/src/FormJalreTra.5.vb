@@ -77,131 +77,68 @@ Partial Public Class FormJalreTra
 
     End Sub
 
-    Private Sub NetworkAdjustmentToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NetworkAdjustmentToolStripMenuItem.Click
-        ' activate Network Adjustment Dialogue
+    ''' <summary>
+    ''' Shows a surveying form in mode enumVK after the map state is reset as for the other tool
+    ''' forms; its Tag gives pubActiveVK again whenever the mouse enters it.
+    ''' </summary>
+    Private Sub openSurveying(ByVal frm As Form, ByVal mode As Integer)
         pubActiveDigitzer = 0
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         pubActiveData = 0
         pubZoomState = 0
         pubActiveTopo = 0
-        frmnetzaus = New FormAusgleichung()
-        ' The form's Tag gives pubActiveVK again whenever the mouse enters it.
-        pubActiveVK = enumVK.NetworkAdjustment
-        frmnetzaus.Tag = pubActiveVK
+        pubActiveVK = mode
+        frm.Tag = mode
         setLanguage(0)
+        frm.Show()
+    End Sub
 
-        frmnetzaus.Show()
-
+    Private Sub NetworkAdjustmentToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NetworkAdjustmentToolStripMenuItem.Click
+        frmnetzaus = New FormAusgleichung()
+        openSurveying(frmnetzaus, enumVK.NetworkAdjustment)
     End Sub
 
     Private Sub FreeStationingMeasToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreeStationingMeasToolStripMenuItem.Click
-        ' activate Free Stationing Dialogue: Measurement
-        pubActiveDigitzer = 0
-        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
         ' Open in the other mode: closing re-creates frmstation, so Load sets up this mode.
         If frmstation.Visible And CInt(frmstation.Tag) <> enumVK.StationingMeasure Then frmstation.Close()
-        frmstation.Tag = enumVK.StationingMeasure
-        pubActiveVK = enumVK.StationingMeasure
-        setLanguage(0)
-
-        frmstation.Show()
-
+        openSurveying(frmstation, enumVK.StationingMeasure)
     End Sub
 
     Private Sub FreeStationingPlanToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreeStationingPlanToolStripMenuItem.Click
-        ' activate Free Stationing Dialogue: Stake-Out
-        pubActiveDigitzer = 0
-        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
         If frmstation.Visible And CInt(frmstation.Tag) <> enumVK.StationingStakeOut Then frmstation.Close()
-        frmstation.Tag = enumVK.StationingStakeOut
-        pubActiveVK = enumVK.StationingStakeOut
-        setLanguage(0)
-
-        frmstation.Show()
-
-    End Sub
-
-    ''' <summary>
-    ''' Opens the section form in mode enumVK 11 to 13; its Tag keeps the mode for MouseEnter.
-    ''' </summary>
-    Private Sub openVKSchnitte(ByVal mode As Integer)
-        pubActiveDigitzer = 0
-        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = mode
-        frmschnitt = Nothing
-        frmschnitt = New FormVKSchnitte()
-        frmschnitt.Tag = mode
-        setLanguage(0)
-        frmschnitt.Show()
+        openSurveying(frmstation, enumVK.StationingStakeOut)
     End Sub
 
     Private Sub ArcSectionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ArcSectionToolStripMenuItem.Click
-        openVKSchnitte(enumVK.ArcSection)
+        frmschnitt = New FormVKSchnitte()
+        openSurveying(frmschnitt, enumVK.ArcSection)
     End Sub
 
     Private Sub ForwardSectionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ForwardSectionToolStripMenuItem.Click
-        openVKSchnitte(enumVK.ForwardSection)
+        frmschnitt = New FormVKSchnitte()
+        openSurveying(frmschnitt, enumVK.ForwardSection)
     End Sub
 
     Private Sub BackwardSectionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackwardSectionToolStripMenuItem.Click
-        openVKSchnitte(enumVK.BackwardSection)
-    End Sub
-
-    ''' <summary>
-    ''' Opens the traverse form in mode enumVK 21 or 22; its Tag keeps the mode for MouseEnter.
-    ''' </summary>
-    Private Sub openVKPolygone(ByVal mode As Integer)
-        pubActiveDigitzer = 0
-        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = mode
-        frmpolygon = Nothing
-        frmpolygon = New FormVKPolygone()
-        frmpolygon.Tag = mode
-        setLanguage(0)
-        frmpolygon.Show()
+        frmschnitt = New FormVKSchnitte()
+        openSurveying(frmschnitt, enumVK.BackwardSection)
     End Sub
 
     Private Sub TraverseOneSidedToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TraverseOneSidedToolStripMenuItem.Click
-        openVKPolygone(enumVK.TraverseOneSided)
+        frmpolygon = New FormVKPolygone()
+        openSurveying(frmpolygon, enumVK.TraverseOneSided)
     End Sub
 
     Private Sub TraverseTwoSidedToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TraverseTwoSidedToolStripMenuItem.Click
-        openVKPolygone(enumVK.TraverseTwoSided)
+        frmpolygon = New FormVKPolygone()
+        openSurveying(frmpolygon, enumVK.TraverseTwoSided)
     End Sub
 
     Private Sub RouteMarkedOutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RouteMarkedOutToolStripMenuItem.Click
-        ' activate Route Design Dialogue
-        pubActiveDigitzer = 0
-        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = enumVK.RouteMarkeOutDev
-        frmvkroute = Nothing
         frmvkroute = New FormVKroute()
-        frmvkroute.Tag = enumVK.RouteMarkeOutDev
-        setLanguage(0)
-        frmvkroute.Show()
+        openSurveying(frmvkroute, enumVK.RouteMarkeOutDev)
     End Sub
-
 
     Private Sub ContourLevelsOnToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLevelsOnToolStripMenuItem.Click
         ' The contour flag is only set once contour levels have been calculated. Otherwise the
