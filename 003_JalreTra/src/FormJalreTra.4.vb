@@ -705,27 +705,11 @@ Partial Public Class FormJalreTra
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
     End Sub
 
-    Private Sub AttrChangeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrChangeToolStripMenuItem.Click
-        ' Puffer die letzte aktive Funktionalität
-        Dim x As Integer = pushActiveTask(0)
-
-        pubActiveData = 2
-        LabelToolFunction.Text = pubDataEdit(pubActiveData)
-    End Sub
-
     Private Sub AttrDeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrDeleteToolStripMenuItem.Click
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 
         pubActiveData = 3
-        LabelToolFunction.Text = pubDataEdit(pubActiveData)
-    End Sub
-
-    Private Sub AttrShowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AttrShowToolStripMenuItem.Click
-        ' Puffer die letzte aktive Funktionalität
-        Dim x As Integer = pushActiveTask(0)
-
-        pubActiveData = 4
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
     End Sub
 
@@ -775,10 +759,6 @@ Partial Public Class FormJalreTra
         setLanguage(0)
         frmquery.Tag = enumQUERYTYPE.QUERYgeom
         frmquery.Show()
-    End Sub
-
-    Private Sub QuByAttributeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuByAttributeToolStripMenuItem.Click
-        ButtonAttrQuery_Click(sender, e)
     End Sub
 
     Private Sub TriangulationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TriangulationToolStripMenuItem.Click

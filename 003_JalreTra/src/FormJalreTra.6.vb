@@ -241,8 +241,8 @@ Partial Public Class FormJalreTra
         Dim OldSizeLocations As Integer = pubSizeLocations
         pubSizeLocations = NewSizeLocations
 
-        ' Names and coordinates get the same bound so each index stays a matching pair. Existing
-        ' place markers are dropped because ReDim has no Preserve.
+        ' Names, coordinates and scales get the same bound so each index stays a matching set.
+        ' Existing place markers are dropped because ReDim has no Preserve, so the count is reset.
         Try
             ' --------------------------------------------------------------------------------------------------------
             ReDim pubLocationNames(pubSizeLocations)
@@ -449,7 +449,7 @@ Partial Public Class FormJalreTra
     End Sub
 
 #Region "query attributes of objects"
-    Private Sub ButtonAttrQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrQuery.Click
+    Private Sub ButtonAttrQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrQuery.Click, QuByAttributeToolStripMenuItem.Click
 
         ' aktive Funktionen des Digitizers und des Zooms demaktivieren
         pubActiveDigitzer = 0
@@ -594,7 +594,7 @@ Partial Public Class FormJalreTra
 
 #Region "query and edit attributes and time by query for mouse selection"
 
-    Private Sub ButtonAttributes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrShow.Click
+    Private Sub ButtonAttributes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrShow.Click, AttrShowToolStripMenuItem.Click
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 
@@ -604,7 +604,7 @@ Partial Public Class FormJalreTra
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
     End Sub
 
-    Private Sub ButtonAttrEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrEdit.Click
+    Private Sub ButtonAttrEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrEdit.Click, AttrChangeToolStripMenuItem.Click
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 

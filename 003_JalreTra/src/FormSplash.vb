@@ -8,10 +8,10 @@ Public Class FormSplash
     Public Sub New()
         Dim LabelName As New Label
         Dim LabelVersion As New Label
-        LabelName.Text = "JalreTra"
+        LabelName.Text = MGISlogo
         LabelName.Font = New Font("Microsoft Sans Serif", 24.0!, FontStyle.Bold)
         LabelName.SetBounds(20, 20, 320, 45)
-        LabelVersion.Text = "Version 1.1.8" & vbCrLf & "July 2008 - Nov. 2012, telsalia"
+        LabelVersion.Text = "Version " & MGISvers & vbCrLf & "July 2008 - Nov. 2012, telsalia"
         LabelVersion.SetBounds(20, 75, 320, 40)
         Me.Controls.Add(LabelName)
         Me.Controls.Add(LabelVersion)

@@ -193,7 +193,7 @@ Partial Module ModuleDataExchange
         Next feature
 
         If countP > 0 And extTag <> "x" Then
-            pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOfAny({"\"c, "/"c}) + 1)
+            pubImportNames(pubCountImportExtents) = IO.Path.GetFileName(filename)
             pubImportExtents(pubCountImportExtents) = getImportExtent("P-OCDB#" & extTag)
         ElseIf extTag <> "x" Then
             pubCountImportExtents = pubCountImportExtents - 1

@@ -3,7 +3,7 @@ Partial Module ModulePlotFunctions
     ''' <summary>
     ''' Fills and outlines the ring of area index, with the fills of the style editor's sample:
     ''' atyp 0 solid with a white outline, 1 to 6 GDI+ hatches over AntiqueWhite, 7 to 14 the hatch
-    ''' bitmaps pubHatchName in pubIconDir (outline only while a bitmap is missing).
+    ''' bitmaps pubHatchName in pubIconDir.
     ''' </summary>
     Sub plotArea(ByVal index As Long, ByVal col As Integer, ByVal atyp As Integer)
 
@@ -12,7 +12,6 @@ Partial Module ModulePlotFunctions
         Dim br As Brush = Nothing
         Dim pen As Pen
         Dim im As Image = Nothing
-        Dim hatchFile As String
         Dim p As ModuleBaseGeom.mgisPOINTUV
         Dim i, n As Long
 
@@ -43,20 +42,15 @@ Partial Module ModulePlotFunctions
             If atyp = 5 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Cross, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
             If atyp = 6 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DiagonalCross, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
         ElseIf atyp >= 7 And atyp <= 14 Then
-            hatchFile = pubIconDir + IO.Path.DirectorySeparatorChar + pubHatchName(atyp - 6, 1)
-            If System.IO.File.Exists(hatchFile) Then
-                im = Image.FromFile(hatchFile)
-                br = New TextureBrush(im)
-            End If
+            im = Image.FromFile(pubIconDir + IO.Path.DirectorySeparatorChar + pubHatchName(atyp - 6, 1))
+            br = New TextureBrush(im)
         Else
             br = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
             If pubLanguage = 1 Then MsgBox("Fläche: type nicht definiert!", MsgBoxStyle.Critical, "PlotArea") Else MsgBox("Area: type not defined!", MsgBoxStyle.Critical, "PlotArea")
         End If
 
-        If br IsNot Nothing Then
-            objgr.FillPolygon(br, pts)
-            br.Dispose()
-        End If
+        objgr.FillPolygon(br, pts)
+        br.Dispose()
         objgr.DrawPolygon(pen, pts)
 
         pen.Dispose()
