@@ -157,6 +157,8 @@ Public Class FormAtlasViewer
         frmquery = Nothing
         frmquery = New FormAbfrage()
         setLanguage(0)
+        ' The query window copies its Tag into pubActiveQuery whenever the mouse enters it.
+        frmquery.Tag = enumQUERYTYPE.QUERYattr
         frmquery.Show()
     End Sub
 
