@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 
 ''' <summary>
@@ -20,15 +19,6 @@ Public Class AnalysisTests
         pubActiveData = 0
         pubActiveGeoEdit = 0
         pubLayerOnOff(1) = True
-    End Sub
-
-    ' A click on the map: mouse down and up at pixel (u, v), as PicturePlot raises them.
-    Private Shared Sub ClickAt(ByVal p As ModuleBaseGeom.mgisPOINTUV, Optional ByVal button As MouseButtons = MouseButtons.Left)
-        Dim main = MainWindow()
-        Dim args As New MouseEventArgs(button, 1, p.u, p.v, 0)
-        For Each name In {"PicturePlot_MouseDown", "PicturePlot_MouseUp"}
-            main.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, New Object() {main.PicturePlot, args})
-        Next
     End Sub
 
     Private Shared Function Px(ByVal x As Double, ByVal y As Double) As ModuleBaseGeom.mgisPOINTUV
@@ -133,7 +123,7 @@ Public Class AnalysisTests
     Public Sub DigitisePointDrawsIt()
         Dim main = MainWindow()
         main.ComboBoxDigitizer.SelectedIndex = 1
-        Dim bmp = Drawn(Sub() ClickAt(Px(10, 20)))
+        Dim bmp = Drawn(Sub() ClickMap(10, 20))
 
         Assert.AreEqual(1, pubCountPoint)
         Assert.IsTrue(pubPlotPoint(1).vis)
@@ -151,8 +141,8 @@ Public Class AnalysisTests
         Dim target = Px(40, 0)
         target.u += 3
         Dim bmp = Drawn(Sub()
-                            ClickAt(Px(0, 0))
-                            ClickAt(target)
+                            ClickMap(0, 0)
+                            ClickPixel(target.u, target.v)
                         End Sub)
 
         Assert.AreEqual(1, pubCountLine)
@@ -165,10 +155,10 @@ Public Class AnalysisTests
     Public Sub DigitisePolylineMakesOneMultiline()
         Dim main = MainWindow()
         main.ComboBoxDigitizer.SelectedIndex = 3
-        ClickAt(Px(0, 0))
-        ClickAt(Px(20, 10))
-        ClickAt(Px(40, 0))
-        Dim bmp = Drawn(Sub() ClickAt(Px(40, 0), MouseButtons.Right))
+        ClickMap(0, 0)
+        ClickMap(20, 10)
+        ClickMap(40, 0)
+        Dim bmp = Drawn(Sub() ClickMap(40, 0, MouseButtons.Right))
 
         Dim segments = LinesOf(pubCountMultiLine)
         Assert.AreEqual(2, segments.Count)
@@ -181,8 +171,8 @@ Public Class AnalysisTests
     Public Sub DigitiseRectangleMakesFourSides()
         Dim main = MainWindow()
         main.ComboBoxDigitizer.SelectedIndex = 4
-        ClickAt(Px(0, 0))
-        Dim bmp = Drawn(Sub() ClickAt(Px(40, 30)))
+        ClickMap(0, 0)
+        Dim bmp = Drawn(Sub() ClickMap(40, 30))
 
         Dim sides = LinesOf(pubCountMultiLine)
         Assert.AreEqual(4, sides.Count)
@@ -199,11 +189,11 @@ Public Class AnalysisTests
         main.ComboBoxColor.SelectedIndex = 1
         main.ComboBoxAreaHatch.SelectedIndex = 5
         main.ComboBoxDigitizer.SelectedIndex = 5
-        ClickAt(Px(0, 0))
-        ClickAt(Px(60, 0))
-        ClickAt(Px(60, 40))
-        ClickAt(Px(0, 40))
-        Dim bmp = Drawn(Sub() ClickAt(Px(0, 40), MouseButtons.Right))
+        ClickMap(0, 0)
+        ClickMap(60, 0)
+        ClickMap(60, 40)
+        ClickMap(0, 40)
+        Dim bmp = Drawn(Sub() ClickMap(0, 40, MouseButtons.Right))
 
         Assert.AreEqual(1, pubCountArea)
         Assert.AreEqual(4, pubPlotArea(1).pIDS(0))
@@ -222,7 +212,7 @@ Public Class AnalysisTests
         Dim a = Area(2, 0, 0, 0, 0, 60, 0, 60, 40, 0, 40)
         main.ComboBoxDigitizer.SelectedIndex = 7
         Answers.Enqueue(DialogResult.Yes)
-        ClickAt(Px(30, 20))
+        ClickMap(30, 20)
 
         Assert.IsFalse(pubPlotArea(a).activ)
     End Sub
@@ -235,7 +225,7 @@ Public Class AnalysisTests
         Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
         pubPlotData(pubPlotPoint(p).attr).attr(1) = "Rathaus"
         main.ButtonAttrShow.PerformClick()
-        ClickAt(Px(10, 20))
+        ClickMap(10, 20)
 
         Assert.IsTrue(frmattr.Visible)
         Assert.AreEqual(CStr(p), frmattr.LabelID.Text)
@@ -250,7 +240,7 @@ Public Class AnalysisTests
         pubActiveClass = schema
         Dim multi = Polyline(0, 0, 20, 0, 40, 10)
         main.ButtonAttrEdit.PerformClick()
-        ClickAt(Px(10, 0))
+        ClickMap(10, 0)
         frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "Hauptstrasse"
         frmattr.ButtonSave.PerformClick()
 
@@ -267,7 +257,7 @@ Public Class AnalysisTests
         Dim data = pubPlotData(pubPlotArea(a).attr)
         ' capture (Data > Attributes > capture sets mode 1)
         pubActiveData = 1
-        ClickAt(Px(30, 20))
+        ClickMap(30, 20)
         frmattr.ListBoxChangClass.SelectedIndex = CInt(schema)
         frmattr.ButtonChangeClass.PerformClick()
         frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "Buche"
@@ -276,7 +266,7 @@ Public Class AnalysisTests
         Assert.AreEqual("Buche", data.attr(1))
         ' delete (mode 3): the class link is removed
         pubActiveData = 3
-        ClickAt(Px(30, 20))
+        ClickMap(30, 20)
         frmattr.ListBoxChangClass.SelectedIndex = 0
         Answers.Enqueue(DialogResult.Yes)
         frmattr.ButtonChangeClass.PerformClick()
@@ -289,13 +279,13 @@ Public Class AnalysisTests
         Dim t = saveText("T", 10, 20, "alt", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
         main.TChangeToolStripMenuItem.PerformClick()
         InputAnswers.Enqueue("neu")
-        ClickAt(Px(10, 20))
+        ClickMap(10, 20)
         Assert.AreEqual("neu", pubPlotText(t).inhalt)
 
         main.TAngleSingleToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.Yes)
         InputAnswers.Enqueue("45")
-        ClickAt(Px(10, 20))
+        ClickMap(10, 20)
         Assert.AreEqual(45, pubPlotText(t).orient)
     End Sub
 
@@ -305,7 +295,7 @@ Public Class AnalysisTests
         Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
         main.PGeometryToolStripMenuItem.PerformClick()
         InputAnswers.Enqueue("12.5, 21.5")
-        ClickAt(Px(10, 20))
+        ClickMap(10, 20)
 
         Assert.AreEqual(12.5, pubPlotPoint(p).x)
         Assert.AreEqual(21.5, pubPlotPoint(p).y)
@@ -318,7 +308,7 @@ Public Class AnalysisTests
         Dim old = Polyline(0, 0, 40, 0, 40, 40)
         main.ChaikinPlusToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.Yes)
-        ClickAt(Px(20, 0))
+        ClickMap(20, 0)
 
         Assert.AreEqual(0, LinesOf(old).Count)
         Dim cut = LinesOf(pubCountMultiLine)
@@ -335,7 +325,7 @@ Public Class AnalysisTests
         Dim old = Polyline(0, 0, 10, 0, 30, 0, 40, 10, 40, 30, 40, 40)
         main.ChaikinMinusToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.Yes)
-        ClickAt(Px(20, 0))
+        ClickMap(20, 0)
 
         Assert.AreEqual(0, LinesOf(old).Count)
         Dim coarse = LinesOf(pubCountMultiLine)
@@ -352,7 +342,7 @@ Public Class AnalysisTests
         main.DouglasPeuckerToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.No)
         InputAnswers.Enqueue("1")
-        ClickAt(Px(50, 15))
+        ClickMap(50, 15)
 
         Assert.AreEqual(3, LinesOf(old).Count, "the old polyline is kept")
         Dim simple = LinesOf(pubCountMultiLine)
@@ -367,8 +357,8 @@ Public Class AnalysisTests
         Dim main = MainWindow()
         ProjectedMap()
         main.ButtonDist.PerformClick()
-        ClickAt(Px(1000, 1000))
-        ClickAt(Px(4000, 5000))
+        ClickMap(1000, 1000)
+        ClickMap(4000, 5000)
 
         Assert.AreEqual(5.0, Number(Messages.Last()), 0.0005)
         Assert.AreEqual(0, pubActiveDigitzer)
@@ -379,11 +369,11 @@ Public Class AnalysisTests
         Dim main = MainWindow()
         ProjectedMap()
         main.ButtonArea.PerformClick()
-        ClickAt(Px(1000, 1000))
-        ClickAt(Px(3000, 1000))
-        ClickAt(Px(3000, 4000))
-        ClickAt(Px(1000, 4000))
-        ClickAt(Px(1000, 4000), MouseButtons.Right)
+        ClickMap(1000, 1000)
+        ClickMap(3000, 1000)
+        ClickMap(3000, 4000)
+        ClickMap(1000, 4000)
+        ClickMap(1000, 4000, MouseButtons.Right)
 
         Assert.AreEqual(6.0, Number(Messages.Last()), 0.0005)
         Assert.AreEqual(0, pubDigAreaCount)

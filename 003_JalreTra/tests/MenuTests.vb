@@ -34,14 +34,6 @@ Public Class MenuTests
         Return CType(GetType(FormJalreTra).GetProperty(name & "ToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(main), ToolStripMenuItem)
     End Function
 
-    ''' <summary>A left click on the map at (x, y), as PicturePlot's MouseUp gets it.</summary>
-    Private Shared Sub Pick(ByVal x As Double, ByVal y As Double)
-        Dim main = MainWindow()
-        Dim p = math2scrn(x, y)
-        pubCursorMenuActive = False
-        GetType(FormJalreTra).GetMethod("PicturePlot_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.Left, 1, CInt(p.u), CInt(p.v), 0)})
-    End Sub
-
     Private Shared Sub ClickLabel(ByVal label As Label)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
     End Sub
@@ -104,7 +96,7 @@ Public Class MenuTests
             Dim xy = picks.Split("|"c)
             For k = 0 To xy.Length - 1
                 buttons(k).PerformClick()
-                Pick(Val(xy(k).Split(";"c)(0)), Val(xy(k).Split(";"c)(1)))
+                ClickMap(Val(xy(k).Split(";"c)(0)), Val(xy(k).Split(";"c)(1)))
             Next
             .TextBoxDistanz1.Text = dist
             If .ComboBoxRelation1.Items.Count > 1 Then .ComboBoxRelation1.SelectedIndex = 0
@@ -191,7 +183,7 @@ Public Class MenuTests
 
         ' capture: B gets the class Town and a name
         main.AttrCaptureToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        ClickMap(100, 100)
         Assert.AreEqual("Attribute: New", frmattr.Text)
         frmattr.ListBoxChangClass.SelectedIndex = 1
         frmattr.ButtonChangeClass.PerformClick()
@@ -202,7 +194,7 @@ Public Class MenuTests
 
         ' change: the height of B
         main.AttrChangeToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        ClickMap(100, 100)
         Assert.AreEqual("Attributes: Change", frmattr.Text)
         frmattr.DataGridViewAttr.Rows(1).Cells(1).Value = "250"
         frmattr.ButtonSave.PerformClick()
@@ -210,7 +202,7 @@ Public Class MenuTests
 
         ' show
         main.AttrShowToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        ClickMap(100, 100)
         Assert.AreEqual("Attribute: View", frmattr.Text)
         Assert.AreEqual("Height", frmattr.DataGridViewAttr.Rows(1).Cells(0).Value)
         Assert.AreEqual("250", frmattr.DataGridViewAttr.Rows(1).Cells(1).Value)
@@ -218,7 +210,7 @@ Public Class MenuTests
 
         ' delete: B loses its class again
         main.AttrDeleteToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        ClickMap(100, 100)
         Assert.AreEqual("Attribute: Delete", frmattr.Text)
         Assert.AreEqual(1, frmattr.ListBoxChangClass.SelectedIndex)
         frmattr.ListBoxChangClass.SelectedIndex = 0
@@ -329,7 +321,7 @@ Public Class MenuTests
             Dim buttons = If(known.Length = 3, {.ButtonPunkt1, .ButtonPunktM, .ButtonPunkt2}, {.ButtonPunkt1, .ButtonPunkt2})
             For k = 0 To known.Length - 1
                 buttons(k).PerformClick()
-                Pick(known(k)(0), known(k)(1))
+                ClickMap(known(k)(0), known(k)(1))
                 Assert.AreEqual("P " & (k + 1), buttons(k).Text)
             Next
             .TextBoxS1Alpha.Text = e1 : .TextBoxS2Beta.Text = e2
@@ -365,7 +357,7 @@ Public Class MenuTests
             Dim buttons = If(twoSided, {.ButtonPunkt0, .ButtonPunkt1, .ButtonPunktN, .ButtonPunktM}, {.ButtonPunkt0, .ButtonPunkt1})
             For k = 0 To buttons.Length - 1
                 buttons(k).PerformClick()
-                Pick(known(k)(0), known(k)(1))
+                ClickMap(known(k)(0), known(k)(1))
                 Assert.AreEqual("P " & (k + 1), buttons(k).Text)
             Next
             For Each leg In legs.Split("|"c)
@@ -408,8 +400,8 @@ Public Class MenuTests
             Assert.AreEqual(3, .ComboBoxPunkt1.Items.Count)
             ' route points 0 and 1 onto the map points Q1 and Q2: the route is moved by (1000, 1000)
             .ComboBoxPunkt1.SelectedIndex = 0 : .ComboBoxPunkt2.SelectedIndex = 1
-            .ButtonPunkt1.PerformClick() : Pick(1000, 1000)
-            .ButtonPunkt2.PerformClick() : Pick(1000, 1100)
+            .ButtonPunkt1.PerformClick() : ClickMap(1000, 1000)
+            .ButtonPunkt2.PerformClick() : ClickMap(1000, 1100)
             .ButtonCalcTrafo.PerformClick()
             Assert.AreEqual("Trafo successful!", .LabelCalcMeldung.Text)
             .Close()

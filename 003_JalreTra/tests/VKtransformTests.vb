@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports System.Reflection
 
 ''' <summary>Free stationing (Surveying > Free Stat. / Measurement and / Stake-Out, FormVKtransform).</summary>
 <TestFixture>
@@ -63,7 +62,7 @@ Public Class VKtransformTests
             ' Stake-out values as distance and direction from the station.
             f.ComboBoxCoordType.SelectedIndex = 1
             f.ButtonMeasPntLoadPick.PerformClick()
-            clickOnMap(target)
+            ClickMap(pubPlotPoint(target).x, pubPlotPoint(target).y)
             Assert.AreEqual(target.ToString, f.TextBoxMeasPntNum.Text)
             f.ButtonMeasPntAdd.PerformClick()
             f.ButtonCalcNewPnts.PerformClick()
@@ -196,18 +195,10 @@ Public Class VKtransformTests
         Return id
     End Function
 
-    ''' <summary>A left click on the map at the point, as the main window's mouse handler gets it.</summary>
-    Private Sub clickOnMap(ByVal id As Long)
-        Dim uv = math2scrn(pubPlotPoint(id).x, pubPlotPoint(id).y)
-        Dim main = MainWindow()
-        main.GetType().GetMethod("PicturePlot_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).
-            Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.Left, 1, CInt(uv.u), CInt(uv.v), 0)})
-    End Sub
-
     ''' <summary>Picks the map point and types its measurement-system coordinates, then adds the pair.</summary>
     Private Sub addIdenticalPoint(ByVal f As FormVKtransform, ByVal id As Long)
         f.ButtonIdPntPick.PerformClick()
-        clickOnMap(id)
+        ClickMap(pubPlotPoint(id).x, pubPlotPoint(id).y)
         Dim l = toLocal(pubPlotPoint(id).x, pubPlotPoint(id).y)
         f.TextBoxIdPntXsys1.Text = txt(l.X) : f.TextBoxIdPntYsys1.Text = txt(l.Y)
         f.ButtonIdPntAdd.PerformClick()

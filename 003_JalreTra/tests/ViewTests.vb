@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The view, edit-style, cartography, height and Extras jobs of the main window, each through the
 ''' menu item, button or form control that a user would use.
@@ -17,13 +15,6 @@ Public Class ViewTests
         For Each t In texts
             InputAnswers.Enqueue(t)
         Next
-    End Sub
-
-    ''' <summary>A mouse release on the map, as PicturePlot raises it.</summary>
-    Private Shared Sub ClickMap(ByVal u As Integer, ByVal v As Integer)
-        Dim main = MainWindow()
-        GetType(FormJalreTra).GetMethod("PicturePlot_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance) _
-            .Invoke(main, New Object() {main.PicturePlot, New MouseEventArgs(MouseButtons.Left, 1, u, v, 0)})
     End Sub
 
     ''' <summary>Sets the map window and clears every pick mode, as after a fresh start.</summary>
@@ -208,7 +199,7 @@ Public Class ViewTests
         Window(0, 0, 100, 50)
         Answer("Hut")
         main.PMsetToolStripMenuItem.PerformClick()
-        ClickMap(500, 200)
+        ClickPixel(500, 200)
         Dim items As New List(Of Tuple(Of ToolStripMenuItem, Func(Of Long), Func(Of Long)))
         Dim add = Sub(item As ToolStripMenuItem, size As Func(Of Long), bound As Func(Of Long)) _
                       items.Add(Tuple.Create(item, size, bound))
@@ -290,7 +281,7 @@ Public Class ViewTests
         Window(0, 0, 100, 50)
         Dim centre = scrn2math(400, 300)
         main.ZoomInToolStripMenuItem.PerformClick()
-        ClickMap(400, 300)
+        ClickPixel(400, 300)
         Assert.AreEqual(centre.x, (pubMAT.xmin + pubMAT.xmax) / 2, 0.000001)
         Assert.AreEqual(centre.y, (pubMAT.ymin + pubMAT.ymax) / 2, 0.000001)
         Assert.AreEqual(100.0 / pubZOOMscale, pubMAT.xmax - pubMAT.xmin, 0.000001)
@@ -331,8 +322,8 @@ Public Class ViewTests
         Window(0, 0, 100, 50)
         Dim from = scrn2math(300, 300), [to] = scrn2math(420, 250)
         main.PanToolStripMenuItem.PerformClick()
-        ClickMap(300, 300)
-        ClickMap(420, 250)
+        ClickPixel(300, 300)
+        ClickPixel(420, 250)
         Assert.AreEqual(-([to].x - from.x), pubMAT.xmin, 0.000001)
         Assert.AreEqual(-([to].y - from.y), pubMAT.ymin, 0.000001)
         Assert.AreEqual(100 - ([to].x - from.x), pubMAT.xmax, 0.000001)
@@ -398,7 +389,7 @@ Public Class ViewTests
         Dim pixelsPerUnit = calMM(0)
         Answer("Hut")
         main.PMsetToolStripMenuItem.PerformClick()
-        ClickMap(500, 200)
+        ClickPixel(500, 200)
         Dim n = pubCountLocations
         Assert.AreEqual("Hut", pubLocationNames(n))
         Assert.AreEqual(spot.x, pubLocationCoords(n).x, 0.000001)
@@ -790,8 +781,7 @@ Public Class ViewTests
         Dim form = frmprofile
         Try
             form.ButtonPickLine.PerformClick()
-            Dim onLine = math2scrn(40, 15)
-            ClickMap(CInt(onLine.u), CInt(onLine.v))
+            ClickMap(40, 15)
             Assert.AreEqual(CStr(poly), form.ButtonPickLine.Text)
 
             form.ComboBoxClass.SelectedIndex = heights
@@ -806,7 +796,7 @@ Public Class ViewTests
             Assert.AreEqual(150.0, pubProfileMAT.ymax)
 
             form.ButtonPickLine.PerformClick()
-            ClickMap(5, 5)
+            ClickPixel(5, 5)
             Assert.AreEqual("-1", form.ButtonPickLine.Text, "a miss picks no polyline")
         Finally
             form.Close()
