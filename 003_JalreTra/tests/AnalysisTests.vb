@@ -90,21 +90,6 @@ Public Class AnalysisTests
         Return pubCountMultiLine
     End Function
 
-    ' An area on a closed ring of corners, saved as the area tool does; returns its index.
-    Private Shared Function Area(ByVal col As Integer, ByVal atyp As Integer, ByVal multi2 As Long, ParamArray xy() As Double) As Long
-        Dim n = xy.Length \ 2
-        Dim pIDs(n) As Long, lIDs(n) As Long
-        For i = 1 To n
-            pIDs(i) = savePoint("P", xy(2 * i - 2), xy(2 * i - 1), col, 3, 1, False, 0)
-        Next
-        For i = 1 To n
-            Dim j = i Mod n + 1
-            lIDs(i) = saveLine("L", pIDs(i), pIDs(j), 0, 0, 0, 0, col, 1, 1, False, 0, 0).line
-        Next
-        pIDs(0) = n : lIDs(0) = n
-        Return saveArea("A", pIDs, lIDs, col, atyp, 1, True, multi2, multi2)
-    End Function
-
     Private Shared Function LinesOf(ByVal multi As Long) As List(Of Long)
         Dim found As New List(Of Long)
         For l As Long = 1 To pubCountLine
@@ -209,7 +194,7 @@ Public Class AnalysisTests
     <Test>
     Public Sub DeleteAnAreaByClick()
         Dim main = MainWindow()
-        Dim a = Area(2, 0, 0, 0, 0, 60, 0, 60, 40, 0, 40)
+        Dim a = Area({0, 0, 60, 0, 60, 40, 0, 40}, 2)
         main.ComboBoxDigitizer.SelectedIndex = 7
         Answers.Enqueue(DialogResult.Yes)
         ClickMap(30, 20)
@@ -220,8 +205,7 @@ Public Class AnalysisTests
     <Test>
     Public Sub ShowAttributesOfAClickedPoint()
         Dim main = MainWindow()
-        Dim schema = saveSchema(1, 0, "Haus", {"1", "Name"}, {False, False}, New String(1, 2) {}).classID
-        pubActiveClass = schema
+        Dim schema = NewClass(1, "Haus", "Name")
         Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
         pubPlotData(pubPlotPoint(p).attr).attr(1) = "Rathaus"
         main.ButtonAttrShow.PerformClick()
@@ -236,8 +220,7 @@ Public Class AnalysisTests
     <Test>
     Public Sub ChangeAttributesOfAClickedPolylineAndSave()
         Dim main = MainWindow()
-        Dim schema = saveSchema(2, 0, "Strasse", {"1", "Name"}, {False, False}, New String(1, 2) {}).classID
-        pubActiveClass = schema
+        Dim schema = NewClass(2, "Strasse", "Name")
         Dim multi = Polyline(0, 0, 20, 0, 40, 10)
         main.ButtonAttrEdit.PerformClick()
         ClickMap(10, 0)
@@ -252,8 +235,8 @@ Public Class AnalysisTests
 
     <Test>
     Public Sub CaptureAndDeleteAttributesOfAClickedArea()
-        Dim schema = saveSchema(3, 0, "Wald", {"1", "Art"}, {False, False}, New String(1, 2) {}).classID
-        Dim a = Area(3, 0, 0, 0, 0, 60, 0, 60, 40, 0, 40)
+        Dim schema = NewClass(3, "Wald", "Art")
+        Dim a = Area({0, 0, 60, 0, 60, 40, 0, 40}, 3)
         Dim data = pubPlotData(pubPlotArea(a).attr)
         ' capture (Data > Attributes > capture sets mode 1)
         pubActiveData = 1
@@ -384,8 +367,8 @@ Public Class AnalysisTests
     <Test>
     Public Sub RedrawShowsAreasTopFirst()
         Dim main = MainWindow()
-        Dim top = Area(2, 0, 0, 0, 0, 40, 0, 40, 40, 0, 40)
-        Area(3, 1, 0, 20, 20, 80, 20, 80, 60, 20, 60)
+        Dim top = Area({0, 0, 40, 0, 40, 40, 0, 40}, 2)
+        Area({20, 20, 80, 20, 80, 60, 20, 60}, 3, 1)
         Dim bmp = Drawn(Sub() main.ButtonFit.PerformClick())
 
         Assert.AreEqual(Rgb(2), bmp.GetPixel(Px(30, 30).u, Px(30, 30).v).ToArgb(), "area 1 lies on top")
@@ -398,7 +381,7 @@ Public Class AnalysisTests
     <Test>
     Public Sub PrintToPdfFillsAreas()
         Dim main = MainWindow()
-        Dim a = Area(2, 0, 0, 0, 0, 40, 0, 40, 40, 0, 40)
+        Dim a = Area({0, 0, 40, 0, 40, 40, 0, 40}, 2)
         main.ButtonFit.PerformClick()
         ' the page as printall sets it up
         Dim doc As New PdfSharp.Pdf.PdfDocument
@@ -441,8 +424,8 @@ Public Class AnalysisTests
 
     <Test>
     Public Sub PointInPolygonCountsTheRingAndLeavesHoles()
-        Dim outer = Area(2, 0, 7, 0, 0, 100, 0, 100, 100, 0, 100)
-        Dim hole = Area(0, 0, 7, 40, 40, 60, 40, 60, 60, 40, 60)
+        Dim outer = Area({0, 0, 100, 0, 100, 100, 0, 100}, 2, multi:=7)
+        Dim hole = Area({40, 40, 60, 40, 60, 60, 40, 60}, 0, multi:=7)
 
         Assert.IsTrue(pointInPolygon(outer, 20, 20).inPoly)
         Assert.IsFalse(pointInPolygon(outer, 50, 50).inPoly, "in the hole")
@@ -459,12 +442,12 @@ Public Class AnalysisTests
     Public Sub DistanceAndAreaProjectedAndGeographic()
         pubCRSMainTyp = 1
         Assert.AreEqual(5.0, calDistInKM(0, 0, 3000, 4000), 0.000001)
-        Dim square = Area(2, 0, 0, 0, 0, 2000, 0, 2000, 3000, 0, 3000)
+        Dim square = Area({0, 0, 2000, 0, 2000, 3000, 0, 3000}, 2)
         Assert.AreEqual(6.0, calAreaPolygon(square), 0.000001)
         pubCRSMainTyp = 2
         Assert.AreEqual(111.19444 / 2, calDistInKM(10, 60, 11, 60), 0.001)
         Assert.AreEqual(111.19444, calDistInKM(10, 59.5, 10, 60.5), 0.001)
-        Dim cell = Area(2, 0, 0, 10, 59.5, 11, 59.5, 11, 60.5, 10, 60.5)
+        Dim cell = Area({10, 59.5, 11, 59.5, 11, 60.5, 10, 60.5}, 2)
         Assert.AreEqual(111.19444 ^ 2 / 2, calAreaPolygon(cell), 0.1)
     End Sub
 
@@ -476,7 +459,7 @@ Public Class AnalysisTests
         Dim box = getMBR(2, LinesOf(multi)(1))
         Assert.AreEqual({0.0, 3000.0, 0.0, 4000.0}, {box.xmin, box.xmax, box.ymin, box.ymax}, "the whole polyline")
         ' an L of a 2 x 1 and a 1 x 1 square, corners far from the origin
-        Dim ell = Area(2, 0, 0, 500000, 5000000, 500002, 5000000, 500002, 5000001, 500001, 5000001, 500001, 5000002, 500000, 5000002)
+        Dim ell = Area({500000, 5000000, 500002, 5000000, 500002, 5000001, 500001, 5000001, 500001, 5000002, 500000, 5000002}, 2)
         Dim c = getCentroid(3, ell)
         Assert.AreEqual(500000 + 5 / 6, c.x, 0.000001)
         Assert.AreEqual(5000000 + 5 / 6, c.y, 0.000001)

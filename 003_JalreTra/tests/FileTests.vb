@@ -65,32 +65,13 @@ Public Class FileTests
         Dim l2 = saveLine("L_1", l1.eID, 0, 11.25, 48.1, 11.5, 48.0, 4, 1, 2, True, pubCountMultiLine, pubCountMultiLine2)
         saveData(2, l2.line, roads, {"2", "B13", "2"})
         Dim lakes = NewClass(3, "Lake", "name", "area")
-        Dim p(pubSizeIDref), l(pubSizeIDref) As Long
-        Dim corners = {New PointF(12.0F, 48.0F), New PointF(12.5F, 48.0F), New PointF(12.25F, 48.5F)}
-        For i = 1 To 3
-            p(i) = savePoint("P", corners(i - 1).X, corners(i - 1).Y, 5, 3, 1, False, 0)
-        Next
-        For i = 1 To 3
-            Dim a = corners(i - 1), b = corners(i Mod 3)
-            l(i) = saveLine("L", p(i), p(i Mod 3 + 1), a.X, a.Y, b.X, b.Y, 5, 1, 1, False, 0, 0).line
-        Next
-        p(0) = 3 : l(0) = 3
         pubCountMultiArea += 1 : pubCountMultiArea2 += 1
-        saveArea("A_1", p, l, 5, 0, 1, True, pubCountMultiArea, pubCountMultiArea2)
-        saveData(3, pubCountArea, lakes, {"2", "Chiemsee", "80"})
+        saveData(3, Area({12.0, 48.0, 12.5, 48.0, 12.25, 48.5}, 5, multi:=pubCountMultiArea), lakes, {"2", "Chiemsee", "80"})
         pubActiveClass = 0
         saveText("T_1", 11.6, 48.3, "Lake", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
     End Sub
 
     Private Const MapRecords = "Well spring 12|Well well 40|Road B13 2|Road B13 2|Lake Chiemsee 80"
-
-    Private Function NewClass(ByVal grtyp As Integer, ByVal name As String, ParamArray attributes() As String) As Long
-        Dim names = {CStr(attributes.Length)}.Concat(attributes).ToArray()
-        Dim bounded(attributes.Length) As Boolean
-        Dim bounds(attributes.Length, 2) As String
-        pubActiveClass = saveSchema(grtyp, 0, name, names, bounded, bounds).classID
-        Return pubActiveClass
-    End Function
 
     ''' <summary>The visible points, the texts and the areas' corners as "x y" lists, rounded to 1e-5.</summary>
     Private Function Shapes() As String

@@ -22,12 +22,12 @@ Public Class QueryTests
     ''' </summary>
     Private Shared Sub BuildMap()
         NewProject()
-        cityCls = AddClass(1, "OCDB_City", "code", "name", "inhabitants")
+        cityCls = NewClass(1, "OCDB_City", "code", "name", "inhabitants")
         AddPoint(9.05, 48.1, "1001", "Alpha", "500")
         AddPoint(9.2, 48.2, "2001", "Beta", "1500")
         AddPoint(9.4, 48.3, "2002", "Gamma", "1500.0")
         AddPoint(9.6, 48.45, "3003", "delta", "90")
-        riverCls = AddClass(2, "OCDB_River", "name", "length")
+        riverCls = NewClass(2, "OCDB_River", "name", "length")
         pubCountMultiLine += 1 : pubCountMultiLine2 += 1
         Dim seg = saveLine("L", 0, 0, 9.0, 48.0, 9.3, 48.15, 1, 1, 1, True, pubCountMultiLine, pubCountMultiLine2)
         saveData(2, seg.line, riverCls, {"2", "Neckar", "3"})
@@ -35,25 +35,10 @@ Public Class QueryTests
         saveData(2, seg.line, riverCls, {"2", "Neckar", "3"})
         seg = saveLine("L", 0, 0, 9.1, 48.05, 9.15, 48.1, 1, 1, 1, True, 0, 0)
         saveData(2, seg.line, riverCls, {"2", "Brook", "1"})
-        lakeCls = AddClass(3, "OCDB_Lake", "name", "depth")
-        Dim xy = {9.2, 48.0, 9.35, 48.0, 9.35, 48.1, 9.2, 48.1}
-        Dim p(4), l(4) As Long
-        For k = 1 To 4
-            p(k) = savePoint("P", xy(2 * k - 2), xy(2 * k - 1), 1, 3, 1, False, 0)
-        Next
-        For k = 1 To 4
-            l(k) = saveLine("L", p(k), p(k Mod 4 + 1), 0, 0, 0, 0, 1, 1, 1, False, 0, 0).line
-        Next
-        p(0) = 4 : l(0) = 4
+        lakeCls = NewClass(3, "OCDB_Lake", "name", "depth")
         pubCountMultiArea += 1 : pubCountMultiArea2 += 1
-        saveData(3, saveArea("A", p, l, 2, 0, 1, True, pubCountMultiArea, pubCountMultiArea2), lakeCls, {"2", "Pond", "4"})
+        saveData(3, Area({9.2, 48.0, 9.35, 48.0, 9.35, 48.1, 9.2, 48.1}, 2, multi:=pubCountMultiArea), lakeCls, {"2", "Pond", "4"})
     End Sub
-
-    Private Shared Function AddClass(ByVal grtyp As Integer, ByVal name As String, ByVal ParamArray attrs As String()) As Long
-        Dim names = {CStr(attrs.Length)}.Concat(attrs).ToArray()
-        Dim flags(attrs.Length) As Boolean, bounds(attrs.Length, 2) As String
-        Return saveSchema(grtyp, 0, name, names, flags, bounds).classID
-    End Function
 
     Private Shared Sub AddPoint(ByVal x As Double, ByVal y As Double, ByVal ParamArray values As String())
         saveData(1, savePoint("P", x, y, 1, 3, 1, True, 0), cityCls, {"3"}.Concat(values).ToArray())

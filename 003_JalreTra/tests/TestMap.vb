@@ -2,7 +2,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Test helpers shared by the fixtures that work on the map: clicks on the main window's
-''' PicturePlot.
+''' PicturePlot, objects made with the program's save functions, the map drawn into a bitmap and
+''' a folder for a fixture's files.
 ''' </summary>
 Public Module TestMap
 
@@ -21,4 +22,28 @@ Public Module TestMap
         Dim p = math2scrn(x, y)
         ClickPixel(p.u, p.v, button)
     End Sub
+
+    ''' <summary>A new object class (graphic type 1/2/3) with the given attribute names; saveSchema
+    ''' makes it the active class. Returns its number.</summary>
+    Public Function NewClass(ByVal grtyp As Integer, ByVal name As String, ByVal ParamArray attrs() As String) As Integer
+        Dim names = {CStr(attrs.Length)}.Concat(attrs).ToArray()
+        Dim bounded(attrs.Length) As Boolean, bounds(attrs.Length, 2) As String
+        Return saveSchema(grtyp, 0, name, names, bounded, bounds).classID
+    End Function
+
+    ''' <summary>An area on a closed ring of new corner points (x1, y1, x2, y2, ...) and sides, all hidden
+    ''' but the area, in colour col on the layer; returns the area's index.</summary>
+    Public Function Area(ByVal corners() As Double, Optional ByVal col As Integer = 1, Optional ByVal atyp As Integer = 0,
+                         Optional ByVal layer As Integer = 1, Optional ByVal multi As Long = 0) As Long
+        Dim n = corners.Length \ 2
+        Dim pIDs(n), lIDs(n) As Long
+        For i = 1 To n
+            pIDs(i) = savePoint("P", corners(2 * i - 2), corners(2 * i - 1), col, 3, layer, False, 0)
+        Next
+        For i = 1 To n
+            lIDs(i) = saveLine("L", pIDs(i), pIDs(i Mod n + 1), 0, 0, 0, 0, col, 1, layer, False, 0, 0).line
+        Next
+        pIDs(0) = n : lIDs(0) = n
+        Return saveArea("A", pIDs, lIDs, col, atyp, layer, True, multi, multi)
+    End Function
 End Module

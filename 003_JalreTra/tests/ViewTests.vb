@@ -51,18 +51,6 @@ Public Class ViewTests
         Return n
     End Function
 
-    ''' <summary>A new object class with the given attribute names, made the active class.</summary>
-    Private Shared Function NewClass(ByVal grtyp As Integer, ByVal name As String, ByVal ParamArray attrs() As String) As Integer
-        Dim names(attrs.Length) As String
-        Dim bounded(attrs.Length) As Boolean
-        Dim bounds(attrs.Length, 2) As String
-        names(0) = CStr(attrs.Length)
-        For i = 1 To attrs.Length
-            names(i) = attrs(i - 1)
-        Next
-        Return saveSchema(grtyp, 0, name, names, bounded, bounds).classID
-    End Function
-
     ''' <summary>Gives the object (graphic type 1/2/3, index) of class cls the attribute values.</summary>
     Private Shared Sub SetAttributes(ByVal grtyp As Integer, ByVal index As Long, ByVal cls As Integer, ByVal ParamArray values() As String)
         Dim a(values.Length) As String
@@ -72,16 +60,6 @@ Public Class ViewTests
         Next
         saveData(grtyp, index, cls, a)
     End Sub
-
-    Private Shared Function AreaOf(ByVal layer As Integer, ByVal ParamArray points() As Long) As Long
-        Dim pIDs(points.Length) As Long
-        Dim lIDs(0) As Long
-        pIDs(0) = points.Length
-        For i = 1 To points.Length
-            pIDs(i) = points(i - 1)
-        Next
-        Return saveArea("A", pIDs, lIDs, 1, 0, layer, True, 0, 0)
-    End Function
 
     ' ------------------------------------------------------------------ Extras
 
@@ -501,14 +479,15 @@ Public Class ViewTests
         saveLayer("2")
         Dim p2 = savePoint("P", 2, 2, 1, 3, 2, True, 0)
         Dim l2 = saveLine("L", c1, c2, 0, 0, 0, 0, 1, 1, 2, True, 0, 0).line
-        Dim a2 = AreaOf(2, p1, c1, c2)
+        Dim a2 = Area({1, 1, 5, 1, 5, 5}, layer:=2)
         main.ComboBoxColor.SelectedIndex = 3
         main.ComboBoxPSize.SelectedIndex = 6
         main.ComboBoxLineType.SelectedIndex = 2
         main.ComboBoxAreaHatch.SelectedIndex = 5
 
         main.ColorByLayerToolStripMenuItem.PerformClick()
-        StringAssert.StartsWith("Color by Layer | 3 ", LastMessage("Color by Layer"))
+        ' p2, l2, a2 and the area's three corners and three sides
+        StringAssert.StartsWith("Color by Layer | 9 ", LastMessage("Color by Layer"))
         main.PSizeByLayerToolStripMenuItem.PerformClick()
         main.LTypeByLayerToolStripMenuItem.PerformClick()
         main.AHatchByLayerToolStripMenuItem.PerformClick()
@@ -535,7 +514,7 @@ Public Class ViewTests
         Dim roads = NewClass(2, "Roads")
         Dim road = saveLine("L", c1, c2, 0, 0, 0, 0, 1, 1, 1, True, 0, 0).line
         Dim fields = NewClass(3, "Fields")
-        Dim field = AreaOf(1, loose, c1, c2)
+        Dim field = Area({1, 1, 5, 1, 5, 5})
         main.ComboBoxColor.SelectedIndex = 3
         main.ComboBoxPSize.SelectedIndex = 6
         main.ComboBoxLineType.SelectedIndex = 2
@@ -630,14 +609,12 @@ Public Class ViewTests
         NewProject()
         Dim main = MainWindow()
         Dim loose = savePoint("P", 1, 1, 1, 3, 1, True, 0)
-        Dim c1 = savePoint("P", 5, 1, 1, 3, 1, False, 0)
-        Dim c2 = savePoint("P", 5, 5, 1, 3, 1, False, 0)
         saveLayer("2")
         Dim onTwo = savePoint("P", 2, 2, 1, 3, 2, True, 0)
         Dim fields = NewClass(3, "Fields", "crop")
-        Dim wheat = AreaOf(1, loose, c1, c2)
+        Dim wheat = Area({1, 1, 5, 1, 5, 5})
         SetAttributes(3, wheat, fields, "wheat")
-        Dim rye = AreaOf(1, loose, c1, c2)
+        Dim rye = Area({1, 1, 5, 1, 5, 5})
         SetAttributes(3, rye, fields, "rye")
         main.StyleEditorToolStripMenuItem.PerformClick()
         Dim form = frmstyleedit
