@@ -25,21 +25,6 @@ Public Class AnalysisTests
         Return math2scrn(x, y)
     End Function
 
-    ' Runs a job with the map drawn into a bitmap instead of the window, and returns the bitmap.
-    Private Shared Function Drawn(ByVal job As Action) As Bitmap
-        Dim bmp As New Bitmap(CInt(pubSCR.umax), CInt(pubSCR.vmax))
-        Dim screen = objgr
-        objgr = Graphics.FromImage(bmp)
-        Try
-            objgr.Clear(Color.White)
-            job()
-        Finally
-            objgr.Dispose()
-            objgr = screen
-        End Try
-        Return bmp
-    End Function
-
     Private Shared Function Rgb(ByVal col As Integer) As Integer
         Return Color.FromArgb(pubColors(col).red, pubColors(col).grn, pubColors(col).blu).ToArgb()
     End Function

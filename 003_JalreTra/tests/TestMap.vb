@@ -46,4 +46,21 @@ Public Module TestMap
         pIDs(0) = n : lIDs(0) = n
         Return saveArea("A", pIDs, lIDs, col, atyp, layer, True, multi, multi)
     End Function
+
+    ''' <summary>Runs the job (by default a redraw, plotall) with the map drawn into a white bitmap of the
+    ''' map's size instead of the window, and returns the bitmap.</summary>
+    Public Function Drawn(Optional ByVal job As Action = Nothing) As Bitmap
+        Dim main = MainWindow()
+        Dim bmp As New Bitmap(main.PicturePlot.Width, main.PicturePlot.Height)
+        Dim screen = objgr
+        objgr = Graphics.FromImage(bmp)
+        Try
+            objgr.Clear(Color.White)
+            If job Is Nothing Then plotall(0) Else job()
+        Finally
+            objgr.Dispose()
+            objgr = screen
+        End Try
+        Return bmp
+    End Function
 End Module

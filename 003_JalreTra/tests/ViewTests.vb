@@ -24,21 +24,6 @@ Public Class ViewTests
         pubActiveTopo = 0 : pubActiveGeoEdit = 0 : pubZoomState = 0 : pubCursorMenuActive = False
     End Sub
 
-    ''' <summary>What plotall draws, rendered into a bitmap of the map's size.</summary>
-    Private Shared Function Snapshot() As Bitmap
-        Dim main = MainWindow()
-        Dim bmp As New Bitmap(main.PicturePlot.Width, main.PicturePlot.Height)
-        Dim screen = objgr
-        objgr = Graphics.FromImage(bmp)
-        Try
-            plotall(0)
-        Finally
-            objgr.Dispose()
-            objgr = screen
-        End Try
-        Return bmp
-    End Function
-
     ''' <summary>Number of non-white pixels within r pixels of the map point (x, y).</summary>
     Private Shared Function Ink(ByVal bmp As Bitmap, ByVal x As Double, ByVal y As Double, Optional ByVal r As Integer = 3) As Integer
         Dim p = math2scrn(x, y)
@@ -396,10 +381,10 @@ Public Class ViewTests
         Window(0, 0, 1000, 500)
         main.GridOnToolStripMenuItem.PerformClick()
         Assert.IsTrue(pubShowGrid)
-        Dim withGrid = Snapshot()
+        Dim withGrid = Drawn()
         main.GridOffToolStripMenuItem.PerformClick()
         Assert.IsFalse(pubShowGrid)
-        Dim without = Snapshot()
+        Dim without = Drawn()
         Assert.Greater(Ink(withGrid, pubGridX(2), 250, 1), 0, "a grid line is drawn")
         Assert.AreEqual(0, Ink(without, pubGridX(2), 250, 1))
     End Sub
@@ -415,22 +400,22 @@ Public Class ViewTests
         savePoint("P", 20, 20, 1, 5, 2, True, 0)
         NewClass(1, "Wells")
         savePoint("P", 60, 30, 1, 5, 1, True, 0)
-        Assert.Greater(Ink(Snapshot(), 20, 20), 0)
+        Assert.Greater(Ink(Drawn(), 20, 20), 0)
 
         main.CheckedListBoxLayer.SetItemChecked(1, False)
         Assert.IsFalse(pubLayerOnOff(2))
-        Dim shot = Snapshot()
+        Dim shot = Drawn()
         Assert.AreEqual(0, Ink(shot, 20, 20), "layer 2 is hidden")
         Assert.Greater(Ink(shot, 60, 30), 0)
         main.CheckedListBoxLayer.SetItemChecked(1, True)
         Assert.IsTrue(pubLayerOnOff(2))
 
         main.CheckedListBoxClass.SetItemChecked(0, False)
-        shot = Snapshot()
+        shot = Drawn()
         Assert.AreEqual(0, Ink(shot, 60, 30), "class Wells is hidden")
         Assert.Greater(Ink(shot, 20, 20), 0)
         main.CheckedListBoxClass.SetItemChecked(0, True)
-        Assert.Greater(Ink(Snapshot(), 60, 30), 0)
+        Assert.Greater(Ink(Drawn(), 60, 30), 0)
     End Sub
 
     <Test>
@@ -699,11 +684,11 @@ Public Class ViewTests
         Try
             main.IconsOffToolStripMenuItem.PerformClick()
             Assert.IsFalse(pubPlotIcons)
-            Assert.Greater(Ink(Snapshot(), 50, 25, 12), 0, "a dot without icons")
+            Assert.Greater(Ink(Drawn(), 50, 25, 12), 0, "a dot without icons")
             main.IconsOnToolStripMenuItem.PerformClick()
             Assert.IsTrue(pubPlotIcons)
             Assert.AreEqual(Color.LightSeaGreen, main.LabelPointIcons.BackColor)
-            Assert.AreEqual(0, Ink(Snapshot(), 50, 25, 12), "the blank Buddhism.JPG is drawn")
+            Assert.AreEqual(0, Ink(Drawn(), 50, 25, 12), "the blank Buddhism.JPG is drawn")
         Finally
             main.IconsOffToolStripMenuItem.PerformClick()
         End Try
