@@ -9,13 +9,7 @@ Public Class DbaseTests
 
     <SetUp>
     Public Sub MakeFolder()
-        folder = Path.Combine(Path.GetTempPath(), "jalretra-dbase-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-    End Sub
-
-    <TearDown>
-    Public Sub RemoveFolder()
-        Directory.Delete(folder, True)
+        folder = FixtureFolder()
     End Sub
 
     Private Shared Function DataFile(ByVal name As String) As String

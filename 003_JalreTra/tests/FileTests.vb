@@ -13,13 +13,7 @@ Public Class FileTests
     <OneTimeSetUp>
     Public Sub StartUp()
         main = MainWindow()
-        dir = Path.Combine(Path.GetTempPath(), "jalretra-files-" & Process.GetCurrentProcess().Id)
-        Directory.CreateDirectory(dir)
-    End Sub
-
-    <OneTimeTearDown>
-    Public Sub CleanUp()
-        Directory.Delete(dir, True)
+        dir = FixtureFolder()
     End Sub
 
     <SetUp>

@@ -9,11 +9,12 @@ Public Class QueryTests
 
     Private Shared cityCls, riverCls, lakeCls As Long
 
-    Private Shared Function Tmp() As String
-        Dim dir = Path.Combine(TestContext.CurrentContext.WorkDirectory, "queries")
-        Directory.CreateDirectory(dir)
-        Return dir
-    End Function
+    Private Shared folder As String
+
+    <OneTimeSetUp>
+    Public Sub MakeFolder()
+        folder = FixtureFolder()
+    End Sub
 
     ''' <summary>
     ''' An empty map with three classes: four cities (code, name, inhabitants), a polyline of two
@@ -205,7 +206,7 @@ Public Class QueryTests
         For Each opt In {"2", "1"}
             BuildMap()
             Dim before = Describe()
-            Dim file = Path.Combine(Tmp(), "ocdb" & opt & ".xml")
+            Dim file = Path.Combine(folder, "ocdb" & opt & ".xml")
             FileAnswers.Enqueue(file)
             InputAnswers.Enqueue(opt)
             If opt = "1" Then InputAnswers.Enqueue("9")
@@ -241,9 +242,9 @@ Public Class QueryTests
         BuildMap()
         Dim oldCfg = cfgFile
         Try
-            cfgFile = Path.Combine(Tmp(), "surveycfg.xml")
+            cfgFile = Path.Combine(folder, "surveycfg.xml")
             MainWindow().ProjectOverviewToolStripMenuItem.PerformClick()
-            Dim text = File.ReadAllText(Path.Combine(Tmp(), "survey.txt"))
+            Dim text = File.ReadAllText(Path.Combine(folder, "survey.txt"))
             StringAssert.Contains(cfgFile, text)
             StringAssert.Contains("OCDB_City (" & pubGraphTyp(1) & ", 4): code, name, inhabitants", text)
             StringAssert.Contains("OCDB_River (" & pubGraphTyp(2) & ", 3): name, length", text)

@@ -63,4 +63,14 @@ Public Module TestMap
         End Try
         Return bmp
     End Function
+
+    ''' <summary>The running fixture's folder for its files (work/fixture class name under the test
+    ''' work directory), made fresh and empty on each call.</summary>
+    Public Function FixtureFolder() As String
+        Dim name = TestContext.CurrentContext.Test.ClassName
+        Dim dir = Path.Combine(TestContext.CurrentContext.WorkDirectory, "work", name.Substring(name.LastIndexOf("."c) + 1))
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
 End Module

@@ -151,7 +151,7 @@ Public Class VKtransformTests
     <Test>
     Public Sub MeasuredPointsFromFileAsDistanceAndDirection()
         MainWindow()
-        Dim file = Path.Combine(Path.GetTempPath(), "vktransform_polar.txt")
+        Dim file = Path.Combine(FixtureFolder(), "polar.txt")
         IO.File.WriteAllLines(file, {"7 100 100 12.5", "8 50,0 200"})
         Dim f = openStation(MainWindow().FreeStationingMeasToolStripMenuItem)
         Try

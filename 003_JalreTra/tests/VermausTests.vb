@@ -10,13 +10,7 @@ Public Class VermausTests
 
     <SetUp>
     Public Sub MakeDir()
-        dir = Path.Combine(Path.GetTempPath(), "VermausTests" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-    End Sub
-
-    <TearDown>
-    Public Sub RemoveDir()
-        Directory.Delete(dir, True)
+        dir = FixtureFolder()
     End Sub
 
     Private Function Inv(d As Double) As String

@@ -12,7 +12,7 @@ Public Class WeatherTests
 
     <SetUp>
     Public Sub MakeRoot()
-        root = Path.Combine(Path.GetTempPath(), "WeatherTests" & Guid.NewGuid().ToString("N"))
+        root = FixtureFolder()
         Directory.CreateDirectory(Path.Combine(root, "data", "observations", "metar", "decoded"))
         NewProject()
         dataDir = pubDataDir
@@ -28,7 +28,6 @@ Public Class WeatherTests
             server = Nothing
         End If
         pubDataDir = dataDir
-        Directory.Delete(root, True)
     End Sub
 
     ''' <summary>Starts stubs/metar-ftp on a free port serving root and points the setting at it.</summary>
