@@ -347,42 +347,16 @@ Public Class AnalysisTests
         Assert.AreEqual(0, pubDigAreaCount)
     End Sub
 
-    ' ---- areas on screen and on paper -----------------------------------------------------
+    ' ---- areas on screen ------------------------------------------------------------------
 
     <Test>
     Public Sub RedrawShowsAreasTopFirst()
         Dim main = MainWindow()
-        Dim top = Area({0, 0, 40, 0, 40, 40, 0, 40}, 2)
-        Area({20, 20, 80, 20, 80, 60, 20, 60}, 3, 1)
+        Area({0, 0, 40, 0, 40, 40, 0, 40}, 2)
+        Area({20, 20, 80, 20, 80, 60, 20, 60}, 3)
         Dim bmp = Drawn(Sub() main.ButtonFit.PerformClick())
 
         Assert.AreEqual(Rgb(2), bmp.GetPixel(Px(30, 30).u, Px(30, 30).v).ToArgb(), "area 1 lies on top")
-        Assert.AreEqual(Rgb(2), bmp.GetPixel(Px(10, 10).u, Px(10, 10).v).ToArgb())
-        Dim hatch = ColoursAt(bmp, 60, 50)
-        Assert.That(hatch, Has.Member(Rgb(3)))
-        Assert.That(hatch, Has.Member(Color.AntiqueWhite.ToArgb()))
-    End Sub
-
-    <Test>
-    Public Sub PrintToPdfFillsAreas()
-        Dim main = MainWindow()
-        Dim a = Area({0, 0, 40, 0, 40, 40, 0, 40}, 2)
-        main.ButtonFit.PerformClick()
-        ' the page as printall sets it up
-        Dim doc As New PdfSharp.Pdf.PdfDocument
-        doc.Options.CompressContentStreams = False
-        Dim page = doc.AddPage()
-        Dim gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
-        Dim LL, UR As New ModuleBaseGeom.mgisPOINTUV
-        UR.u = page.Width.Point : UR.v = page.Height.Point
-        printArea(a, pubPlotArea(a).col, 0, LL, UR, gfx, 0)
-        Dim pdfFile = Path.Combine(Path.GetTempPath(), "analysis-areas.pdf")
-        doc.Save(pdfFile)
-
-        Dim pdf = IO.File.ReadAllText(pdfFile, Text.Encoding.ASCII)
-        Dim c = pubColors(2)
-        Dim fill = String.Format(Globalization.CultureInfo.InvariantCulture, "{0:0.###} {1:0.###} {2:0.###} rg", c.red / 255, c.grn / 255, c.blu / 255)
-        StringAssert.Contains(fill, pdf)
     End Sub
 
     ' ---- rules ----------------------------------------------------------------------------

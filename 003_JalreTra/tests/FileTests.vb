@@ -298,24 +298,28 @@ Public Class FileTests
     End Sub
 
     ''' <summary>
-    ''' Portrait and landscape: the two road segments, the point, the point icon (an image) and the
-    ''' two texts are drawn (the lake's class is switched off); landscape turns the map, so the
-    ''' road's first segment runs the other way.
+    ''' Portrait and landscape: the lake (filled in its colour), the two road segments, the point,
+    ''' the point icon (an image) and the two texts are drawn; landscape turns the map, so the road's
+    ''' first segment runs the other way.
     ''' </summary>
     <TestCase("0", 1)>
     <TestCase("1", -1)>
     Public Sub MapPrintedToPdf(ByVal orientation As String, ByVal eastward As Integer)
         BuildMap()
         pubPlotPoint(2).size = 101 ' icon 1
-        main.CheckedListBoxClass.SetItemChecked(2, False) ' areas are printArea's (map-picking work)
         main.LimFitToolStripMenuItem.PerformClick()
         Menu(main.PrintToolStripMenuItem, FileIn("map" & orientation & ".pdf"), orientation)
         Dim ops = PdfContent(FileIn("map" & orientation & ".pdf"))
         Dim count = Function(op As String) ops.Where(Function(o) o.Split(" "c)(0) = op).Count()
-        Assert.AreEqual("2 2 1 1 2", count("S") - 1 & " " & count("l") & " " & count("f") & " " & count("Do") & " " & count("Tj"), "strokes (lines, point outline), line segments, point fills, images, texts")
-        Dim first = ops.FindIndex(Function(o) o.StartsWith("m "))
+        Assert.AreEqual("1 2 4 1 1 2", count("B") & " " & count("S") - 1 & " " & count("l") & " " & count("f") & " " & count("Do") & " " & count("Tj"),
+                        "area fills, strokes (lines, point outline), line segments (road, lake), point fills, images, texts")
+        Dim lake = ops.IndexOf("B")
+        Dim c = pubColors(5)
+        Assert.AreEqual(String.Format(Globalization.CultureInfo.InvariantCulture, "rg {0:0.###} {1:0.###} {2:0.###}", c.red / 255, c.grn / 255, c.blu / 255),
+                        ops.Take(lake).Last(Function(o) o.StartsWith("rg ")), "the lake is filled in its colour")
+        Dim road = ops.FindIndex(lake, Function(o) o.StartsWith("m "))
         Dim u = Function(op As String) Val(op.Split(" "c)(1))
-        Assert.AreEqual(eastward, Math.Sign(u(ops(first + 1)) - u(ops(first))))
+        Assert.AreEqual(eastward, Math.Sign(u(ops(road + 1)) - u(ops(road))))
     End Sub
 
     ''' <summary>Map in degrees, files in UTM: trafoOut projects on export, trafoIn takes it back.</summary>
