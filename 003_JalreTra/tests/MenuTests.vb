@@ -253,30 +253,6 @@ Public Class MenuTests
         Assert.AreEqual(Color.LightSalmon, main.LabelQuickInfo.BackColor)
     End Sub
 
-    <TestCase("QuByGeometry", enumQUERYTYPE.QUERYgeom, "geometric Query")>
-    <TestCase("QuByAttribute", enumQUERYTYPE.QUERYattr, "attibutive Query")>
-    Public Sub QueriesFindTheTownsInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
-        Dim main = TownsProject()
-        Town("A", 0, 1000) : Town("B", 100, 1100) : Town("C", 300, 1300)
-        MenuItem(main, item).PerformClick()
-        Assert.AreEqual(mode, pubActiveQuery)
-        Assert.AreEqual(mode, CInt(frmquery.Tag))
-        Assert.IsTrue(frmquery.Visible)
-        Assert.AreEqual(title, frmquery.Text)
-        ' towns A (0,1000), B (100,1100), C (300,1300): B and C lie in the window, B has the name
-        With frmquery
-            .ComboBoxClass.SelectedIndex = 1 : .ComboBoxAttrNameSel.SelectedIndex = 1
-            If mode = enumQUERYTYPE.QUERYgeom Then
-                .TextBoxXmin.Text = "50" : .TextBoxYmin.Text = "1050" : .TextBoxXmax.Text = "400" : .TextBoxYmax.Text = "1400"
-            Else
-                .ComboBoxAttrName.SelectedIndex = 1 : .ComboBoxOperator.SelectedIndex = pubCompListOffset - 1 : .TextBoxAttrValue.Text = "B"
-            End If
-            .ButtonQuery.PerformClick()
-            Assert.AreEqual(If(mode = enumQUERYTYPE.QUERYgeom, "2", "1"), .LabelAnzahl.Text)
-            .Close()
-        End With
-    End Sub
-
     <Test>
     Public Sub TriangulationJoinsTheClassPointsByLines()
         Dim main = TownsProject()

@@ -67,10 +67,13 @@ Public Class QueryTests
     <Test>
     Public Sub AttributeQueryWindowSelectsByOneAndTwoConditions()
         BuildMap()
-        Dim main = MainWindow()
-        main.ButtonAttrQuery.PerformClick()
+        MainWindow().QuByAttributeToolStripMenuItem.PerformClick()
         Dim q = frmquery
         Try
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYattr), pubActiveQuery)
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYattr), CInt(q.Tag))
+            Assert.IsTrue(q.Visible)
+            Assert.AreEqual("attibutive Query", q.Text)
             q.ComboBoxClass.SelectedIndex = cityCls
             q.ComboBoxAttrNameSel.SelectedIndex = 2
             q.ComboBoxAttrName.SelectedIndex = 3
@@ -100,13 +103,13 @@ Public Class QueryTests
     <Test>
     Public Sub GeometryQueryWindowSelectsWholeObjectsOfTheClassInTheWindow()
         BuildMap()
-        ' as ButtonAttrQuery_Click opens the window, in geometric mode
-        pubActiveQuery = enumQUERYTYPE.QUERYgeom
-        frmquery = New FormAbfrage
-        frmquery.Tag = enumQUERYTYPE.QUERYgeom
-        frmquery.Show()
+        MainWindow().QuByGeometryToolStripMenuItem.PerformClick()
         Dim q = frmquery
         Try
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYgeom), pubActiveQuery)
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYgeom), CInt(q.Tag))
+            Assert.IsTrue(q.Visible)
+            Assert.AreEqual("geometric Query", q.Text)
             q.ComboBoxClass.SelectedIndex = cityCls
             q.ComboBoxAttrNameSel.SelectedIndex = 2
             q.TextBoxXmin.Text = "9.1" : q.TextBoxXmax.Text = "9.5"
