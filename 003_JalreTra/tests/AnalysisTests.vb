@@ -188,21 +188,6 @@ Public Class AnalysisTests
     End Sub
 
     <Test>
-    Public Sub ShowAttributesOfAClickedPoint()
-        Dim main = MainWindow()
-        Dim schema = NewClass(1, "Haus", "Name")
-        Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
-        pubPlotData(pubPlotPoint(p).attr).attr(1) = "Rathaus"
-        main.ButtonAttrShow.PerformClick()
-        ClickMap(10, 20)
-
-        Assert.IsTrue(frmattr.Visible)
-        Assert.AreEqual(CStr(p), frmattr.LabelID.Text)
-        Assert.AreEqual("Haus", frmattr.LabelClass.Text)
-        Assert.AreEqual("Rathaus", frmattr.DataGridViewAttr.Rows(0).Cells(1).Value)
-    End Sub
-
-    <Test>
     Public Sub ChangeAttributesOfAClickedPolylineAndSave()
         Dim main = MainWindow()
         Dim schema = NewClass(2, "Strasse", "Name")
@@ -219,26 +204,20 @@ Public Class AnalysisTests
     End Sub
 
     <Test>
-    Public Sub CaptureAndDeleteAttributesOfAClickedArea()
-        Dim schema = NewClass(3, "Wald", "Art")
+    Public Sub CaptureAttributesOfAClickedArea()
+        Dim main = MainWindow()
         Dim a = Area({0, 0, 60, 0, 60, 40, 0, 40}, 3)
+        Dim schema = NewClass(3, "Wald", "Art")
         Dim data = pubPlotData(pubPlotArea(a).attr)
-        ' capture (Data > Attributes > capture sets mode 1)
-        pubActiveData = 1
+        main.AttrCaptureToolStripMenuItem.PerformClick()
         ClickMap(30, 20)
-        frmattr.ListBoxChangClass.SelectedIndex = CInt(schema)
+        frmattr.ListBoxChangClass.SelectedIndex = schema
         frmattr.ButtonChangeClass.PerformClick()
         frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "Buche"
         frmattr.ButtonSave.PerformClick()
+
         Assert.AreEqual(schema, data.cls)
         Assert.AreEqual("Buche", data.attr(1))
-        ' delete (mode 3): the class link is removed
-        pubActiveData = 3
-        ClickMap(30, 20)
-        frmattr.ListBoxChangClass.SelectedIndex = 0
-        Answers.Enqueue(DialogResult.Yes)
-        frmattr.ButtonChangeClass.PerformClick()
-        Assert.AreEqual(0, data.cls)
     End Sub
 
     <Test>

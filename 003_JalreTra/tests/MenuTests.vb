@@ -160,19 +160,6 @@ Public Class MenuTests
     End Sub
 
     <Test>
-    Public Sub AttributeItemsArmTheirPickModes()
-        Dim main = MainWindow()
-        Dim items = {main.AttrCaptureToolStripMenuItem, main.AttrChangeToolStripMenuItem, main.AttrDeleteToolStripMenuItem, main.AttrShowToolStripMenuItem}
-        For n = 1 To 4
-            pubActiveData = 0
-            items(n - 1).PerformClick()
-            Assert.AreEqual(n, pubActiveData)
-            Assert.AreEqual(pubDataEdit(n), main.LabelToolFunction.Text)
-        Next
-        pubActiveData = 0
-    End Sub
-
-    <Test>
     Public Sub AttributesAreCapturedChangedDeletedAndShownByClick()
         Dim main = TownsProject()
         Town("A", 0, 0)
@@ -183,6 +170,7 @@ Public Class MenuTests
 
         ' capture: B gets the class Town and a name
         main.AttrCaptureToolStripMenuItem.PerformClick()
+        Assert.AreEqual(pubDataEdit(1), main.LabelToolFunction.Text)
         ClickMap(100, 100)
         Assert.AreEqual("Attribute: New", frmattr.Text)
         frmattr.ListBoxChangClass.SelectedIndex = 1
@@ -194,6 +182,7 @@ Public Class MenuTests
 
         ' change: the height of B
         main.AttrChangeToolStripMenuItem.PerformClick()
+        Assert.AreEqual(pubDataEdit(2), main.LabelToolFunction.Text)
         ClickMap(100, 100)
         Assert.AreEqual("Attributes: Change", frmattr.Text)
         frmattr.DataGridViewAttr.Rows(1).Cells(1).Value = "250"
@@ -202,14 +191,18 @@ Public Class MenuTests
 
         ' show
         main.AttrShowToolStripMenuItem.PerformClick()
+        Assert.AreEqual(pubDataEdit(4), main.LabelToolFunction.Text)
         ClickMap(100, 100)
         Assert.AreEqual("Attribute: View", frmattr.Text)
+        Assert.AreEqual(CStr(b), frmattr.LabelID.Text)
+        Assert.AreEqual("Town", frmattr.LabelClass.Text)
         Assert.AreEqual("Height", frmattr.DataGridViewAttr.Rows(1).Cells(0).Value)
         Assert.AreEqual("250", frmattr.DataGridViewAttr.Rows(1).Cells(1).Value)
         Assert.IsFalse(frmattr.ButtonSave.Visible)
 
         ' delete: B loses its class again
         main.AttrDeleteToolStripMenuItem.PerformClick()
+        Assert.AreEqual(pubDataEdit(3), main.LabelToolFunction.Text)
         ClickMap(100, 100)
         Assert.AreEqual("Attribute: Delete", frmattr.Text)
         Assert.AreEqual(1, frmattr.ListBoxChangClass.SelectedIndex)
