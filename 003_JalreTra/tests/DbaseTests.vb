@@ -130,6 +130,8 @@ Public Class DbaseTests
         viewer.ButtonOpenQuery.PerformClick()
         viewer.ComboBoxNameList.SelectedIndex = viewer.ComboBoxNameList.Items.IndexOf("Switzerland")
         frmquery.ButtonQuery.PerformClick()
+        ' twice: each selected object is listed once
+        viewer.ButtonZoomToResult.PerformClick()
         viewer.ButtonZoomToResult.PerformClick()
 
         Assert.AreEqual("1 L: " & Format(6.0, "000.00") & "<" & Format(10.5, "000.00") & ", B: " & _

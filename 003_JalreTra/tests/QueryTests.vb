@@ -1,8 +1,7 @@
 Imports System.Globalization
 
 ''' <summary>
-''' Queries by attribute and geometry, the selection list of the atlas viewer, openCartoDB export
-''' and import, and the project overview.
+''' Queries by attribute and geometry, openCartoDB export and import, and the project overview.
 ''' </summary>
 <TestFixture>
 Public Class QueryTests
@@ -154,27 +153,6 @@ Public Class QueryTests
         queryAttribute(2, cityCls, 3, enumQUERYCOMP.COMPequal, "1500", enumQUERYCOMBINE.COMB1st, False)
         Assert.AreEqual(2, queryAttribute(2, cityCls, 0, -4, "", enumQUERYCOMBINE.COMBand, False))
         Assert.AreEqual("P:Beta,P:Gamma", Selected())
-    End Sub
-
-    <Test>
-    Public Sub AtlasZoomToResultListsEachSelectedObjectOnce()
-        BuildMap()
-        queryAttribute(2, cityCls, 3, enumQUERYCOMP.COMPequal, "1500", enumQUERYCOMBINE.COMBsingle, False)
-        queryAttribute(1, lakeCls, 1, enumQUERYCOMP.COMPequal, "Pond", enumQUERYCOMBINE.COMBsingle, False)
-        Dim atlas As New FormAtlasViewer
-        atlas.Show()
-        Try
-            atlas.ButtonZoomToResult.Enabled = True
-            atlas.ButtonZoomToResult.PerformClick()
-            atlas.ButtonZoomToResult.PerformClick()
-            Assert.AreEqual(3, pubAtlasListSelection.Count)
-            Assert.AreEqual(3, atlas.RichTextBoxQueryResult.Lines.Count(Function(s) s <> ""))
-            Dim lake = pubAtlasListSelection(2)
-            Assert.AreEqual({3.0, 9.2, 9.35, 48.0, 48.1}, {lake.grtyp, lake.boundary.xmin, lake.boundary.xmax, lake.boundary.ymin, lake.boundary.ymax})
-            Assert.AreEqual(9.4, pubAtlasListSelection(1).boundary.xmax)
-        Finally
-            atlas.Close()
-        End Try
     End Sub
 
     ''' <summary>Every visible object with class, attributes and coordinates (5 decimals).</summary>
