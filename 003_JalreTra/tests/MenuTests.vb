@@ -62,12 +62,16 @@ Public Class MenuTests
         Assert.AreEqual(2, pubTopoPoint(2).lIDs(0))
     End Sub
 
-    <TestCase("Routing", enumTOPO.TOPORouting, "Routing")>
-    <TestCase("Spreading", enumTOPO.TOPOSpreading, "Spreading")>
-    <TestCase("PointBuffer", enumTOPO.TOPOPntBuffer, "Point Buffer")>
-    <TestCase("LineBuffer", enumTOPO.TOPOLinBuffer, "Line Buffer")>
-    Public Sub TopologyItemsOpenTheAnalysisFormInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
+    ' The item opens the analysis form in its mode and title; picks from A (0,0) (routing: to C
+    ' (1000,1000); line buffer: the diagonal A-C), the distance, the result's points / lines /
+    ' areas and its report; Topo end switches the mode off.
+    <TestCase("Routing", enumTOPO.TOPORouting, "Routing", "0;0|1000;1000", "", "2|1.414|1.697", "Routing.html")>
+    <TestCase("Spreading", enumTOPO.TOPOSpreading, "Spreading", "0;0", "1.2", "2|-|-", "Spreading.html")>
+    <TestCase("PointBuffer", enumTOPO.TOPOPntBuffer, "Point Buffer", "0;0", "1100", "3|5|0", "Puffer.html")>
+    <TestCase("LineBuffer", enumTOPO.TOPOLinBuffer, "Line Buffer", "500;500", "100", "2|5|0", "Puffer.html")>
+    Public Sub TopologicalAnalysesComputeAndReport(ByVal item As String, ByVal mode As Integer, ByVal title As String, ByVal picks As String, ByVal dist As String, ByVal result As String, ByVal report As String)
         Dim main = RoadNetwork()
+        main.TopoCreateToolStripMenuItem.PerformClick()
         MenuItem(main, item).PerformClick()
         Assert.AreEqual(mode, pubActiveTopo)
         Assert.AreEqual(mode, CInt(frmtopo.Tag))
@@ -75,22 +79,6 @@ Public Class MenuTests
         Assert.AreEqual(title, frmtopo.Text)
         Assert.AreEqual(title, main.LabelToolFunction.Text)
         Assert.AreEqual("4", frmtopo.LabelPunkte.Text)
-        main.TopoEndToolStripMenuItem.PerformClick()
-        Assert.AreEqual(CInt(enumTOPO.TOPOOff), pubActiveTopo)
-        Assert.AreEqual("Topo off", main.LabelToolFunction.Text)
-        frmtopo.Close()
-    End Sub
-
-    ' Picks from A (0,0) (routing: to C (1000,1000); line buffer: the diagonal A-C), the distance,
-    ' the result's points / lines / areas and its report
-    <TestCase("Routing", "0;0|1000;1000", "", "2|1.414|1.697", "Routing.html")>
-    <TestCase("Spreading", "0;0", "1.2", "2|-|-", "Spreading.html")>
-    <TestCase("PointBuffer", "0;0", "1100", "3|5|0", "Puffer.html")>
-    <TestCase("LineBuffer", "500;500", "100", "2|5|0", "Puffer.html")>
-    Public Sub TopologicalAnalysesComputeAndReport(ByVal item As String, ByVal picks As String, ByVal dist As String, ByVal result As String, ByVal report As String)
-        Dim main = RoadNetwork()
-        main.TopoCreateToolStripMenuItem.PerformClick()
-        MenuItem(main, item).PerformClick()
         With frmtopo
             Dim buttons = {.ButtonElem1, .ButtonElem2}
             Dim xy = picks.Split("|"c)
@@ -102,8 +90,11 @@ Public Class MenuTests
             If .ComboBoxRelation1.Items.Count > 1 Then .ComboBoxRelation1.SelectedIndex = 0
             .ButtonBerechne.PerformClick()
             Assert.AreEqual(result, .LabelPunkte2.Text & "|" & .LabelLinien2.Text & "|" & .LabelFlaechen2.Text)
-            .Close()
         End With
+        main.TopoEndToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumTOPO.TOPOOff), pubActiveTopo)
+        Assert.AreEqual("Topo off", main.LabelToolFunction.Text)
+        frmtopo.Close()
         Dim message = LastMessage(" was created!")
         Dim file = message.Substring(message.IndexOf(" | ") + 3).Replace(" was created!", "").Replace("\"c, Path.DirectorySeparatorChar)
         StringAssert.EndsWith(report, file)
