@@ -22,19 +22,26 @@ Public Class DbaseTests
         MainWindow().SHPinToolStripMenuItem.PerformClick()
     End Sub
 
-    ''' <summary>One line per active area of the class: its ring's coordinates and its attribute values.</summary>
-    Private Shared Function AreasWithAttributes(ByVal cls As Integer) As List(Of String)
+    ''' <summary>One line per visible point, line and area of the class: its coordinates (a line's two
+    ''' ends in order of their coordinates, an area's ring) and its attribute values.</summary>
+    Private Shared Function ObjectsOf(ByVal cls As Integer) As List(Of String)
         Dim result As New List(Of String)
+        Dim xy = Function(id As Long) Math.Round(pubPlotPoint(id).x, 6) & " " & Math.Round(pubPlotPoint(id).y, 6)
+        Dim add = Sub(attr As Long, corners As IEnumerable(Of String))
+                      Dim data = pubPlotData(attr)
+                      If data.cls <> cls Then Return
+                      result.Add(String.Join(",", corners) & " | " & String.Join("|", data.attr.Skip(1).Take(CInt(data.attr(0)))))
+                  End Sub
+        For i = 1 To pubCountPoint
+            If pubPlotPoint(i).activ And pubPlotPoint(i).vis Then add(pubPlotPoint(i).attr, {xy(i)})
+        Next
+        For i = 1 To pubCountLine
+            Dim l = pubPlotLine(i)
+            If l.activ And l.vis Then add(l.attr, {xy(l.aID), xy(l.eID)}.OrderBy(Function(c) c))
+        Next
         For i = 1 To pubCountArea
-            Dim data = pubPlotData(pubPlotArea(i).attr)
-            If Not pubPlotArea(i).activ OrElse data.cls <> cls Then Continue For
-            Dim ring As New List(Of String)
-            For k = 1 To CInt(pubPlotArea(i).pIDS(0))
-                Dim p = pubPlotPoint(pubPlotArea(i).pIDS(k))
-                ring.Add(Math.Round(p.x, 6) & " " & Math.Round(p.y, 6))
-            Next
-            Dim values = Enumerable.Range(1, CInt(data.attr(0))).Select(Function(j) data.attr(j))
-            result.Add(String.Join(",", ring) & " | " & String.Join("|", values))
+            Dim a = pubPlotArea(i)
+            If a.activ And a.vis Then add(a.attr, a.pIDS.Skip(1).Take(CInt(a.pIDS(0))).Select(xy))
         Next
         Return result
     End Function
@@ -46,20 +53,39 @@ Public Class DbaseTests
         Return 0
     End Function
 
+    ''' <summary>One shapefile per class, chosen in the class list: the areas of another tool's file,
+    ''' points and a two-segment polyline made here.</summary>
     <Test>
     Public Sub ShapefileExportAndImportKeepGeometryAndAttributes()
         NewProject()
+        Dim main = MainWindow()
         ImportShape(DataFile("parcels.shp"))
-        Dim before = AreasWithAttributes(ClassNamed("parcels"))
-        Assert.AreEqual(3, before.Count)
+        Dim springs = NewClass(1, "springs", "name", "depth")
+        saveData(1, savePoint("P", 8.25, 47.125, 1, 3, 1, True, 0), springs, {"2", "North", "12"})
+        saveData(1, savePoint("P", 8.5, 47.375, 1, 3, 1, True, 0), springs, {"2", "South", "40"})
+        Dim roads = NewClass(2, "roads", "ref")
+        pubCountMultiLine += 1 : pubCountMultiLine2 += 1
+        Dim l1 = saveLine("L", 0, 0, 8.0, 47.0, 8.5, 47.25, 1, 1, 1, True, pubCountMultiLine, pubCountMultiLine2)
+        saveData(2, l1.line, roads, {"1", "B13"})
+        saveData(2, saveLine("L", l1.eID, 0, 0, 0, 9.0, 47.5, 1, 1, 1, True, pubCountMultiLine, pubCountMultiLine2).line, roads, {"1", "B13"})
+        Dim names = {"parcels", "springs", "roads"}
+        Dim before = names.Select(Function(n) ObjectsOf(ClassNamed(n))).ToList()
+        Assert.AreEqual({3, 2, 2}, before.Select(Function(o) o.Count))
 
-        FileAnswers.Enqueue(Path.Combine(folder, "parcels.shp"))
-        MainWindow().SHPoutToolStripMenuItem.PerformClick()
-        StringAssert.Contains("2 Attributes exported", LastMessage("DBF out"))
+        For Each n In names
+            main.CheckedListBoxClass.SelectedIndex = ClassNamed(n) - 1
+            FileAnswers.Enqueue(Path.Combine(folder, n & ".shp"))
+            main.SHPoutToolStripMenuItem.PerformClick()
+            If n = "parcels" Then StringAssert.Contains("2 Attributes exported", LastMessage("DBF out"))
+        Next
         NewProject()
-        ImportShape(Path.Combine(folder, "parcels.shp"))
+        For Each n In names
+            ImportShape(Path.Combine(folder, n & ".shp"))
+        Next
 
-        CollectionAssert.AreEqual(before, AreasWithAttributes(ClassNamed("parcels")))
+        For k = 0 To names.Length - 1
+            CollectionAssert.AreEqual(before(k), ObjectsOf(ClassNamed(names(k))), names(k))
+        Next
     End Sub
 
     <Test>

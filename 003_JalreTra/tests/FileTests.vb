@@ -279,24 +279,6 @@ Public Class FileTests
         StringAssert.Contains(vbLf & "Lake" & vbCrLf & "</text>", svg)
     End Sub
 
-    ''' <summary>One shapefile per class, chosen in the class list; the attributes are the dBASE work's.</summary>
-    <Test>
-    Public Sub ShapefileGeometryExportedAndImportedAgain()
-        BuildMap()
-        Dim before = Shapes().Replace("T Lake 11.6 48.3;", "")
-        Dim ways = Lines(True)
-        For Each c In {"Well", "Road", "Lake"}
-            main.CheckedListBoxClass.SelectedIndex = pubDataSchema.FindIndex(Function(s) s.name = c) - 1
-            Menu(main.SHPoutToolStripMenuItem, FileIn(c & ".shp"))
-        Next
-        NewProject()
-        For Each c In {"Well", "Road", "Lake"}
-            Menu(main.SHPinToolStripMenuItem, FileIn(c & ".shp"))
-        Next
-        Assert.AreEqual(before, Shapes())
-        Assert.AreEqual(ways, Lines(True))
-    End Sub
-
     ''' <summary>
     ''' Portrait and landscape: the lake (filled in its colour), the two road segments, the point,
     ''' the point icon (an image) and the two texts are drawn; landscape turns the map, so the road's
