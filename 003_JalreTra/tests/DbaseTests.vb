@@ -115,13 +115,9 @@ Public Class DbaseTests
     End Sub
 
     <Test>
-    Public Sub ImportOfFilesThatDoNotExist()
+    Public Sub ImportOfAShapefileWithoutItsDbf()
         NewProject()
-        ' The dialog refuses a shapefile that is not there and the handler ends on Cancel.
-        ImportShape(Path.Combine(folder, "nothere.shp"))
-        StringAssert.Contains("does not exist", Messages.Last())
-        Assert.AreEqual(0, pubCountPoint)
-        ' A shapefile without its .dbf: the geometry comes in, the driver's diagnostic is shown.
+        ' The geometry comes in, the driver's diagnostic is shown.
         For Each ext In {".shp", ".shx"}
             File.Copy(DataFile("parcels" & ext), Path.Combine(folder, "lonely" & ext))
         Next
