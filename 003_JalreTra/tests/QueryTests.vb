@@ -186,6 +186,8 @@ Public Class QueryTests
         Dim main = MainWindow()
         For Each opt In {"2", "1"}
             BuildMap()
+            ' in degrees.minutes a town just west of Greenwich keeps its sign
+            If opt = "2" Then AddPoint(-0.5, 48.5, "4004", "Epsilon", "10")
             Dim before = Describe()
             Dim file = Path.Combine(folder, "ocdb" & opt & ".xml")
             FileAnswers.Enqueue(file)
@@ -214,8 +216,6 @@ Public Class QueryTests
             main.OCDBinToolStripMenuItem.PerformClick()
             Assert.AreEqual({lines, 2 * points}, {getActiveLines(0), getVisiblePoints(0)})
         Next
-        ' degrees.minutes keep the sign of a coordinate between -1 and 0
-        Assert.AreEqual(-0.5, formatDEGhex2DEGdec(formatDEGdec2DEGhex(-0.5)))
     End Sub
 
     <Test>
