@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Map picks, measuring and area drawing (ModuleDataAnalysis, plotArea, printArea), driven like a
+''' Map picks, measuring and area drawing (ModuleDataAnalysis, plotArea), driven like a
 ''' user: a tool is chosen with the main window's own combo box, buttons and menu items, and the
 ''' clicks go to its PicturePlot mouse handlers at screen positions from math2scrn.
 ''' </summary>
