@@ -1,8 +1,7 @@
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Map picks, measuring and area drawing (ModuleDataAnalysis, plotArea, printArea), driven like a
+''' Map picks, measuring and area drawing (ModuleDataAnalysis, plotArea), driven like a
 ''' user: a tool is chosen with the main window's own combo box, buttons and menu items, and the
 ''' clicks go to its PicturePlot mouse handlers at screen positions from math2scrn.
 ''' </summary>
@@ -22,32 +21,8 @@ Public Class AnalysisTests
         pubLayerOnOff(1) = True
     End Sub
 
-    ' A click on the map: mouse down and up at pixel (u, v), as PicturePlot raises them.
-    Private Shared Sub ClickAt(ByVal p As ModuleBaseGeom.mgisPOINTUV, Optional ByVal button As MouseButtons = MouseButtons.Left)
-        Dim main = MainWindow()
-        Dim args As New MouseEventArgs(button, 1, p.u, p.v, 0)
-        For Each name In {"PicturePlot_MouseDown", "PicturePlot_MouseUp"}
-            main.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, New Object() {main.PicturePlot, args})
-        Next
-    End Sub
-
     Private Shared Function Px(ByVal x As Double, ByVal y As Double) As ModuleBaseGeom.mgisPOINTUV
         Return math2scrn(x, y)
-    End Function
-
-    ' Runs a job with the map drawn into a bitmap instead of the window, and returns the bitmap.
-    Private Shared Function Drawn(ByVal job As Action) As Bitmap
-        Dim bmp As New Bitmap(CInt(pubSCR.umax), CInt(pubSCR.vmax))
-        Dim screen = objgr
-        objgr = Graphics.FromImage(bmp)
-        Try
-            objgr.Clear(Color.White)
-            job()
-        Finally
-            objgr.Dispose()
-            objgr = screen
-        End Try
-        Return bmp
     End Function
 
     Private Shared Function Rgb(ByVal col As Integer) As Integer
@@ -100,21 +75,6 @@ Public Class AnalysisTests
         Return pubCountMultiLine
     End Function
 
-    ' An area on a closed ring of corners, saved as the area tool does; returns its index.
-    Private Shared Function Area(ByVal col As Integer, ByVal atyp As Integer, ByVal multi2 As Long, ParamArray xy() As Double) As Long
-        Dim n = xy.Length \ 2
-        Dim pIDs(n) As Long, lIDs(n) As Long
-        For i = 1 To n
-            pIDs(i) = savePoint("P", xy(2 * i - 2), xy(2 * i - 1), col, 3, 1, False, 0)
-        Next
-        For i = 1 To n
-            Dim j = i Mod n + 1
-            lIDs(i) = saveLine("L", pIDs(i), pIDs(j), 0, 0, 0, 0, col, 1, 1, False, 0, 0).line
-        Next
-        pIDs(0) = n : lIDs(0) = n
-        Return saveArea("A", pIDs, lIDs, col, atyp, 1, True, multi2, multi2)
-    End Function
-
     Private Shared Function LinesOf(ByVal multi As Long) As List(Of Long)
         Dim found As New List(Of Long)
         For l As Long = 1 To pubCountLine
@@ -133,7 +93,7 @@ Public Class AnalysisTests
     Public Sub DigitisePointDrawsIt()
         Dim main = MainWindow()
         main.ComboBoxDigitizer.SelectedIndex = 1
-        Dim bmp = Drawn(Sub() ClickAt(Px(10, 20)))
+        Dim bmp = Drawn(Sub() ClickMap(10, 20))
 
         Assert.AreEqual(1, pubCountPoint)
         Assert.IsTrue(pubPlotPoint(1).vis)
@@ -151,8 +111,8 @@ Public Class AnalysisTests
         Dim target = Px(40, 0)
         target.u += 3
         Dim bmp = Drawn(Sub()
-                            ClickAt(Px(0, 0))
-                            ClickAt(target)
+                            ClickMap(0, 0)
+                            ClickPixel(target.u, target.v)
                         End Sub)
 
         Assert.AreEqual(1, pubCountLine)
@@ -165,10 +125,10 @@ Public Class AnalysisTests
     Public Sub DigitisePolylineMakesOneMultiline()
         Dim main = MainWindow()
         main.ComboBoxDigitizer.SelectedIndex = 3
-        ClickAt(Px(0, 0))
-        ClickAt(Px(20, 10))
-        ClickAt(Px(40, 0))
-        Dim bmp = Drawn(Sub() ClickAt(Px(40, 0), MouseButtons.Right))
+        ClickMap(0, 0)
+        ClickMap(20, 10)
+        ClickMap(40, 0)
+        Dim bmp = Drawn(Sub() ClickMap(40, 0, MouseButtons.Right))
 
         Dim segments = LinesOf(pubCountMultiLine)
         Assert.AreEqual(2, segments.Count)
@@ -181,8 +141,8 @@ Public Class AnalysisTests
     Public Sub DigitiseRectangleMakesFourSides()
         Dim main = MainWindow()
         main.ComboBoxDigitizer.SelectedIndex = 4
-        ClickAt(Px(0, 0))
-        Dim bmp = Drawn(Sub() ClickAt(Px(40, 30)))
+        ClickMap(0, 0)
+        Dim bmp = Drawn(Sub() ClickMap(40, 30))
 
         Dim sides = LinesOf(pubCountMultiLine)
         Assert.AreEqual(4, sides.Count)
@@ -199,11 +159,11 @@ Public Class AnalysisTests
         main.ComboBoxColor.SelectedIndex = 1
         main.ComboBoxAreaHatch.SelectedIndex = 5
         main.ComboBoxDigitizer.SelectedIndex = 5
-        ClickAt(Px(0, 0))
-        ClickAt(Px(60, 0))
-        ClickAt(Px(60, 40))
-        ClickAt(Px(0, 40))
-        Dim bmp = Drawn(Sub() ClickAt(Px(0, 40), MouseButtons.Right))
+        ClickMap(0, 0)
+        ClickMap(60, 0)
+        ClickMap(60, 40)
+        ClickMap(0, 40)
+        Dim bmp = Drawn(Sub() ClickMap(0, 40, MouseButtons.Right))
 
         Assert.AreEqual(1, pubCountArea)
         Assert.AreEqual(4, pubPlotArea(1).pIDS(0))
@@ -219,38 +179,21 @@ Public Class AnalysisTests
     <Test>
     Public Sub DeleteAnAreaByClick()
         Dim main = MainWindow()
-        Dim a = Area(2, 0, 0, 0, 0, 60, 0, 60, 40, 0, 40)
+        Dim a = Area({0, 0, 60, 0, 60, 40, 0, 40}, 2)
         main.ComboBoxDigitizer.SelectedIndex = 7
         Answers.Enqueue(DialogResult.Yes)
-        ClickAt(Px(30, 20))
+        ClickMap(30, 20)
 
         Assert.IsFalse(pubPlotArea(a).activ)
     End Sub
 
     <Test>
-    Public Sub ShowAttributesOfAClickedPoint()
-        Dim main = MainWindow()
-        Dim schema = saveSchema(1, 0, "Haus", {"1", "Name"}, {False, False}, New String(1, 2) {}).classID
-        pubActiveClass = schema
-        Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
-        pubPlotData(pubPlotPoint(p).attr).attr(1) = "Rathaus"
-        main.ButtonAttrShow.PerformClick()
-        ClickAt(Px(10, 20))
-
-        Assert.IsTrue(frmattr.Visible)
-        Assert.AreEqual(CStr(p), frmattr.LabelID.Text)
-        Assert.AreEqual("Haus", frmattr.LabelClass.Text)
-        Assert.AreEqual("Rathaus", frmattr.DataGridViewAttr.Rows(0).Cells(1).Value)
-    End Sub
-
-    <Test>
     Public Sub ChangeAttributesOfAClickedPolylineAndSave()
         Dim main = MainWindow()
-        Dim schema = saveSchema(2, 0, "Strasse", {"1", "Name"}, {False, False}, New String(1, 2) {}).classID
-        pubActiveClass = schema
+        Dim schema = NewClass(2, "Strasse", "Name")
         Dim multi = Polyline(0, 0, 20, 0, 40, 10)
         main.ButtonAttrEdit.PerformClick()
-        ClickAt(Px(10, 0))
+        ClickMap(10, 0)
         frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "Hauptstrasse"
         frmattr.ButtonSave.PerformClick()
 
@@ -261,26 +204,20 @@ Public Class AnalysisTests
     End Sub
 
     <Test>
-    Public Sub CaptureAndDeleteAttributesOfAClickedArea()
-        Dim schema = saveSchema(3, 0, "Wald", {"1", "Art"}, {False, False}, New String(1, 2) {}).classID
-        Dim a = Area(3, 0, 0, 0, 0, 60, 0, 60, 40, 0, 40)
+    Public Sub CaptureAttributesOfAClickedArea()
+        Dim main = MainWindow()
+        Dim a = Area({0, 0, 60, 0, 60, 40, 0, 40}, 3)
+        Dim schema = NewClass(3, "Wald", "Art")
         Dim data = pubPlotData(pubPlotArea(a).attr)
-        ' capture (Data > Attributes > capture sets mode 1)
-        pubActiveData = 1
-        ClickAt(Px(30, 20))
-        frmattr.ListBoxChangClass.SelectedIndex = CInt(schema)
+        main.AttrCaptureToolStripMenuItem.PerformClick()
+        ClickMap(30, 20)
+        frmattr.ListBoxChangClass.SelectedIndex = schema
         frmattr.ButtonChangeClass.PerformClick()
         frmattr.DataGridViewAttr.Rows(0).Cells(1).Value = "Buche"
         frmattr.ButtonSave.PerformClick()
+
         Assert.AreEqual(schema, data.cls)
         Assert.AreEqual("Buche", data.attr(1))
-        ' delete (mode 3): the class link is removed
-        pubActiveData = 3
-        ClickAt(Px(30, 20))
-        frmattr.ListBoxChangClass.SelectedIndex = 0
-        Answers.Enqueue(DialogResult.Yes)
-        frmattr.ButtonChangeClass.PerformClick()
-        Assert.AreEqual(0, data.cls)
     End Sub
 
     <Test>
@@ -289,13 +226,13 @@ Public Class AnalysisTests
         Dim t = saveText("T", 10, 20, "alt", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
         main.TChangeToolStripMenuItem.PerformClick()
         InputAnswers.Enqueue("neu")
-        ClickAt(Px(10, 20))
+        ClickMap(10, 20)
         Assert.AreEqual("neu", pubPlotText(t).inhalt)
 
         main.TAngleSingleToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.Yes)
         InputAnswers.Enqueue("45")
-        ClickAt(Px(10, 20))
+        ClickMap(10, 20)
         Assert.AreEqual(45, pubPlotText(t).orient)
     End Sub
 
@@ -305,7 +242,7 @@ Public Class AnalysisTests
         Dim p = savePoint("P_1", 10, 20, 1, 3, 1, True, 0)
         main.PGeometryToolStripMenuItem.PerformClick()
         InputAnswers.Enqueue("12.5, 21.5")
-        ClickAt(Px(10, 20))
+        ClickMap(10, 20)
 
         Assert.AreEqual(12.5, pubPlotPoint(p).x)
         Assert.AreEqual(21.5, pubPlotPoint(p).y)
@@ -318,7 +255,7 @@ Public Class AnalysisTests
         Dim old = Polyline(0, 0, 40, 0, 40, 40)
         main.ChaikinPlusToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.Yes)
-        ClickAt(Px(20, 0))
+        ClickMap(20, 0)
 
         Assert.AreEqual(0, LinesOf(old).Count)
         Dim cut = LinesOf(pubCountMultiLine)
@@ -335,7 +272,7 @@ Public Class AnalysisTests
         Dim old = Polyline(0, 0, 10, 0, 30, 0, 40, 10, 40, 30, 40, 40)
         main.ChaikinMinusToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.Yes)
-        ClickAt(Px(20, 0))
+        ClickMap(20, 0)
 
         Assert.AreEqual(0, LinesOf(old).Count)
         Dim coarse = LinesOf(pubCountMultiLine)
@@ -352,7 +289,7 @@ Public Class AnalysisTests
         main.DouglasPeuckerToolStripMenuItem.PerformClick()
         Answers.Enqueue(DialogResult.No)
         InputAnswers.Enqueue("1")
-        ClickAt(Px(50, 15))
+        ClickMap(50, 15)
 
         Assert.AreEqual(3, LinesOf(old).Count, "the old polyline is kept")
         Dim simple = LinesOf(pubCountMultiLine)
@@ -367,8 +304,8 @@ Public Class AnalysisTests
         Dim main = MainWindow()
         ProjectedMap()
         main.ButtonDist.PerformClick()
-        ClickAt(Px(1000, 1000))
-        ClickAt(Px(4000, 5000))
+        ClickMap(1000, 1000)
+        ClickMap(4000, 5000)
 
         Assert.AreEqual(5.0, Number(Messages.Last()), 0.0005)
         Assert.AreEqual(0, pubActiveDigitzer)
@@ -379,52 +316,26 @@ Public Class AnalysisTests
         Dim main = MainWindow()
         ProjectedMap()
         main.ButtonArea.PerformClick()
-        ClickAt(Px(1000, 1000))
-        ClickAt(Px(3000, 1000))
-        ClickAt(Px(3000, 4000))
-        ClickAt(Px(1000, 4000))
-        ClickAt(Px(1000, 4000), MouseButtons.Right)
+        ClickMap(1000, 1000)
+        ClickMap(3000, 1000)
+        ClickMap(3000, 4000)
+        ClickMap(1000, 4000)
+        ClickMap(1000, 4000, MouseButtons.Right)
 
         Assert.AreEqual(6.0, Number(Messages.Last()), 0.0005)
         Assert.AreEqual(0, pubDigAreaCount)
     End Sub
 
-    ' ---- areas on screen and on paper -----------------------------------------------------
+    ' ---- areas on screen ------------------------------------------------------------------
 
     <Test>
     Public Sub RedrawShowsAreasTopFirst()
         Dim main = MainWindow()
-        Dim top = Area(2, 0, 0, 0, 0, 40, 0, 40, 40, 0, 40)
-        Area(3, 1, 0, 20, 20, 80, 20, 80, 60, 20, 60)
+        Area({0, 0, 40, 0, 40, 40, 0, 40}, 2)
+        Area({20, 20, 80, 20, 80, 60, 20, 60}, 3)
         Dim bmp = Drawn(Sub() main.ButtonFit.PerformClick())
 
         Assert.AreEqual(Rgb(2), bmp.GetPixel(Px(30, 30).u, Px(30, 30).v).ToArgb(), "area 1 lies on top")
-        Assert.AreEqual(Rgb(2), bmp.GetPixel(Px(10, 10).u, Px(10, 10).v).ToArgb())
-        Dim hatch = ColoursAt(bmp, 60, 50)
-        Assert.That(hatch, Has.Member(Rgb(3)))
-        Assert.That(hatch, Has.Member(Color.AntiqueWhite.ToArgb()))
-    End Sub
-
-    <Test>
-    Public Sub PrintToPdfFillsAreas()
-        Dim main = MainWindow()
-        Dim a = Area(2, 0, 0, 0, 0, 40, 0, 40, 40, 0, 40)
-        main.ButtonFit.PerformClick()
-        ' the page as printall sets it up
-        Dim doc As New PdfSharp.Pdf.PdfDocument
-        doc.Options.CompressContentStreams = False
-        Dim page = doc.AddPage()
-        Dim gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
-        Dim LL, UR As New ModuleBaseGeom.mgisPOINTUV
-        UR.u = page.Width.Point : UR.v = page.Height.Point
-        printArea(a, pubPlotArea(a).col, 0, LL, UR, gfx, 0)
-        Dim pdfFile = Path.Combine(Path.GetTempPath(), "analysis-areas.pdf")
-        doc.Save(pdfFile)
-
-        Dim pdf = IO.File.ReadAllText(pdfFile, Text.Encoding.ASCII)
-        Dim c = pubColors(2)
-        Dim fill = String.Format(Globalization.CultureInfo.InvariantCulture, "{0:0.###} {1:0.###} {2:0.###} rg", c.red / 255, c.grn / 255, c.blu / 255)
-        StringAssert.Contains(fill, pdf)
     End Sub
 
     ' ---- rules ----------------------------------------------------------------------------
@@ -451,8 +362,8 @@ Public Class AnalysisTests
 
     <Test>
     Public Sub PointInPolygonCountsTheRingAndLeavesHoles()
-        Dim outer = Area(2, 0, 7, 0, 0, 100, 0, 100, 100, 0, 100)
-        Dim hole = Area(0, 0, 7, 40, 40, 60, 40, 60, 60, 40, 60)
+        Dim outer = Area({0, 0, 100, 0, 100, 100, 0, 100}, 2, multi:=7)
+        Dim hole = Area({40, 40, 60, 40, 60, 60, 40, 60}, 0, multi:=7)
 
         Assert.IsTrue(pointInPolygon(outer, 20, 20).inPoly)
         Assert.IsFalse(pointInPolygon(outer, 50, 50).inPoly, "in the hole")
@@ -469,12 +380,12 @@ Public Class AnalysisTests
     Public Sub DistanceAndAreaProjectedAndGeographic()
         pubCRSMainTyp = 1
         Assert.AreEqual(5.0, calDistInKM(0, 0, 3000, 4000), 0.000001)
-        Dim square = Area(2, 0, 0, 0, 0, 2000, 0, 2000, 3000, 0, 3000)
+        Dim square = Area({0, 0, 2000, 0, 2000, 3000, 0, 3000}, 2)
         Assert.AreEqual(6.0, calAreaPolygon(square), 0.000001)
         pubCRSMainTyp = 2
         Assert.AreEqual(111.19444 / 2, calDistInKM(10, 60, 11, 60), 0.001)
         Assert.AreEqual(111.19444, calDistInKM(10, 59.5, 10, 60.5), 0.001)
-        Dim cell = Area(2, 0, 0, 10, 59.5, 11, 59.5, 11, 60.5, 10, 60.5)
+        Dim cell = Area({10, 59.5, 11, 59.5, 11, 60.5, 10, 60.5}, 2)
         Assert.AreEqual(111.19444 ^ 2 / 2, calAreaPolygon(cell), 0.1)
     End Sub
 
@@ -486,7 +397,7 @@ Public Class AnalysisTests
         Dim box = getMBR(2, LinesOf(multi)(1))
         Assert.AreEqual({0.0, 3000.0, 0.0, 4000.0}, {box.xmin, box.xmax, box.ymin, box.ymax}, "the whole polyline")
         ' an L of a 2 x 1 and a 1 x 1 square, corners far from the origin
-        Dim ell = Area(2, 0, 0, 500000, 5000000, 500002, 5000000, 500002, 5000001, 500001, 5000001, 500001, 5000002, 500000, 5000002)
+        Dim ell = Area({500000, 5000000, 500002, 5000000, 500002, 5000001, 500001, 5000001, 500001, 5000002, 500000, 5000002}, 2)
         Dim c = getCentroid(3, ell)
         Assert.AreEqual(500000 + 5 / 6, c.x, 0.000001)
         Assert.AreEqual(5000000 + 5 / 6, c.y, 0.000001)

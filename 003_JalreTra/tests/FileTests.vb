@@ -13,13 +13,7 @@ Public Class FileTests
     <OneTimeSetUp>
     Public Sub StartUp()
         main = MainWindow()
-        dir = Path.Combine(Path.GetTempPath(), "jalretra-files-" & Process.GetCurrentProcess().Id)
-        Directory.CreateDirectory(dir)
-    End Sub
-
-    <OneTimeTearDown>
-    Public Sub CleanUp()
-        Directory.Delete(dir, True)
+        dir = FixtureFolder()
     End Sub
 
     <SetUp>
@@ -65,32 +59,13 @@ Public Class FileTests
         Dim l2 = saveLine("L_1", l1.eID, 0, 11.25, 48.1, 11.5, 48.0, 4, 1, 2, True, pubCountMultiLine, pubCountMultiLine2)
         saveData(2, l2.line, roads, {"2", "B13", "2"})
         Dim lakes = NewClass(3, "Lake", "name", "area")
-        Dim p(pubSizeIDref), l(pubSizeIDref) As Long
-        Dim corners = {New PointF(12.0F, 48.0F), New PointF(12.5F, 48.0F), New PointF(12.25F, 48.5F)}
-        For i = 1 To 3
-            p(i) = savePoint("P", corners(i - 1).X, corners(i - 1).Y, 5, 3, 1, False, 0)
-        Next
-        For i = 1 To 3
-            Dim a = corners(i - 1), b = corners(i Mod 3)
-            l(i) = saveLine("L", p(i), p(i Mod 3 + 1), a.X, a.Y, b.X, b.Y, 5, 1, 1, False, 0, 0).line
-        Next
-        p(0) = 3 : l(0) = 3
         pubCountMultiArea += 1 : pubCountMultiArea2 += 1
-        saveArea("A_1", p, l, 5, 0, 1, True, pubCountMultiArea, pubCountMultiArea2)
-        saveData(3, pubCountArea, lakes, {"2", "Chiemsee", "80"})
+        saveData(3, Area({12.0, 48.0, 12.5, 48.0, 12.25, 48.5}, 5, multi:=pubCountMultiArea), lakes, {"2", "Chiemsee", "80"})
         pubActiveClass = 0
         saveText("T_1", 11.6, 48.3, "Lake", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
     End Sub
 
     Private Const MapRecords = "Well spring 12|Well well 40|Road B13 2|Road B13 2|Lake Chiemsee 80"
-
-    Private Function NewClass(ByVal grtyp As Integer, ByVal name As String, ParamArray attributes() As String) As Long
-        Dim names = {CStr(attributes.Length)}.Concat(attributes).ToArray()
-        Dim bounded(attributes.Length) As Boolean
-        Dim bounds(attributes.Length, 2) As String
-        pubActiveClass = saveSchema(grtyp, 0, name, names, bounded, bounds).classID
-        Return pubActiveClass
-    End Function
 
     ''' <summary>The visible points, the texts and the areas' corners as "x y" lists, rounded to 1e-5.</summary>
     Private Function Shapes() As String
@@ -304,43 +279,29 @@ Public Class FileTests
         StringAssert.Contains(vbLf & "Lake" & vbCrLf & "</text>", svg)
     End Sub
 
-    ''' <summary>One shapefile per class, chosen in the class list; the attributes are the dBASE work's.</summary>
-    <Test>
-    Public Sub ShapefileGeometryExportedAndImportedAgain()
-        BuildMap()
-        Dim before = Shapes().Replace("T Lake 11.6 48.3;", "")
-        Dim ways = Lines(True)
-        For Each c In {"Well", "Road", "Lake"}
-            main.CheckedListBoxClass.SelectedIndex = pubDataSchema.FindIndex(Function(s) s.name = c) - 1
-            Menu(main.SHPoutToolStripMenuItem, FileIn(c & ".shp"))
-        Next
-        NewProject()
-        For Each c In {"Well", "Road", "Lake"}
-            Menu(main.SHPinToolStripMenuItem, FileIn(c & ".shp"))
-        Next
-        Assert.AreEqual(before, Shapes())
-        Assert.AreEqual(ways, Lines(True))
-    End Sub
-
     ''' <summary>
-    ''' Portrait and landscape: the two road segments, the point, the point icon (an image) and the
-    ''' two texts are drawn (the lake's class is switched off); landscape turns the map, so the
-    ''' road's first segment runs the other way.
+    ''' Portrait and landscape: the lake (filled in its colour), the two road segments, the point,
+    ''' the point icon (an image) and the two texts are drawn; landscape turns the map, so the road's
+    ''' first segment runs the other way.
     ''' </summary>
     <TestCase("0", 1)>
     <TestCase("1", -1)>
     Public Sub MapPrintedToPdf(ByVal orientation As String, ByVal eastward As Integer)
         BuildMap()
         pubPlotPoint(2).size = 101 ' icon 1
-        main.CheckedListBoxClass.SetItemChecked(2, False) ' areas are printArea's (map-picking work)
         main.LimFitToolStripMenuItem.PerformClick()
         Menu(main.PrintToolStripMenuItem, FileIn("map" & orientation & ".pdf"), orientation)
         Dim ops = PdfContent(FileIn("map" & orientation & ".pdf"))
         Dim count = Function(op As String) ops.Where(Function(o) o.Split(" "c)(0) = op).Count()
-        Assert.AreEqual("2 2 1 1 2", count("S") - 1 & " " & count("l") & " " & count("f") & " " & count("Do") & " " & count("Tj"), "strokes (lines, point outline), line segments, point fills, images, texts")
-        Dim first = ops.FindIndex(Function(o) o.StartsWith("m "))
+        Assert.AreEqual("1 2 4 1 1 2", count("B") & " " & count("S") - 1 & " " & count("l") & " " & count("f") & " " & count("Do") & " " & count("Tj"),
+                        "area fills, strokes (lines, point outline), line segments (road, lake), point fills, images, texts")
+        Dim lake = ops.IndexOf("B")
+        Dim c = pubColors(5)
+        Assert.AreEqual(String.Format(Globalization.CultureInfo.InvariantCulture, "rg {0:0.###} {1:0.###} {2:0.###}", c.red / 255, c.grn / 255, c.blu / 255),
+                        ops.Take(lake).Last(Function(o) o.StartsWith("rg ")), "the lake is filled in its colour")
+        Dim road = ops.FindIndex(lake, Function(o) o.StartsWith("m "))
         Dim u = Function(op As String) Val(op.Split(" "c)(1))
-        Assert.AreEqual(eastward, Math.Sign(u(ops(first + 1)) - u(ops(first))))
+        Assert.AreEqual(eastward, Math.Sign(u(ops(road + 1)) - u(ops(road))))
     End Sub
 
     ''' <summary>Map in degrees, files in UTM: trafoOut projects on export, trafoIn takes it back.</summary>

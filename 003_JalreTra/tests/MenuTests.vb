@@ -34,14 +34,6 @@ Public Class MenuTests
         Return CType(GetType(FormJalreTra).GetProperty(name & "ToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(main), ToolStripMenuItem)
     End Function
 
-    ''' <summary>A left click on the map at (x, y), as PicturePlot's MouseUp gets it.</summary>
-    Private Shared Sub Pick(ByVal x As Double, ByVal y As Double)
-        Dim main = MainWindow()
-        Dim p = math2scrn(x, y)
-        pubCursorMenuActive = False
-        GetType(FormJalreTra).GetMethod("PicturePlot_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.Left, 1, CInt(p.u), CInt(p.v), 0)})
-    End Sub
-
     Private Shared Sub ClickLabel(ByVal label As Label)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
     End Sub
@@ -70,12 +62,16 @@ Public Class MenuTests
         Assert.AreEqual(2, pubTopoPoint(2).lIDs(0))
     End Sub
 
-    <TestCase("Routing", enumTOPO.TOPORouting, "Routing")>
-    <TestCase("Spreading", enumTOPO.TOPOSpreading, "Spreading")>
-    <TestCase("PointBuffer", enumTOPO.TOPOPntBuffer, "Point Buffer")>
-    <TestCase("LineBuffer", enumTOPO.TOPOLinBuffer, "Line Buffer")>
-    Public Sub TopologyItemsOpenTheAnalysisFormInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
+    ' The item opens the analysis form in its mode and title; picks from A (0,0) (routing: to C
+    ' (1000,1000); line buffer: the diagonal A-C), the distance, the result's points / lines /
+    ' areas and its report; Topo end switches the mode off.
+    <TestCase("Routing", enumTOPO.TOPORouting, "Routing", "0;0|1000;1000", "", "2|1.414|1.697", "Routing.html")>
+    <TestCase("Spreading", enumTOPO.TOPOSpreading, "Spreading", "0;0", "1.2", "2|-|-", "Spreading.html")>
+    <TestCase("PointBuffer", enumTOPO.TOPOPntBuffer, "Point Buffer", "0;0", "1100", "3|5|0", "Puffer.html")>
+    <TestCase("LineBuffer", enumTOPO.TOPOLinBuffer, "Line Buffer", "500;500", "100", "2|5|0", "Puffer.html")>
+    Public Sub TopologicalAnalysesComputeAndReport(ByVal item As String, ByVal mode As Integer, ByVal title As String, ByVal picks As String, ByVal dist As String, ByVal result As String, ByVal report As String)
         Dim main = RoadNetwork()
+        main.TopoCreateToolStripMenuItem.PerformClick()
         MenuItem(main, item).PerformClick()
         Assert.AreEqual(mode, pubActiveTopo)
         Assert.AreEqual(mode, CInt(frmtopo.Tag))
@@ -83,35 +79,22 @@ Public Class MenuTests
         Assert.AreEqual(title, frmtopo.Text)
         Assert.AreEqual(title, main.LabelToolFunction.Text)
         Assert.AreEqual("4", frmtopo.LabelPunkte.Text)
-        main.TopoEndToolStripMenuItem.PerformClick()
-        Assert.AreEqual(CInt(enumTOPO.TOPOOff), pubActiveTopo)
-        Assert.AreEqual("Topo off", main.LabelToolFunction.Text)
-        frmtopo.Close()
-    End Sub
-
-    ' Picks from A (0,0) (routing: to C (1000,1000); line buffer: the diagonal A-C), the distance,
-    ' the result's points / lines / areas and its report
-    <TestCase("Routing", "0;0|1000;1000", "", "2|1.414|1.697", "Routing.html")>
-    <TestCase("Spreading", "0;0", "1.2", "2|-|-", "Spreading.html")>
-    <TestCase("PointBuffer", "0;0", "1100", "3|5|0", "Puffer.html")>
-    <TestCase("LineBuffer", "500;500", "100", "2|5|0", "Puffer.html")>
-    Public Sub TopologicalAnalysesComputeAndReport(ByVal item As String, ByVal picks As String, ByVal dist As String, ByVal result As String, ByVal report As String)
-        Dim main = RoadNetwork()
-        main.TopoCreateToolStripMenuItem.PerformClick()
-        MenuItem(main, item).PerformClick()
         With frmtopo
             Dim buttons = {.ButtonElem1, .ButtonElem2}
             Dim xy = picks.Split("|"c)
             For k = 0 To xy.Length - 1
                 buttons(k).PerformClick()
-                Pick(Val(xy(k).Split(";"c)(0)), Val(xy(k).Split(";"c)(1)))
+                ClickMap(Val(xy(k).Split(";"c)(0)), Val(xy(k).Split(";"c)(1)))
             Next
             .TextBoxDistanz1.Text = dist
             If .ComboBoxRelation1.Items.Count > 1 Then .ComboBoxRelation1.SelectedIndex = 0
             .ButtonBerechne.PerformClick()
             Assert.AreEqual(result, .LabelPunkte2.Text & "|" & .LabelLinien2.Text & "|" & .LabelFlaechen2.Text)
-            .Close()
         End With
+        main.TopoEndToolStripMenuItem.PerformClick()
+        Assert.AreEqual(CInt(enumTOPO.TOPOOff), pubActiveTopo)
+        Assert.AreEqual("Topo off", main.LabelToolFunction.Text)
+        frmtopo.Close()
         Dim message = LastMessage(" was created!")
         Dim file = message.Substring(message.IndexOf(" | ") + 3).Replace(" was created!", "").Replace("\"c, Path.DirectorySeparatorChar)
         StringAssert.EndsWith(report, file)
@@ -168,19 +151,6 @@ Public Class MenuTests
     End Sub
 
     <Test>
-    Public Sub AttributeItemsArmTheirPickModes()
-        Dim main = MainWindow()
-        Dim items = {main.AttrCaptureToolStripMenuItem, main.AttrChangeToolStripMenuItem, main.AttrDeleteToolStripMenuItem, main.AttrShowToolStripMenuItem}
-        For n = 1 To 4
-            pubActiveData = 0
-            items(n - 1).PerformClick()
-            Assert.AreEqual(n, pubActiveData)
-            Assert.AreEqual(pubDataEdit(n), main.LabelToolFunction.Text)
-        Next
-        pubActiveData = 0
-    End Sub
-
-    <Test>
     Public Sub AttributesAreCapturedChangedDeletedAndShownByClick()
         Dim main = TownsProject()
         Town("A", 0, 0)
@@ -191,7 +161,8 @@ Public Class MenuTests
 
         ' capture: B gets the class Town and a name
         main.AttrCaptureToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        Assert.AreEqual(pubDataEdit(1), main.LabelToolFunction.Text)
+        ClickMap(100, 100)
         Assert.AreEqual("Attribute: New", frmattr.Text)
         frmattr.ListBoxChangClass.SelectedIndex = 1
         frmattr.ButtonChangeClass.PerformClick()
@@ -202,7 +173,8 @@ Public Class MenuTests
 
         ' change: the height of B
         main.AttrChangeToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        Assert.AreEqual(pubDataEdit(2), main.LabelToolFunction.Text)
+        ClickMap(100, 100)
         Assert.AreEqual("Attributes: Change", frmattr.Text)
         frmattr.DataGridViewAttr.Rows(1).Cells(1).Value = "250"
         frmattr.ButtonSave.PerformClick()
@@ -210,15 +182,19 @@ Public Class MenuTests
 
         ' show
         main.AttrShowToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        Assert.AreEqual(pubDataEdit(4), main.LabelToolFunction.Text)
+        ClickMap(100, 100)
         Assert.AreEqual("Attribute: View", frmattr.Text)
+        Assert.AreEqual(CStr(b), frmattr.LabelID.Text)
+        Assert.AreEqual("Town", frmattr.LabelClass.Text)
         Assert.AreEqual("Height", frmattr.DataGridViewAttr.Rows(1).Cells(0).Value)
         Assert.AreEqual("250", frmattr.DataGridViewAttr.Rows(1).Cells(1).Value)
         Assert.IsFalse(frmattr.ButtonSave.Visible)
 
         ' delete: B loses its class again
         main.AttrDeleteToolStripMenuItem.PerformClick()
-        Pick(100, 100)
+        Assert.AreEqual(pubDataEdit(3), main.LabelToolFunction.Text)
+        ClickMap(100, 100)
         Assert.AreEqual("Attribute: Delete", frmattr.Text)
         Assert.AreEqual(1, frmattr.ListBoxChangClass.SelectedIndex)
         frmattr.ListBoxChangClass.SelectedIndex = 0
@@ -259,30 +235,6 @@ Public Class MenuTests
         ClickLabel(main.LabelQuickInfo)
         Assert.IsFalse(pubQuickInfo)
         Assert.AreEqual(Color.LightSalmon, main.LabelQuickInfo.BackColor)
-    End Sub
-
-    <TestCase("QuByGeometry", enumQUERYTYPE.QUERYgeom, "geometric Query")>
-    <TestCase("QuByAttribute", enumQUERYTYPE.QUERYattr, "attibutive Query")>
-    Public Sub QueriesFindTheTownsInTheirMode(ByVal item As String, ByVal mode As Integer, ByVal title As String)
-        Dim main = TownsProject()
-        Town("A", 0, 1000) : Town("B", 100, 1100) : Town("C", 300, 1300)
-        MenuItem(main, item).PerformClick()
-        Assert.AreEqual(mode, pubActiveQuery)
-        Assert.AreEqual(mode, CInt(frmquery.Tag))
-        Assert.IsTrue(frmquery.Visible)
-        Assert.AreEqual(title, frmquery.Text)
-        ' towns A (0,1000), B (100,1100), C (300,1300): B and C lie in the window, B has the name
-        With frmquery
-            .ComboBoxClass.SelectedIndex = 1 : .ComboBoxAttrNameSel.SelectedIndex = 1
-            If mode = enumQUERYTYPE.QUERYgeom Then
-                .TextBoxXmin.Text = "50" : .TextBoxYmin.Text = "1050" : .TextBoxXmax.Text = "400" : .TextBoxYmax.Text = "1400"
-            Else
-                .ComboBoxAttrName.SelectedIndex = 1 : .ComboBoxOperator.SelectedIndex = pubCompListOffset - 1 : .TextBoxAttrValue.Text = "B"
-            End If
-            .ButtonQuery.PerformClick()
-            Assert.AreEqual(If(mode = enumQUERYTYPE.QUERYgeom, "2", "1"), .LabelAnzahl.Text)
-            .Close()
-        End With
     End Sub
 
     <Test>
@@ -329,7 +281,7 @@ Public Class MenuTests
             Dim buttons = If(known.Length = 3, {.ButtonPunkt1, .ButtonPunktM, .ButtonPunkt2}, {.ButtonPunkt1, .ButtonPunkt2})
             For k = 0 To known.Length - 1
                 buttons(k).PerformClick()
-                Pick(known(k)(0), known(k)(1))
+                ClickMap(known(k)(0), known(k)(1))
                 Assert.AreEqual("P " & (k + 1), buttons(k).Text)
             Next
             .TextBoxS1Alpha.Text = e1 : .TextBoxS2Beta.Text = e2
@@ -365,7 +317,7 @@ Public Class MenuTests
             Dim buttons = If(twoSided, {.ButtonPunkt0, .ButtonPunkt1, .ButtonPunktN, .ButtonPunktM}, {.ButtonPunkt0, .ButtonPunkt1})
             For k = 0 To buttons.Length - 1
                 buttons(k).PerformClick()
-                Pick(known(k)(0), known(k)(1))
+                ClickMap(known(k)(0), known(k)(1))
                 Assert.AreEqual("P " & (k + 1), buttons(k).Text)
             Next
             For Each leg In legs.Split("|"c)
@@ -408,8 +360,8 @@ Public Class MenuTests
             Assert.AreEqual(3, .ComboBoxPunkt1.Items.Count)
             ' route points 0 and 1 onto the map points Q1 and Q2: the route is moved by (1000, 1000)
             .ComboBoxPunkt1.SelectedIndex = 0 : .ComboBoxPunkt2.SelectedIndex = 1
-            .ButtonPunkt1.PerformClick() : Pick(1000, 1000)
-            .ButtonPunkt2.PerformClick() : Pick(1000, 1100)
+            .ButtonPunkt1.PerformClick() : ClickMap(1000, 1000)
+            .ButtonPunkt2.PerformClick() : ClickMap(1000, 1100)
             .ButtonCalcTrafo.PerformClick()
             Assert.AreEqual("Trafo successful!", .LabelCalcMeldung.Text)
             .Close()

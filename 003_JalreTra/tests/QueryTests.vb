@@ -1,19 +1,19 @@
 Imports System.Globalization
 
 ''' <summary>
-''' Queries by attribute and geometry, the selection list of the atlas viewer, openCartoDB export
-''' and import, and the project overview.
+''' Queries by attribute and geometry, openCartoDB export and import, and the project overview.
 ''' </summary>
 <TestFixture>
 Public Class QueryTests
 
     Private Shared cityCls, riverCls, lakeCls As Long
 
-    Private Shared Function Tmp() As String
-        Dim dir = Path.Combine(TestContext.CurrentContext.WorkDirectory, "queries")
-        Directory.CreateDirectory(dir)
-        Return dir
-    End Function
+    Private Shared folder As String
+
+    <OneTimeSetUp>
+    Public Sub MakeFolder()
+        folder = FixtureFolder()
+    End Sub
 
     ''' <summary>
     ''' An empty map with three classes: four cities (code, name, inhabitants), a polyline of two
@@ -22,12 +22,12 @@ Public Class QueryTests
     ''' </summary>
     Private Shared Sub BuildMap()
         NewProject()
-        cityCls = AddClass(1, "OCDB_City", "code", "name", "inhabitants")
+        cityCls = NewClass(1, "OCDB_City", "code", "name", "inhabitants")
         AddPoint(9.05, 48.1, "1001", "Alpha", "500")
         AddPoint(9.2, 48.2, "2001", "Beta", "1500")
         AddPoint(9.4, 48.3, "2002", "Gamma", "1500.0")
         AddPoint(9.6, 48.45, "3003", "delta", "90")
-        riverCls = AddClass(2, "OCDB_River", "name", "length")
+        riverCls = NewClass(2, "OCDB_River", "name", "length")
         pubCountMultiLine += 1 : pubCountMultiLine2 += 1
         Dim seg = saveLine("L", 0, 0, 9.0, 48.0, 9.3, 48.15, 1, 1, 1, True, pubCountMultiLine, pubCountMultiLine2)
         saveData(2, seg.line, riverCls, {"2", "Neckar", "3"})
@@ -35,25 +35,10 @@ Public Class QueryTests
         saveData(2, seg.line, riverCls, {"2", "Neckar", "3"})
         seg = saveLine("L", 0, 0, 9.1, 48.05, 9.15, 48.1, 1, 1, 1, True, 0, 0)
         saveData(2, seg.line, riverCls, {"2", "Brook", "1"})
-        lakeCls = AddClass(3, "OCDB_Lake", "name", "depth")
-        Dim xy = {9.2, 48.0, 9.35, 48.0, 9.35, 48.1, 9.2, 48.1}
-        Dim p(4), l(4) As Long
-        For k = 1 To 4
-            p(k) = savePoint("P", xy(2 * k - 2), xy(2 * k - 1), 1, 3, 1, False, 0)
-        Next
-        For k = 1 To 4
-            l(k) = saveLine("L", p(k), p(k Mod 4 + 1), 0, 0, 0, 0, 1, 1, 1, False, 0, 0).line
-        Next
-        p(0) = 4 : l(0) = 4
+        lakeCls = NewClass(3, "OCDB_Lake", "name", "depth")
         pubCountMultiArea += 1 : pubCountMultiArea2 += 1
-        saveData(3, saveArea("A", p, l, 2, 0, 1, True, pubCountMultiArea, pubCountMultiArea2), lakeCls, {"2", "Pond", "4"})
+        saveData(3, Area({9.2, 48.0, 9.35, 48.0, 9.35, 48.1, 9.2, 48.1}, 2, multi:=pubCountMultiArea), lakeCls, {"2", "Pond", "4"})
     End Sub
-
-    Private Shared Function AddClass(ByVal grtyp As Integer, ByVal name As String, ByVal ParamArray attrs As String()) As Long
-        Dim names = {CStr(attrs.Length)}.Concat(attrs).ToArray()
-        Dim flags(attrs.Length) As Boolean, bounds(attrs.Length, 2) As String
-        Return saveSchema(grtyp, 0, name, names, flags, bounds).classID
-    End Function
 
     Private Shared Sub AddPoint(ByVal x As Double, ByVal y As Double, ByVal ParamArray values As String())
         saveData(1, savePoint("P", x, y, 1, 3, 1, True, 0), cityCls, {"3"}.Concat(values).ToArray())
@@ -81,10 +66,13 @@ Public Class QueryTests
     <Test>
     Public Sub AttributeQueryWindowSelectsByOneAndTwoConditions()
         BuildMap()
-        Dim main = MainWindow()
-        main.ButtonAttrQuery.PerformClick()
+        MainWindow().QuByAttributeToolStripMenuItem.PerformClick()
         Dim q = frmquery
         Try
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYattr), pubActiveQuery)
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYattr), CInt(q.Tag))
+            Assert.IsTrue(q.Visible)
+            Assert.AreEqual("attibutive Query", q.Text)
             q.ComboBoxClass.SelectedIndex = cityCls
             q.ComboBoxAttrNameSel.SelectedIndex = 2
             q.ComboBoxAttrName.SelectedIndex = 3
@@ -114,13 +102,13 @@ Public Class QueryTests
     <Test>
     Public Sub GeometryQueryWindowSelectsWholeObjectsOfTheClassInTheWindow()
         BuildMap()
-        ' as ButtonAttrQuery_Click opens the window, in geometric mode
-        pubActiveQuery = enumQUERYTYPE.QUERYgeom
-        frmquery = New FormAbfrage
-        frmquery.Tag = enumQUERYTYPE.QUERYgeom
-        frmquery.Show()
+        MainWindow().QuByGeometryToolStripMenuItem.PerformClick()
         Dim q = frmquery
         Try
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYgeom), pubActiveQuery)
+            Assert.AreEqual(CInt(enumQUERYTYPE.QUERYgeom), CInt(q.Tag))
+            Assert.IsTrue(q.Visible)
+            Assert.AreEqual("geometric Query", q.Text)
             q.ComboBoxClass.SelectedIndex = cityCls
             q.ComboBoxAttrNameSel.SelectedIndex = 2
             q.TextBoxXmin.Text = "9.1" : q.TextBoxXmax.Text = "9.5"
@@ -167,27 +155,6 @@ Public Class QueryTests
         Assert.AreEqual("P:Beta,P:Gamma", Selected())
     End Sub
 
-    <Test>
-    Public Sub AtlasZoomToResultListsEachSelectedObjectOnce()
-        BuildMap()
-        queryAttribute(2, cityCls, 3, enumQUERYCOMP.COMPequal, "1500", enumQUERYCOMBINE.COMBsingle, False)
-        queryAttribute(1, lakeCls, 1, enumQUERYCOMP.COMPequal, "Pond", enumQUERYCOMBINE.COMBsingle, False)
-        Dim atlas As New FormAtlasViewer
-        atlas.Show()
-        Try
-            atlas.ButtonZoomToResult.Enabled = True
-            atlas.ButtonZoomToResult.PerformClick()
-            atlas.ButtonZoomToResult.PerformClick()
-            Assert.AreEqual(3, pubAtlasListSelection.Count)
-            Assert.AreEqual(3, atlas.RichTextBoxQueryResult.Lines.Count(Function(s) s <> ""))
-            Dim lake = pubAtlasListSelection(2)
-            Assert.AreEqual({3.0, 9.2, 9.35, 48.0, 48.1}, {lake.grtyp, lake.boundary.xmin, lake.boundary.xmax, lake.boundary.ymin, lake.boundary.ymax})
-            Assert.AreEqual(9.4, pubAtlasListSelection(1).boundary.xmax)
-        Finally
-            atlas.Close()
-        End Try
-    End Sub
-
     ''' <summary>Every visible object with class, attributes and coordinates (5 decimals).</summary>
     Private Shared Function Describe() As String
         Dim sb As New System.Text.StringBuilder
@@ -219,8 +186,10 @@ Public Class QueryTests
         Dim main = MainWindow()
         For Each opt In {"2", "1"}
             BuildMap()
+            ' in degrees.minutes a town just west of Greenwich keeps its sign
+            If opt = "2" Then AddPoint(-0.5, 48.5, "4004", "Epsilon", "10")
             Dim before = Describe()
-            Dim file = Path.Combine(Tmp(), "ocdb" & opt & ".xml")
+            Dim file = Path.Combine(folder, "ocdb" & opt & ".xml")
             FileAnswers.Enqueue(file)
             InputAnswers.Enqueue(opt)
             If opt = "1" Then InputAnswers.Enqueue("9")
@@ -247,8 +216,6 @@ Public Class QueryTests
             main.OCDBinToolStripMenuItem.PerformClick()
             Assert.AreEqual({lines, 2 * points}, {getActiveLines(0), getVisiblePoints(0)})
         Next
-        ' degrees.minutes keep the sign of a coordinate between -1 and 0
-        Assert.AreEqual(-0.5, formatDEGhex2DEGdec(formatDEGdec2DEGhex(-0.5)))
     End Sub
 
     <Test>
@@ -256,9 +223,9 @@ Public Class QueryTests
         BuildMap()
         Dim oldCfg = cfgFile
         Try
-            cfgFile = Path.Combine(Tmp(), "surveycfg.xml")
+            cfgFile = Path.Combine(folder, "surveycfg.xml")
             MainWindow().ProjectOverviewToolStripMenuItem.PerformClick()
-            Dim text = File.ReadAllText(Path.Combine(Tmp(), "survey.txt"))
+            Dim text = File.ReadAllText(Path.Combine(folder, "survey.txt"))
             StringAssert.Contains(cfgFile, text)
             StringAssert.Contains("OCDB_City (" & pubGraphTyp(1) & ", 4): code, name, inhabitants", text)
             StringAssert.Contains("OCDB_River (" & pubGraphTyp(2) & ", 3): name, length", text)

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The view, edit-style, cartography, height and Extras jobs of the main window, each through the
 ''' menu item, button or form control that a user would use.
@@ -19,34 +17,12 @@ Public Class ViewTests
         Next
     End Sub
 
-    ''' <summary>A mouse release on the map, as PicturePlot raises it.</summary>
-    Private Shared Sub ClickMap(ByVal u As Integer, ByVal v As Integer)
-        Dim main = MainWindow()
-        GetType(FormJalreTra).GetMethod("PicturePlot_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance) _
-            .Invoke(main, New Object() {main.PicturePlot, New MouseEventArgs(MouseButtons.Left, 1, u, v, 0)})
-    End Sub
-
     ''' <summary>Sets the map window and clears every pick mode, as after a fresh start.</summary>
     Private Shared Sub Window(ByVal xmin As Double, ByVal ymin As Double, ByVal xmax As Double, ByVal ymax As Double)
         pubMAT.xmin = xmin : pubMAT.ymin = ymin : pubMAT.xmax = xmax : pubMAT.ymax = ymax
         pubActiveDigitzer = 0 : pubActiveData = 0 : pubActiveQuery = 0 : pubActiveVK = 0
         pubActiveTopo = 0 : pubActiveGeoEdit = 0 : pubZoomState = 0 : pubCursorMenuActive = False
     End Sub
-
-    ''' <summary>What plotall draws, rendered into a bitmap of the map's size.</summary>
-    Private Shared Function Snapshot() As Bitmap
-        Dim main = MainWindow()
-        Dim bmp As New Bitmap(main.PicturePlot.Width, main.PicturePlot.Height)
-        Dim screen = objgr
-        objgr = Graphics.FromImage(bmp)
-        Try
-            plotall(0)
-        Finally
-            objgr.Dispose()
-            objgr = screen
-        End Try
-        Return bmp
-    End Function
 
     ''' <summary>Number of non-white pixels within r pixels of the map point (x, y).</summary>
     Private Shared Function Ink(ByVal bmp As Bitmap, ByVal x As Double, ByVal y As Double, Optional ByVal r As Integer = 3) As Integer
@@ -60,18 +36,6 @@ Public Class ViewTests
         Return n
     End Function
 
-    ''' <summary>A new object class with the given attribute names, made the active class.</summary>
-    Private Shared Function NewClass(ByVal grtyp As Integer, ByVal name As String, ByVal ParamArray attrs() As String) As Integer
-        Dim names(attrs.Length) As String
-        Dim bounded(attrs.Length) As Boolean
-        Dim bounds(attrs.Length, 2) As String
-        names(0) = CStr(attrs.Length)
-        For i = 1 To attrs.Length
-            names(i) = attrs(i - 1)
-        Next
-        Return saveSchema(grtyp, 0, name, names, bounded, bounds).classID
-    End Function
-
     ''' <summary>Gives the object (graphic type 1/2/3, index) of class cls the attribute values.</summary>
     Private Shared Sub SetAttributes(ByVal grtyp As Integer, ByVal index As Long, ByVal cls As Integer, ByVal ParamArray values() As String)
         Dim a(values.Length) As String
@@ -81,16 +45,6 @@ Public Class ViewTests
         Next
         saveData(grtyp, index, cls, a)
     End Sub
-
-    Private Shared Function AreaOf(ByVal layer As Integer, ByVal ParamArray points() As Long) As Long
-        Dim pIDs(points.Length) As Long
-        Dim lIDs(0) As Long
-        pIDs(0) = points.Length
-        For i = 1 To points.Length
-            pIDs(i) = points(i - 1)
-        Next
-        Return saveArea("A", pIDs, lIDs, 1, 0, layer, True, 0, 0)
-    End Function
 
     ' ------------------------------------------------------------------ Extras
 
@@ -208,7 +162,7 @@ Public Class ViewTests
         Window(0, 0, 100, 50)
         Answer("Hut")
         main.PMsetToolStripMenuItem.PerformClick()
-        ClickMap(500, 200)
+        ClickPixel(500, 200)
         Dim items As New List(Of Tuple(Of ToolStripMenuItem, Func(Of Long), Func(Of Long)))
         Dim add = Sub(item As ToolStripMenuItem, size As Func(Of Long), bound As Func(Of Long)) _
                       items.Add(Tuple.Create(item, size, bound))
@@ -290,7 +244,7 @@ Public Class ViewTests
         Window(0, 0, 100, 50)
         Dim centre = scrn2math(400, 300)
         main.ZoomInToolStripMenuItem.PerformClick()
-        ClickMap(400, 300)
+        ClickPixel(400, 300)
         Assert.AreEqual(centre.x, (pubMAT.xmin + pubMAT.xmax) / 2, 0.000001)
         Assert.AreEqual(centre.y, (pubMAT.ymin + pubMAT.ymax) / 2, 0.000001)
         Assert.AreEqual(100.0 / pubZOOMscale, pubMAT.xmax - pubMAT.xmin, 0.000001)
@@ -331,8 +285,8 @@ Public Class ViewTests
         Window(0, 0, 100, 50)
         Dim from = scrn2math(300, 300), [to] = scrn2math(420, 250)
         main.PanToolStripMenuItem.PerformClick()
-        ClickMap(300, 300)
-        ClickMap(420, 250)
+        ClickPixel(300, 300)
+        ClickPixel(420, 250)
         Assert.AreEqual(-([to].x - from.x), pubMAT.xmin, 0.000001)
         Assert.AreEqual(-([to].y - from.y), pubMAT.ymin, 0.000001)
         Assert.AreEqual(100 - ([to].x - from.x), pubMAT.xmax, 0.000001)
@@ -398,7 +352,7 @@ Public Class ViewTests
         Dim pixelsPerUnit = calMM(0)
         Answer("Hut")
         main.PMsetToolStripMenuItem.PerformClick()
-        ClickMap(500, 200)
+        ClickPixel(500, 200)
         Dim n = pubCountLocations
         Assert.AreEqual("Hut", pubLocationNames(n))
         Assert.AreEqual(spot.x, pubLocationCoords(n).x, 0.000001)
@@ -427,10 +381,10 @@ Public Class ViewTests
         Window(0, 0, 1000, 500)
         main.GridOnToolStripMenuItem.PerformClick()
         Assert.IsTrue(pubShowGrid)
-        Dim withGrid = Snapshot()
+        Dim withGrid = Drawn()
         main.GridOffToolStripMenuItem.PerformClick()
         Assert.IsFalse(pubShowGrid)
-        Dim without = Snapshot()
+        Dim without = Drawn()
         Assert.Greater(Ink(withGrid, pubGridX(2), 250, 1), 0, "a grid line is drawn")
         Assert.AreEqual(0, Ink(without, pubGridX(2), 250, 1))
     End Sub
@@ -446,22 +400,22 @@ Public Class ViewTests
         savePoint("P", 20, 20, 1, 5, 2, True, 0)
         NewClass(1, "Wells")
         savePoint("P", 60, 30, 1, 5, 1, True, 0)
-        Assert.Greater(Ink(Snapshot(), 20, 20), 0)
+        Assert.Greater(Ink(Drawn(), 20, 20), 0)
 
         main.CheckedListBoxLayer.SetItemChecked(1, False)
         Assert.IsFalse(pubLayerOnOff(2))
-        Dim shot = Snapshot()
+        Dim shot = Drawn()
         Assert.AreEqual(0, Ink(shot, 20, 20), "layer 2 is hidden")
         Assert.Greater(Ink(shot, 60, 30), 0)
         main.CheckedListBoxLayer.SetItemChecked(1, True)
         Assert.IsTrue(pubLayerOnOff(2))
 
         main.CheckedListBoxClass.SetItemChecked(0, False)
-        shot = Snapshot()
+        shot = Drawn()
         Assert.AreEqual(0, Ink(shot, 60, 30), "class Wells is hidden")
         Assert.Greater(Ink(shot, 20, 20), 0)
         main.CheckedListBoxClass.SetItemChecked(0, True)
-        Assert.Greater(Ink(Snapshot(), 60, 30), 0)
+        Assert.Greater(Ink(Drawn(), 60, 30), 0)
     End Sub
 
     <Test>
@@ -510,14 +464,15 @@ Public Class ViewTests
         saveLayer("2")
         Dim p2 = savePoint("P", 2, 2, 1, 3, 2, True, 0)
         Dim l2 = saveLine("L", c1, c2, 0, 0, 0, 0, 1, 1, 2, True, 0, 0).line
-        Dim a2 = AreaOf(2, p1, c1, c2)
+        Dim a2 = Area({1, 1, 5, 1, 5, 5}, layer:=2)
         main.ComboBoxColor.SelectedIndex = 3
         main.ComboBoxPSize.SelectedIndex = 6
         main.ComboBoxLineType.SelectedIndex = 2
         main.ComboBoxAreaHatch.SelectedIndex = 5
 
         main.ColorByLayerToolStripMenuItem.PerformClick()
-        StringAssert.StartsWith("Color by Layer | 3 ", LastMessage("Color by Layer"))
+        ' p2, l2, a2 and the area's three corners and three sides
+        StringAssert.StartsWith("Color by Layer | 9 ", LastMessage("Color by Layer"))
         main.PSizeByLayerToolStripMenuItem.PerformClick()
         main.LTypeByLayerToolStripMenuItem.PerformClick()
         main.AHatchByLayerToolStripMenuItem.PerformClick()
@@ -544,7 +499,7 @@ Public Class ViewTests
         Dim roads = NewClass(2, "Roads")
         Dim road = saveLine("L", c1, c2, 0, 0, 0, 0, 1, 1, 1, True, 0, 0).line
         Dim fields = NewClass(3, "Fields")
-        Dim field = AreaOf(1, loose, c1, c2)
+        Dim field = Area({1, 1, 5, 1, 5, 5})
         main.ComboBoxColor.SelectedIndex = 3
         main.ComboBoxPSize.SelectedIndex = 6
         main.ComboBoxLineType.SelectedIndex = 2
@@ -639,14 +594,12 @@ Public Class ViewTests
         NewProject()
         Dim main = MainWindow()
         Dim loose = savePoint("P", 1, 1, 1, 3, 1, True, 0)
-        Dim c1 = savePoint("P", 5, 1, 1, 3, 1, False, 0)
-        Dim c2 = savePoint("P", 5, 5, 1, 3, 1, False, 0)
         saveLayer("2")
         Dim onTwo = savePoint("P", 2, 2, 1, 3, 2, True, 0)
         Dim fields = NewClass(3, "Fields", "crop")
-        Dim wheat = AreaOf(1, loose, c1, c2)
+        Dim wheat = Area({1, 1, 5, 1, 5, 5})
         SetAttributes(3, wheat, fields, "wheat")
-        Dim rye = AreaOf(1, loose, c1, c2)
+        Dim rye = Area({1, 1, 5, 1, 5, 5})
         SetAttributes(3, rye, fields, "rye")
         main.StyleEditorToolStripMenuItem.PerformClick()
         Dim form = frmstyleedit
@@ -731,11 +684,11 @@ Public Class ViewTests
         Try
             main.IconsOffToolStripMenuItem.PerformClick()
             Assert.IsFalse(pubPlotIcons)
-            Assert.Greater(Ink(Snapshot(), 50, 25, 12), 0, "a dot without icons")
+            Assert.Greater(Ink(Drawn(), 50, 25, 12), 0, "a dot without icons")
             main.IconsOnToolStripMenuItem.PerformClick()
             Assert.IsTrue(pubPlotIcons)
             Assert.AreEqual(Color.LightSeaGreen, main.LabelPointIcons.BackColor)
-            Assert.AreEqual(0, Ink(Snapshot(), 50, 25, 12), "the blank Buddhism.JPG is drawn")
+            Assert.AreEqual(0, Ink(Drawn(), 50, 25, 12), "the blank Buddhism.JPG is drawn")
         Finally
             main.IconsOffToolStripMenuItem.PerformClick()
         End Try
@@ -790,8 +743,7 @@ Public Class ViewTests
         Dim form = frmprofile
         Try
             form.ButtonPickLine.PerformClick()
-            Dim onLine = math2scrn(40, 15)
-            ClickMap(CInt(onLine.u), CInt(onLine.v))
+            ClickMap(40, 15)
             Assert.AreEqual(CStr(poly), form.ButtonPickLine.Text)
 
             form.ComboBoxClass.SelectedIndex = heights
@@ -806,7 +758,7 @@ Public Class ViewTests
             Assert.AreEqual(150.0, pubProfileMAT.ymax)
 
             form.ButtonPickLine.PerformClick()
-            ClickMap(5, 5)
+            ClickPixel(5, 5)
             Assert.AreEqual("-1", form.ButtonPickLine.Text, "a miss picks no polyline")
         Finally
             form.Close()
