@@ -214,7 +214,7 @@ importAbort:
     ''' <summary>
     ''' Inverse of formatDEGdec2DEGhex: "12.30" (degrees.minutes) gives 12.5, "-7.15" gives -7.25.
     ''' </summary>
-    Public Function formatDEGhex2DEGdec(ByVal degreeStr As String) As Double
+    Private Function formatDEGhex2DEGdec(ByVal degreeStr As String) As Double
         Dim parts() As String = degreeStr.Trim.Split(".")
         Dim degreeAbso As Double
 

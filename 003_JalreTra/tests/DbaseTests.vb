@@ -151,6 +151,8 @@ Public Class DbaseTests
         CollectionAssert.AreEqual({"Austria", "France", "Germany", "Italy", "Switzerland"}, viewer.ComboBoxNameList.Items)
         viewer.ButtonOpenQuery.PerformClick()
         viewer.ComboBoxNameList.SelectedIndex = viewer.ComboBoxNameList.Items.IndexOf("Switzerland")
+        ' the mouse moves into the query window before its button is pressed
+        GetType(Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmquery, {EventArgs.Empty})
         frmquery.ButtonQuery.PerformClick()
         ' twice: each selected object is listed once
         viewer.ButtonZoomToResult.PerformClick()
