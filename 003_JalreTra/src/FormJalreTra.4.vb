@@ -618,17 +618,19 @@ Partial Public Class FormJalreTra
 
     End Sub
 
-    Private Sub SchXmlImportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SchXmlImportToolStripMenuItem.Click
+    Private Sub SchXmlImportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SchXmlImportToolStripMenuItem.Click, XSDImportToolStripMenuItem.Click
 
         '
         ' Aktion: Schema Import
         '
         Dim FileName As String = ""
         Dim schoutput As Integer
+        ' Data > Schema > XSD import reads an XML schema with readXSD, otherwise a sch.xml file.
+        Dim kind As String = If(sender Is XSDImportToolStripMenuItem, "XSD", "sch.xml")
         '
         frmplot.OpenFileDialog1.InitialDirectory = pubDataDir
-        ' Only files whose names end in sch.xml are listed.
-        frmplot.OpenFileDialog1.Filter = "*sch.xml|*sch.xml"
+        ' Only files whose names end in sch.xml (or .xsd) are listed.
+        frmplot.OpenFileDialog1.Filter = If(kind = "XSD", "*.xsd|*.xsd", "*sch.xml|*sch.xml")
         frmplot.OpenFileDialog1.Title = "JalreTra-Schema Input"
         ' FileName is cleared before ShowDialog. On Cancel the dialog leaves this empty value in
         ' place, and the check below then exits.
@@ -640,51 +642,14 @@ Partial Public Class FormJalreTra
         If FileName = "" Then
             Exit Sub
         Else
-            ' readSchema returns -1 on failure and otherwise the number of imported object
+            ' readSchema and readXSD return -1 on failure and otherwise the number of imported object
             ' classes. That number can be 0, which is still reported as a success.
-            schoutput = readSchema(FileName)
+            schoutput = If(kind = "XSD", readXSD(FileName), readSchema(FileName))
             If schoutput = -1 Then
                 If pubLanguage = 1 Then
-                    MsgBox("Das sch.xml-Schema konnte nicht gelesen werden.", MsgBoxStyle.Information, "XSD-Import")
+                    MsgBox("Das " & kind & "-Schema konnte nicht gelesen werden.", MsgBoxStyle.Information, "XSD-Import")
                 Else
-                    MsgBox("The sch.xml Schema could not be read.", MsgBoxStyle.Information, "XSD Import")
-                End If
-            Else
-                If pubLanguage = 1 Then
-                    MsgBox("Es wurden " + schoutput.ToString + " Objektarten importiert.", MsgBoxStyle.Information, "XSD-Import")
-                Else
-                    MsgBox(schoutput.ToString + " Object Classes were imported.", MsgBoxStyle.Information, "XSD Import")
-                End If
-            End If
-        End If
-
-    End Sub
-
-    Private Sub XSDImportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XSDImportToolStripMenuItem.Click
-
-        '
-        ' Aktion: XSD-Schema Import
-        '
-        Dim FileName As String = ""
-        Dim schoutput As Integer
-        '
-        frmplot.OpenFileDialog1.InitialDirectory = pubDataDir
-        frmplot.OpenFileDialog1.Filter = "*.xsd|*.xsd"
-        frmplot.OpenFileDialog1.Title = "JalreTra-Schema Input"
-        frmplot.OpenFileDialog1.FileName = FileName
-        '
-        frmplot.OpenFileDialog1.ShowDialog()
-        '
-        FileName = frmplot.OpenFileDialog1.FileName
-        If FileName = "" Then
-            Exit Sub
-        Else
-            schoutput = readXSD(FileName)
-            If schoutput = -1 Then
-                If pubLanguage = 1 Then
-                    MsgBox("Das XSD-Schema konnte nicht gelesen werden.", MsgBoxStyle.Information, "XSD-Import")
-                Else
-                    MsgBox("The XSD Schema could not be read.", MsgBoxStyle.Information, "XSD Import")
+                    MsgBox("The " & kind & " Schema could not be read.", MsgBoxStyle.Information, "XSD Import")
                 End If
             Else
                 If pubLanguage = 1 Then
@@ -743,24 +708,6 @@ Partial Public Class FormJalreTra
         End If
     End Sub
 
-    Private Sub QuByGeometryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuByGeometryToolStripMenuItem.Click
-        ' aktive Funktionen des Digitizers und des Zooms demaktivieren
-        pubActiveDigitzer = 0
-        ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveVK = 0
-        pubActiveTopo = 0
-
-        pubActiveQuery = 1
-        frmquery = Nothing
-        frmquery = New FormAbfrage
-        setLanguage(0)
-        frmquery.Tag = enumQUERYTYPE.QUERYgeom
-        frmquery.Show()
-    End Sub
-
     Private Sub TriangulationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TriangulationToolStripMenuItem.Click
         ' Delaunay triangulation of the active class's points; the edges become lines
         Dim nvert As Long = prepareTriang(0)
@@ -814,16 +761,8 @@ Partial Public Class FormJalreTra
         LabelToolFunction.Text = pubTopoAnalyse(pubActiveTopo)
     End Sub
 
-    Private Sub MainSystemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainSystemToolStripMenuItem.Click
-        pubActiveCRS = enumCRS.CRSmain
-        frmrefsys = Nothing
-        frmrefsys = New FormRefSystem
-        setLanguage(0)
-        frmrefsys.Show()
-    End Sub
-
-    Private Sub ImpExpSystemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImpExpSystemToolStripMenuItem.Click
-        pubActiveCRS = enumCRS.CRSinout
+    Private Sub MainSystemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainSystemToolStripMenuItem.Click, ImpExpSystemToolStripMenuItem.Click
+        pubActiveCRS = If(sender Is ImpExpSystemToolStripMenuItem, enumCRS.CRSinout, enumCRS.CRSmain)
         frmrefsys = Nothing
         frmrefsys = New FormRefSystem
         setLanguage(0)

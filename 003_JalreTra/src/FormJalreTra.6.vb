@@ -449,13 +449,13 @@ Partial Public Class FormJalreTra
     End Sub
 
 #Region "query attributes of objects"
-    Private Sub ButtonAttrQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrQuery.Click, QuByAttributeToolStripMenuItem.Click
+    Private Sub ButtonAttrQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrQuery.Click, QuByAttributeToolStripMenuItem.Click, QuByGeometryToolStripMenuItem.Click
 
         ' aktive Funktionen des Digitizers und des Zooms demaktivieren
         pubActiveDigitzer = 0
         ' Setting SelectedIndex raises ComboBoxDigitizer_SelectedIndexChanged when the index
         ' changes, and that handler resets pubActiveQuery and the other modes to 0. pubActiveQuery
-        ' must therefore be set to 2 only after this line.
+        ' must therefore be set only after this line.
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
 
@@ -465,8 +465,9 @@ Partial Public Class FormJalreTra
         pubActiveVK = 0
         pubActiveTopo = 0
 
-        ' Mark Object modification
-        pubActiveQuery = 2
+        ' Mark Object modification: 1 query by geometry (Data > Query menu), 2 by attribute
+        Dim byGeometry As Boolean = sender Is QuByGeometryToolStripMenuItem
+        pubActiveQuery = If(byGeometry, 1, 2)
 
         ' Setting of Form Properties
         frmquery = Nothing
@@ -478,7 +479,7 @@ Partial Public Class FormJalreTra
 
         setLanguage(0)
         ' The query type is passed to the form through Tag.
-        frmquery.Tag = enumQUERYTYPE.QUERYattr
+        frmquery.Tag = If(byGeometry, enumQUERYTYPE.QUERYgeom, enumQUERYTYPE.QUERYattr)
 
         ' Show Dialog Form
         frmquery.Show()
