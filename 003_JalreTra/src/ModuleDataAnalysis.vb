@@ -16,23 +16,31 @@ Partial Module ModuleDataAnalysis
         Return pubLayerOnOff(layer) And (cls = 0 Or (cls > 0 And pubDataSchema(cls).activ))
     End Function
 
-    ' Naechster Punkt im Fang-Radius; visOnly = nur sichtbare Punkte
+    ' Abstand zum Punkt in Pixeln; unendlich fuer Punkte, die nicht gefangen werden
+    ' (visOnly = nur sichtbare Punkte)
+    Private Function distPoint(ByVal i As Long, ByVal u As Integer, ByVal v As Integer, ByVal visOnly As Boolean) As Double
+        Dim p As ModuleBaseGeom.mgisPOINTUV
+
+        If pubPlotPoint(i).activ And (pubPlotPoint(i).vis Or Not visOnly) Then
+            If pickable(pubPlotPoint(i).layer, pubPlotPoint(i).attr) Then
+                p = math2scrn(pubPlotPoint(i).x, pubPlotPoint(i).y)
+                Return Sqrt((p.u - u) ^ 2 + (p.v - v) ^ 2)
+            End If
+        End If
+        Return Double.PositiveInfinity
+    End Function
+
+    ' Naechster Punkt im Fang-Radius
     Private Function nearestPoint(ByVal u As Integer, ByVal v As Integer, ByVal visOnly As Boolean) As Long
         Dim i As Long
         Dim d, dmin As Double
-        Dim p As ModuleBaseGeom.mgisPOINTUV
 
         nearestPoint = 0
         For i = 1 To pubCountPoint
-            If pubPlotPoint(i).activ And (pubPlotPoint(i).vis Or Not visOnly) Then
-                If pickable(pubPlotPoint(i).layer, pubPlotPoint(i).attr) Then
-                    p = math2scrn(pubPlotPoint(i).x, pubPlotPoint(i).y)
-                    d = Sqrt((p.u - u) ^ 2 + (p.v - v) ^ 2)
-                    If d <= pubEqualPoint And (nearestPoint = 0 Or d < dmin) Then
-                        nearestPoint = i
-                        dmin = d
-                    End If
-                End If
+            d = distPoint(i, u, v, visOnly)
+            If d <= pubEqualPoint And (nearestPoint = 0 Or d < dmin) Then
+                nearestPoint = i
+                dmin = d
             End If
         Next i
     End Function
@@ -222,16 +230,12 @@ Partial Module ModuleDataAnalysis
     Public Function checkPointLst(ByVal u As Integer, ByVal v As Integer) As Long()
         Dim res(pubCheckListDim) As Long
         Dim i As Long
-        Dim p As ModuleBaseGeom.mgisPOINTUV
 
         For i = 1 To pubCountPoint
             If res(0) = pubCheckListDim Then Exit For
-            If pubPlotPoint(i).activ And pubPlotPoint(i).vis And pickable(pubPlotPoint(i).layer, pubPlotPoint(i).attr) Then
-                p = math2scrn(pubPlotPoint(i).x, pubPlotPoint(i).y)
-                If Sqrt((p.u - u) ^ 2 + (p.v - v) ^ 2) <= pubEqualPoint Then
-                    res(0) = res(0) + 1
-                    res(res(0)) = i
-                End If
+            If distPoint(i, u, v, True) <= pubEqualPoint Then
+                res(0) = res(0) + 1
+                res(res(0)) = i
             End If
         Next i
         Return res
