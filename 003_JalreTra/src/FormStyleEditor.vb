@@ -739,30 +739,10 @@ Public Class FormStyleEditor
             'not displayed, since the corresponding brush Type is not defined.
             'Therefore this portion was programmed by additional If-Condition
             'instead of Select-Case! This Bug was reported in September 2008
-            br = Nothing : penType = Nothing
-            ' Area codes select the fill. 0 is a solid fill with a white outline, 1..6 are GDI+
-            ' hatches over AntiqueWhite, and 7..14 are textures read from image files. Any other
-            ' code leaves br and penType as Nothing.
-            If style = 0 Then
-                br = New SolidBrush(Color.FromArgb(col.red, col.grn, col.blu))
-                ' Solid areas get a white outline.
-                penType = New Pen(Color.White)
-            ElseIf style >= 1 And style <= 6 Then
-                If style = 1 Then br = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.DarkVertical, Color.FromArgb(col.red, col.grn, col.blu), Color.AntiqueWhite)
-                If style = 2 Then br = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.DarkHorizontal, Color.FromArgb(col.red, col.grn, col.blu), Color.AntiqueWhite)
-                If style = 3 Then br = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.DarkDownwardDiagonal, Color.FromArgb(col.red, col.grn, col.blu), Color.AntiqueWhite)
-                If style = 4 Then br = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.DarkUpwardDiagonal, Color.FromArgb(col.red, col.grn, col.blu), Color.AntiqueWhite)
-                If style = 5 Then br = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.Cross, Color.FromArgb(col.red, col.grn, col.blu), Color.AntiqueWhite)
-                If style = 6 Then br = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.DiagonalCross, Color.FromArgb(col.red, col.grn, col.blu), Color.AntiqueWhite)
-                ' Hatched areas are outlined in the fill colour.
-                penType = New Pen(Color.FromArgb(col.red, col.grn, col.blu))
-            ElseIf style >= 7 And style <= 14 Then
-                ' Codes 7..14 map to rows 1..8 of pubHatchName. For example, "Hatch Meadow" (code
-                ' 7) uses row 1. Image.FromFile throws if the file is missing or is not a valid
-                ' image, and it keeps the file locked while the image is alive.
-                im = System.Drawing.Image.FromFile(pubIconDir + IO.Path.DirectorySeparatorChar + pubHatchName(style - 6, 1))
-                br = New TextureBrush(im) : penType = New Pen(Color.FromArgb(col.red, col.grn, col.blu))
-            End If
+            ' Area codes select the fill as on the map (plotArea): 0 is a solid fill with a white
+            ' outline, 1..6 are GDI+ hatches over AntiqueWhite, and 7..14 are textures read from
+            ' image files. Any other code leaves br as Nothing.
+            br = areaBrush(colorIndex, style, penType, im)
 
             'Draw Area
             locgr.FillRectangle(br, rec1)

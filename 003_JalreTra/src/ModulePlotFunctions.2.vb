@@ -1,16 +1,13 @@
 Partial Module ModulePlotFunctions
 
     ''' <summary>
-    ''' Fills and outlines the ring of area index, with the fills of the style editor's sample:
-    ''' atyp 0 solid with a white outline, 1 to 6 GDI+ hatches over AntiqueWhite, 7 to 14 the hatch
-    ''' bitmaps pubHatchName in pubIconDir.
+    ''' Fills and outlines the ring of area index with the fill and pen of areaBrush.
     ''' </summary>
     Sub plotArea(ByVal index As Long, ByVal col As Integer, ByVal atyp As Integer)
 
         ' Flaeche plotten
-        Dim rgbCol As New ModuleBaseGeom.mgisRGB
-        Dim br As Brush = Nothing
-        Dim pen As Pen
+        Dim br As Brush
+        Dim pen As Pen = Nothing
         Dim im As Image = Nothing
         Dim p As ModuleBaseGeom.mgisPOINTUV
         Dim i, n As Long
@@ -26,26 +23,9 @@ Partial Module ModulePlotFunctions
             pts(CInt(i) - 1) = New Point(p.u, p.v)
         Next i
 
-        rgbCol.red = pubColors(col).red
-        rgbCol.grn = pubColors(col).grn
-        rgbCol.blu = pubColors(col).blu
-
-        pen = New Pen(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
-        If atyp = 0 Then
-            br = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
-            pen.Color = Color.White
-        ElseIf atyp >= 1 And atyp <= 6 Then
-            If atyp = 1 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkVertical, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
-            If atyp = 2 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkHorizontal, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
-            If atyp = 3 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkDownwardDiagonal, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
-            If atyp = 4 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkUpwardDiagonal, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
-            If atyp = 5 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Cross, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
-            If atyp = 6 Then br = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DiagonalCross, Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu), Color.AntiqueWhite)
-        ElseIf atyp >= 7 And atyp <= 14 Then
-            im = Image.FromFile(pubIconDir + IO.Path.DirectorySeparatorChar + pubHatchName(atyp - 6, 1))
-            br = New TextureBrush(im)
-        Else
-            br = New SolidBrush(Color.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
+        br = areaBrush(col, atyp, pen, im)
+        If br Is Nothing Then
+            br = New SolidBrush(pen.Color)
             If pubLanguage = 1 Then MsgBox("Fläche: type nicht definiert!", MsgBoxStyle.Critical, "PlotArea") Else MsgBox("Area: type not defined!", MsgBoxStyle.Critical, "PlotArea")
         End If
 
@@ -59,6 +39,31 @@ Partial Module ModulePlotFunctions
 exitPlotArea:
 
     End Sub
+
+    ''' <summary>
+    ''' The fill of area type atyp in colour col (index in pubColors) and the pen of its outline,
+    ''' for the map and the style editor's sample: 0 solid with a white outline, 1 to 6 GDI+
+    ''' hatches over AntiqueWhite, 7 to 14 the hatch bitmaps pubHatchName in pubIconDir (im holds
+    ''' the bitmap while the brush is used), both outlined in the fill colour. Another atyp gives
+    ''' Nothing and the pen in the fill colour.
+    ''' </summary>
+    Function areaBrush(ByVal col As Integer, ByVal atyp As Integer, ByRef pen As Pen, ByRef im As Image) As Brush
+        Dim hatches() As Drawing2D.HatchStyle = {Drawing2D.HatchStyle.DarkVertical, Drawing2D.HatchStyle.DarkHorizontal,
+            Drawing2D.HatchStyle.DarkDownwardDiagonal, Drawing2D.HatchStyle.DarkUpwardDiagonal, Drawing2D.HatchStyle.Cross, Drawing2D.HatchStyle.DiagonalCross}
+        Dim c As Color = Color.FromArgb(pubColors(col).red, pubColors(col).grn, pubColors(col).blu)
+
+        pen = New Pen(c)
+        If atyp = 0 Then
+            pen.Color = Color.White
+            Return New SolidBrush(c)
+        ElseIf atyp >= 1 And atyp <= 6 Then
+            Return New Drawing2D.HatchBrush(hatches(atyp - 1), c, Color.AntiqueWhite)
+        ElseIf atyp >= 7 And atyp <= 14 Then
+            im = Image.FromFile(pubIconDir + IO.Path.DirectorySeparatorChar + pubHatchName(atyp - 6, 1))
+            Return New TextureBrush(im)
+        End If
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' The area filled in its colour on the PDF page, outlined like plotArea (PDFsharp has no
