@@ -228,13 +228,12 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
 
         ' create Schema
         '--------------
-        Dim frmDate As String = frm.Kin.Substring(frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, frm.Kin.IndexOf(".") - frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
+        Dim frmDate As String = frm.Kin.Substring(frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, frm.Kin.IndexOf(".", frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1) - frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
         num = 3  'number of labels
         labelSchema(0) = CStr(num) : labelSchema(1) = "CoordNumber" : labelSchema(2) = "Time" : labelSchema(3) = "Height"
         For i = 1 To num : changePos(i) = False : changeText(i, 1) = "" : changeText(i, 2) = "" : Next
         ' The schema is named after the coordinate file name between the last path separator and
-        ' the first dot, e.g. "C:\net\a.kin" gives "a". A dot in a folder name makes that length
-        ' negative and Substring throws.
+        ' the first dot after it, e.g. "C:\net\a.kin" gives "a".
         saveInfo = saveSchema(parentID, 0, frmDate, labelSchema, changePos, changeText)
         schemaID = saveInfo.classID
 

@@ -62,9 +62,9 @@ Partial Module ModuleDataExchange
                 geomtyp = 3
             End If
             ' Class name is the file name without folder and extension plus the class suffix. For
-            ' example, "C:\data\park.kml" with "Point" gives "parkPoint". The length uses the
-            ' first dot anywhere in the path, so folder names must not contain a dot.
-            filenameshort = filename.Substring(filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1, filename.IndexOf(".") - filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) - 1) & klass
+            ' example, "C:\data\park.kml" with "Point" gives "parkPoint". The name ends at the
+            ' first dot after the last path separator, so a dot in a folder name does not count.
+            filenameshort = filename.Substring(filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1, filename.IndexOf(".", filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1) - filename.LastIndexOf(System.IO.Path.DirectorySeparatorChar) - 1) & klass
             countps = 3
             ' Element 0 holds the field count; the field names follow in 1..countps.
             schArr(0) = CStr(countps)

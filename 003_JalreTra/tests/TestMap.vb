@@ -64,11 +64,12 @@ Public Module TestMap
         Return bmp
     End Function
 
-    ''' <summary>The running fixture's folder for its files (work/fixture class name under the test
-    ''' work directory), made fresh and empty on each call.</summary>
+    ''' <summary>The running fixture's folder for its files (work.d/fixture class name under the test
+    ''' work directory: a folder name with a dot, as a user's may have), made fresh and empty on
+    ''' each call.</summary>
     Public Function FixtureFolder() As String
         Dim name = TestContext.CurrentContext.Test.ClassName
-        Dim dir = Path.Combine(TestContext.CurrentContext.WorkDirectory, "work", name.Substring(name.LastIndexOf("."c) + 1))
+        Dim dir = Path.Combine(TestContext.CurrentContext.WorkDirectory, "work.d", name.Substring(name.LastIndexOf("."c) + 1))
         If Directory.Exists(dir) Then Directory.Delete(dir, True)
         Directory.CreateDirectory(dir)
         Return dir
