@@ -330,7 +330,7 @@ Module ModuleDataEdit
     Public Function changeClassByLayer(ByVal cls As Integer, ByVal layer As Integer) As Long
 
         Dim countElem As Long = 0
-        Dim i, n1, n2, n3, attr As Long
+        Dim i, j, n1, n2, n3, attr As Long
         changeClassByLayer = countElem
 
         ' Punkte
@@ -342,8 +342,11 @@ Module ModuleDataEdit
                 pubPlotData(attr).cls = cls
                 ' attr(0) is the attribute count used as the loop bound by showAttributes and
                 ' saveAttributesFromForm, and it is taken from the new class's aNames(0). Values
-                ' in attr(1…) are not reset.
+                ' in attr(1…) are kept; those never set become empty texts.
                 pubPlotData(attr).attr(0) = pubDataSchema(cls).aNames(0)
+                For j = 1 To CInt(pubPlotData(attr).attr(0))
+                    If pubPlotData(attr).attr(j) Is Nothing Then pubPlotData(attr).attr(j) = ""
+                Next j
 
                 countElem = countElem + 1
             End If
@@ -357,6 +360,9 @@ Module ModuleDataEdit
                 attr = pubPlotLine(i).attr
                 pubPlotData(attr).cls = cls
                 pubPlotData(attr).attr(0) = pubDataSchema(cls).aNames(0)
+                For j = 1 To CInt(pubPlotData(attr).attr(0))
+                    If pubPlotData(attr).attr(j) Is Nothing Then pubPlotData(attr).attr(j) = ""
+                Next j
 
                 countElem = countElem + 1
             End If
@@ -370,6 +376,9 @@ Module ModuleDataEdit
                 attr = pubPlotArea(i).attr
                 pubPlotData(attr).cls = cls
                 pubPlotData(attr).attr(0) = pubDataSchema(cls).aNames(0)
+                For j = 1 To CInt(pubPlotData(attr).attr(0))
+                    If pubPlotData(attr).attr(j) Is Nothing Then pubPlotData(attr).attr(j) = ""
+                Next j
 
                 countElem = countElem + 1
             End If

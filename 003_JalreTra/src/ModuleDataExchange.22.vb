@@ -83,6 +83,8 @@ Partial Module ModuleDataExchange
             klassenID(i) = savesch.classID
             grx = pubCountPoint + 1
             impColNames(0) = CStr(countps)
+            ' No placemark part fills "Any"; its value is an empty text.
+            impColNames(3) = ""
         Next i
 
         klass = ""

@@ -255,6 +255,9 @@ Public Class FileTests
         Assert.AreEqual(before.Replace("T Lake 11.6 48.3;", ""), Shapes())
         Assert.AreEqual(ways, Lines(True))
         Assert.AreEqual("mapPoint Well/Object 1 0 |mapPoint Well/Object 2 0 |mapLine Road/Object 1 0 |mapLine Road/Object 1 0 |mapPoly Lake/Object 1 0 ", Records())
+        ' the imported objects' third value "Any" is empty text: the SVG export checks every value
+        Menu(main.SVGoutToolStripMenuItem, FileIn("kml.svg"), "12")
+        Assert.IsTrue(File.Exists(FileIn("kml.svg")))
     End Sub
 
     <Test>

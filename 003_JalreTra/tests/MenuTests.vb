@@ -206,15 +206,19 @@ Public Class MenuTests
     <Test>
     Public Sub ClassByLayerGivesTheLayersObjectsTheActiveClass()
         Dim main = TownsProject()
+        main.CheckedListBoxClass.SelectedIndex = 1      ' Road, a line class: the point gets no class and keeps none
         Dim p = savePoint("P", 1, 1, 1, 1, 1, True, 0)
-        main.CheckedListBoxClass.SelectedIndex = 1      ' Road, a line class: points stay
         main.AttrClassByLayerToolStripMenuItem.PerformClick()
         Assert.IsNotNull(LastMessage("0 Objects were changed"))
-        pubPlotData(pubPlotPoint(p).attr).cls = 0
         main.CheckedListBoxClass.SelectedIndex = 0
         main.AttrClassByLayerToolStripMenuItem.PerformClick()
         Assert.IsNotNull(LastMessage("1 Objects were changed"))
         Assert.AreEqual(1, pubPlotData(pubPlotPoint(p).attr).cls)
+        ' its new values are empty texts, which the GML export writes
+        Dim gml = Path.Combine(FixtureFolder(), "towns.gml")
+        FileAnswers.Enqueue(gml)
+        main.GML2outToolStripMenuItem.PerformClick()
+        StringAssert.Contains("<gml2:Name></gml2:Name>", IO.File.ReadAllText(gml))
     End Sub
 
     <Test>
