@@ -257,12 +257,8 @@ Partial Module ModuleDataExchange
                                     readGPXdata = False
                                     Exit Function 'wenn abbruchflag gesetzt
                                 End If
-                                luref = 1
-                                cpsav = cpsav + 1
-                                ' pubCountPoint is used as the index of the point just stored by
-                                ' savePoint. Any store between these two calls would attach the
-                                ' attributes to the wrong point.
-                                result = saveData(luref, pubCountPoint, schid, spaltenDat)
+                                ' The point is hidden and has no record of its own; the line that ends
+                                ' here carries its values.
                             Else
                                 j = j + 1
                                 pubImpAreaPoints(2).ID = POKID
@@ -365,7 +361,8 @@ Partial Module ModuleDataExchange
         'Routen
         'Schemadaten bestimmen
         Zeile = 0
-        pidsav = 0
+        ' j counts on through the sections; pidsav keeps its value at this section's start.
+        pidsav = j
         cpsav = pubCountData
 
         Try
@@ -465,9 +462,6 @@ Partial Module ModuleDataExchange
                                 readGPXdata = False
                                 Exit Function 'wenn abbruchflag gesetzt
                             End If
-                            luref = 1
-                            cpsav = cpsav + 1
-                            result = saveData(luref, pubCountPoint, schid, spaltenDat)
                         Else
                             j = j + 1
                             pubImpAreaPoints(1).ID = POKID
@@ -531,7 +525,7 @@ Partial Module ModuleDataExchange
                 Next
             Next
 
-            If j > 0 And COMM <> "x" Then
+            If j > pidsav And COMM <> "x" Then
                 pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXR#" & COMM)
             Else
@@ -552,7 +546,7 @@ Partial Module ModuleDataExchange
         'Waypoints
         'Schemadaten bestimmen
         Zeile = 0
-        pidsav = 0
+        pidsav = j
         cpsav = pubCountData
 
         Try
@@ -644,7 +638,7 @@ Partial Module ModuleDataExchange
                 End If
             Next
 
-            If j > 0 And COMM <> "x" Then
+            If j > pidsav And COMM <> "x" Then
                 pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXW#" & COMM)
             Else

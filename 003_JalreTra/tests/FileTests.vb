@@ -232,6 +232,12 @@ Public Class FileTests
         Menu(main.GPXinToolStripMenuItem, FileIn("way.gpx"), DialogResult.No)
         Assert.AreEqual(before, Lines(True))
         StringAssert.StartsWith("way B13 2 0|way B13 2 0|way Chiemsee 80 0", Records())
+        ' colour by the active class "way" changes its 5 lines only; Limits > Subset lists one import
+        main.ColorByClassToolStripMenuItem.PerformClick()
+        Assert.AreEqual("Color by Object Class | 5 Objects were changed.", LastMessage("Color by Object Class"))
+        main.LimSubsetToolStripMenuItem.PerformClick()
+        Assert.AreEqual(1, frmlimits.ComboBoxLocations.Items.Count)
+        frmlimits.Close()
     End Sub
 
     <Test>
