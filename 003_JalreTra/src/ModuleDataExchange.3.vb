@@ -68,7 +68,6 @@ Partial Module ModuleDataExchange
             id = datax.GetElementsByTagName("ID")
             clsnam = datax.GetElementsByTagName("name")
             For clss = 1 To cx
-                pubDataSchema.Add(clsCont)
                 adda = True
                 ' When no schema exists yet this loop does not run, and the class is added without
                 ' asking.
@@ -94,6 +93,7 @@ Partial Module ModuleDataExchange
                 If Not adda Then
                     Continue For
                 End If
+                pubDataSchema.Add(clsCont)
 
                 ' Only classes that are actually added are counted for the return value.
                 readSchema = readSchema + 1

@@ -157,6 +157,20 @@ Public Class FileTests
         Assert.AreEqual("roads", pubLayer(pubPlotLine(1).layer))
     End Sub
 
+    ''' <summary>Data > Schema > sch.xml import of the saved project's classes into a map that has
+    ''' "Well" already: the duplicate is declined, the two others come in as two classes.</summary>
+    <Test>
+    Public Sub SchemaImportSkipsADeclinedDuplicate()
+        BuildMap()
+        Menu(main.SaveToolStripMenuItem, FileIn("schema.minfo"))
+        NewProject()
+        NewClass(1, "Well", "kind")
+        Menu(main.SchXmlImportToolStripMenuItem, FileIn("schemasch.xml"), DialogResult.No)
+        Assert.AreEqual("XSD Import | 2 Object Classes were imported.", LastMessage("XSD Import"))
+        Assert.AreEqual("Well Road Lake", String.Join(" ", pubDataSchema.Skip(1).Select(Function(c) c.name)))
+        Assert.AreEqual("lanes", pubDataSchema(2).aNames(2))
+    End Sub
+
     <Test>
     Public Sub DxfExportedAndImportedAgain()
         BuildMap()
