@@ -436,9 +436,10 @@ Partial Public Class FormJalreTra
         pubActiveData = 0
         pubZoomState = 0
         pubActiveTopo = 0
-        pubDeleteText = True
         pubActiveDigitzer = 7
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
+        ' After the combo box: choosing its tool 7 (delete element) clears pubDeleteText.
+        pubDeleteText = True
         pubShowAnchors = True
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
 

@@ -221,7 +221,7 @@ Public Class AnalysisTests
     End Sub
 
     <Test>
-    Public Sub ChangeContentAndAngleOfAClickedText()
+    Public Sub ChangeContentAndAngleOfAClickedTextThenDeleteIt()
         Dim main = MainWindow()
         Dim t = saveText("T", 10, 20, "alt", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
         main.TChangeToolStripMenuItem.PerformClick()
@@ -234,6 +234,10 @@ Public Class AnalysisTests
         InputAnswers.Enqueue("45")
         ClickMap(10, 20)
         Assert.AreEqual(45, pubPlotText(t).orient)
+
+        main.TDeleteToolStripMenuItem.PerformClick()
+        ClickMap(10, 20)
+        Assert.IsFalse(pubPlotText(t).activ)
     End Sub
 
     <Test>
