@@ -220,9 +220,9 @@ Partial Module ModuleDataExchange
                 If pubPlotData(X).cls = cls And pubPlotPoint(ii).activ = True Then 'Klassenselektion und Aktivst
                     'Header
                     byteOrderBig = False
-                    ' The offset is taken before the record header, so the index points at the
-                    ' header, not the content.
-                    lngFileLenShape = fsShape.Position
+                    ' The offset, in 16-bit words like all lengths, is taken before the record
+                    ' header, so the index points at the header, not the content.
+                    lngFileLenShape = fsShape.Position \ 2
                     blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, byteOrderBig)
                     blnWrite = writeBytesFromLng(bwShape, recordLenPT, 4, 1, byteOrderBig)
                     'Index
@@ -294,7 +294,7 @@ Partial Module ModuleDataExchange
                     If validMBR Then
                         'Header
                         byteOrderBig = False
-                        lngFileLenShape = fsShape.Position
+                        lngFileLenShape = fsShape.Position \ 2
                         blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, byteOrderBig)
                         blnWrite = writeBytesFromLng(bwShape, recordLenPL, 4, 1, byteOrderBig)
                         'Index
@@ -397,7 +397,7 @@ Partial Module ModuleDataExchange
                     ' 22 + 4 + 88 = 114 words.
                     recordLenPA = 22 + 2 * intCountParts + lngCountXY * 8 'XY-Koordinaten
                     If intCountParts = 1 Or intCountParts > 1 Then 'Außenpolygon
-                        lngFileLenShape = fsShape.Position
+                        lngFileLenShape = fsShape.Position \ 2
                         blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, byteOrderBig)
                         blnWrite = writeBytesFromLng(bwShape, recordLenPA, 4, 1, byteOrderBig)
                         'Index

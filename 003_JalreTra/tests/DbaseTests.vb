@@ -46,6 +46,20 @@ Public Class DbaseTests
         Return result
     End Function
 
+    ''' <summary>The record starts of a .shp, walked by the records' content lengths, and the offsets
+    ''' its .shx gives, both in 16-bit words as the format counts them.</summary>
+    Private Shared Sub AssertIndexFitsTheRecords(ByVal shp As String)
+        Dim big = Function(b() As Byte, i As Integer) BitConverter.ToInt32(b.Skip(i).Take(4).Reverse().ToArray(), 0)
+        Dim main = File.ReadAllBytes(shp), index = File.ReadAllBytes(Path.ChangeExtension(shp, ".shx"))
+        Dim starts As New List(Of Integer)
+        Dim at = 100
+        Do While at < main.Length
+            starts.Add(at \ 2)
+            at += 8 + 2 * big(main, at + 4)
+        Loop
+        CollectionAssert.AreEqual(starts, Enumerable.Range(0, (index.Length - 100) \ 8).Select(Function(k) big(index, 100 + 8 * k)), shp)
+    End Sub
+
     Private Shared Function ClassNamed(ByVal name As String) As Integer
         For c = 1 To pubCountSchema
             If pubDataSchema(c).name = name Then Return c
@@ -76,6 +90,7 @@ Public Class DbaseTests
             main.CheckedListBoxClass.SelectedIndex = ClassNamed(n) - 1
             FileAnswers.Enqueue(Path.Combine(folder, n & ".shp"))
             main.SHPoutToolStripMenuItem.PerformClick()
+            AssertIndexFitsTheRecords(Path.Combine(folder, n & ".shp"))
             If n = "parcels" Then StringAssert.Contains("2 Attributes exported", LastMessage("DBF out"))
         Next
         NewProject()
