@@ -349,6 +349,8 @@ Private Sub ButtonKoordUebernehmen_Click(ByVal sender As System.Object, ByVal e 
 
     ' Koord in DataGridView übernehmen
     '---------------------------------
+    ' Row 0 must be a real row: values written into the grid's new-row line are not kept.
+    If DataGridViewKoord.Rows(0).IsNewRow Then DataGridViewKoord.Rows.Insert(0, 1)
     DataGridViewKoord.Item(0, 0).Value = TextBoxKoordNummer.Text
     DataGridViewKoord.Item(1, 0).Value = TextBoxX.Text
     DataGridViewKoord.Item(2, 0).Value = TextBoxY.Text

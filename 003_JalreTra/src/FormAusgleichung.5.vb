@@ -222,6 +222,8 @@ Partial Public Class FormAusgleichung
             ' number of stored rows.
             countBeob = countBeob + 1
 
+            ' Row 0 must be a real row: values written into the grid's new-row line are not kept.
+            If DataGridViewBeob.Rows(0).IsNewRow Then DataGridViewBeob.Rows.Insert(0, 1)
             If ComboBoxBeobTyp.SelectedIndex = 0 Then
                 DataGridViewBeob.Item(0, 0).Value = "ha"
             ElseIf ComboBoxBeobTyp.SelectedIndex = 1 Then
@@ -418,6 +420,8 @@ Partial Public Class FormAusgleichung
             ' to countOrient, with row 0 left blank for input.
             countOrient = countOrient + 1
 
+            ' Row 0 must be a real row: values written into the grid's new-row line are not kept.
+            If DataGridViewOrient.Rows(0).IsNewRow Then DataGridViewOrient.Rows.Insert(0, 1)
             DataGridViewOrient.Item(0, 0).Value = TextBoxOrientNummer.Text
             DataGridViewOrient.Item(1, 0).Value = TextBoxOrientUnbekannte.Text
 

@@ -114,6 +114,55 @@ Public Class VermausTests
         frm.Close()
     End Sub
 
+    <Test>
+    Public Sub NetTypedIntoTheTabsIsSavedAndAdjusted()
+        NewProject()
+        MainWindow().NetworkAdjustmentToolStripMenuItem.PerformClick()
+        Dim frm = frmnetzaus
+        Dim net = Path.Combine(TestContext.CurrentContext.TestDirectory, "data", "lsqunet", "net2d.")
+        Dim lines = Function(ext As String) File.ReadAllLines(net & ext).Select(Function(l) l.Split(" "c))
+        ' the 2D net of the data files typed in line by line on each tab and saved there
+        For Each f In lines("kin")
+            frm.TextBoxKoordNummer.Text = f(0) : frm.TextBoxY.Text = f(1) : frm.TextBoxX.Text = f(2) : frm.TextBoxH.Text = f(3)
+            frm.ComboBoxKoordStatus.SelectedIndex = CInt(f(4))
+            frm.ButtonKoordUebernehmen.PerformClick()
+        Next
+        FileAnswers.Enqueue(Path.Combine(dir, "typed.kin"))
+        frm.ButtonKoordSpeichern.PerformClick()
+        frm.TabControlErfassung.SelectedIndex = 1
+        ' horizontal distances (from, to) and directions (at, to)
+        For Each f In lines("min")
+            frm.ComboBoxBeobTyp.SelectedIndex = If(f(0) = "hs", 5, 7)
+            If f(0) = "hs" Then frm.TextBoxBeobVon.Text = f(1) Else frm.TextBoxBeobIn.Text = f(1)
+            frm.TextBoxBeobNach.Text = f(2) : frm.TextBoxBeobSigmaOrWert1.Text = f(3) : frm.TextBoxBeobSigmaOrWert2.Text = f(4)
+            frm.ButtonBeobUebernehmen.PerformClick()
+        Next
+        FileAnswers.Enqueue(Path.Combine(dir, "typed.min"))
+        frm.ButtonBeobSpeichern.PerformClick()
+        frm.TabControlErfassung.SelectedIndex = 2
+        For Each f In lines("oin")
+            frm.TextBoxOrientNummer.Text = f(0) : frm.TextBoxOrientUnbekannte.Text = f(1)
+            frm.ButtonOrientUebernehmen.PerformClick()
+        Next
+        FileAnswers.Enqueue(Path.Combine(dir, "typed.oin"))
+        frm.ButtonOrientSpeichern.PerformClick()
+        For Each ext In {"kin", "min", "oin"}
+            Assert.AreEqual(File.ReadAllLines(net & ext), File.ReadAllLines(Path.Combine(dir, "typed." & ext)), ext)
+        Next
+
+        frm.ComboBoxNetzart.SelectedIndex = 1
+        frm.ComboBoxMetrik.SelectedIndex = 3
+        frm.ComboBoxWinkel.SelectedIndex = 3
+        frm.TextBoxDeltaX.Text = "0.0001"
+        frm.TextBoxIterationen.Text = "10"
+        frm.ButtonStart.PerformClick()
+        ' point 4 is truly at N 5380, E 1520
+        Dim p4 = File.ReadAllLines(Path.Combine(dir, "typed.kot")).Select(Function(l) l.Split(" "c)).First(Function(f) f(0) = "4")
+        Assert.AreEqual(5380, Num(p4(1)), 0.005)
+        Assert.AreEqual(1520, Num(p4(2)), 0.005)
+        frm.Close()
+    End Sub
+
     Private Shared ReadOnly TrueNet As Double(,) = {{1000, 1000, 100}, {1000, 1600, 110}, {1450, 1150, 120}, {1380, 1520, 105}}
 
     Private Function Dist(a As Integer, b As Integer) As Double
