@@ -90,7 +90,7 @@ Public Class FormContour
         SchichtStufen = 2 ^ (ComboBoxThreeshold.SelectedIndex + 1)
         Kontrast = 1 / (ComboBoxKontrast.SelectedIndex + 1)
 
-        If classIndex = 0 Or nameIndex = 0 Then
+        If classIndex <= 0 Or nameIndex <= 0 Then
             If pubLanguage = 1 Then
                 MsgBox("Bitte Objektart und dann Attribut wählen, " & _
                        "das die Höhen-Information enthält!", vbInformation, _

@@ -148,14 +148,15 @@ Public Class FormContourLines
         decide = RadioButtonStorage.Checked
 
 
-        ' Index 0 is the "-----" placeholder, not a real class or attribute.
-        If (fromClass = 0 Or fromAttr = 0) Then
+        ' Index 0 is the "-----" placeholder and -1 means nothing chosen; neither is a real class
+        ' or attribute.
+        If (fromClass <= 0 Or fromAttr <= 0) Then
             If (pubLanguage = ModuleGlobal.eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Bitte Objektart und dann Attribut wählen, das die Höhen-Information enthält!", MsgBoxStyle.Information, "Höhen-Information")
             Else
                 MsgBox("Please choose Object Class and then Attribute which contains Height Information!", MsgBoxStyle.Information, "Height Information")
             End If
-        ElseIf (toClass = 0 Or toAttr = 0) Then
+        ElseIf (toClass <= 0 Or toAttr <= 0) Then
             If (pubLanguage = ModuleGlobal.eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Bitte Objektart und dann Attribut wählen, das die Höhen-Information enthält!", MsgBoxStyle.Information, "Speicherort")
             Else

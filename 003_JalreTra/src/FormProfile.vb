@@ -129,7 +129,7 @@ Public Class FormProfile
 
         ' Test of correct values
         ' ======================
-        If classnr = 0 Or attrnr = 0 Then
+        If classnr <= 0 Or attrnr <= 0 Then
             If pubLanguage = 1 Then
                 MsgBox("Bitte Objektart und dann Attribut wählen, das die Höhen-Information enthält!", MsgBoxStyle.Information, "Höhen-Information")
             Else

@@ -385,9 +385,15 @@ Public Class MenuTests
         main.ContourLinesCalcToolStripMenuItem.PerformClick()
         Assert.IsTrue(frmcontlin.Visible)
         With frmcontlin
-            .ComboBoxFromClass.SelectedIndex = 1 : .ComboBoxFromAttrName.SelectedIndex = 2
-            .ComboBoxToClass.SelectedIndex = 2 : .ComboBoxToAttrName.SelectedIndex = 1
+            .ComboBoxFromClass.SelectedIndex = 1 : .ComboBoxToClass.SelectedIndex = 2
             .ComboBoxMethode.SelectedIndex = 1                    ' inverse distance
+            ' the height attribute, then the destination attribute left unchosen
+            .ButtonCalculate.PerformClick()
+            Assert.IsNotNull(LastMessage("Height Information | Please choose Object Class and then Attribute"))
+            .ComboBoxFromAttrName.SelectedIndex = 2
+            .ButtonCalculate.PerformClick()
+            Assert.IsNotNull(LastMessage("Destination | Please choose Object Class and then Attribute"))
+            .ComboBoxToAttrName.SelectedIndex = 1
             .RadioButtonStorage.Checked = True
             .ButtonCalculate.PerformClick()
             StringAssert.EndsWith(" Contour Lines generated!", .LabelResult.Text)

@@ -708,8 +708,10 @@ Public Class ViewTests
         Dim form = frmcontour
         Try
             form.ComboBoxClass.SelectedIndex = heights
-            form.ComboBoxAttrName.SelectedIndex = 1
             form.ComboBoxMethode.SelectedIndex = 0
+            form.ButtonBerechne.PerformClick()
+            Assert.IsNotNull(LastMessage("and then Attribute"), "attribute left unchosen")
+            form.ComboBoxAttrName.SelectedIndex = 1
             form.ButtonBerechne.PerformClick()
             Assert.IsTrue(pubPlotContourLevels)
             Dim low = math2scrn(40, 20), high = math2scrn(42, 22)
@@ -747,8 +749,11 @@ Public Class ViewTests
             Assert.AreEqual(CStr(poly), form.ButtonPickLine.Text)
 
             form.ComboBoxClass.SelectedIndex = heights
-            form.ComboBoxAttrName.SelectedIndex = 1
             form.ComboBoxMethode.SelectedIndex = 0
+            form.TextBoxResolution.Text = "1000000"
+            form.ButtonBerechne.PerformClick()
+            Assert.IsNotNull(LastMessage("and then Attribute"), "attribute left unchosen")
+            form.ComboBoxAttrName.SelectedIndex = 1
             ' 1000 km is about 9 degrees: samples at 0, 9, ..., 36 and 40 on the first line, at 0,
             ' 9 and 15 on the second.
             form.TextBoxResolution.Text = "1000000"
