@@ -203,7 +203,9 @@ Module ModuleGridFunctions
                 posMathB.x = pubPlotPoint(locID02).x
                 posMathB.y = pubPlotPoint(locID02).y
 
-                distLine = Sqrt((posMathB.x - posMathA.x) ^ 2 + (posMathB.y - posMathA.y) ^ 2)
+                ' Measured as linLength is, so that the line lengths add up to the frame width.
+                distLine = calDistInKM(posMathA.x, posMathA.y, posMathB.x, posMathB.y) * 1000
+                If ModuleBaseGeod.pubCRSMainUnit = 1 Then distLine = distLine / 40030173.59204114 * 360
 
                 ' Samples fall at multiples of linResolution; the end point, which the last
                 ' multiple usually falls short of, is handled after the loop.

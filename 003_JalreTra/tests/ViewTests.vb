@@ -754,11 +754,16 @@ Public Class ViewTests
             form.ButtonBerechne.PerformClick()
             Assert.IsNotNull(LastMessage("and then Attribute"), "attribute left unchosen")
             form.ComboBoxAttrName.SelectedIndex = 1
-            ' 1000 km is about 9 degrees: samples at 0, 9, ..., 36 and 40 on the first line, at 0,
-            ' 9 and 15 on the second.
+            ' 1000 km is about 9 degrees: samples at 0, 9, ..., 36 and 38.6 (40 degrees at latitude
+            ' 15) on the first line, at 0, 9 and 15 on the second.
             form.TextBoxResolution.Text = "1000000"
+            Dim bmp As New Bitmap(form.PictureBoxProfile.Width, form.PictureBoxProfile.Height)
+            GetType(FormProfile).GetField("locgr", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, Graphics.FromImage(bmp))
             form.ButtonBerechne.PerformClick()
             Assert.AreEqual("9 Points interpolated!", form.LabelResult.Text)
+            ' the vertical at the end point (60, 30) stands on the frame's right edge
+            Dim edge = bmp.Width - pubProfileSCR.rand
+            Assert.Greater(Enumerable.Range(0, bmp.Height).Count(Function(v) bmp.GetPixel(edge, v).ToArgb() <> Color.White.ToArgb()), 50)
             Assert.AreEqual(100.0, pubProfileMAT.ymin, "nearest height at the start")
             Assert.AreEqual(150.0, pubProfileMAT.ymax)
 
