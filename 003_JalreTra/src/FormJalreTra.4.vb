@@ -732,6 +732,8 @@ Partial Public Class FormJalreTra
         pubZoomState = 0
         pubActiveVK = 0
         pubActiveTopo = mode
+        ' No result is drawn until this analysis has run.
+        pubTopoDone = False
         LabelToolFunction.Text = pubTopoAnalyse(mode)
         frmtopo = Nothing
         frmtopo = New FormTopoAnalyse
