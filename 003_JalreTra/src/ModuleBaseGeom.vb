@@ -46,7 +46,7 @@ Module ModuleBaseGeom
     End Structure
     Public Structure mgisOGS
         Dim index As Long
-        Dim dist As Integer
+        Dim dist As Double
         Dim tAE As Double
         Dim inAE As Boolean
     End Structure

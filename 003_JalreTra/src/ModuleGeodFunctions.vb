@@ -3782,10 +3782,9 @@ Module ModuleGeodFunctions
     End Function
 
     ''' <summary>
-    ''' Perpendicular offset of point 3 from the line A–E. The arguments are Integer, so fractional
-    ''' coordinates are rounded on the call.
+    ''' Perpendicular offset of point 3 from the line A–E.
     ''' </summary>
-    Function orthogs(ByVal yA As Integer, ByVal xA As Integer, ByVal yE As Integer, ByVal xE As Integer, ByVal y3 As Integer, ByVal x3 As Integer) As mgisOGS
+    Function orthogs(ByVal yA As Double, ByVal xA As Double, ByVal yE As Double, ByVal xE As Double, ByVal y3 As Double, ByVal x3 As Double) As mgisOGS
         ' Orthogonalabstand eines Punktes von der Linie A-E
         Dim dyAE, dxAE, dy3, dx3, ri, tAE, tA3, k, dist, sAE, sAF, sEF As Double
         Dim side, xF, yF As Double
@@ -3846,8 +3845,7 @@ Module ModuleGeodFunctions
         Else
             result.inAE = False
         End If
-        ' The signed distance is rounded to a whole number.
-        result.dist = CInt(dist)
+        result.dist = dist
         ' The direction is converted from gon to degrees: 100 gon becomes 90.
         result.tAE = tAE * 180 / 200
         Return result

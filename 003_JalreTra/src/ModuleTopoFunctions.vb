@@ -1445,9 +1445,7 @@ Module ModuleTopoFunctions
         num = 0
         For point0 = 1 To pubCountPoint
             If pubPlotPoint(point0).activ Then
-                ' CInt rounds every coordinate to a whole number, so fractional degrees are lost.
-                ' It throws OverflowException for values outside the Integer range.
-                stPoint = orthogs(CInt(Orte.x(point1)), CInt(Orte.y(point1)), CInt(Orte.x(point2)), CInt(Orte.y(point2)), CInt(Orte.x(point0)), CInt(Orte.y(point0)))
+                stPoint = orthogs(Orte.x(point1), Orte.y(point1), Orte.x(point2), Orte.y(point2), Orte.x(point0), Orte.y(point0))
 
                 If (verkOp = -2 Or verkOp = -1) Then
                     If Math.Abs(stPoint.dist) <= pufferInput.dist And _
@@ -1608,7 +1606,7 @@ Module ModuleTopoFunctions
         ' As in calPointBuffer, this second pass clears hidden points and sets the final pcount.
         For point0 = 1 To pubCountPoint
             If pubPlotPoint(point0).activ And pubPlotPoint(point0).vis Then
-                stPoint = orthogs(CInt(Orte.x(point1)), CInt(Orte.y(point1)), CInt(Orte.x(point2)), CInt(Orte.y(point2)), CInt(Orte.x(point0)), CInt(Orte.y(point0)))
+                stPoint = orthogs(Orte.x(point1), Orte.y(point1), Orte.x(point2), Orte.y(point2), Orte.x(point0), Orte.y(point0))
 
                 If (verkOp = -2 Or verkOp = -1) Then
                     If Math.Abs(stPoint.dist) <= pufferInput.dist And _

@@ -102,6 +102,41 @@ Public Class MenuTests
         IO.File.Delete(file)
     End Sub
 
+    ' In degrees and after a routing run (no buffer run yet, as after the start): Line Buffer
+    ' opens without drawing another analysis's result, and the buffer of 0.6 around the road
+    ' (0, 0.4)-(1, 0.4) takes its ends and P 0.55 away, not Q 0.7 and R 0.65 away.
+    <Test>
+    Public Sub LineBufferAfterRoutingMeasuresInDegrees()
+        Dim main = TownsProject()
+        Dim a = Town("A", 0, 0.4), b = Town("B", 1, 0.4), p = Town("P", 0.5, 0.95)
+        Town("Q", 0.5, -0.3) : Town("R", 0.3, -0.25)
+        main.CheckedListBoxClass.SelectedIndex = 1
+        saveLine("R", a, b, 0, 0, 0, 0, 1, 1, 1, True, 0, 0)
+        main.ButtonFit.PerformClick()
+        main.TopoCreateToolStripMenuItem.PerformClick()
+        main.RoutingToolStripMenuItem.PerformClick()
+        frmtopo.ButtonElem1.PerformClick() : ClickMap(0, 0.4)
+        frmtopo.ButtonElem2.PerformClick() : ClickMap(1, 0.4)
+        frmtopo.ButtonBerechne.PerformClick()
+        frmtopo.Close()
+        Puffer = New mgisTOPObuffer
+        main.LineBufferToolStripMenuItem.PerformClick()
+        Drawn()
+        With frmtopo
+            .ButtonElem1.PerformClick() : ClickMap(0.5, 0.4)
+            .TextBoxDistanz1.Text = "0.6"
+            .ComboBoxRelation1.SelectedIndex = 0
+            .ButtonBerechne.PerformClick()
+            Assert.AreEqual("3|1", .LabelPunkte2.Text & "|" & .LabelLinien2.Text)
+            Assert.IsTrue(Puffer.pIDs(p))
+            .Close()
+        End With
+        main.TopoEndToolStripMenuItem.PerformClick()
+        For Each report In {"Routing.html", "Puffer.html"}
+            IO.File.Delete(Path.Combine(Application.StartupPath, report))
+        Next
+    End Sub
+
     <Test>
     Public Sub ReferenceSystemsAreSetAndUsedByAnImport()
         Dim main = MainWindow()
