@@ -15,7 +15,7 @@ Partial Module ModuleDataExchange
     Public Function readOpenCartoDBxml(ByVal filename As String, ByVal testident As Boolean) As Boolean
         Dim ocdbDoc As New XmlDocument
         Dim feature, child As XmlNode
-        Dim grtyp, countAttr, n, k As Integer
+        Dim grtyp, countAttr, n, k, theme, kind, psize As Integer
         Dim tag, extTag, msg As String
         Dim coordX, coordY As String
         Dim geographic As Boolean
@@ -135,7 +135,12 @@ Partial Module ModuleDataExchange
                 If testident Then isIn = testPoint(normPoi(1).x, normPoi(1).y) Else isIn = 0
                 If isIn = 0 Then
                     countP = countP + 1
-                    savePoint("P-OCDB#" & extTag & "_" & CStr(countP), normPoi(1).x, normPoi(1).y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
+                    ' a code "<theme><kind>" (2001: peaks, kind 1) within the theme's icon rows takes
+                    ' the size 100 + that row, which plotPointIcon draws as the row's icon
+                    psize = pubActivePSize : k = Array.IndexOf(names, "code")
+                    If k > 0 Then theme = Val(Left(values(k), 1)) : kind = Val(Mid(values(k), 2))
+                    If k > 0 AndAlso kind >= 1 And kind <= pubIconIndex(theme, 2) Then psize = 100 + pubIconIndex(theme, 1) + kind - 1
+                    savePoint("P-OCDB#" & extTag & "_" & CStr(countP), normPoi(1).x, normPoi(1).y, pubActiveColor, psize, pubActiveLayer, True, 0)
                     If pubStopImport Then GoTo importAbort
                     saveData(1, pubCountPoint, classIDs(tag), values)
                 End If
