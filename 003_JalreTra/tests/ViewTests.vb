@@ -694,6 +694,41 @@ Public Class ViewTests
         End Try
     End Sub
 
+    ''' <summary>The atlas peaks and sanctuaries carry the size of their kind's icon row (Summit 10,
+    ''' Christianity 2), and the file the Icon Manager gives the Summit row is drawn at a peak.</summary>
+    <Test>
+    Public Sub AtlasPeaksAndSanctuariesAreDrawnThroughTheirIconRows()
+        NewProject()
+        Dim main = MainWindow()
+        main.AtlasViewerToolStripMenuItem.PerformClick()
+        frmatlasview.Close()
+        Dim named = Function(name As String) Enumerable.Range(1, CInt(pubCountPoint)).First(Function(i) pubPlotPoint(i).vis AndAlso pubPlotData(pubPlotPoint(i).attr).attr(2) = name)
+        Dim peak = named("Matterhorn")
+        Assert.AreEqual({110, 102}, {pubPlotPoint(peak).size, pubPlotPoint(named("Einsiedeln")).size})
+
+        Dim iconDir = pubIconDir, summit = pubIconName(10, 1)
+        pubIconDir = FixtureFolder()
+        Using red As New Bitmap(16, 16)
+            Graphics.FromImage(red).Clear(Color.Red)
+            red.Save(Path.Combine(pubIconDir, "red.bmp"), Imaging.ImageFormat.Bmp)
+        End Using
+        Dim p = math2scrn(pubPlotPoint(peak).x, pubPlotPoint(peak).y)
+        Try
+            main.IconManagerToolStripMenuItem.PerformClick()
+            frmiconman.ComboBoxThema.SelectedIndex = 1
+            frmiconman.ComboBoxAttribut.SelectedIndex = 0
+            frmiconman.ComboBoxIconFile.SelectedItem = "red.bmp"
+            frmiconman.ButtonSaveAssign.PerformClick()
+            frmiconman.Close()
+            Assert.AreEqual(Color.Red.ToArgb(), Drawn().GetPixel(p.u, p.v).ToArgb(), "the Summit row's file")
+            main.IconsOffToolStripMenuItem.PerformClick()
+            Assert.AreNotEqual(Color.Red.ToArgb(), Drawn().GetPixel(p.u, p.v).ToArgb(), "a plain symbol")
+        Finally
+            pubIconDir = iconDir
+            pubIconName(10, 1) = summit
+        End Try
+    End Sub
+
     ' ------------------------------------------------------------------ Heights
 
     <Test>
