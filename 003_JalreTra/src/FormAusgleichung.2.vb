@@ -151,6 +151,8 @@ Partial Public Class FormAusgleichung
 
         ' Tabelle löschen
         DataGridViewKoord.Rows.Clear()
+        ' Row 0 must be a real row: values written into the grid's new-row line are not kept.
+        DataGridViewKoord.Rows.Insert(0, 1)
 
         ' FreeFile returns a file number that is not in use, for the FileOpen, EOF, LineInput and
         ' FileClose calls.

@@ -27,6 +27,8 @@ Partial Public Class FormAusgleichung
         ' The grid is emptied only after a file was chosen, so a cancelled dialog keeps the
         ' previous entries.
         DataGridViewOrient.Rows.Clear()
+        ' Row 0 must be a real row: values written into the grid's new-row line are not kept.
+        DataGridViewOrient.Rows.Insert(0, 1)
 
         Dim File As Integer
         ' FreeFile returns an unused file number. FileClose below releases it, on both the normal
@@ -52,8 +54,7 @@ Partial Public Class FormAusgleichung
                 DataGridViewOrient.Item(0, 0).Value = punkt(0)
                 DataGridViewOrient.Item(1, 0).Value = punkt(1)
                 ' Inserting an empty row at index 0 pushes the just-filled row down, so the grid
-                ' lists entries in reverse file order with a blank row on top. Writing to row 0
-                ' relies on that row existing even right after Rows.Clear.
+                ' lists entries in reverse file order with a blank row on top.
                 DataGridViewOrient.Rows.Insert(0, 1)
             Else
                 If pubLanguage = 1 Then
@@ -102,6 +103,8 @@ Partial Public Class FormAusgleichung
         RichTextBoxBeobachtungen.Text = OpenFileDialog1.FileName
         RichTextBoxBeobachtungen.BackColor = System.Drawing.Color.White
         DataGridViewBeob.Rows.Clear()
+        ' Row 0 must be a real row: values written into the grid's new-row line are not kept.
+        DataGridViewBeob.Rows.Insert(0, 1)
 
         Dim File As Integer
         File = FreeFile()

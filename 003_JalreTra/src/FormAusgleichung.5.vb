@@ -352,14 +352,14 @@ Partial Public Class FormAusgleichung
             For x = countBeob To 1 Step -1
                 ' The Von field is read into tgtto (column 2) and the Nach field into tgtfrom
                 ' (column 3), so the output writes Von before Nach.
-                kind = DataGridViewBeob.Item(0, x).Value.ToString
-                point = DataGridViewBeob.Item(1, x).Value.ToString
-                tgtto = DataGridViewBeob.Item(2, x).Value.ToString
-                tgtfrom = DataGridViewBeob.Item(3, x).Value.ToString
+                kind = CStr(DataGridViewBeob.Item(0, x).Value)
+                point = CStr(DataGridViewBeob.Item(1, x).Value)
+                tgtto = CStr(DataGridViewBeob.Item(2, x).Value)
+                tgtfrom = CStr(DataGridViewBeob.Item(3, x).Value)
                 ' Commas become points so the file always uses a point as the decimal separator,
                 ' whichever separator IsNumeric accepted on input.
-                value = DataGridViewBeob.Item(4, x).Value.ToString.Replace(",", ".")
-                sigma = DataGridViewBeob.Item(5, x).Value.ToString.Replace(",", ".")
+                value = Replace(CStr(DataGridViewBeob.Item(4, x).Value), ",", ".")
+                sigma = Replace(CStr(DataGridViewBeob.Item(5, x).Value), ",", ".")
                 If kind = "ha" Then
                     ' Only one value is written for "ha", so the empty second field of index 0 and
                     ' the disabled one of index 2 never reach the file.

@@ -59,6 +59,13 @@ Public Class VermausTests
         frm.ButtonBeobachtungen.PerformClick()
         FileAnswers.Enqueue(Path.Combine(dir, "net2d.oin"))
         frm.ButtonOrientierungen.PerformClick()
+        ' saved over the loaded files from the tabs, they come out unchanged
+        For Each t In {(0, frm.ButtonKoordSpeichern, "net2d.kin"), (1, frm.ButtonBeobSpeichern, "net2d.min"), (2, frm.ButtonOrientSpeichern, "net2d.oin")}
+            frm.TabControlErfassung.SelectedIndex = t.Item1
+            FileAnswers.Enqueue(Path.Combine(dir, t.Item3))
+            t.Item2.PerformClick()
+            Assert.AreEqual(File.ReadAllLines(Path.Combine(TestContext.CurrentContext.TestDirectory, "data", "lsqunet", t.Item3)), File.ReadAllLines(Path.Combine(dir, t.Item3)), t.Item3)
+        Next
         frm.ComboBoxNetzart.SelectedIndex = 1
         frm.ComboBoxMetrik.SelectedIndex = 3
         frm.ComboBoxWinkel.SelectedIndex = 3
