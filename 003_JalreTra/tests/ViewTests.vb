@@ -785,7 +785,6 @@ Public Class ViewTests
 
             form.ComboBoxClass.SelectedIndex = heights
             form.ComboBoxMethode.SelectedIndex = 0
-            form.TextBoxResolution.Text = "1000000"
             form.ButtonBerechne.PerformClick()
             Assert.IsNotNull(LastMessage("and then Attribute"), "attribute left unchosen")
             form.ComboBoxAttrName.SelectedIndex = 1
