@@ -330,7 +330,7 @@ Module ModuleDataEdit
     Public Function changeClassByLayer(ByVal cls As Integer, ByVal layer As Integer) As Long
 
         Dim countElem As Long = 0
-        Dim i, j, n1, n2, n3, attr As Long
+        Dim i, n1, n2, n3, attr As Long
         changeClassByLayer = countElem
 
         ' Punkte
@@ -339,14 +339,7 @@ Module ModuleDataEdit
         For i = 1 To n3
             If pubPlotPoint(i).activ And pubPlotPoint(i).vis And pubPlotPoint(i).layer = layer And pubDataSchema(cls).grtyp = 1 Then
                 attr = pubPlotPoint(i).attr
-                pubPlotData(attr).cls = cls
-                ' attr(0) is the attribute count used as the loop bound by showAttributes and
-                ' saveAttributesFromForm, and it is taken from the new class's aNames(0). Values
-                ' in attr(1…) are kept; those never set become empty texts.
-                pubPlotData(attr).attr(0) = pubDataSchema(cls).aNames(0)
-                For j = 1 To CInt(pubPlotData(attr).attr(0))
-                    If pubPlotData(attr).attr(j) Is Nothing Then pubPlotData(attr).attr(j) = ""
-                Next j
+                setDataClass(attr, cls)
 
                 countElem = countElem + 1
             End If
@@ -358,11 +351,7 @@ Module ModuleDataEdit
         For i = 1 To n2
             If pubPlotLine(i).activ And pubPlotLine(i).vis And pubPlotLine(i).layer = layer And pubDataSchema(cls).grtyp = 2 Then
                 attr = pubPlotLine(i).attr
-                pubPlotData(attr).cls = cls
-                pubPlotData(attr).attr(0) = pubDataSchema(cls).aNames(0)
-                For j = 1 To CInt(pubPlotData(attr).attr(0))
-                    If pubPlotData(attr).attr(j) Is Nothing Then pubPlotData(attr).attr(j) = ""
-                Next j
+                setDataClass(attr, cls)
 
                 countElem = countElem + 1
             End If
@@ -374,11 +363,7 @@ Module ModuleDataEdit
         For i = 1 To n1
             If pubPlotArea(i).activ And pubPlotArea(i).vis And pubPlotArea(i).layer = layer And pubDataSchema(cls).grtyp = 3 Then
                 attr = pubPlotArea(i).attr
-                pubPlotData(attr).cls = cls
-                pubPlotData(attr).attr(0) = pubDataSchema(cls).aNames(0)
-                For j = 1 To CInt(pubPlotData(attr).attr(0))
-                    If pubPlotData(attr).attr(j) Is Nothing Then pubPlotData(attr).attr(j) = ""
-                Next j
+                setDataClass(attr, cls)
 
                 countElem = countElem + 1
             End If
@@ -386,6 +371,20 @@ Module ModuleDataEdit
         Return countElem
 
     End Function   ' changeClassByLayer
+
+    ''' <summary>
+    ''' Gives record attr the class cls. attr(0) is the attribute count used as the loop bound by
+    ''' showAttributes and saveAttributesFromForm, and it is taken from the new class's aNames(0).
+    ''' Values in attr(1…) are kept; those never set become empty texts.
+    ''' </summary>
+    Private Sub setDataClass(ByVal attr As Long, ByVal cls As Integer)
+        Dim j As Integer
+        pubPlotData(attr).cls = cls
+        pubPlotData(attr).attr(0) = pubDataSchema(cls).aNames(0)
+        For j = 1 To CInt(pubPlotData(attr).attr(0))
+            If pubPlotData(attr).attr(j) Is Nothing Then pubPlotData(attr).attr(j) = ""
+        Next j
+    End Sub
 
     ''' <summary>
     ''' Moves active points, lines and areas of class cls to layer. Returns the number moved.
