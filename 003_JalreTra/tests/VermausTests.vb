@@ -40,6 +40,17 @@ Public Class VermausTests
         Return File.ReadAllLines(v.Kaus).Select(Function(l) l.Split(" "c)).First(Function(f) f(0) = nr)
     End Function
 
+    ''' <summary>Starts the form's adjustment as a 2D net with sigmas in mm and mgon, to 0.0001 in at
+    ''' most 10 iterations.</summary>
+    Private Sub Start2D(frm As FormAusgleichung)
+        frm.ComboBoxNetzart.SelectedIndex = 1
+        frm.ComboBoxMetrik.SelectedIndex = 3
+        frm.ComboBoxWinkel.SelectedIndex = 3
+        frm.TextBoxDeltaX.Text = "0.0001"
+        frm.TextBoxIterationen.Text = "10"
+        frm.ButtonStart.PerformClick()
+    End Sub
+
     <Test>
     Public Sub NetworkAdjustmentRunsFromTheSurveyingMenu()
         NewProject()
@@ -66,15 +77,10 @@ Public Class VermausTests
             t.Item2.PerformClick()
             Assert.AreEqual(File.ReadAllLines(Path.Combine(TestContext.CurrentContext.TestDirectory, "data", "lsqunet", t.Item3)), File.ReadAllLines(Path.Combine(dir, t.Item3)), t.Item3)
         Next
-        frm.ComboBoxNetzart.SelectedIndex = 1
-        frm.ComboBoxMetrik.SelectedIndex = 3
-        frm.ComboBoxWinkel.SelectedIndex = 3
         frm.TextBoxGewichtseinheit.Text = "1000"
-        frm.TextBoxDeltaX.Text = "0.0001"
-        frm.TextBoxIterationen.Text = "10"
         frm.CheckBoxUebernehmen.Checked = True
         Dim points = pubCountPoint
-        frm.ButtonStart.PerformClick()
+        Start2D(frm)
 
         Dim finished = If(pubLanguage = 1, "Ausgleichung beendet,", "Adjustment finished,")
         StringAssert.StartsWith(finished, frm.RichTextBoxStatus.Text)
@@ -156,13 +162,7 @@ Public Class VermausTests
         For Each ext In {"kin", "min", "oin"}
             Assert.AreEqual(File.ReadAllLines(net & ext), File.ReadAllLines(Path.Combine(dir, "typed." & ext)), ext)
         Next
-
-        frm.ComboBoxNetzart.SelectedIndex = 1
-        frm.ComboBoxMetrik.SelectedIndex = 3
-        frm.ComboBoxWinkel.SelectedIndex = 3
-        frm.TextBoxDeltaX.Text = "0.0001"
-        frm.TextBoxIterationen.Text = "10"
-        frm.ButtonStart.PerformClick()
+        Start2D(frm)
         ' point 4 is truly at N 5380, E 1520
         Dim p4 = File.ReadAllLines(Path.Combine(dir, "typed.kot")).Select(Function(l) l.Split(" "c)).First(Function(f) f(0) = "4")
         Assert.AreEqual(5380, Num(p4(1)), 0.005)
