@@ -103,7 +103,7 @@ Partial Module ModuleDataExchange
 
                 pubDataSchema(pubCountSchema).grtyp = clk.Item(clss - 1).InnerText
 
-                pubDataSchema(pubCountSchema).ID = id.Item(clss - 1).InnerText
+                pubDataSchema(pubCountSchema).ID = pubCountSchema
 
                 pubDataSchema(pubCountSchema).name = clsnam.Item(clss - 1).InnerText
 

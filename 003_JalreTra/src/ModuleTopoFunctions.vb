@@ -1973,7 +1973,7 @@ Module ModuleTopoFunctions
                             fak2 = 111.19444444444444
                         End If
 
-                        distAE(p1) = Math.Sqrt(((Orte.x(pidref1(p1)) - Orte.xo(p)) * fak1) ^ 2 + (Orte.y(pidref1(p1)) - Orte.y(p)) ^ 2) * fak2
+                        distAE(p1) = Math.Sqrt(((Orte.xo(pidref1(p1)) - Orte.xo(p)) * fak1) ^ 2 + (Orte.y(pidref1(p1)) - Orte.y(p)) ^ 2) * fak2
                         distout(p1) = Replace(Format(distAE(p1), "0.000"), ",", ".")
                     Next p1
 

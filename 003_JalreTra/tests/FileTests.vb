@@ -158,17 +158,26 @@ Public Class FileTests
     End Sub
 
     ''' <summary>Data > Schema > sch.xml import of the saved project's classes into a map that has
-    ''' "Well" already: the duplicate is declined, the two others come in as two classes.</summary>
+    ''' "Spring" and "Well" already: the duplicate is declined, the two others come in as two
+    ''' classes after them, and a project with an area of the last one opens again.</summary>
     <Test>
     Public Sub SchemaImportSkipsADeclinedDuplicate()
         BuildMap()
         Menu(main.SaveToolStripMenuItem, FileIn("schema.minfo"))
         NewProject()
+        NewClass(1, "Spring", "depth")
         NewClass(1, "Well", "kind")
         Menu(main.SchXmlImportToolStripMenuItem, FileIn("schemasch.xml"), DialogResult.No)
         Assert.AreEqual("XSD Import | 2 Object Classes were imported.", LastMessage("XSD Import"))
-        Assert.AreEqual("Well Road Lake", String.Join(" ", pubDataSchema.Skip(1).Select(Function(c) c.name)))
-        Assert.AreEqual("lanes", pubDataSchema(2).aNames(2))
+        Assert.AreEqual("Spring Well Road Lake", String.Join(" ", pubDataSchema.Skip(1).Select(Function(c) c.name)))
+        Assert.AreEqual("lanes", pubDataSchema(3).aNames(2))
+        saveData(3, Area({12.0, 48.0, 12.5, 48.0, 12.25, 48.5}, 5), 4, {"2", "Chiemsee", "80"})
+        Menu(main.SaveToolStripMenuItem, FileIn("imported.minfo"))
+        NewProject()
+        Menu(main.OpenToolStripMenuItem, FileIn("imported.minfo"))
+        Assert.AreEqual("Spring Well Road Lake", String.Join(" ", pubDataSchema.Skip(1).Select(Function(c) c.name)))
+        Assert.AreEqual("depth|kind|ref lanes|name area", String.Join("|", pubDataSchema.Skip(1).Select(Function(c) String.Join(" ", c.aNames.Skip(1).Take(CInt(c.aNames(0)))))))
+        Assert.AreEqual("Lake Chiemsee 80", Records())
     End Sub
 
     <Test>

@@ -104,26 +104,27 @@ Public Class MenuTests
 
     ' In degrees and after a routing run (no buffer run yet, as after the start): Line Buffer
     ' opens without drawing another analysis's result, and the buffer of 0.6 around the road
-    ' (0, 0.4)-(1, 0.4) takes its ends and P 0.55 away, not Q 0.7 and R 0.65 away.
+    ' (2, 0.4)-(3, 0.4) takes its ends and P 0.55 away, not Q 0.7 and R 0.65 away; the report
+    ' lists the road's start 0 km away.
     <Test>
     Public Sub LineBufferAfterRoutingMeasuresInDegrees()
         Dim main = TownsProject()
-        Dim a = Town("A", 0, 0.4), b = Town("B", 1, 0.4), p = Town("P", 0.5, 0.95)
-        Town("Q", 0.5, -0.3) : Town("R", 0.3, -0.25)
+        Dim a = Town("A", 2, 0.4), b = Town("B", 3, 0.4), p = Town("P", 2.5, 0.95)
+        Town("Q", 2.5, -0.3) : Town("R", 2.3, -0.25)
         main.CheckedListBoxClass.SelectedIndex = 1
         saveLine("R", a, b, 0, 0, 0, 0, 1, 1, 1, True, 0, 0)
         main.ButtonFit.PerformClick()
         main.TopoCreateToolStripMenuItem.PerformClick()
         main.RoutingToolStripMenuItem.PerformClick()
-        frmtopo.ButtonElem1.PerformClick() : ClickMap(0, 0.4)
-        frmtopo.ButtonElem2.PerformClick() : ClickMap(1, 0.4)
+        frmtopo.ButtonElem1.PerformClick() : ClickMap(2, 0.4)
+        frmtopo.ButtonElem2.PerformClick() : ClickMap(3, 0.4)
         frmtopo.ButtonBerechne.PerformClick()
         frmtopo.Close()
         Puffer = New mgisTOPObuffer
         main.LineBufferToolStripMenuItem.PerformClick()
         Drawn()
         With frmtopo
-            .ButtonElem1.PerformClick() : ClickMap(0.5, 0.4)
+            .ButtonElem1.PerformClick() : ClickMap(2.5, 0.4)
             .TextBoxDistanz1.Text = "0.6"
             .ComboBoxRelation1.SelectedIndex = 0
             .ButtonBerechne.PerformClick()
@@ -132,6 +133,7 @@ Public Class MenuTests
             .Close()
         End With
         main.TopoEndToolStripMenuItem.PerformClick()
+        StringAssert.Contains("<th>" & a & "</th><th>0.000</th>", IO.File.ReadAllText(Path.Combine(Application.StartupPath, "Puffer.html")))
         For Each report In {"Routing.html", "Puffer.html"}
             IO.File.Delete(Path.Combine(Application.StartupPath, report))
         Next
