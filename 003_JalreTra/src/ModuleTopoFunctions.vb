@@ -1997,7 +1997,7 @@ Module ModuleTopoFunctions
                             fak1 = Math.Cos((Orte.y(pidref1(p1)) + cenLine.y) / 2 * Math.PI / 180)
                             fak2 = 111.19444444444444
                         End If
-                        distAE(p1) = Math.Sqrt(((Orte.x(pidref1(p1)) - cenLine.x) * fak1) ^ 2 + (Orte.y(pidref1(p1)) - cenLine.y) ^ 2) * fak2
+                        distAE(p1) = Math.Sqrt(((Orte.xo(pidref1(p1)) - cenLine.x) * fak1) ^ 2 + (Orte.y(pidref1(p1)) - cenLine.y) ^ 2) * fak2
                         distout(p1) = Replace(Format(distAE(p1), "0.000"), ",", ".")
                     Next p1
 

@@ -105,7 +105,7 @@ Public Class MenuTests
     ' In degrees and after a routing run (no buffer run yet, as after the start): Line Buffer
     ' opens without drawing another analysis's result, and the buffer of 0.6 around the road
     ' (2, 0.4)-(3, 0.4) takes its ends and P 0.55 away, not Q 0.7 and R 0.65 away; the report
-    ' lists the road's start 0 km away.
+    ' lists the road's start 0 km away and its middle 0.5° of longitude away.
     <Test>
     Public Sub LineBufferAfterRoutingMeasuresInDegrees()
         Dim main = TownsProject()
@@ -133,7 +133,9 @@ Public Class MenuTests
             .Close()
         End With
         main.TopoEndToolStripMenuItem.PerformClick()
-        StringAssert.Contains("<th>" & a & "</th><th>0.000</th>", IO.File.ReadAllText(Path.Combine(Application.StartupPath, "Puffer.html")))
+        Dim html = IO.File.ReadAllText(Path.Combine(Application.StartupPath, "Puffer.html"))
+        StringAssert.Contains("<th>" & a & "</th><th>0.000</th>", html)
+        StringAssert.Contains("<th>1</th><th>55.596</th>", html, "the road's middle")
         For Each report In {"Routing.html", "Puffer.html"}
             IO.File.Delete(Path.Combine(Application.StartupPath, report))
         Next
