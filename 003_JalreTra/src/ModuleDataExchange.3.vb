@@ -19,7 +19,6 @@ Partial Module ModuleDataExchange
         Dim n As Integer
         Dim cls As Xml.XmlNodeList
         Dim actsch As Xml.XmlNodeList
-        Dim id As Xml.XmlNodeList
         Dim clsnam As Xml.XmlNodeList
         Dim clss As Long
         Dim atrs As Long
@@ -65,7 +64,6 @@ Partial Module ModuleDataExchange
             ' element, so the tags must appear in the same order and count.
             actsch = datax.GetElementsByTagName("activ")
             clk = datax.GetElementsByTagName("grtyp")
-            id = datax.GetElementsByTagName("ID")
             clsnam = datax.GetElementsByTagName("name")
             For clss = 1 To cx
                 adda = True
@@ -155,7 +153,6 @@ Partial Module ModuleDataExchange
 
         cls = Nothing
         actsch = Nothing
-        id = Nothing
         clsnam = Nothing
         attName = Nothing
         attx = Nothing
