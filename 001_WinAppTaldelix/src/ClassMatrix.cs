@@ -204,9 +204,11 @@ namespace WinAppTaldelix
                 for (i = 1; i <= n; i++)
                 {
                     // When the pivot is zero, row i is swapped with the first later row that has a
-                    // nonzero entry in this column.
+                    // nonzero entry in this column. If none exists the matrix is singular and the
+                    // method returns with the flag set to 0.
                     if (A[i, i] == 0)
                     {
+                        l = 0;
                         for (int j = i; j <= n; j++)
                         {
                             if (A[j, i] != 0)
@@ -214,6 +216,11 @@ namespace WinAppTaldelix
                                 l = j;
                                 break;
                             }
+                        }
+                        if (l == 0)
+                        {
+                            M2[0, 0] = 0;
+                            return M2;
                         }
                         for (int j = i; j <= 2 * n; j++)
                         {
