@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The main window's menu items of issue 7, each through its PerformClick, and the surveying
+''' The main window's menu items, each through its PerformClick, and the surveying
 ''' forms' computations through their own buttons.
 ''' </summary>
 <TestFixture>
