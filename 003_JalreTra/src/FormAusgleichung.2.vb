@@ -125,7 +125,7 @@ Partial Public Class FormAusgleichung
 
     Private Sub ButtonKoordinaten_Click(sender As System.Object, e As System.EventArgs) Handles ButtonKoordinaten.Click
 
-        Dim nrows, k As Integer
+        Dim fileNum, k As Integer
         Dim wortsplit() As String
         Dim zeile As String
 
@@ -156,14 +156,14 @@ Partial Public Class FormAusgleichung
 
         ' FreeFile returns a file number that is not in use, for the FileOpen, EOF, LineInput and
         ' FileClose calls.
-        nrows = FreeFile() ' Dateiverweiser besorgen.
+        fileNum = FreeFile() ' Dateiverweiser besorgen.
 
-        FileOpen(nrows, RichTextBoxKoordinaten.Text, OpenMode.Input) '' öffnen zum Lesen
+        FileOpen(fileNum, RichTextBoxKoordinaten.Text, OpenMode.Input) '' öffnen zum Lesen
         ' The counter is reset on every load because the table was just cleared.
         countKoord = 0
-        Do While Not EOF(nrows)   ' Zeilen lesen.
+        Do While Not EOF(fileNum)   ' Zeilen lesen.
 
-            zeile = LineInput(nrows)
+            zeile = LineInput(fileNum)
 
             ' Splitting on a single space means doubled spaces produce empty entries and tabs are
             ' not separators, so such lines fail the five-field check below.
@@ -196,7 +196,7 @@ Partial Public Class FormAusgleichung
             End If
         Loop
         ' This is also reached after Exit Do, so the file is closed on a format error.
-        FileClose(nrows)   ' Datei schließen.	
+        FileClose(fileNum)   ' Datei schließen.	
 
         If pubLanguage = 1 Then
             LabelKoordCounter.Text = Me.countKoord & " Punkte"

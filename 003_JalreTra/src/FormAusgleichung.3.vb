@@ -35,7 +35,7 @@ Partial Public Class FormAusgleichung
         ' and the error path.
         File = FreeFile()
         FileOpen(File, RichTextBoxOrientierungen.Text, OpenMode.Input)
-        Dim punkt() As String
+        Dim felder() As String
         Dim zeile As String
         ' The count is a form field and keeps the last loaded number until the next successful
         ' dialog.
@@ -45,14 +45,14 @@ Partial Public Class FormAusgleichung
             ' The split is on single spaces only, so two spaces in a row give an empty field and
             ' change the count. For example, "5  0.01" has 3 fields and is rejected. Tabs are not
             ' separators.
-            punkt = zeile.Split(CChar(" "))
-            ' Split always returns at least one element, so punkt(0) exists. An empty line gives
+            felder = zeile.Split(CChar(" "))
+            ' Split always returns at least one element, so felder(0) exists. An empty line gives
             ' one empty field and counts as a format error. A trailing blank line therefore stops
             ' loading with the error message.
-            If punkt.Count = 2 And IsNumeric(punkt(0)) Then
+            If felder.Count = 2 And IsNumeric(felder(0)) Then
                 countOrient = countOrient + 1
-                DataGridViewOrient.Item(0, 0).Value = punkt(0)
-                DataGridViewOrient.Item(1, 0).Value = punkt(1)
+                DataGridViewOrient.Item(0, 0).Value = felder(0)
+                DataGridViewOrient.Item(1, 0).Value = felder(1)
                 ' Inserting an empty row at index 0 pushes the just-filled row down, so the grid
                 ' lists entries in reverse file order with a blank row on top.
                 DataGridViewOrient.Rows.Insert(0, 1)
@@ -109,101 +109,101 @@ Partial Public Class FormAusgleichung
         Dim File As Integer
         File = FreeFile()
         FileOpen(File, RichTextBoxBeobachtungen.Text, OpenMode.Input)
-        Dim punkt() As String
+        Dim felder() As String
         Dim zeile As String
         countBeob = 0
         Do While Not EOF(File)
             zeile = LineInput(File)
-            punkt = zeile.Split(CChar(" "))
+            felder = zeile.Split(CChar(" "))
             ' The code in field 0 picks the layout, and the field count must match exactly. Only
             ' the fields named in IsNumeric are checked; the rest go into the grid unchecked as
             ' text.
-            If punkt(0) = "ha" AndAlso punkt.Count = 3 AndAlso IsNumeric(punkt(1)) Then
+            If felder(0) = "ha" AndAlso felder.Count = 3 AndAlso IsNumeric(felder(1)) Then
                 ' Höhendifferenz
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(1, 0).Value = punkt(1)
-                DataGridViewBeob.Item(4, 0).Value = punkt(2)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(1, 0).Value = felder(1)
+                DataGridViewBeob.Item(4, 0).Value = felder(2)
                 DataGridViewBeob.Rows.Insert(0, 1)
-            ElseIf punkt(0) = "la" AndAlso punkt.Count = 4 AndAlso IsNumeric(punkt(1)) Then
+            ElseIf felder(0) = "la" AndAlso felder.Count = 4 AndAlso IsNumeric(felder(1)) Then
                 ' Streckenmessung
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(1, 0).Value = punkt(1)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(1, 0).Value = felder(1)
                 ' Example: "la 12 100.5 0.003" puts la in column 0, 12 in column 1, 100.5 in
                 ' column 4 and 0.003 in column 5. Columns 2 and 3 stay empty.
-                DataGridViewBeob.Item(4, 0).Value = punkt(2)
-                DataGridViewBeob.Item(5, 0).Value = punkt(3)
+                DataGridViewBeob.Item(4, 0).Value = felder(2)
+                DataGridViewBeob.Item(5, 0).Value = felder(3)
                 DataGridViewBeob.Rows.Insert(0, 1)
-            ElseIf punkt(0) = "hu" AndAlso (punkt.Count = 5 Or punkt.Count = 6) AndAlso IsNumeric(punkt(1)) AndAlso IsNumeric(punkt(2)) Then
+            ElseIf felder(0) = "hu" AndAlso (felder.Count = 5 Or felder.Count = 6) AndAlso IsNumeric(felder(1)) AndAlso IsNumeric(felder(2)) Then
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
                 ' With 5 fields column 1 stays empty. With 6 fields the last field goes into
                 ' column 1, ahead of the other values.
-                If punkt.Count = 6 Then
-                    DataGridViewBeob.Item(1, 0).Value = punkt(5)
+                If felder.Count = 6 Then
+                    DataGridViewBeob.Item(1, 0).Value = felder(5)
                 End If
-                DataGridViewBeob.Item(2, 0).Value = punkt(1)
-                DataGridViewBeob.Item(3, 0).Value = punkt(2)
-                DataGridViewBeob.Item(4, 0).Value = punkt(3)
-                DataGridViewBeob.Item(5, 0).Value = punkt(4)
+                DataGridViewBeob.Item(2, 0).Value = felder(1)
+                DataGridViewBeob.Item(3, 0).Value = felder(2)
+                DataGridViewBeob.Item(4, 0).Value = felder(3)
+                DataGridViewBeob.Item(5, 0).Value = felder(4)
                 DataGridViewBeob.Rows.Insert(0, 1)
-            ElseIf punkt(0) = "hs" AndAlso punkt.Count = 5 AndAlso IsNumeric(punkt(1)) AndAlso IsNumeric(punkt(2)) Then
+            ElseIf felder(0) = "hs" AndAlso felder.Count = 5 AndAlso IsNumeric(felder(1)) AndAlso IsNumeric(felder(2)) Then
                 ' Distanzmessung (schräg) Horizontal
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(2, 0).Value = punkt(1)
-                DataGridViewBeob.Item(3, 0).Value = punkt(2)
-                DataGridViewBeob.Item(4, 0).Value = punkt(3)
-                DataGridViewBeob.Item(5, 0).Value = punkt(4)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(2, 0).Value = felder(1)
+                DataGridViewBeob.Item(3, 0).Value = felder(2)
+                DataGridViewBeob.Item(4, 0).Value = felder(3)
+                DataGridViewBeob.Item(5, 0).Value = felder(4)
                 DataGridViewBeob.Rows.Insert(0, 1)
-            ElseIf punkt(0) = "rs" AndAlso punkt.Count = 5 AndAlso IsNumeric(punkt(1)) AndAlso IsNumeric(punkt(2)) Then
+            ElseIf felder(0) = "rs" AndAlso felder.Count = 5 AndAlso IsNumeric(felder(1)) AndAlso IsNumeric(felder(2)) Then
                 ' Distanzmessung (schräg)
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(2, 0).Value = punkt(1)
-                DataGridViewBeob.Item(3, 0).Value = punkt(2)
-                DataGridViewBeob.Item(4, 0).Value = punkt(3)
-                DataGridViewBeob.Item(5, 0).Value = punkt(4)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(2, 0).Value = felder(1)
+                DataGridViewBeob.Item(3, 0).Value = felder(2)
+                DataGridViewBeob.Item(4, 0).Value = felder(3)
+                DataGridViewBeob.Item(5, 0).Value = felder(4)
                 DataGridViewBeob.Rows.Insert(0, 1)
-            ElseIf punkt(0) = "hr" AndAlso punkt.Count = 5 AndAlso IsNumeric(punkt(1)) AndAlso IsNumeric(punkt(2)) Then
+            ElseIf felder(0) = "hr" AndAlso felder.Count = 5 AndAlso IsNumeric(felder(1)) AndAlso IsNumeric(felder(2)) Then
                 ' rechtwinkliges dr
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(1, 0).Value = punkt(1)
-                DataGridViewBeob.Item(3, 0).Value = punkt(2)
-                DataGridViewBeob.Item(4, 0).Value = punkt(3)
-                DataGridViewBeob.Item(5, 0).Value = punkt(4)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(1, 0).Value = felder(1)
+                DataGridViewBeob.Item(3, 0).Value = felder(2)
+                DataGridViewBeob.Item(4, 0).Value = felder(3)
+                DataGridViewBeob.Item(5, 0).Value = felder(4)
                 DataGridViewBeob.Rows.Insert(0, 1)
 
-            ElseIf punkt(0) = "rw" AndAlso punkt.Count = 5 AndAlso IsNumeric(punkt(1)) AndAlso IsNumeric(punkt(2)) Then
+            ElseIf felder(0) = "rw" AndAlso felder.Count = 5 AndAlso IsNumeric(felder(1)) AndAlso IsNumeric(felder(2)) Then
                 ' Horizontalwinkel
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(1, 0).Value = punkt(1)
-                DataGridViewBeob.Item(3, 0).Value = punkt(2)
-                DataGridViewBeob.Item(4, 0).Value = punkt(3)
-                DataGridViewBeob.Item(5, 0).Value = punkt(4)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(1, 0).Value = felder(1)
+                DataGridViewBeob.Item(3, 0).Value = felder(2)
+                DataGridViewBeob.Item(4, 0).Value = felder(3)
+                DataGridViewBeob.Item(5, 0).Value = felder(4)
                 DataGridViewBeob.Rows.Insert(0, 1)
-            ElseIf punkt(0) = "zd" AndAlso punkt.Count = 5 AndAlso IsNumeric(punkt(1)) AndAlso IsNumeric(punkt(2)) Then
+            ElseIf felder(0) = "zd" AndAlso felder.Count = 5 AndAlso IsNumeric(felder(1)) AndAlso IsNumeric(felder(2)) Then
                 ' Zenitdistanz
                 countBeob = countBeob + 1
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(1, 0).Value = punkt(1)
-                DataGridViewBeob.Item(3, 0).Value = punkt(2)
-                DataGridViewBeob.Item(4, 0).Value = punkt(3)
-                DataGridViewBeob.Item(5, 0).Value = punkt(4)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(1, 0).Value = felder(1)
+                DataGridViewBeob.Item(3, 0).Value = felder(2)
+                DataGridViewBeob.Item(4, 0).Value = felder(3)
+                DataGridViewBeob.Item(5, 0).Value = felder(4)
                 DataGridViewBeob.Rows.Insert(0, 1)
-            ElseIf punkt(0) = "hw" AndAlso punkt.Count = 6 AndAlso IsNumeric(punkt(1)) AndAlso IsNumeric(punkt(2)) AndAlso IsNumeric(punkt(3)) Then
+            ElseIf felder(0) = "hw" AndAlso felder.Count = 6 AndAlso IsNumeric(felder(1)) AndAlso IsNumeric(felder(2)) AndAlso IsNumeric(felder(3)) Then
                 ' Lageplanwinkel
                 countBeob = countBeob + 1
                 ' This is the only code that fills all six columns and needs three numeric fields.
-                DataGridViewBeob.Item(0, 0).Value = punkt(0)
-                DataGridViewBeob.Item(1, 0).Value = punkt(1)
-                DataGridViewBeob.Item(2, 0).Value = punkt(2)
-                DataGridViewBeob.Item(3, 0).Value = punkt(3)
-                DataGridViewBeob.Item(4, 0).Value = punkt(4)
-                DataGridViewBeob.Item(5, 0).Value = punkt(5)
+                DataGridViewBeob.Item(0, 0).Value = felder(0)
+                DataGridViewBeob.Item(1, 0).Value = felder(1)
+                DataGridViewBeob.Item(2, 0).Value = felder(2)
+                DataGridViewBeob.Item(3, 0).Value = felder(3)
+                DataGridViewBeob.Item(4, 0).Value = felder(4)
+                DataGridViewBeob.Item(5, 0).Value = felder(5)
                 DataGridViewBeob.Rows.Insert(0, 1)
             Else
                 If pubLanguage = 1 Then

@@ -3,12 +3,10 @@ Partial Class FormAusgleichung
 
 Private Function changeExtension(ByVal pathFile As String, ByVal newExt As String, ByVal extLength As Integer) As String
 
-    Dim newFile As String
     ' Precondition: the path ends in an extension of exactly extLength characters. The dot stays,
     ' so "C:\net\a.kin" with "kot" and 3 gives "C:\net\a.kot". A path shorter than extLength makes
     ' Substring throw.
-    newFile = pathFile.Substring(0, pathFile.Length - extLength) & newExt
-    Return newFile
+    Return pathFile.Substring(0, pathFile.Length - extLength) & newExt
 
 End Function
 
@@ -102,53 +100,53 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
 
     ' Parse follows the current culture and throws on non-numeric text. These parses run outside
     ' the Try below, so such input ends the handler with an unhandled exception.
-    Dim frm As New WinAppTaldelix.Vermaus
+    Dim netAdj As New WinAppTaldelix.Vermaus
 
-    frm.Kin = RichTextBoxKoordinaten.Text
-    frm.Bin = RichTextBoxBeobachtungen.Text
-    frm.Oin = RichTextBoxOrientierungen.Text
+    netAdj.Kin = RichTextBoxKoordinaten.Text
+    netAdj.Bin = RichTextBoxBeobachtungen.Text
+    netAdj.Oin = RichTextBoxOrientierungen.Text
     ' Output files go next to their inputs. Report and graphic are named after the observation
     ' file.
-    frm.Kaus = changeExtension(frm.Kin, "kot", 3)
-    frm.Baus = changeExtension(frm.Bin, "mot", 3)
+    netAdj.Kaus = changeExtension(netAdj.Kin, "kot", 3)
+    netAdj.Baus = changeExtension(netAdj.Bin, "mot", 3)
     ' The orientation file is optional. Without it the output is a bare file name with no
     ' directory.
     If RichTextBoxOrientierungen.Text = "-" Then
-        frm.Oaus = "lSquNet.oot"
+        netAdj.Oaus = "lSquNet.oot"
     Else
-        frm.Oaus = changeExtension(frm.Oin, "oot", 3)
+        netAdj.Oaus = changeExtension(netAdj.Oin, "oot", 3)
     End If
-    frm.report = changeExtension(frm.Bin, "htm", 3)
-    frm.graphik = changeExtension(frm.Bin, "svg", 3)
+    netAdj.report = changeExtension(netAdj.Bin, "htm", 3)
+    netAdj.graphik = changeExtension(netAdj.Bin, "svg", 3)
     ' The first entry gives 1; DD is also the row stride per point in CoordsAdj.
-    frm.DD = (ComboBoxNetzart.SelectedIndex + 1)
-    frm.E0 = Double.Parse(TextBoxGewichtseinheit.Text)
-    frm.KK = Double.Parse(TextBoxRefraktion.Text)
-    Dim frmExp As Integer
-    frmExp = ComboBoxMetrik.SelectedIndex + 1
+    netAdj.DD = (ComboBoxNetzart.SelectedIndex + 1)
+    netAdj.E0 = Double.Parse(TextBoxGewichtseinheit.Text)
+    netAdj.KK = Double.Parse(TextBoxRefraktion.Text)
+    Dim metricExp As Integer
+    metricExp = ComboBoxMetrik.SelectedIndex + 1
     ' FM = 10^(index): index 0 gives 1, 1 gives 10, 2 gives 100, 3 gives 1000, and later entries
     ' give 0.001. With nothing selected, index -1 gives 0.1.
-    If frmExp < 5 Then
-        frm.FM = 1 / 10 * (10 ^ frmExp)
+    If metricExp < 5 Then
+        netAdj.FM = 1 / 10 * (10 ^ metricExp)
     Else
-        frm.FM = 0.001  ' E-3
+        netAdj.FM = 0.001  ' E-3
     End If
     ' Same scale as FM: index 0 gives 1, 1 gives 10, 2 gives 100, and no selection gives 0.1.
-    frm.FW = 1 / 10 * (10 ^ (ComboBoxWinkel.SelectedIndex + 1))
-    frm.S00 = Double.Parse(TextBoxVarianzfaktor.Text)
-    frm.Sdx = Double.Parse(TextBoxDeltaX.Text)
-    frm.Miter = Integer.Parse(TextBoxIterationen.Text)
-    frm.Rege = CheckBoxRegewichtung.Checked
-    frm.FR = Double.Parse(TextBoxRegeFaktor.Text)
-    frm.Iter = 0
-    frm.Stop = False
+    netAdj.FW = 1 / 10 * (10 ^ (ComboBoxWinkel.SelectedIndex + 1))
+    netAdj.S00 = Double.Parse(TextBoxVarianzfaktor.Text)
+    netAdj.Sdx = Double.Parse(TextBoxDeltaX.Text)
+    netAdj.Miter = Integer.Parse(TextBoxIterationen.Text)
+    netAdj.Rege = CheckBoxRegewichtung.Checked
+    netAdj.FR = Double.Parse(TextBoxRegeFaktor.Text)
+    netAdj.Iter = 0
+    netAdj.Stop = False
     ' Starts Delta_x above Sdx, e.g. Sdx 0.001 gives 0.002.
-    frm.Delta_x = 2 * frm.Sdx
+    netAdj.Delta_x = 2 * netAdj.Sdx
 
     Try
         ' Any exception from the adjustment only sets the status text and leaves the map
         ' untouched.
-        succ = frm.in_verm(pubLanguage)
+        succ = netAdj.in_verm(pubLanguage)
     Catch
         If pubLanguage = 1 Then
             RichTextBoxStatus.Text = "Fehler" & vbCrLf & "Runtime Error in DLL. Bitte Eingaben überprüfen (Dateien/Maske)!"
@@ -158,27 +156,27 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End Try
     ' Status and markers are shown even when succ is False. Only storing below depends on succ.
-    RichTextBoxStatus.Text = frm.Status & ", " & frm.Iter & " Iteration(s)" & vbCrLf & frm.Fehler
+    RichTextBoxStatus.Text = netAdj.Status & ", " & netAdj.Iter & " Iteration(s)" & vbCrLf & netAdj.Fehler
 
     ' plot blue marker for unknown points
     '-------------------------------------
-    For i As Integer = 1 To frm.CoordsCnt
+    For i As Integer = 1 To netAdj.CoordsCnt
         ' Row layout per point i: in 3D, rows 3i-2 (y), 3i-1 (x) and 3i (height), so point 2 uses
         ' rows 4, 5, 6. In 2D, rows 2i-1 (y) and 2i (x). The second value of each point becomes
         ' the map x.
-        If frm.DD = 3 Then
-            newPoint.x = frm.CoordsAdj((frm.DD * i) - 1, 1)
-            newPoint.y = frm.CoordsAdj((frm.DD * i) - 2, 1)
+        If netAdj.DD = 3 Then
+            newPoint.x = netAdj.CoordsAdj((netAdj.DD * i) - 1, 1)
+            newPoint.y = netAdj.CoordsAdj((netAdj.DD * i) - 2, 1)
         Else
-            newPoint.x = frm.CoordsAdj(frm.DD * i, 1)
-            newPoint.y = frm.CoordsAdj((frm.DD * i) - 1, 1)
+            newPoint.x = netAdj.CoordsAdj(netAdj.DD * i, 1)
+            newPoint.y = netAdj.CoordsAdj((netAdj.DD * i) - 1, 1)
         End If
         sysPoint = math2scrn(newPoint.x, newPoint.y)
         setMarker(sysPoint.u, sysPoint.v, True)
     Next i
 
     ' A 1D net has no map position, so points are stored only for 2D and 3D.
-    If CheckBoxUebernehmen.Checked = True And succ = True And frm.DD >= 2 Then
+    If CheckBoxUebernehmen.Checked = True And succ = True And netAdj.DD >= 2 Then
 
         Dim labelSchema() As String, changePos() As Boolean, changeText(,) As String, vals() As String
         Dim saveInfo As mgisSAVESCH
@@ -189,25 +187,25 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         ReDim changePos(5), changeText(5, 2), vals(5)
         saveInfo = Nothing
 
-        Dim strTime As String
+        Dim strDate As String
         Dim strZeit As String
         Dim adjLayer As String
         Dim layerID As Integer
         Dim i As Integer
         Dim schemaID As Long
         Dim num As Integer
-        Dim hDoc As Date
+        Dim curDate As Date
         Dim zTime As Date
         Dim parentID As Integer
         Dim elemID As Long
         Dim testID As Long
         Dim FirstSave As Boolean
-        Dim ImpAreaCounter As Long
+        Dim pointCounter As Long
 
         FirstSave = True
-        hDoc = Date.Today
+        curDate = Date.Today
         ' Day, month, hour, minute and second are not zero-padded.
-        strTime = hDoc.Day & "." & hDoc.Month & "." & hDoc.Year
+        strDate = curDate.Day & "." & curDate.Month & "." & curDate.Year
         zTime = Now
         strZeit = zTime.Hour & ":" & zTime.Minute & ":" & zTime.Second
 
@@ -228,13 +226,13 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
 
         ' create Schema
         '--------------
-        Dim frmDate As String = frm.Kin.Substring(frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, frm.Kin.IndexOf(".", frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1) - frm.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
+        Dim schemaName As String = netAdj.Kin.Substring(netAdj.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, netAdj.Kin.IndexOf(".", netAdj.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1) - netAdj.Kin.LastIndexOf(IO.Path.DirectorySeparatorChar) - 1)
         num = 3  'number of labels
         labelSchema(0) = CStr(num) : labelSchema(1) = "CoordNumber" : labelSchema(2) = "Time" : labelSchema(3) = "Height"
         For i = 1 To num : changePos(i) = False : changeText(i, 1) = "" : changeText(i, 2) = "" : Next
         ' The schema is named after the coordinate file name between the last path separator and
         ' the first dot after it, e.g. "C:\net\a.kin" gives "a".
-        saveInfo = saveSchema(parentID, 0, frmDate, labelSchema, changePos, changeText)
+        saveInfo = saveSchema(parentID, 0, schemaName, labelSchema, changePos, changeText)
         schemaID = saveInfo.classID
 
         elemID = pubCountPoint + 1
@@ -243,22 +241,22 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         '-------------------------------------------------------------------------
         vals(0) = CStr(num)
 
-        For i = 1 To frm.CoordsCnt
+        For i = 1 To netAdj.CoordsCnt
 
             ' Same row layout as the marker loop above. In 3D the height comes from row 3i.
-            If frm.DD = 3 Then
-                newPoint.X = frm.CoordsAdj((frm.DD * i) - 1, 1)
-                newPoint.Y = frm.CoordsAdj((frm.DD * i) - 2, 1)
+            If netAdj.DD = 3 Then
+                newPoint.X = netAdj.CoordsAdj((netAdj.DD * i) - 1, 1)
+                newPoint.Y = netAdj.CoordsAdj((netAdj.DD * i) - 2, 1)
             Else
-                newPoint.X = frm.CoordsAdj(frm.DD * i, 1)
-                newPoint.Y = frm.CoordsAdj((frm.DD * i) - 1, 1)
+                newPoint.X = netAdj.CoordsAdj(netAdj.DD * i, 1)
+                newPoint.Y = netAdj.CoordsAdj((netAdj.DD * i) - 1, 1)
             End If
 
 
-            vals(1) = CStr(frm.CoordsNum(i))
-            vals(2) = strTime & " " & strZeit
-            If frm.DD = 3 Then
-                vals(3) = frm.CoordsAdj((frm.DD * i), 1).ToString
+            vals(1) = netAdj.CoordsNum(i)
+            vals(2) = strDate & " " & strZeit
+            If netAdj.DD = 3 Then
+                vals(3) = netAdj.CoordsAdj((netAdj.DD * i), 1).ToString
             Else
                 vals(3) = ""
             End If
@@ -276,15 +274,15 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
             If testID = 0 Then
                 ' The counter also advances for reused points, so names have gaps. If point 2
                 ' already exists, the new ones are P-LSQUNET_1 and P-LSQUNET_3.
-                ImpAreaCounter = ImpAreaCounter + 1
+                pointCounter = pointCounter + 1
                 ' Only slot 1 is used; each point overwrites the previous one.
-                ModuleGlobal.pubImpAreaPoints(1).ID = savePoint("P-LSQUNET_" & ImpAreaCounter, newPoint.X, newPoint.Y, pubActiveColor, 2, layerID, True, 0)
+                ModuleGlobal.pubImpAreaPoints(1).ID = savePoint("P-LSQUNET_" & pointCounter, newPoint.X, newPoint.Y, pubActiveColor, 2, layerID, True, 0)
                 ModuleGlobal.pubImpAreaPoints(1).old = False
                 parentID = 1
                 elemID = elemID + 1
                 succ = saveData(parentID, pubCountPoint, schemaID, vals)
             Else
-                ImpAreaCounter = ImpAreaCounter + 1
+                pointCounter = pointCounter + 1
                 ModuleGlobal.pubImpAreaPoints(1).ID = testID
                 ModuleGlobal.pubImpAreaPoints(1).old = True
             End If

@@ -316,8 +316,8 @@ Partial Public Class FormAusgleichung
 
         Dim kind As String
         Dim point As String
-        Dim tgtto As String
-        Dim tgtfrom As String
+        Dim ptVon As String
+        Dim ptNach As String
         Dim value As String
         Dim sigma As String
         Dim x As Integer
@@ -350,12 +350,10 @@ Partial Public Class FormAusgleichung
             ' them to the file in the order they were entered. The loop relies on countBeob
             ' matching the number of filled rows below the blank row 0.
             For x = countBeob To 1 Step -1
-                ' The Von field is read into tgtto (column 2) and the Nach field into tgtfrom
-                ' (column 3), so the output writes Von before Nach.
                 kind = CStr(DataGridViewBeob.Item(0, x).Value)
                 point = CStr(DataGridViewBeob.Item(1, x).Value)
-                tgtto = CStr(DataGridViewBeob.Item(2, x).Value)
-                tgtfrom = CStr(DataGridViewBeob.Item(3, x).Value)
+                ptVon = CStr(DataGridViewBeob.Item(2, x).Value)
+                ptNach = CStr(DataGridViewBeob.Item(3, x).Value)
                 ' Commas become points so the file always uses a point as the decimal separator,
                 ' whichever separator IsNumeric accepted on input.
                 value = Replace(CStr(DataGridViewBeob.Item(4, x).Value), ",", ".")
@@ -371,22 +369,22 @@ Partial Public Class FormAusgleichung
                     ' When it is empty the trailing field is left off rather than written as an
                     ' empty token.
                     If point = "" Then
-                        PrintLine(Datei1, kind & " " & tgtto & " " & tgtfrom & " " & value & " " & sigma)
+                        PrintLine(Datei1, kind & " " & ptVon & " " & ptNach & " " & value & " " & sigma)
                     Else
-                        PrintLine(Datei1, kind & " " & tgtto & " " & tgtfrom & " " & value & " " & sigma & " " & point)
+                        PrintLine(Datei1, kind & " " & ptVon & " " & ptNach & " " & value & " " & sigma & " " & point)
                     End If
                 ElseIf kind = "hs" Then
-                    PrintLine(Datei1, kind & " " & tgtto & " " & tgtfrom & " " & value & " " & sigma)
+                    PrintLine(Datei1, kind & " " & ptVon & " " & ptNach & " " & value & " " & sigma)
                 ElseIf kind = "rs" Then
-                    PrintLine(Datei1, kind & " " & tgtto & " " & tgtfrom & " " & value & " " & sigma)
+                    PrintLine(Datei1, kind & " " & ptVon & " " & ptNach & " " & value & " " & sigma)
                 ElseIf kind = "hr" Then
-                    PrintLine(Datei1, kind & " " & point & " " & tgtfrom & " " & value & " " & sigma)
+                    PrintLine(Datei1, kind & " " & point & " " & ptNach & " " & value & " " & sigma)
                 ElseIf kind = "rw" Then
-                    PrintLine(Datei1, kind & " " & point & " " & tgtfrom & " " & value & " " & sigma)
+                    PrintLine(Datei1, kind & " " & point & " " & ptNach & " " & value & " " & sigma)
                 ElseIf kind = "zd" Then
-                    PrintLine(Datei1, kind & " " & point & " " & tgtfrom & " " & value & " " & sigma)
+                    PrintLine(Datei1, kind & " " & point & " " & ptNach & " " & value & " " & sigma)
                 ElseIf kind = "hw" Then
-                    PrintLine(Datei1, kind & " " & point & " " & tgtto & " " & tgtfrom & " " & value & " " & sigma)
+                    PrintLine(Datei1, kind & " " & point & " " & ptVon & " " & ptNach & " " & value & " " & sigma)
                 End If
             Next
 
