@@ -20,15 +20,15 @@ Partial Public Class FormJalreTra
         ' set on its first click, on its second click.
         Static o As ModuleBaseGeom.mgisPOINTUV
         ' Ordinary Dim locals are reset to 0 or Nothing on every call. The "nothing found" tests
-        ' below rely on ID, ID2, IDa and di starting at 0.
+        ' below rely on ID, ID2, IDa and IDt starting at 0.
         Dim mPS As ModuleBaseGeom.mgisPOINTUV, ls As ModuleBaseGeom.mgisINDICES, mAE As ModuleBaseGeom.mgisOGS
-        Dim Pick3(ModuleGlobal.pubCheckListDim) As ModuleBaseGeom.mgisOGS
-        Dim ppo(ModuleGlobal.pubSizeIDref) As Long, llo(ModuleGlobal.pubSizeIDref) As Long
-        Dim Pick(ModuleGlobal.pubCheckListDim) As Long, Pick2(ModuleGlobal.pubCheckListDim) As Long, Pick4(ModuleGlobal.pubCheckListDim) As Long, Pick5(ModuleGlobal.pubCheckListDim) As Long
-        Dim ID As Long, ID2 As Long, ID3 As Long, IDa As Long, di As Long, ret As Boolean, attr As Long, schema As String
-        Dim xstr As Double, ystr As Double, poskom As Integer, strDigKey1 As String, strTxt As String
-        Dim sval As String, l As Double, t As Integer, elemType As Integer, fak As Double, fac As Double, tem As Double
-        Dim Res As MsgBoxResult, a1 As Boolean, I As Integer, i2 As Integer, nval As Integer, ParTxt As String, ntemp As String, s1 As String
+        Dim hitLinesOGS(ModuleGlobal.pubCheckListDim) As ModuleBaseGeom.mgisOGS
+        Dim pIDs(ModuleGlobal.pubSizeIDref) As Long, lIDs(ModuleGlobal.pubSizeIDref) As Long
+        Dim hitPoints(ModuleGlobal.pubCheckListDim) As Long, hitLines(ModuleGlobal.pubCheckListDim) As Long, hitAreas(ModuleGlobal.pubCheckListDim) As Long, hitTexts(ModuleGlobal.pubCheckListDim) As Long
+        Dim ID As Long, ID2 As Long, ID3 As Long, IDa As Long, IDt As Long, ret As Boolean, attr As Long, schema As String
+        Dim xKey As Double, yKey As Double, poskom As Integer, strDigKey1 As String, strTxt As String
+        Dim sval As String, l As Double, t As Integer, elemType As Integer, fak As Double, fac As Double, areaSize As Double
+        Dim Res As MsgBoxResult, delOldLine As Boolean, I As Integer, i2 As Integer, nval As Integer, ParTxt As String, hitList As String, s1 As String
 
         'check Task
         If ModuleGlobal.pubCursorMenuActive = True Then
@@ -63,11 +63,11 @@ Partial Public Class FormJalreTra
                     ' Val reads only a leading number, skips blanks and accepts only a period as
                     ' decimal point. A decimal comma therefore cannot be typed, because it would
                     ' be taken as the separator.
-                    xstr = (Val(strDigKey1.Substring(0, poskom)))
-                    ystr = (Val(strDigKey1.Substring(poskom + 1)))
+                    xKey = (Val(strDigKey1.Substring(0, poskom)))
+                    yKey = (Val(strDigKey1.Substring(poskom + 1)))
                     ' Typed values are map coordinates. They are converted to screen position only
                     ' for hit testing and drawing.
-                    mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                    mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                 Else
                     mPS.u = e.X
                     mPS.v = e.Y
@@ -82,8 +82,8 @@ Partial Public Class FormJalreTra
                     If ModuleGlobal.pubDigiKeyInput = True Then
                         ' With keyboard input the typed values are stored as given, instead of
                         ' being converted back from the screen position.
-                        b.x = xstr
-                        b.y = ystr
+                        b.x = xKey
+                        b.y = yKey
                     Else
                         b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                     End If
@@ -122,9 +122,9 @@ Partial Public Class FormJalreTra
                         Loop
 
 
-                        xstr = (Val(strDigKey1.Substring(0, poskom)))
-                        ystr = (Val(strDigKey1.Substring(poskom + 1)))
-                        mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                        xKey = (Val(strDigKey1.Substring(0, poskom)))
+                        yKey = (Val(strDigKey1.Substring(poskom + 1)))
+                        mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                         ' pubDigAreaCount is used here only in keyboard mode. It is reset after
                         ' the line is saved and when the second input is cancelled.
                         pubDigAreaCount += 1
@@ -142,8 +142,8 @@ Partial Public Class FormJalreTra
                         pubFirstPoint.u = mPS.u
                         pubFirstPoint.v = mPS.v
                         If ModuleGlobal.pubDigiKeyInput = True Then
-                            b.x = xstr
-                            b.y = ystr
+                            b.x = xKey
+                            b.y = yKey
                         Else
                             b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                         End If
@@ -186,9 +186,9 @@ Partial Public Class FormJalreTra
                         Loop
 
 
-                        xstr = (Val(strDigKey1.Substring(0, poskom)))
-                        ystr = (Val(strDigKey1.Substring(poskom + 1)))
-                        mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                        xKey = (Val(strDigKey1.Substring(0, poskom)))
+                        yKey = (Val(strDigKey1.Substring(poskom + 1)))
+                        mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                     Else
                         mPS.u = e.X
                         mPS.v = e.Y
@@ -202,8 +202,8 @@ Partial Public Class FormJalreTra
                         o.u = mPS.u
                         o.v = mPS.v
                         If ModuleGlobal.pubDigiKeyInput = True Then
-                            b.x = xstr
-                            b.y = ystr
+                            b.x = xKey
+                            b.y = yKey
                         Else
                             b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                         End If
@@ -277,10 +277,10 @@ Partial Public Class FormJalreTra
                         Loop
 
 
-                        xstr = (Val(strDigKey1.Substring(0, poskom)))
-                        ystr = (Val(strDigKey1.Substring(poskom + 1)))
+                        xKey = (Val(strDigKey1.Substring(0, poskom)))
+                        yKey = (Val(strDigKey1.Substring(poskom + 1)))
 
-                        mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                        mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                         ' pubDigAreaPoints is 1-based. The count is raised before writing, so
                         ' after k vertices entries 1 to k are filled.
                         pubDigAreaCount += 1
@@ -299,8 +299,8 @@ Partial Public Class FormJalreTra
                     If ID = 0 Then
                         'create point and plot
                         If ModuleGlobal.pubDigiKeyInput = True Then
-                            b.x = xstr
-                            b.y = ystr
+                            b.x = xKey
+                            b.y = yKey
                         Else
                             b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                         End If
@@ -415,10 +415,10 @@ Partial Public Class FormJalreTra
                         Loop
 
 
-                        xstr = (Val(strDigKey1.Substring(0, poskom)))
-                        ystr = (Val(strDigKey1.Substring(poskom + 1)))
+                        xKey = (Val(strDigKey1.Substring(0, poskom)))
+                        yKey = (Val(strDigKey1.Substring(poskom + 1)))
 
-                        mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                        mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                         pubFirstPoint.u = mPS.u
                         pubFirstPoint.v = mPS.v
 
@@ -444,8 +444,8 @@ Partial Public Class FormJalreTra
                         'create point and plot
 
                         If ModuleGlobal.pubDigiKeyInput = True Then
-                            b.x = xstr
-                            b.y = ystr
+                            b.x = xKey
+                            b.y = yKey
                         Else
                             b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                         End If
@@ -480,10 +480,10 @@ Partial Public Class FormJalreTra
                         Loop
 
 
-                        xstr = (Val(strDigKey1.Substring(0, poskom)))
-                        ystr = (Val(strDigKey1.Substring(poskom + 1)))
+                        xKey = (Val(strDigKey1.Substring(0, poskom)))
+                        yKey = (Val(strDigKey1.Substring(poskom + 1)))
 
-                        mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                        mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                     Else
                         mPS.u = e.X
                         mPS.v = e.Y
@@ -497,8 +497,8 @@ Partial Public Class FormJalreTra
                     If ID = 0 Then
                         'new point
                         If ModuleGlobal.pubDigiKeyInput = True Then
-                            b.x = xstr
-                            b.y = ystr
+                            b.x = xKey
+                            b.y = yKey
                         Else
                             b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                         End If
@@ -574,10 +574,10 @@ Partial Public Class FormJalreTra
                         Loop
 
 
-                        xstr = (Val(strDigKey1.Substring(0, poskom)))
-                        ystr = (Val(strDigKey1.Substring(poskom + 1)))
+                        xKey = (Val(strDigKey1.Substring(0, poskom)))
+                        yKey = (Val(strDigKey1.Substring(poskom + 1)))
 
-                        mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                        mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                         pubDigAreaCount += 1
                         pubDigAreaPoints(pubDigAreaCount).u = mPS.u
                         pubDigAreaPoints(pubDigAreaCount).v = mPS.v
@@ -595,8 +595,8 @@ Partial Public Class FormJalreTra
                         'create point and plot
 
                         If ModuleGlobal.pubDigiKeyInput = True Then
-                            b.x = xstr
-                            b.y = ystr
+                            b.x = xKey
+                            b.y = yKey
                         Else
                             b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                         End If
@@ -681,18 +681,18 @@ Partial Public Class FormJalreTra
 
                     'create area element + plot
                     For i = 1 To pubDigAreaCount
-                        ' ppo and llo hold the count in element 0 and the IDs in 1 to n. Example:
-                        ' 4 vertices give ppo = {4, p1, p2, p3, p4} and llo = {4, l1, l2, l3, l4},
+                        ' pIDs and lIDs hold the count in element 0 and the IDs in 1 to n. Example:
+                        ' 4 vertices give pIDs = {4, p1, p2, p3, p4} and lIDs = {4, l1, l2, l3, l4},
                         ' where l4 closes back to p1. n must not exceed pubSizeIDref, the upper
                         ' bound of both arrays.
-                        ppo(i) = pubDigAreaPoints(i).ID
-                        llo(i) = pubDigAreaLines(i).ID
+                        pIDs(i) = pubDigAreaPoints(i).ID
+                        lIDs(i) = pubDigAreaLines(i).ID
                     Next
-                    ppo(0) = pubDigAreaCount
-                    llo(0) = pubDigAreaCount
+                    pIDs(0) = pubDigAreaCount
+                    lIDs(0) = pubDigAreaCount
 
                     'last Param: start of inner loops
-                    IDa = ModuleDataExchange.saveArea("A_" & ModuleBaseGeom.pubCountMultiArea, ppo, llo, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActiveAreaHatch, ModuleGlobal.pubActiveLayer, True, ModuleBaseGeom.pubCountMultiArea, ModuleBaseGeom.pubCountMultiArea2)
+                    IDa = ModuleDataExchange.saveArea("A_" & ModuleBaseGeom.pubCountMultiArea, pIDs, lIDs, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActiveAreaHatch, ModuleGlobal.pubActiveLayer, True, ModuleBaseGeom.pubCountMultiArea, ModuleBaseGeom.pubCountMultiArea2)
                     ModulePlotFunctions.plotArea(IDa, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActiveAreaHatch)
 
                     For i = 1 To pubDigAreaCount
@@ -740,10 +740,10 @@ Partial Public Class FormJalreTra
                     Loop
 
 
-                    xstr = (Val(strDigKey1.Substring(0, poskom)))
-                    ystr = (Val(strDigKey1.Substring(poskom + 1)))
+                    xKey = (Val(strDigKey1.Substring(0, poskom)))
+                    yKey = (Val(strDigKey1.Substring(poskom + 1)))
 
-                    mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                    mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
 
                 Else
 
@@ -752,14 +752,14 @@ Partial Public Class FormJalreTra
                 End If
 
                 'check text
-                di = ModuleDataAnalysis.checkText(mPS.u, mPS.v)
-                ' di = 0 means no text lies at this position. Only then is a new text created.
+                IDt = ModuleDataAnalysis.checkText(mPS.u, mPS.v)
+                ' IDt = 0 means no text lies at this position. Only then is a new text created.
                 ' Clicking an existing text does nothing.
-                If di = 0 Then
+                If IDt = 0 Then
                     'set mark, create text and plot
                     If ModuleGlobal.pubDigiKeyInput = True Then
-                        b.x = xstr
-                        b.y = ystr
+                        b.x = xKey
+                        b.y = yKey
                     Else
                         b = ModulePlotFunctions.scrn2math(mPS.u, mPS.v)
                     End If
@@ -776,8 +776,8 @@ Partial Public Class FormJalreTra
                         End If
                     Loop
 
-                    di = ModuleDataExchange.saveText("P_" & ModuleBaseGeom.pubCountMultiPoint, b.x, b.y, strTxt, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActivePSize, 1, 1, 0, ModuleGlobal.pubActiveLayer, True, 0, 300000000)
-                    ModulePlotFunctions.plotText(di, mPS.u, mPS.v, strTxt, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActivePSize, 1, 1, 0)
+                    IDt = ModuleDataExchange.saveText("P_" & ModuleBaseGeom.pubCountMultiPoint, b.x, b.y, strTxt, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActivePSize, 1, 1, 0, ModuleGlobal.pubActiveLayer, True, 0, 300000000)
+                    ModulePlotFunctions.plotText(IDt, mPS.u, mPS.v, strTxt, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActivePSize, 1, 1, 0)
                 End If
                 ' The text tool is single shot, whether or not a text was created.
                 ModuleGlobal.pubActiveDigitzer = 0
@@ -803,13 +803,13 @@ Partial Public Class FormJalreTra
                         elemType = 3
                     End If
                 Else
-                    di = ModuleDataAnalysis.checkText(e.X, e.Y)
+                    IDt = ModuleDataAnalysis.checkText(e.X, e.Y)
                     elemType = 0
                 End If
 
                 ' All four IDs are 0 only when nothing was hit in the active mode. The IDs of
                 ' untested kinds stay at their start value 0.
-                If ID = 0 And ID2 = 0 And IDa = 0 And di = 0 Then
+                If ID = 0 And ID2 = 0 And IDa = 0 And IDt = 0 Then
                     If ModuleGlobal.pubLanguage = 1 Then
                         MsgBox("Kein Element gefunden!", MsgBoxStyle.Information, "Daten")
                     Else
@@ -857,7 +857,7 @@ Partial Public Class FormJalreTra
                 ElseIf elemType = 0 Then
                     'select text
                     ModulePlotFunctions.setMarker(e.X, e.Y, True)
-                    ret = ModuleDataEdit.deleteText(di)
+                    ret = ModuleDataEdit.deleteText(IDt)
                     ' Anchor display is switched off after a text is deleted.
                     ModuleGlobal.pubShowAnchors = False
 
@@ -957,7 +957,7 @@ Partial Public Class FormJalreTra
                     End If
 
                     'Calculation
-                    tem = ModuleDataAnalysis.calAreaMeasure(0)
+                    areaSize = ModuleDataAnalysis.calAreaMeasure(0)
                     s1 = ""
                     If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then
                         s1 = "km"
@@ -967,9 +967,9 @@ Partial Public Class FormJalreTra
 
                     ' The "s" prefix turns the unit label into square units, "skm" or "skft".
                     If ModuleGlobal.pubLanguage = 1 Then
-                        MsgBox("Fläche [s" & s1 & "]: " & (tem).ToString("0.000"), MsgBoxStyle.Information, "Flächeninhalt")
+                        MsgBox("Fläche [s" & s1 & "]: " & (areaSize).ToString("0.000"), MsgBoxStyle.Information, "Flächeninhalt")
                     Else
-                        MsgBox("Area [s" & s1 & "]: " & (tem).ToString("0.000"), MsgBoxStyle.Information, "Area Measure")
+                        MsgBox("Area [s" & s1 & "]: " & (areaSize).ToString("0.000"), MsgBoxStyle.Information, "Area Measure")
                     End If
                     For i = 1 To pubDigAreaCount
                         If pubDigAreaPoints(pubDigAreaCount).old = True Then
@@ -994,33 +994,33 @@ Partial Public Class FormJalreTra
                 'check, select , delete , data , text
                 If ModuleGlobal.pubActiveData < 5 Then
                     'select elements delete, data,point datas
-                    Pick = ModuleDataAnalysis.checkPointLst(e.X, e.Y)
+                    hitPoints = ModuleDataAnalysis.checkPointLst(e.X, e.Y)
                     ' Modes 1 to 4 collect every point, line and area under the cursor. Modes 5 to
-                    ' 10 collect texts only. Each Pick array holds the hit count in element 0 and
+                    ' 10 collect texts only. Each hit array holds the hit count in element 0 and
                     ' IDs from element 1.
                     elemType = 1
 
-                    Pick3 = ModuleDataAnalysis.checkLineLst(e.X, e.Y)
+                    hitLinesOGS = ModuleDataAnalysis.checkLineLst(e.X, e.Y)
                     For i = 1 To pubCheckListDim
-                        Pick2(i) = Pick3(i).index
+                        hitLines(i) = hitLinesOGS(i).index
                     Next
                     ' Element 0 is the count and is copied separately, since the loop above starts
                     ' at 1.
-                    Pick2(0) = Pick3(0).index
+                    hitLines(0) = hitLinesOGS(0).index
                     elemType = 2
-                    Pick4 = ModuleDataAnalysis.checkAreaLst(e.X, e.Y)
+                    hitAreas = ModuleDataAnalysis.checkAreaLst(e.X, e.Y)
                     ' elemType ends as 3 after the geometry lookups and as 0 after the text
                     ' lookup. Below, only "0 or not 0" is used to tell the two modes apart.
                     elemType = 3
                 Else
-                    Pick5 = ModuleDataAnalysis.checkTextLst(e.X, e.Y)
+                    hitTexts = ModuleDataAnalysis.checkTextLst(e.X, e.Y)
                     elemType = 0
 
                 End If
 
                 ' The lists of the kind not searched stay all zero from Dim, so this test covers
                 ' both modes.
-                If Pick(0) = 0 And Pick2(0) = 0 And Pick4(0) = 0 And Pick5(0) = 0 Then
+                If hitPoints(0) = 0 And hitLines(0) = 0 And hitAreas(0) = 0 And hitTexts(0) = 0 Then
                     'error no element found
                     If ModuleGlobal.pubLanguage = 1 Then
                         MsgBox("Kein Element gefunden!", MsgBoxStyle.Information, "Daten/Text")
@@ -1031,26 +1031,26 @@ Partial Public Class FormJalreTra
                 End If
 
                 'check and one element selected?
-                If (Pick(0) + Pick2(0) + Pick4(0) = 1) And elemType <> 0 Then
+                If (hitPoints(0) + hitLines(0) + hitAreas(0) = 1) And elemType <> 0 Then
                     ' Exactly one geometry hit is taken directly, without asking the user.
-                    If Pick(0) = 1 Then
+                    If hitPoints(0) = 1 Then
                         'select point
-                        ID = Pick(1)
+                        ID = hitPoints(1)
                         elemType = 1
-                    ElseIf Pick2(0) = 1 Then
+                    ElseIf hitLines(0) = 1 Then
                         'select line
-                        ID2 = Pick2(1)
+                        ID2 = hitLines(1)
                         elemType = 2
-                    ElseIf Pick4(0) = 1 Then
+                    ElseIf hitAreas(0) = 1 Then
                         'select area
-                        IDa = Pick4(1)
+                        IDa = hitAreas(1)
                         elemType = 3
                     End If
                 Else
                     'more than one element found: select and check here
                     If elemType = 0 Then
                         ' In text mode the first text hit is taken and any others are ignored.
-                        di = Pick5(1)
+                        IDt = hitTexts(1)
                         elemType = 0
                     Else
 
@@ -1059,32 +1059,32 @@ Partial Public Class FormJalreTra
                         ' Hits are numbered continuously across points, then lines, then areas.
                         ' Example: 2 points, 1 line and 3 areas give 1 and 2 for points, 3 for the
                         ' line and 4 to 6 for areas.
-                        ntemp = ""
+                        hitList = ""
                         If ModuleGlobal.pubLanguage = 1 Then
-                            For i = 1 To Pick(0)
+                            For i = 1 To hitPoints(0)
                                 i2 = i2 + 1
-                                attr = pubPlotPoint(Pick(i)).attr
+                                attr = pubPlotPoint(hitPoints(i)).attr
                                 schema = ModuleGlobal.pubDataSchema(ModuleGlobal.pubPlotData(attr).cls).name
-                                ntemp = ntemp + "(" + i2.ToString + ") Punkt-Objekt " + ModuleGlobal.pubPlotPoint(Pick(i)).name + vbCrLf + " ... Objektart " + schema + vbCrLf
+                                hitList = hitList + "(" + i2.ToString + ") Punkt-Objekt " + ModuleGlobal.pubPlotPoint(hitPoints(i)).name + vbCrLf + " ... Objektart " + schema + vbCrLf
                             Next
-                            For i = 1 To Pick2(0)
+                            For i = 1 To hitLines(0)
                                 i2 = i2 + 1
-                                attr = pubPlotLine(Pick2(i)).attr
+                                attr = pubPlotLine(hitLines(i)).attr
                                 schema = ModuleGlobal.pubDataSchema(ModuleGlobal.pubPlotData(attr).cls).name
-                                ntemp = ntemp + "(" + i2.ToString + ") Linien-Objekt " + ModuleGlobal.pubPlotLine(Pick2(i)).name + vbCrLf + " ... Objektart " + schema + vbCrLf
+                                hitList = hitList + "(" + i2.ToString + ") Linien-Objekt " + ModuleGlobal.pubPlotLine(hitLines(i)).name + vbCrLf + " ... Objektart " + schema + vbCrLf
                             Next
-                            For i = 1 To Pick4(0)
+                            For i = 1 To hitAreas(0)
                                 i2 = i2 + 1
-                                attr = pubPlotArea(Pick4(i)).attr
+                                attr = pubPlotArea(hitAreas(i)).attr
                                 schema = ModuleGlobal.pubDataSchema(ModuleGlobal.pubPlotData(attr).cls).name
-                                ntemp = ntemp + "(" + i2.ToString + ") Flächen-Objekt " + ModuleGlobal.pubPlotArea(Pick4(i)).name + vbCrLf + " ... Objektart " + schema + vbCrLf
+                                hitList = hitList + "(" + i2.ToString + ") Flächen-Objekt " + ModuleGlobal.pubPlotArea(hitAreas(i)).name + vbCrLf + " ... Objektart " + schema + vbCrLf
                             Next
-                            ntemp = ntemp + " " + vbCrLf + " "
+                            hitList = hitList + " " + vbCrLf + " "
                             nval = -1
                             ' Prompts again until the number lies between 1 and the total hit
                             ' count. Cancel ("") ends the handler without selecting anything.
                             Do While nval < 1 Or nval > i2
-                                sval = InputBox("Folgende Elemente " & i2 & " wurden gefunden:" & vbCrLf & ntemp, "Objekt-Auswahl", "1")
+                                sval = InputBox("Folgende Elemente " & i2 & " wurden gefunden:" & vbCrLf & hitList, "Objekt-Auswahl", "1")
                                 If sval = "" Then
                                     Exit Sub 'cancel
                                 End If
@@ -1094,29 +1094,29 @@ Partial Public Class FormJalreTra
                             Loop
                         Else
                             'english
-                            For i = 1 To Pick(0)
+                            For i = 1 To hitPoints(0)
                                 i2 = i2 + 1
-                                attr = pubPlotPoint(Pick(i)).attr
+                                attr = pubPlotPoint(hitPoints(i)).attr
                                 schema = ModuleGlobal.pubDataSchema(ModuleGlobal.pubPlotData(attr).cls).name
-                                ntemp = ntemp + "(" + i2.ToString + ") Point Object " + ModuleGlobal.pubPlotPoint(Pick(i)).name + vbCrLf + " ... ObjectClass " + schema + vbCrLf
+                                hitList = hitList + "(" + i2.ToString + ") Point Object " + ModuleGlobal.pubPlotPoint(hitPoints(i)).name + vbCrLf + " ... ObjectClass " + schema + vbCrLf
 
                             Next
-                            For i = 1 To Pick2(0)
+                            For i = 1 To hitLines(0)
                                 i2 = i2 + 1
-                                attr = pubPlotLine(Pick2(i)).attr
+                                attr = pubPlotLine(hitLines(i)).attr
                                 schema = ModuleGlobal.pubDataSchema(ModuleGlobal.pubPlotData(attr).cls).name
-                                ntemp = ntemp + "(" + i2.ToString + ") Line Object " + ModuleGlobal.pubPlotLine(Pick2(i)).name + vbCrLf + "  ... ObjectClass " + schema + vbCrLf
+                                hitList = hitList + "(" + i2.ToString + ") Line Object " + ModuleGlobal.pubPlotLine(hitLines(i)).name + vbCrLf + "  ... ObjectClass " + schema + vbCrLf
                             Next
-                            For i = 1 To Pick4(0)
+                            For i = 1 To hitAreas(0)
                                 i2 = i2 + 1
-                                attr = pubPlotArea(Pick4(i)).attr
+                                attr = pubPlotArea(hitAreas(i)).attr
                                 schema = ModuleGlobal.pubDataSchema(ModuleGlobal.pubPlotData(attr).cls).name
-                                ntemp = ntemp + "(" + i2.ToString + ") Area Object " + ModuleGlobal.pubPlotArea(Pick4(i)).name + vbCrLf + " ... ObjectClass " + schema + vbCrLf
+                                hitList = hitList + "(" + i2.ToString + ") Area Object " + ModuleGlobal.pubPlotArea(hitAreas(i)).name + vbCrLf + " ... ObjectClass " + schema + vbCrLf
                             Next
-                            ntemp = ntemp + " " + vbCrLf + " "
+                            hitList = hitList + " " + vbCrLf + " "
                             nval = -1
                             Do While nval < 1 Or nval > i2
-                                sval = InputBox("The following " & i2 & " Elements were found:" & vbCrLf & ntemp, "Object Choice", "1")
+                                sval = InputBox("The following " & i2 & " Elements were found:" & vbCrLf & hitList, "Object Choice", "1")
                                 If sval = "" Then
                                     Exit Sub 'cancel
                                 End If
@@ -1125,15 +1125,15 @@ Partial Public Class FormJalreTra
                         End If
 
                         ' Maps the running number back to its list. With 2 points and 1 line,
-                        ' choice 5 gives IDa = Pick4(5 - 3) = Pick4(2).
-                        If nval <= Pick(0) Then
-                            ID = Pick(nval)
+                        ' choice 5 gives IDa = hitAreas(5 - 3) = hitAreas(2).
+                        If nval <= hitPoints(0) Then
+                            ID = hitPoints(nval)
                             elemType = 1
-                        ElseIf nval <= Pick(0) + Pick2(0) Then
-                            ID2 = Pick2(nval - Pick(0))
+                        ElseIf nval <= hitPoints(0) + hitLines(0) Then
+                            ID2 = hitLines(nval - hitPoints(0))
                             elemType = 2
-                        ElseIf nval <= Pick(0) + Pick2(0) + Pick4(0) Then
-                            IDa = Pick4(nval - (Pick(0) + Pick2(0)))
+                        ElseIf nval <= hitPoints(0) + hitLines(0) + hitAreas(0) Then
+                            IDa = hitAreas(nval - (hitPoints(0) + hitLines(0)))
                             elemType = 3
                         End If
                     End If
@@ -1158,7 +1158,7 @@ Partial Public Class FormJalreTra
                 ElseIf elemType = 0 Then
 
                     ' Text modes: 5 changes content, 6 colour, 7 size, 8 layer, 9 alignment and 10
-                    ' orientation of the picked text di.
+                    ' orientation of the picked text IDt.
                     ModulePlotFunctions.setMarker(e.X, e.Y, True) 'reset marker
                     If ModuleGlobal.pubActiveData = 5 Then
                         strTxt = ""
@@ -1166,13 +1166,13 @@ Partial Public Class FormJalreTra
                         ' prompts again, so an empty text cannot be stored.
                         Do While strTxt = ""
                             If ModuleGlobal.pubLanguage = 1 Then
-                                strTxt = (InputBox("Neuen Text eingeben:", "Text-Inhalt ändern", ModuleGlobal.pubPlotText(di).inhalt))
+                                strTxt = (InputBox("Neuen Text eingeben:", "Text-Inhalt ändern", ModuleGlobal.pubPlotText(IDt).inhalt))
                             Else
-                                strTxt = (InputBox("Please type in Text:", "Change Text Contents", ModuleGlobal.pubPlotText(di).inhalt))
+                                strTxt = (InputBox("Please type in Text:", "Change Text Contents", ModuleGlobal.pubPlotText(IDt).inhalt))
                             End If
                         Loop
 
-                        ModuleGlobal.pubPlotText(di).inhalt = strTxt
+                        ModuleGlobal.pubPlotText(IDt).inhalt = strTxt
 
 
                     ElseIf ModuleGlobal.pubActiveData = 6 Then
@@ -1186,7 +1186,7 @@ Partial Public Class FormJalreTra
                         If Res = MsgBoxResult.No Then
                             Exit Sub
                         End If
-                        ModuleGlobal.pubPlotText(di).col = ModuleBaseGeom.pubActiveColor
+                        ModuleGlobal.pubPlotText(IDt).col = ModuleBaseGeom.pubActiveColor
 
                     ElseIf ModuleGlobal.pubActiveData = 7 Then
                         If ModuleGlobal.pubLanguage = 1 Then
@@ -1197,7 +1197,7 @@ Partial Public Class FormJalreTra
                         If Res = MsgBoxResult.No Then
                             Exit Sub
                         End If
-                        ModuleGlobal.pubPlotText(di).size = ModuleBaseGeom.pubActivePSize
+                        ModuleGlobal.pubPlotText(IDt).size = ModuleBaseGeom.pubActivePSize
 
                     ElseIf ModuleGlobal.pubActiveData = 8 Then
                         If ModuleGlobal.pubLanguage = 1 Then
@@ -1208,7 +1208,7 @@ Partial Public Class FormJalreTra
                         If Res = MsgBoxResult.No Then
                             Exit Sub
                         End If
-                        ModuleGlobal.pubPlotText(di).layer = ModuleGlobal.pubActiveLayer
+                        ModuleGlobal.pubPlotText(IDt).layer = ModuleGlobal.pubActiveLayer
                     ElseIf ModuleGlobal.pubActiveData = 9 Then
                         If ModuleGlobal.pubLanguage = 1 Then
                             Res = MsgBox("Text-Alignment ändern?", MsgBoxStyle.YesNo, "Text-Alignment ändern")
@@ -1250,8 +1250,8 @@ Partial Public Class FormJalreTra
                             nval = CInt(Val(ParTxt))
                         Loop
                         ModuleGlobal.pubActiveTextAlignVer = nval
-                        ModuleGlobal.pubPlotText(di).alignhor = ModuleGlobal.pubActiveTextAlignHor
-                        ModuleGlobal.pubPlotText(di).alignver = ModuleGlobal.pubActiveTextAlignVer
+                        ModuleGlobal.pubPlotText(IDt).alignhor = ModuleGlobal.pubActiveTextAlignHor
+                        ModuleGlobal.pubPlotText(IDt).alignver = ModuleGlobal.pubActiveTextAlignVer
                     ElseIf ModuleGlobal.pubActiveData = 10 Then
                         If ModuleGlobal.pubLanguage = 1 Then
                             Res = MsgBox("Text-Orientierung ändern?", MsgBoxStyle.YesNo, "Text-Orientierung ändern")
@@ -1278,7 +1278,7 @@ Partial Public Class FormJalreTra
                         Loop
                         ' The new angle also becomes the active orientation for later texts.
                         ModuleGlobal.pubActiveTextOrientAng = nval
-                        ModuleGlobal.pubPlotText(di).orient = ModuleGlobal.pubActiveTextOrientAng
+                        ModuleGlobal.pubPlotText(IDt).orient = ModuleGlobal.pubActiveTextOrientAng
                     End If
 
                     ' Anchors are hidden and the map is redrawn, so the changed text appears at
@@ -1356,11 +1356,11 @@ Partial Public Class FormJalreTra
                     Loop
 
 
-                    xstr = (Val(strDigKey1.Substring(0, poskom)))
-                    ystr = (Val(strDigKey1.Substring(poskom + 1)))
-                    b.x = xstr
-                    b.y = ystr
-                    mPS = ModulePlotFunctions.math2scrn(xstr, ystr)
+                    xKey = (Val(strDigKey1.Substring(0, poskom)))
+                    yKey = (Val(strDigKey1.Substring(poskom + 1)))
+                    b.x = xKey
+                    b.y = yKey
+                    mPS = ModulePlotFunctions.math2scrn(xKey, yKey)
                 Else
                     b = ModulePlotFunctions.scrn2math(e.X, e.Y)
                     mPS.u = e.X
@@ -1507,21 +1507,21 @@ Partial Public Class FormJalreTra
                     Res = MsgBox("Should the old PolyLine be deleted?", MsgBoxStyle.YesNo, "MultiLine-LOD")
                 End If
 
-                ' a1 tells the edit routine whether to delete the original polyline (Yes) or keep
+                ' delOldLine tells the edit routine whether to delete the original polyline (Yes) or keep
                 ' it (No).
                 If Res = MsgBoxResult.No Then
-                    a1 = False
+                    delOldLine = False
                 Else
-                    a1 = True
+                    delOldLine = True
                 End If
 
                 If ModuleGlobal.pubActiveGeoEdit = 2 Then
                     'chaikinplus      
-                    ret = ModuleDataEdit.chaikinPlus(ID3, a1)
+                    ret = ModuleDataEdit.chaikinPlus(ID3, delOldLine)
 
                 ElseIf ModuleGlobal.pubActiveGeoEdit = 3 Then
                     'chaikinminus
-                    ret = ModuleDataEdit.chaikinMinus(ID3, a1)
+                    ret = ModuleDataEdit.chaikinMinus(ID3, delOldLine)
 
                 ElseIf ModuleGlobal.pubActiveGeoEdit = 4 Then
                     'douglas-peucker
@@ -1539,7 +1539,7 @@ Partial Public Class FormJalreTra
 
                         l = Val(strTxt)
                     Loop
-                    ret = ModuleDataEdit.douglasPeucker(ID3, a1, l)
+                    ret = ModuleDataEdit.douglasPeucker(ID3, delOldLine, l)
                 End If
                 ModuleGlobal.pubActiveGeoEdit = 0
             ElseIf pubActiveTopo = 1 Or pubActiveTopo = 2 Or pubActiveTopo = 3 Or pubActiveTopo = 4 Then
