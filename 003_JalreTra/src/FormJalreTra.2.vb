@@ -78,20 +78,19 @@ Partial Public Class FormJalreTra
 
         'Durchführung Voreinstellungen vom Benutzer
         If pubLanguage = 1 Then
-            ' Style 4 gives Yes/No buttons. Only No loads pubPrefsFile; the Boolean result of
-            ' readPreferences is not checked.
-            Dim busy As MsgBoxResult = MsgBox _
-                    ("Mit Standard-Einstellungen starten?", 4, _
+            ' Only No loads pubPrefsFile; the Boolean result of readPreferences is not checked.
+            Dim answer As MsgBoxResult = MsgBox _
+                    ("Mit Standard-Einstellungen starten?", MsgBoxStyle.YesNo, _
                         "JalreTra Einstellungen")
-            If busy = MsgBoxResult.No Then
-                Dim lok As Boolean = readPreferences(pubPrefsFile)
+            If answer = MsgBoxResult.No Then
+                readPreferences(pubPrefsFile)
             End If
         Else
-            Dim busy As MsgBoxResult = MsgBox _
-                    ("Start up with Standard Preferences?", 4, _
+            Dim answer As MsgBoxResult = MsgBox _
+                    ("Start up with Standard Preferences?", MsgBoxStyle.YesNo, _
                         "JalreTra Preferences")
-            If busy = MsgBoxResult.No Then
-                Dim lok As Boolean = readPreferences(pubPrefsFile)
+            If answer = MsgBoxResult.No Then
+                readPreferences(pubPrefsFile)
             End If
         End If
 

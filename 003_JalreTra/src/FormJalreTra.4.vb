@@ -465,8 +465,7 @@ Partial Public Class FormJalreTra
         End If
         ' A False result from saveLayer is reported as a name that already exists. A True result
         ' shows no message.
-        Dim tf As Boolean = saveLayer(layerIN)
-        If tf = False Then
+        If Not saveLayer(layerIN) Then
             If pubLanguage = 1 Then
                 MsgBox("Layer " & layerIN & " existiert schon!", MsgBoxStyle.Information, "Neuer Layer")
             Else

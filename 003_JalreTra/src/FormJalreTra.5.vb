@@ -288,19 +288,19 @@ Partial Public Class FormJalreTra
             ' created.
             pubPlotIcons = False
 
-            ' okDat is only assigned when okData is True. It stays False after a failed load, so
+            ' okNames is only assigned when okData is True. It stays False after a failed load, so
             ' the text block is skipped.
             Dim okData As Boolean = loadAtlasData(0)
-            Dim okDat As Boolean
+            Dim okNames As Boolean
             If okData Then
-                okDat = getAtlasDataNames(0)
+                okNames = getAtlasDataNames(0)
 
             End If
 
             ' pubAtlasTexts is reset before the text build. A failed load therefore leaves the
             ' viewer's query controls disabled.
             pubAtlasTexts = False
-            If okData And okDat Then
+            If okData And okNames Then
                 ' create Caps Lock Thematic Text for Capitals
                 Dim res0 As Long
                 Dim res1 As Long
@@ -388,16 +388,16 @@ Partial Public Class FormJalreTra
         End If
 
         ' determine db for query
-        Dim query As Integer = -1
+        Dim airportCount As Integer = -1
         ' The airport count is accepted only from 1 to 105. The loop starts at -1 so that the
         ' prompt always appears once.
-        Dim maxstar As Integer = 105
-        While query <= 0 Or query > maxstar
+        Dim maxAirports As Integer = 105
+        While airportCount <= 0 Or airportCount > maxAirports
             ' query user input
             If pubLanguage = 1 Then
-                numins = InputBox("Bitte Anzahl Flughäfen eingeben (max. " + CStr(maxstar) + ")!", "Anzahl Datensätze", "50")
+                numins = InputBox("Bitte Anzahl Flughäfen eingeben (max. " + CStr(maxAirports) + ")!", "Anzahl Datensätze", "50")
             Else
-                numins = InputBox("Please enter Number of Airports (max. " + CStr(maxstar) + ")!", "Number of Datasets", "50")
+                numins = InputBox("Please enter Number of Airports (max. " + CStr(maxAirports) + ")!", "Number of Datasets", "50")
 
             End If
 
@@ -408,12 +408,12 @@ Partial Public Class FormJalreTra
             End If
             ' Val reads leading digits and returns 0 for text with no number, which re-prompts.
             ' For example, "40 airports" gives 40, and "abc" gives 0.
-            query = CLng(Val(numins))
+            airportCount = CLng(Val(numins))
         End While
 
         ' The world base data is loaded before the weather data for the chosen number of airports.
         ergebnis = loadWorldBasedata(0)
-        ergebnis = getWeatherData(query)
+        ergebnis = getWeatherData(airportCount)
 
     End Sub
 

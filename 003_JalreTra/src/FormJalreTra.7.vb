@@ -24,11 +24,11 @@ Partial Public Class FormJalreTra
 
     Public Sub showQuickInfo(ByVal e As System.Windows.Forms.MouseEventArgs)
 
-        Dim a(pubCheckListDim) As Long
-        Dim d(pubCheckListDim) As Long
-        Dim c(pubCheckListDim) As Long
+        Dim hitPoints(pubCheckListDim) As Long
+        Dim hitLines(pubCheckListDim) As Long
+        Dim hitAreas(pubCheckListDim) As Long
 
-        Dim typeOGS(pubCheckListDim) As mgisOGS
+        Dim hitLinesOGS(pubCheckListDim) As mgisOGS
 
         Dim cls As Long
         Dim attr As Long
@@ -39,24 +39,24 @@ Partial Public Class FormJalreTra
         Dim info As String
 
 
-        a = checkPointLst(e.X, e.Y)
+        hitPoints = checkPointLst(e.X, e.Y)
         Dim ag As Integer
 
         i = 1
 
-        typeOGS = checkLineLst(e.X, e.Y)
+        hitLinesOGS = checkLineLst(e.X, e.Y)
 
 
-        ' Copies line indices into d so lines are read the same way as the point and area arrays.
+        ' Copies line indices into hitLines so lines are read the same way as the point and area arrays.
         For ag = 1 To pubCheckListDim
-            d(ag) = typeOGS(ag).index
+            hitLines(ag) = hitLinesOGS(ag).index
 
 
         Next
-        d(0) = typeOGS(0).index
+        hitLines(0) = hitLinesOGS(0).index
         i = 2
 
-        c = checkAreaLst(e.X, e.Y)      'sprawdzanie powierzchni
+        hitAreas = checkAreaLst(e.X, e.Y)      'sprawdzanie powierzchni
 
         i = 3
 
@@ -65,8 +65,8 @@ Partial Public Class FormJalreTra
 
         ' Points take priority over lines, and lines over areas. Element 0 above zero means a hit,
         ' and only the first hit in element 1 is used.
-        If a(0) > 0 Then
-            index = a(1)
+        If hitPoints(0) > 0 Then
+            index = hitPoints(1)
             i = 1
             attr = pubPlotPoint(index).attr
             cls = pubPlotData(attr).cls
@@ -74,15 +74,15 @@ Partial Public Class FormJalreTra
             ' label is hidden.
             If cls = pubQuickInfoClass Then info = pubPlotData(attr).attr(pubQuickInfoIndex)
         Else
-            If d(0) > 0 Then
-                index = d(1)
+            If hitLines(0) > 0 Then
+                index = hitLines(1)
                 i = 2
                 attr = pubPlotLine(index).attr
                 cls = pubPlotData(attr).cls
                 If cls = pubQuickInfoClass Then info = pubPlotData(attr).attr(pubQuickInfoIndex)
             Else
-                If c(0) > 0 Then
-                    index = c(1)
+                If hitAreas(0) > 0 Then
+                    index = hitAreas(1)
                     i = 3
                     attr = pubPlotArea(index).attr
                     cls = pubPlotData(attr).cls
