@@ -59,7 +59,6 @@ Public Class FormVKPolygone
         Dim stext As String
         Dim cellwert As Object
         Dim valstr() As Object
-        Dim masc As String
         ReDim valstr(4)
         Dim mpunkt0, mpuntM1 As mgisPOINTUV
         Dim mpunkt() As mgisPOINTXY
@@ -159,10 +158,10 @@ Public Class FormVKPolygone
         For i = 1 To runde
             ' These strings use the current culture's decimal separator. ButtonSave parses them
             ' back with the comma replaced, so a change of format affects what gets saved.
-            masc = mpunkt(i).x.ToString("0.000") : valstr(0) = masc
-            masc = mpunkt(i).y.ToString("0.000") : valstr(1) = masc
-            masc = mpunkt(i).dx.ToString("0.0") : valstr(2) = masc
-            masc = mpunkt(i).dy.ToString("0.0") : valstr(3) = masc
+            valstr(0) = mpunkt(i).x.ToString("0.000")
+            valstr(1) = mpunkt(i).y.ToString("0.000")
+            valstr(2) = mpunkt(i).dx.ToString("0.0")
+            valstr(3) = mpunkt(i).dy.ToString("0.0")
             DataGridViewNeupunkte.Rows.Add(valstr)
         Next
         ' Each new point is linked by a line to its predecessor, and the first one is linked to P1
@@ -183,9 +182,9 @@ Public Class FormVKPolygone
         Dim cellwert As Object
         Dim mpunkt As mgisPOINTXY
         mpunkt = New mgisPOINTXY
-        Dim typed As String = ""
-        If pubActiveVK = 21 Then : typed = "PZE"
-        ElseIf pubActiveVK = 22 Then : typed = "PZB"
+        Dim pname As String = ""
+        If pubActiveVK = 21 Then : pname = "PZE"
+        ElseIf pubActiveVK = 22 Then : pname = "PZB"
         End If
         ' The two-sided traverse lists its start and end point too, so only the rows between them
         ' are saved; the one-sided traverse lists new points only, and all are saved.
@@ -198,7 +197,7 @@ Public Class FormVKPolygone
             stext = Convert.ToString(cellwert) : mpunkt.x = Val(stext.Replace(",", "."))
             cellwert = DataGridViewNeupunkte.Rows(i - 1).Cells(1).Value
             stext = Convert.ToString(cellwert) : mpunkt.y = Val(stext.Replace(",", "."))
-            i0 = savePoint("P_VK_" & typed, mpunkt.x, mpunkt.y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
+            i0 = savePoint("P_VK_" & pname, mpunkt.x, mpunkt.y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
             Call highlightPoint(i0, True)
         Next i
         ' The full redraw replaces the temporary markers with the saved points and refreshes the

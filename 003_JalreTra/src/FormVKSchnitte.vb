@@ -114,12 +114,12 @@ Public Class FormVKSchnitte
         Dim beta As Double
         Dim pkte As mgisPOINTXY = Nothing
         Dim puvN As mgisPOINTUV = Nothing
-        Dim p1Nsr As Double
-        Dim p1Ehr As Double
-        Dim pMNsr As Double
-        Dim pMEhr As Double
-        Dim p2Nsr As Double
-        Dim p2Ehr As Double
+        Dim p1x As Double
+        Dim p1y As Double
+        Dim pMx As Double
+        Dim pMy As Double
+        Dim p2x As Double
+        Dim p2y As Double
         Dim s1 As Double
         Dim s2 As Double
 
@@ -160,10 +160,10 @@ Public Class FormVKSchnitte
                 Exit Sub
             End If
 
-            p1Nsr = Val(TextBoxP1x.Text.Replace(",", "."))
-            p1Ehr = Val(TextBoxP1y.Text.Replace(",", "."))
-            p2Nsr = Val(TextBoxP2x.Text.Replace(",", "."))
-            p2Ehr = Val(TextBoxP2y.Text.Replace(",", "."))
+            p1x = Val(TextBoxP1x.Text.Replace(",", "."))
+            p1y = Val(TextBoxP1y.Text.Replace(",", "."))
+            p2x = Val(TextBoxP2x.Text.Replace(",", "."))
+            p2y = Val(TextBoxP2y.Text.Replace(",", "."))
         ElseIf pubActiveVK = vkID.vkVS Then
             alpha = Val(TextBoxS1Alpha.Text.Replace(",", "."))
             beta = Val(TextBoxS2Beta.Text.Replace(",", "."))
@@ -179,10 +179,10 @@ Public Class FormVKSchnitte
                 Exit Sub
             End If
 
-            p1Nsr = Val(TextBoxP1x.Text.Replace(",", "."))
-            p1Ehr = Val(TextBoxP1y.Text.Replace(",", "."))
-            p2Nsr = Val(TextBoxP2x.Text.Replace(",", "."))
-            p2Ehr = Val(TextBoxP2y.Text.Replace(",", "."))
+            p1x = Val(TextBoxP1x.Text.Replace(",", "."))
+            p1y = Val(TextBoxP1y.Text.Replace(",", "."))
+            p2x = Val(TextBoxP2x.Text.Replace(",", "."))
+            p2y = Val(TextBoxP2y.Text.Replace(",", "."))
         ElseIf pubActiveVK = vkID.vkRS Then
             alpha = Val(TextBoxS1Alpha.Text.Replace(",", "."))
             beta = Val(TextBoxS2Beta.Text.Replace(",", "."))
@@ -196,16 +196,16 @@ Public Class FormVKSchnitte
                 Exit Sub
             End If
 
-            p1Nsr = Val(TextBoxP1x.Text.Replace(",", "."))
-            p1Ehr = Val(TextBoxP1y.Text.Replace(",", "."))
-            pMNsr = Val(TextBoxPMx.Text.Replace(",", "."))
-            pMEhr = Val(TextBoxPMy.Text.Replace(",", "."))
-            p2Nsr = Val(TextBoxP2x.Text.Replace(",", "."))
-            p2Ehr = Val(TextBoxP2y.Text.Replace(",", "."))
+            p1x = Val(TextBoxP1x.Text.Replace(",", "."))
+            p1y = Val(TextBoxP1y.Text.Replace(",", "."))
+            pMx = Val(TextBoxPMx.Text.Replace(",", "."))
+            pMy = Val(TextBoxPMy.Text.Replace(",", "."))
+            p2x = Val(TextBoxP2x.Text.Replace(",", "."))
+            p2y = Val(TextBoxP2y.Text.Replace(",", "."))
         End If
 
         If pubActiveVK = vkID.vkBS Then
-            pkte = VKbogensch(p1Nsr, p1Ehr, p2Nsr, p2Ehr, s1, s2)
+            pkte = VKbogensch(p1x, p1y, p2x, p2y, s1, s2)
             ' Only a non-finite coordinate counts as "no intersection". Any finite result is shown
             ' and marked.
             If Double.IsInfinity(pkte.x) Or Double.IsInfinity(pkte.y) Or Double.IsNaN(pkte.x) Or Double.IsNaN(pkte.y) Then
@@ -217,7 +217,7 @@ Public Class FormVKSchnitte
                 Exit Sub
             End If
         ElseIf pubActiveVK = vkID.vkVS Then
-            pkte = VKvorsch(p1Nsr, p1Ehr, p2Nsr, p2Ehr, alpha, beta)
+            pkte = VKvorsch(p1x, p1y, p2x, p2y, alpha, beta)
             If Double.IsInfinity(pkte.x) Or Double.IsInfinity(pkte.y) Or Double.IsNaN(pkte.x) Or Double.IsNaN(pkte.y) Then
                 If pubLanguage = Language.GERMAN Then
                     MsgBox("Kein Schnittpunkt!", MsgBoxStyle.Exclamation, "Vorwärtsschnitt")
@@ -227,7 +227,7 @@ Public Class FormVKSchnitte
                 Exit Sub
             End If
         ElseIf pubActiveVK = vkID.vkRS Then
-            pkte = VKruecksch(p1Nsr, p1Ehr, pMNsr, pMEhr, p2Nsr, p2Ehr, alpha, beta)
+            pkte = VKruecksch(p1x, p1y, pMx, pMy, p2x, p2y, alpha, beta)
             If Double.IsInfinity(pkte.x) Or Double.IsInfinity(pkte.y) Or Double.IsNaN(pkte.x) Or Double.IsNaN(pkte.y) Then
                 If pubLanguage = Language.GERMAN Then
                     MsgBox("Kein Schnittpunkt!", MsgBoxStyle.Exclamation, "Rückwärtsschnitt")

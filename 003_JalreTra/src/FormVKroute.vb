@@ -1074,8 +1074,8 @@ Public Class FormVKroute
         Dim testpkt(2) As Integer
         Dim tstIntPkt(2) As Long
         Dim x(2), y(2), ux(2), uy(2) As Double
-        Dim alpa(maxElements), beta(maxElements) As Double
-        Dim mit(maxElements) As ModuleBaseGeom.mgisPOINTXY
+        Dim routeX(maxElements), routeY(maxElements) As Double
+        Dim mapPts(maxElements) As ModuleBaseGeom.mgisPOINTXY
         Dim triTrPr As ModuleBaseGeod.mgisUTtrafoPar
         Dim corTri(maxElements) As Boolean
         Dim i As Integer
@@ -1145,15 +1145,15 @@ Public Class FormVKroute
             For i = 0 To countElements
                 ' Indices are shifted by one: route point i goes to index i + 1, so countElements
                 ' + 1 points are passed.
-                alpa(i + 1) = RoutePntsCoord(i, 1).x
-                beta(i + 1) = RoutePntsCoord(i, 1).y
+                routeX(i + 1) = RoutePntsCoord(i, 1).x
+                routeY(i + 1) = RoutePntsCoord(i, 1).y
             Next
-            mit = ModuleGeodFunctions.VKhelmert2Dtrafo(alpa, beta, triTrPr, countElements + 1)
+            mapPts = ModuleGeodFunctions.VKhelmert2Dtrafo(routeX, routeY, triTrPr, countElements + 1)
 
             'Trafopunkte als Testpunkte speichern 'gleicher Name => ueberschreiben
             For i = 1 To countElements + 1
                 ' Route point 0 is saved as P_VK_TD1, and route point i as P_VK_TD(i + 1).
-                locID = savePoint("P_VK_TD" & i.ToString, mit(i).x, mit(i).y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
+                locID = savePoint("P_VK_TD" & i.ToString, mapPts(i).x, mapPts(i).y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
             Next
             'Refresh und Anzeigen (Highlight)
             objgr.Clear(Color.White)
@@ -1183,7 +1183,6 @@ Public Class FormVKroute
     End Sub
 
     Private Sub PictureBoxPreview_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxPreview.MouseMove
-        Dim x, y As Double
         'Mauskoordinaten
         Dim pntLoc As ModuleBaseGeom.mgisPOINTUV
         Dim pntMath As ModuleBaseGeom.mgisPOINTXY
@@ -1192,11 +1191,9 @@ Public Class FormVKroute
         ' Before the first calculation locMAT is all zero, so preview2math returns without
         ' assigning a result.
         pntMath = preview2math(pntLoc.u, pntLoc.v, locMAT, locSCR)
-        x = pntMath.x
-        y = pntMath.y
 
-        LabelRechtsText.Text = Math.Round(x, 3) & unitStr
-        LabelHochText.Text = Math.Round(y, 3) & unitStr
+        LabelRechtsText.Text = Math.Round(pntMath.x, 3) & unitStr
+        LabelHochText.Text = Math.Round(pntMath.y, 3) & unitStr
 
     End Sub
 

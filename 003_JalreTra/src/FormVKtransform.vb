@@ -278,16 +278,16 @@ Public Class FormVKtransform
     ''' <summary>
     ''' Typed system-1 values as local X/Y. Polar: distance greater than 0 and direction 0 ... 400 gon.
     ''' </summary>
-    Private Function readSys1(ByVal a As Double, ByVal b As Double, ByRef x As Double, ByRef y As Double) As Boolean
+    Private Function readSys1(ByVal xOrDist As Double, ByVal yOrDir As Double, ByRef x As Double, ByRef y As Double) As Boolean
         If ComboBoxCoordType.SelectedIndex = 1 Then
-            If a <= 0 Then
+            If xOrDist <= 0 Then
                 If pubLanguage = 1 Then
                     MsgBox("Strecken müssen größer als Null sein!", MsgBoxStyle.Information, "Eingabe")
                 Else
                     MsgBox("Distances must be greater than Zero!", MsgBoxStyle.Information, "Input")
                 End If
                 Return False
-            ElseIf b < 0 Or b > 400 Then
+            ElseIf yOrDir < 0 Or yOrDir > 400 Then
                 If pubLanguage = 1 Then
                     MsgBox("Richtungen müssen im Bereich 0 ... 400 gon liegen!", MsgBoxStyle.Information, "Eingabe")
                 Else
@@ -295,9 +295,9 @@ Public Class FormVKtransform
                 End If
                 Return False
             End If
-            x = a * Math.Sin(b * Math.PI / 200) : y = a * Math.Cos(b * Math.PI / 200)
+            x = xOrDist * Math.Sin(yOrDir * Math.PI / 200) : y = xOrDist * Math.Cos(yOrDir * Math.PI / 200)
         Else
-            x = a : y = b
+            x = xOrDist : y = yOrDir
         End If
         Return True
     End Function
