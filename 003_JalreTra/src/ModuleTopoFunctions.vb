@@ -356,7 +356,7 @@ Module ModuleTopoFunctions
         ' A point's class comes from pubPlotData(attr).cls.
         Dim nvert As Long
         Dim point As Long
-        Dim classificationID As Long
+        Dim attr As Long
 
         nvert = 0
         ReDim triangPoint(pubSizeVertices)
@@ -365,8 +365,8 @@ Module ModuleTopoFunctions
         ' Vorbereitung der Punkteliste für Delauny-Triangulation
         '
         For point = 1 To pubCountPoint
-            classificationID = pubPlotPoint(point).attr
-            If (pubPlotPoint(point).activ And pubPlotPoint(point).vis And pubPlotData(classificationID).cls = pubActiveClass) Then
+            attr = pubPlotPoint(point).attr
+            If (pubPlotPoint(point).activ And pubPlotPoint(point).vis And pubPlotData(attr).cls = pubActiveClass) Then
                 ' Three slots stay free because Triangulate writes the supertriangle corners to
                 ' nvert+1..nvert+3. nvert therefore never exceeds pubSizeVertices-3, and index
                 ' pubSizeVertices must exist.
@@ -428,7 +428,7 @@ Module ModuleTopoFunctions
         Dim i As Long
         Dim i1 As Long
         Dim vert As Long
-        Dim edgeo(pubSizeTriangles) As Boolean
+        Dim complete(pubSizeTriangles) As Boolean
 
         '
         ' Set up the supertriangle
@@ -471,9 +471,9 @@ Module ModuleTopoFunctions
         pubTriangle(1).vv0 = nvert + 1
         pubTriangle(1).vv1 = nvert + 2
         pubTriangle(1).vv2 = nvert + 3
-        ' edgeo moves with its triangle whenever entries are swapped. Only triangles whose flag is
+        ' complete moves with its triangle whenever entries are swapped. Only triangles whose flag is
         ' False are tested against new vertices.
-        edgeo(1) = False
+        complete(1) = False
         ntrisum = 1
 
         '
@@ -492,7 +492,7 @@ Module ModuleTopoFunctions
             ' that the moved triangle is tested in the same pass.
             Do
                 n = n + 1
-                If edgeo(n) = False Then
+                If complete(n) = False Then
                     InCircleOK = InCircle(pubVertex(vert).x, pubVertex(vert).y, pubVertex(pubTriangle(n).vv0).x, pubVertex(pubTriangle(n).vv0).y, pubVertex(pubTriangle(n).vv1).x, pubVertex(pubTriangle(n).vv1).y, pubVertex(pubTriangle(n).vv2).x, pubVertex(pubTriangle(n).vv2).y, dxc, dyc, dr)
                     If (InCircleOK.OK = False) Then
                         ' An InCircle failure ends the whole triangulation with 0 triangles, and
@@ -516,7 +516,7 @@ Module ModuleTopoFunctions
                         pubTriangle(n).vv0 = pubTriangle(ntrisum).vv0
                         pubTriangle(n).vv1 = pubTriangle(ntrisum).vv1
                         pubTriangle(n).vv2 = pubTriangle(ntrisum).vv2
-                        edgeo(n) = edgeo(ntrisum)
+                        complete(n) = complete(ntrisum)
                         n = n - 1
                         ntrisum = ntrisum - 1
                     End If
@@ -569,7 +569,7 @@ Module ModuleTopoFunctions
                         pubTriangle(ntrisum).vv0 = trvv(1, i)
                         pubTriangle(ntrisum).vv1 = trvv(2, i)
                         pubTriangle(ntrisum).vv2 = vert
-                        edgeo(ntrisum) = False
+                        complete(ntrisum) = False
                     Else
                         If pubLanguage = 1 Then
                             MsgBox("Dimensionierung für Dreiecke zu klein!", MsgBoxStyle.Exclamation, "Triangulate")
@@ -988,7 +988,7 @@ Module ModuleTopoFunctions
         Dim c As Integer
         Dim t, j, e As Long
         Dim n As Long
-        Dim v12 As Long
+        Dim stepNo As Long
         Dim B(pubSizeIDref2 + 2) As Double
         Dim vpi(Orte.num) As Double
         Dim indexmatrix(Orte.num) As Long
@@ -1004,7 +1004,7 @@ Module ModuleTopoFunctions
         Dim vx(Orte.num) As Double
         Dim nrx As Long
         Dim v1 As Long
-        Dim valonginputx As Double
+        Dim newCost As Double
 
         For u = 1 To Orte.num
             ' 1e10 stands for "not reached yet". Nodes that are never reached keep this cost.
@@ -1016,7 +1016,7 @@ Module ModuleTopoFunctions
 
         Dijkstra.S(Startbedingung.indexA) = 0
 
-        For v12 = 1 To Orte.num
+        For stepNo = 1 To Orte.num
             'Wähle den unerledigten Knoten mit minimalen Kosten
             indexmatrix = findValueInVector(Dijkstra.T, Orte.num, 1.0) 'unerledigte Knoten
             vpi = partOfVector(Dijkstra.S, indexmatrix, indexmatrix(0))
@@ -1040,7 +1040,7 @@ Module ModuleTopoFunctions
             End If
 
             ' N records the order of settling, and the route walk-back below depends on it.
-            Dijkstra.N(qs(1)) = v12
+            Dijkstra.N(qs(1)) = stepNo
             ' For a route, the search stops once the target is settled, so nodes after it keep
             ' provisional costs.
             If var = 0 And Verbindungen.C(qs(1), 1) = Startbedingung.indexE Then
@@ -1096,20 +1096,20 @@ Module ModuleTopoFunctions
                 ' 2+position.
                 indexmatrix1 = findValueInVector(B, CInt(B(0)), CInt(vtk(n)))
 
-                valonginputx = Dijkstra.S(qs(1)) + Verbindungen.W(qs(1), 2 + indexmatrix1(1))
+                newCost = Dijkstra.S(qs(1)) + Verbindungen.W(qs(1), 2 + indexmatrix1(1))
                 'wenn S[Ku] + W[Ku i] < S[i], dann S[i] = S[Ku] + W[Ku i] und F[i] = Ku
-                If valonginputx < Dijkstra.S(qstrich(n)) Then
-                    Dijkstra.S(qstrich(n)) = valonginputx
-                    ' The step number v12 is stored instead of the node index. The walk-back turns
+                If newCost < Dijkstra.S(qstrich(n)) Then
+                    Dijkstra.S(qstrich(n)) = newCost
+                    ' The step number stepNo is stored instead of the node index. The walk-back turns
                     ' it into a node again by looking up N.
-                    Dijkstra.F(qstrich(n)) = v12
+                    Dijkstra.F(qstrich(n)) = stepNo
                 End If
             Next n
 
             ' The node is marked settled only after its neighbours are updated. That keeps it in
             ' indexmatrix for this step only.
             Dijkstra.T(qs(1)) = 0
-        Next v12
+        Next stepNo
 
         '
         ' Ausgabe der Route
@@ -1186,7 +1186,7 @@ Module ModuleTopoFunctions
         Dim dist1 As Double
         Dim rc As Boolean
         Dim cnt As Long
-        Dim point, line, area, pointX, ai As Long
+        Dim point, line, area, lastHit, ai As Long
 
         'Punkte
         num = 0
@@ -1235,11 +1235,11 @@ Module ModuleTopoFunctions
         For line = 1 To pubCountLine
             cnt = 0
             If pubPlotLine(line).activ And pubPlotLine(line).vis Then
-                ' pointX keeps the number of the last line that passed. Because line numbers only
-                ' grow, pointX = line is true only when this line passed.
+                ' lastHit keeps the number of the last line that passed. Because line numbers only
+                ' grow, lastHit = line is true only when this line passed.
                 If relationInput = 1 Then
                     If (Puffer.pIDs(pubPlotLine(line).aID) Or Puffer.pIDs(pubPlotLine(line).eID)) Then
-                        pointX = line
+                        lastHit = line
                     End If
                 ElseIf relationInput = 2 Then
                     ' Relation 2 needs both endpoints inside, which is cnt = 2.
@@ -1252,7 +1252,7 @@ Module ModuleTopoFunctions
                 End If
 
                 If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And pointX = line) Then
+                    If (relationInput = 1 And lastHit = line) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
                     ElseIf (relationInput = 2 And cnt = 2) Then
@@ -1260,7 +1260,7 @@ Module ModuleTopoFunctions
                         Puffer.lIDs(line) = True
                     End If
                 ElseIf (verkOp = 1) Then
-                    If (Puffer.lIDs(line) And (relationInput = 1 And pointX = line)) Then
+                    If (Puffer.lIDs(line) And (relationInput = 1 And lastHit = line)) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
                     ElseIf (Puffer.lIDs(line) And (relationInput = 2 And cnt = 2)) Then
@@ -1271,7 +1271,7 @@ Module ModuleTopoFunctions
                     End If
                 ElseIf (verkOp = 2) Then
                     If (Puffer.lIDs(line) Or _
-                        relationInput = 1 And pointX = line) Then
+                        relationInput = 1 And lastHit = line) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
                     ElseIf (Puffer.lIDs(line) Or _
@@ -1303,7 +1303,7 @@ Module ModuleTopoFunctions
                 For ai = 1 To pubPlotArea(area).pIDS(0)
                     If (relationInput = 1) Then
                         If (Puffer.pIDs(pubPlotArea(area).pIDS(ai))) Then
-                            pointX = area
+                            lastHit = area
                             Exit For
                         End If
                     ElseIf (relationInput = 2) Then
@@ -1314,7 +1314,7 @@ Module ModuleTopoFunctions
                 Next ai
 
                 If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And pointX = area) Then
+                    If (relationInput = 1 And lastHit = area) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
                     ElseIf relationInput = 2 And cnt = pubPlotArea(area).pIDS(0) Then
@@ -1322,7 +1322,7 @@ Module ModuleTopoFunctions
                         Puffer.aIDs(area) = True
                     End If
                 ElseIf verkOp = 1 Then
-                    If Puffer.aIDs(area) And (relationInput = 1 And pointX = area) Then
+                    If Puffer.aIDs(area) And (relationInput = 1 And lastHit = area) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
                     ElseIf Puffer.aIDs(area) And (relationInput = 2 And cnt = pubPlotArea(area).pIDS(0)) Then
@@ -1332,7 +1332,7 @@ Module ModuleTopoFunctions
                         Puffer.aIDs(area) = False
                     End If
                 ElseIf verkOp = 2 Then
-                    If Puffer.aIDs(area) Or (relationInput = 1 And pointX = area) Then
+                    If Puffer.aIDs(area) Or (relationInput = 1 And lastHit = area) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
                     ElseIf Puffer.aIDs(area) Or (relationInput = 2 And cnt = pubPlotArea(area).pIDS(0)) Then
@@ -1433,7 +1433,7 @@ Module ModuleTopoFunctions
         End If
         Dim lineN As Long
         lineN = pufferInput.index
-        Dim pointX, point0, point01 As Long
+        Dim pointX, point0, lastHit As Long
         Dim point1, point2 As Long
         Dim line1, area1 As Long
         Dim num As Long
@@ -1487,11 +1487,11 @@ Module ModuleTopoFunctions
         For line1 = 1 To pubCountLine
             cnt = 0
             If (pubPlotLine(line1).activ And pubPlotLine(line1).vis) Then
-                ' point01 works as a marker in the same way as pointX in calPointBuffer: the last
+                ' lastHit works as a marker in the same way as in calPointBuffer: the last
                 ' line that passed.
                 If relationInput = 1 Then
                     If (Puffer.pIDs(pubPlotLine(line1).aID) Or Puffer.pIDs(pubPlotLine(line1).eID)) Then
-                        point01 = line1
+                        lastHit = line1
                     End If
                 ElseIf relationInput = 2 Then
                     If (Puffer.pIDs(pubPlotLine(line1).aID)) Then
@@ -1503,7 +1503,7 @@ Module ModuleTopoFunctions
                 End If
 
                 If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And point01 = line1) Then
+                    If (relationInput = 1 And lastHit = line1) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     ElseIf (relationInput = 2 And cnt = 2) Then
@@ -1511,7 +1511,7 @@ Module ModuleTopoFunctions
                         Puffer.lIDs(line1) = True
                     End If
                 ElseIf verkOp = 1 Then
-                    If (Puffer.lIDs(line1) And (relationInput = 1 And point01 = line1)) Then
+                    If (Puffer.lIDs(line1) And (relationInput = 1 And lastHit = line1)) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     ElseIf (Puffer.lIDs(line1) And _
@@ -1522,7 +1522,7 @@ Module ModuleTopoFunctions
                         Puffer.lIDs(line1) = False
                     End If
                 ElseIf verkOp = 2 Then
-                    If (Puffer.lIDs(line1) Or relationInput = 1 And point01 = line1) Then
+                    If (Puffer.lIDs(line1) Or relationInput = 1 And lastHit = line1) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     ElseIf (Puffer.lIDs(line1) Or
@@ -1551,7 +1551,7 @@ Module ModuleTopoFunctions
                 For pointX = 1 To pubPlotArea(area1).pIDS(0)
                     If (relationInput = 1) Then
                         If (Puffer.pIDs(pubPlotArea(area1).pIDS(pointX))) Then
-                            point01 = area1
+                            lastHit = area1
                             Exit For
                         End If
                     ElseIf (relationInput = 2) Then
@@ -1563,7 +1563,7 @@ Module ModuleTopoFunctions
 
 
                 If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And point01 = area1) Then
+                    If (relationInput = 1 And lastHit = area1) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     ElseIf (relationInput = 2 And cnt = pubPlotArea(area1).pIDS(0)) Then
@@ -1571,7 +1571,7 @@ Module ModuleTopoFunctions
                         Puffer.aIDs(area1) = True
                     End If
                 ElseIf verkOp = 1 Then
-                    If (Puffer.aIDs(area1) And (relationInput = 1 And point01 = area1)) Then
+                    If (Puffer.aIDs(area1) And (relationInput = 1 And lastHit = area1)) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     ElseIf (Puffer.aIDs(area1) And
@@ -1582,7 +1582,7 @@ Module ModuleTopoFunctions
                         Puffer.aIDs(area1) = False
                     End If
                 ElseIf verkOp = 2 Then
-                    If (Puffer.aIDs(area1) Or (relationInput = 1 And point01 = area1)) Then
+                    If (Puffer.aIDs(area1) Or (relationInput = 1 And lastHit = area1)) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     ElseIf (Puffer.aIDs(area1) _
@@ -1716,7 +1716,7 @@ Module ModuleTopoFunctions
         Dim vlabel1(pubCONNBclasses) As String
         Dim fak1, fak2 As Double
         Dim dist0, dist As Double
-        Dim veg1, zeit0, vel0, zeit, ZeitSum, vel, v1 As Double
+        Dim veg1, zeit0, stepHours, zeit, ZeitSum, vel, v1 As Double
         Dim tv As Long
         Dim typStr, ortStr As String
         Dim date1, StartTimeStr, shapeString, datei As String
@@ -1736,9 +1736,9 @@ Module ModuleTopoFunctions
         ' Day, month and year are written without leading zeros.
         date1 = topoAnalyseD.Day & "." & topoAnalyseD.Month & "." & topoAnalyseD.Year
 
-        Dim pufferauswerten As DateTime
-        pufferauswerten = Now
-        StartTimeStr = Format(pufferauswerten.Hour, "00") & ":" & Format(pufferauswerten.Minute, "00") & ":" & Format(pufferauswerten.Second, "00")
+        Dim startTime As DateTime
+        startTime = Now
+        StartTimeStr = Format(startTime.Hour, "00") & ":" & Format(startTime.Minute, "00") & ":" & Format(startTime.Second, "00")
 
         datei = Application.StartupPath & "\Topo.html"
         valueStr = ""
@@ -1819,16 +1819,16 @@ Module ModuleTopoFunctions
                 PoiNo = findValueInVector(Wstrich, CLng(Wstrich(0)), nr3)
                 tv = Verbindungen.B(nr2, 2 + PoiNo(1))
                 v1 = Startbedingung.K(tv)
-                ' vel0 is the travel time in hours (distance / km/h), and zeit converts it to
+                ' stepHours is the travel time in hours (distance / km/h), and zeit converts it to
                 ' minutes. For example, 7 km at 70 km/h gives 0.1 h and 6 min.
-                vel0 = dist0 / v1
-                zeit0 = zeit0 + vel0
+                stepHours = dist0 / v1
+                zeit0 = zeit0 + stepHours
                 ortStr = Orte.name(nr3)
                 typStr = vlabel1(tv)
                 ' The mean speed is total distance over total time, not the average of the class
                 ' speeds.
                 vel = veg1 / zeit0
-                zeit = vel0 * 60
+                zeit = stepHours * 60
                 ZeitSum = zeit0 * 60
 
                 PrintLine(toplvers, "<tr>")
