@@ -118,10 +118,7 @@ Module ModuleDataEdit
 
     End Function     ' changePsizeByLayer
 
-    ''' <summary>
-    ''' The second argument is compared with the class in pubPlotData, not with a layer.
-    ''' </summary>
-    Public Function changePsizeByClass(ByVal Psize As Integer, ByVal layer As Integer) As Long
+    Public Function changePsizeByClass(ByVal Psize As Integer, ByVal cls As Integer) As Long
 
         Dim countElem As Long = 0
         Dim i, n3 As Long
@@ -133,7 +130,7 @@ Module ModuleDataEdit
         n3 = pubCountPoint
         For i = 1 To n3
             class_ = pubPlotData(pubPlotPoint(i).attr).cls
-            If pubPlotPoint(i).activ And class_ = layer Then
+            If pubPlotPoint(i).activ And class_ = cls Then
                 pubPlotPoint(i).size = Psize
                 countElem = countElem + 1
             End If
@@ -912,8 +909,8 @@ Module ModuleDataEdit
 
         Dim indexOfML, countD As Long
         Dim countLines, lastLineOfML As Long
-        Dim multiID, multi2 As Long
-        Dim innerPolygon, condition As Boolean
+        Dim multiID, segmentPos As Long
+        Dim isMiddleSegment, condition As Boolean
         indexOfML = -1
         n4 = 0
         countD = 0
@@ -945,14 +942,14 @@ Module ModuleDataEdit
         lastLineOfML = 0
         countLines = 0
         ' Second pass: walks the same groups. countD becomes the vertex count of the current
-        ' polyline and multi2 the position of the segment within it.
+        ' polyline and segmentPos the position of the segment within it.
         For indML = 1 To pubCountLine
             condition = pubPlotLine(indML).activ And pubPlotLine(indML).vis
 
             If condition Then
                 attMultiLine = pubPlotLine(indML).attr
                 multiID = pubPlotData(attMultiLine).multi
-                innerPolygon = False
+                isMiddleSegment = False
                 If pubPlotLine(indML).activ Then
                     countLines = countLines + 1
 
@@ -961,21 +958,21 @@ Module ModuleDataEdit
                         countD = count(n4) + 1
                         lastLineOfML = lastLineOfML + count(n4)
                         condition = True
-                        multi2 = 1
+                        segmentPos = 1
                     Else
                         condition = False
-                        multi2 = multi2 + 1
+                        segmentPos = segmentPos + 1
                     End If
                 End If
 
                 ' Selects the middle segment: with one segment that segment, with two or three
                 ' segments the second, with four segments the third.
-                If countD = 2 Or (countD Mod 2 = 0 And multi2 > 0.5 * countD - 0.5 And multi2 < 0.5 * countD - 0.5 + 1) Or (countD Mod 2 = 1 And multi2 > 0.5 * countD And multi2 < 0.5 * countD + 1) Then
-                    innerPolygon = True
+                If countD = 2 Or (countD Mod 2 = 0 And segmentPos > 0.5 * countD - 0.5 And segmentPos < 0.5 * countD - 0.5 + 1) Or (countD Mod 2 = 1 And segmentPos > 0.5 * countD And segmentPos < 0.5 * countD + 1) Then
+                    isMiddleSegment = True
                 Else
-                    innerPolygon = False
+                    isMiddleSegment = False
                 End If
-                If innerPolygon = True Then
+                If isMiddleSegment = True Then
                     attMultiLine = pubPlotLine(indML).attr
                     ptyp = pubPlotData(attMultiLine).cls
                     If ptyp = classIndex Then
@@ -1327,7 +1324,7 @@ Module ModuleDataEdit
         Dim newP(0 To 2) As mgisPOINTXY
         Dim lstOrig As New List(Of ModuleBaseGeom.mgisPOINTXY)
         Dim lstReduced As New List(Of ModuleBaseGeom.mgisPOINTXY)
-        Dim Points As mgisPOINTXY
+        Dim vertex As mgisPOINTXY
 
         nr2 = 1
         For indLine = 1 To pubCountLine
@@ -1350,11 +1347,11 @@ Module ModuleDataEdit
             If multiID = indML And pubPlotLine(indLine).activ And pubPlotLine(indLine).vis Then
                 indA = pubPlotLine(indLine).aID
                 indE = pubPlotLine(indLine).eID
-                Points.x = pubPlotPoint(indA).x
-                Points.y = pubPlotPoint(indA).y
-                lstOrig.Add(Points)
-                Points = New mgisPOINTXY
-                Points = New mgisPOINTXY
+                vertex.x = pubPlotPoint(indA).x
+                vertex.y = pubPlotPoint(indA).y
+                lstOrig.Add(vertex)
+                vertex = New mgisPOINTXY
+                vertex = New mgisPOINTXY
                 ' When delOldLine is set, old lines and both of their end points are deactivated
                 ' while collecting, before the reduction runs.
                 If delOldLine = True Then pubPlotLine(indLine).activ = False
@@ -1365,9 +1362,9 @@ Module ModuleDataEdit
                 ' this never runs: no multi id is taken, col, ltyp and layer stay 0, and nothing
                 ' is saved.
                 If nr2 = indP1 Then
-                    Points.x = pubPlotPoint(indE).x
-                    Points.y = pubPlotPoint(indE).y
-                    lstOrig.Add(Points)
+                    vertex.x = pubPlotPoint(indE).x
+                    vertex.y = pubPlotPoint(indE).y
+                    lstOrig.Add(vertex)
                     col = pubPlotLine(indLine).col
                     ltyp = pubPlotLine(indLine).ltyp
                     layer = pubPlotLine(indLine).layer
@@ -1398,7 +1395,7 @@ Module ModuleDataEdit
     ''' Returns the points kept by Douglas–Peucker, in their original order.
     ''' </summary>
     Public Function DouglasPeuckerMain(ByVal Points As List(Of mgisPOINTXY), ByVal Tolerance As Double) As List(Of mgisPOINTXY)
-        Dim EndIndex As Integer = 0
+        Dim FirstIndex As Integer = 0
         Dim LastIndex As Integer = Points.Count - 1
         Dim PointIndexsToKeep As New List(Of Integer)
         'Never remove the first or last point, so add them to the keep list
@@ -1411,16 +1408,16 @@ Module ModuleDataEdit
             DouglasPeuckerMain = Points
             Exit Function
         End If
-        PointIndexsToKeep.Add(EndIndex)
+        PointIndexsToKeep.Add(FirstIndex)
         PointIndexsToKeep.Add(LastIndex)
         ' Steps the end of the first base line back past points equal to the first one, as in a
         ' closed ring, so the base line has non-zero length. The original last index is already in
         ' the keep list, so the closing point is still returned.
-        While Points(EndIndex).Equals(Points(LastIndex))
+        While Points(FirstIndex).Equals(Points(LastIndex))
             LastIndex -= 1
         End While
         'perform the Douglas Peucker reduction routine, passing in our point list, start / end index, tolerence and the list of points to keep
-        DouglasPeuckerReduction(Points, EndIndex, LastIndex, Tolerance, PointIndexsToKeep)
+        DouglasPeuckerReduction(Points, FirstIndex, LastIndex, Tolerance, PointIndexsToKeep)
         Dim ReturnPoints As New List(Of mgisPOINTXY)
         ' The recursion adds indices out of order, and sorting restores the path order.
         PointIndexsToKeep.Sort()
