@@ -26,8 +26,8 @@ Module ModuleGridFunctions
         Dim locMat As New mgisCSMATH
         Dim HeightLimit As New mgisHEIGHTlimits
         Dim Hgt(2) As Double
-        Dim Zmin(2) As Double
-        Dim Zlit(2) As Double
+        Dim sampleDist(2) As Double
+        Dim sampleHgt(2) As Double
         Dim locID As Long
         Dim posProfileA As mgisPOINTUV
         Dim posProfileB As mgisPOINTUV
@@ -39,10 +39,10 @@ Module ModuleGridFunctions
         Dim SB As SolidBrush
         Dim sFont As Font
         Dim locPen As Drawing.Pen
-        Dim locPenWhite As Drawing.Pen
+        Dim locPenCurve As Drawing.Pen
         Dim sF As StringFormat
 
-        Dim locheightStep As New mgisHEIGHTcontour
+        Dim locNextPnts As New mgisHEIGHTcontour
         Dim locOffset As Double = 0
         Dim posProfile1 As mgisPOINTUV
         Dim posProfile2 As mgisPOINTUV
@@ -51,7 +51,7 @@ Module ModuleGridFunctions
         Dim distLine As Double
         Dim iLine As Integer
         Dim r As Double
-        Dim inPoly As Boolean
+        Dim hgtOutOfRange As Boolean
 
         posMath1 = New mgisPOINTXY
         posMath2 = New mgisPOINTXY
@@ -128,8 +128,8 @@ Module ModuleGridFunctions
                 HullPoint.x = posMathA.x
                 HullPoint.y = posMathA.y
 
-                locheightStep = getNextPoints(selClass, selAttr, HullPoint, method)
-                Hgt(0) = calInterpolPoints(locheightStep, HeightLimit.hmin, HeightLimit.hmax, method)
+                locNextPnts = getNextPoints(selClass, selAttr, HullPoint, method)
+                Hgt(0) = calInterpolPoints(locNextPnts, HeightLimit.hmin, HeightLimit.hmax, method)
                 If Hgt(0) < HeightLimit.hmin Or Hgt(0) > HeightLimit.hmax Then   ' Error val caused by interpol
                 Else
                     If Hgt(0) < Hgt(1) Then
@@ -142,8 +142,8 @@ Module ModuleGridFunctions
                 HullPoint.x = posMathB.x
                 HullPoint.y = posMathB.y
 
-                locheightStep = getNextPoints(selClass, selAttr, HullPoint, method)
-                Hgt(0) = calInterpolPoints(locheightStep, HeightLimit.hmin, HeightLimit.hmax, method)
+                locNextPnts = getNextPoints(selClass, selAttr, HullPoint, method)
+                Hgt(0) = calInterpolPoints(locNextPnts, HeightLimit.hmin, HeightLimit.hmax, method)
                 If Hgt(0) < HeightLimit.hmin Or Hgt(0) > HeightLimit.hmax Then   ' Error val caused by interpol
                 Else
                     If Hgt(0) < Hgt(1) Then
@@ -183,7 +183,7 @@ Module ModuleGridFunctions
         LocRGB.red = pubColors(11).red
         LocRGB.grn = pubColors(11).grn
         LocRGB.blu = pubColors(11).blu
-        locPenWhite = New Pen(Color.FromArgb(LocRGB.red, LocRGB.grn, LocRGB.blu))
+        locPenCurve = New Pen(Color.FromArgb(LocRGB.red, LocRGB.grn, LocRGB.blu))
 
         locgr.Clear(Color.White)
 
@@ -211,7 +211,7 @@ Module ModuleGridFunctions
                 ' multiple usually falls short of, is handled after the loop.
                 For r = 0 To distLine Step linResolution
                     locCnt += 1
-                    Zmin(2) = r
+                    sampleDist(2) = r
                     HullPoint.x = posMathA.x + (posMathB.x - posMathA.x) * (r / distLine)
                     HullPoint.y = posMathA.y + (posMathB.y - posMathA.y) * (r / distLine)
 
@@ -227,50 +227,50 @@ Module ModuleGridFunctions
                     Next iLine
 
                     'Determine Next Height Points and Interpolate Height Value
-                    locheightStep = getNextPoints(selClass, selAttr, HullPoint, method)
-                    Zlit(2) = calInterpolPoints(locheightStep, HeightLimit.hmin, HeightLimit.hmax, method)
-                    ' Index 1 of Zmin and Zlit holds the previous sample and index 2 the current
+                    locNextPnts = getNextPoints(selClass, selAttr, HullPoint, method)
+                    sampleHgt(2) = calInterpolPoints(locNextPnts, HeightLimit.hmin, HeightLimit.hmax, method)
+                    ' Index 1 of sampleDist and sampleHgt holds the previous sample and index 2 the current
                     ' one. A curve segment needs both heights in range, and none is drawn at r = 0
                     ' because the previous values belong to the preceding line.
-                    inPoly = False
-                    If Zlit(1) < HeightLimit.hmin Or Zlit(1) > HeightLimit.hmax Or Zlit(2) < HeightLimit.hmin Or _
-                        Zlit(2) > HeightLimit.hmax Then
-                        inPoly = True
+                    hgtOutOfRange = False
+                    If sampleHgt(1) < HeightLimit.hmin Or sampleHgt(1) > HeightLimit.hmax Or sampleHgt(2) < HeightLimit.hmin Or _
+                        sampleHgt(2) > HeightLimit.hmax Then
+                        hgtOutOfRange = True
                     End If
 
                     'Draw lower wall
-                    If r > 0 And visPoly = True And inPoly = False Then
-                        posMath1.x = locOffset + Zmin(1)
-                        posMath1.y = Zlit(1)
-                        posMath2.x = locOffset + Zmin(2)
-                        posMath2.y = Zlit(2)
+                    If r > 0 And visPoly = True And hgtOutOfRange = False Then
+                        posMath1.x = locOffset + sampleDist(1)
+                        posMath1.y = sampleHgt(1)
+                        posMath2.x = locOffset + sampleDist(2)
+                        posMath2.y = sampleHgt(2)
                         posProfileA = math2profile(posMath1.x, posMath1.y, pubProfileMAT, pubProfileSCR)
                         posProfileB = math2profile(posMath2.x, posMath2.y, pubProfileMAT, pubProfileSCR)
-                        locgr.DrawLine(locPenWhite, posProfileA.u, posProfileA.v, posProfileB.u, posProfileB.v)
+                        locgr.DrawLine(locPenCurve, posProfileA.u, posProfileA.v, posProfileB.u, posProfileB.v)
                     End If
 
                     'Draw area under the curves
-                    inPoly = False
-                    If Zlit(2) < HeightLimit.hmin Or Zlit(2) > HeightLimit.hmax Then
-                        inPoly = True
+                    hgtOutOfRange = False
+                    If sampleHgt(2) < HeightLimit.hmin Or sampleHgt(2) > HeightLimit.hmax Then
+                        hgtOutOfRange = True
                     End If
                     ' The vertical from the base height Hgt(1) is drawn only at the first sample
                     ' of each line; the end point gets its own vertical below.
-                    If r = 0 And visPoly = True And inPoly = False Then
-                        posProfile1 = math2profile(locOffset + Zmin(2), Hgt(1), pubProfileMAT, pubProfileSCR)
-                        posProfile2 = math2profile(locOffset + Zmin(2), Zlit(2), pubProfileMAT, pubProfileSCR)
+                    If r = 0 And visPoly = True And hgtOutOfRange = False Then
+                        posProfile1 = math2profile(locOffset + sampleDist(2), Hgt(1), pubProfileMAT, pubProfileSCR)
+                        posProfile2 = math2profile(locOffset + sampleDist(2), sampleHgt(2), pubProfileMAT, pubProfileSCR)
                         locgr.DrawLine(locPen, posProfile1.u, posProfile1.v, posProfile2.u, posProfile2.v)
                     End If
 
-                    Zmin(1) = Zmin(2)
-                    Zlit(1) = Zlit(2)
+                    sampleDist(1) = sampleDist(2)
+                    sampleHgt(1) = sampleHgt(2)
                 Next r
 
                 ' The end point is counted as a sample and joined to the last regular sample, so
                 ' the curve reaches each vertex even when distLine is not a multiple of
                 ' linResolution.
                 locCnt += 1
-                Zmin(2) = distLine
+                sampleDist(2) = distLine
 
                 HullPoint.x = posMathB.x
                 HullPoint.y = posMathB.y
@@ -285,33 +285,33 @@ Module ModuleGridFunctions
                 Next iLine
 
                 'Determine Next Height Points and Interpolate Height Value
-                locheightStep = getNextPoints(selClass, selAttr, HullPoint, method)
-                Zlit(2) = calInterpolPoints(locheightStep, HeightLimit.hmin, HeightLimit.hmax, method)
+                locNextPnts = getNextPoints(selClass, selAttr, HullPoint, method)
+                sampleHgt(2) = calInterpolPoints(locNextPnts, HeightLimit.hmin, HeightLimit.hmax, method)
 
-                inPoly = False
-                If Zlit(1) < HeightLimit.hmin Or Zlit(1) > HeightLimit.hmax Or Zlit(2) < HeightLimit.hmin Or Zlit(2) > HeightLimit.hmax Then
-                    inPoly = True
+                hgtOutOfRange = False
+                If sampleHgt(1) < HeightLimit.hmin Or sampleHgt(1) > HeightLimit.hmax Or sampleHgt(2) < HeightLimit.hmin Or sampleHgt(2) > HeightLimit.hmax Then
+                    hgtOutOfRange = True
                 End If
 
                 'Draw lower wall
-                If visPoly = True And inPoly = False Then
-                    posMath1.x = locOffset + Zmin(1)
-                    posMath1.y = Zlit(1)
-                    posMath2.x = locOffset + Zmin(2)
-                    posMath2.y = Zlit(2)
+                If visPoly = True And hgtOutOfRange = False Then
+                    posMath1.x = locOffset + sampleDist(1)
+                    posMath1.y = sampleHgt(1)
+                    posMath2.x = locOffset + sampleDist(2)
+                    posMath2.y = sampleHgt(2)
                     posProfileA = math2profile(posMath1.x, posMath1.y, pubProfileMAT, pubProfileSCR)
                     posProfileB = math2profile(posMath2.x, posMath2.y, pubProfileMAT, pubProfileSCR)
-                    locgr.DrawLine(locPenWhite, posProfileA.u, posProfileA.v, posProfileB.u, posProfileB.v)
+                    locgr.DrawLine(locPenCurve, posProfileA.u, posProfileA.v, posProfileB.u, posProfileB.v)
                 End If
 
                 'Draw area under the curves
-                inPoly = False
-                If Zlit(2) < HeightLimit.hmin Or Zlit(2) > HeightLimit.hmax Then
-                    inPoly = True
+                hgtOutOfRange = False
+                If sampleHgt(2) < HeightLimit.hmin Or sampleHgt(2) > HeightLimit.hmax Then
+                    hgtOutOfRange = True
                 End If
-                If visPoly = True And inPoly = False Then
-                    posProfile1 = math2profile(locOffset + Zmin(2), Hgt(1), pubProfileMAT, pubProfileSCR)
-                    posProfile2 = math2profile(locOffset + Zmin(2), Zlit(2), pubProfileMAT, pubProfileSCR)
+                If visPoly = True And hgtOutOfRange = False Then
+                    posProfile1 = math2profile(locOffset + sampleDist(2), Hgt(1), pubProfileMAT, pubProfileSCR)
+                    posProfile2 = math2profile(locOffset + sampleDist(2), sampleHgt(2), pubProfileMAT, pubProfileSCR)
                     locgr.DrawLine(locPen, posProfile1.u, posProfile1.v, posProfile2.u, posProfile2.v)
                 End If
 
@@ -436,8 +436,8 @@ Module ModuleGridFunctions
         Dim pntsL() As mgisPOINTXY
         Dim locCount As Integer
         Dim locHulls As mgisPOINTlist
-        Dim arrc_x() As Long
-        Dim arrc_y() As Long
+        Dim hullPIDs() As Long
+        Dim hullLIDs() As Long
         Dim k As Integer
         Dim ThPnt(2) As mgisPOINTXY
         Dim IDl As Long
@@ -450,17 +450,17 @@ Module ModuleGridFunctions
         Dim jter As Integer
         Dim jit As Integer
         Dim stringSplit() As String
-        Dim pointnumber As Integer
+        Dim graphTyp As Integer
         Dim locSchema As Integer
         Dim locClass As Long
         Dim IDb As Boolean
-        Dim numm As Double
+        Dim scaleFac As Double
         Dim MinSpaceGrd As Integer
         Dim ContourLines As List(Of mgisHEIGHTlines)
         Dim locHgt As Double
         Dim locIncluded As Boolean
         Dim HullPoint As New mgisPOINTXY
-        Dim locheightStep As New mgisHEIGHTcontour
+        Dim locNextPnts As New mgisHEIGHTcontour
         Dim cl() As Double
         Dim uv As New mgisPOINTUV
         Dim uvPrev As New mgisPOINTUV
@@ -514,8 +514,8 @@ Module ModuleGridFunctions
                     gridwy += 1
                     HullPoint.x = x
                     HullPoint.y = y
-                    locheightStep = getNextPoints(selFromClass, selFromAttr, HullPoint, method)
-                    locHgt = calInterpolPoints(locheightStep, HeightLimit.hmin, HeightLimit.hmax, method)
+                    locNextPnts = getNextPoints(selFromClass, selFromAttr, HullPoint, method)
+                    locHgt = calInterpolPoints(locNextPnts, HeightLimit.hmin, HeightLimit.hmax, method)
                     xyz(gridwx, gridwy) = locHgt
                 Else
                     Return 0
@@ -562,9 +562,9 @@ Module ModuleGridFunctions
             cl(ptr) = clim + (ptr - 1) * heightStep
         Next
 
-        numm = 300 / Math.Max(locMat.xmax - locMat.xmin, locMat.ymax - locMat.ymin)
+        scaleFac = 300 / Math.Max(locMat.xmax - locMat.xmin, locMat.ymax - locMat.ymin)
 
-        ContourLines = searchContourLines(gridwx, gridwy, numm, nl, locMat.xmin, locMat.xmax, locMat.ymin, locMat.ymax, cl, xyz)
+        ContourLines = searchContourLines(gridwx, gridwy, scaleFac, nl, locMat.xmin, locMat.xmax, locMat.ymin, locMat.ymax, cl, xyz)
 
         '------------------------------------------------------------
         'Set Convex Hulls of Height Measuring Point
@@ -588,8 +588,8 @@ Module ModuleGridFunctions
         locHulls = chainHull_2D(pntsL, locmaxPnts)
         locCount = locHulls.count
 
-        ReDim arrc_x(locCount)
-        ReDim arrc_y(locCount)
+        ReDim hullPIDs(locCount)
+        ReDim hullLIDs(locCount)
 
         'Starting IDs for top of walls
         pubCountMultiLine += 1
@@ -625,8 +625,8 @@ Module ModuleGridFunctions
                     pubImpAreaLines(1).ID = IDl
                 End If
             End If
-            arrc_x(j) = pubImpAreaPoints(2).ID
-            arrc_y(j) = pubImpAreaLines(2).ID
+            hullPIDs(j) = pubImpAreaPoints(2).ID
+            hullLIDs(j) = pubImpAreaLines(2).ID
             pubImpAreaPoints(1).x = pubImpAreaPoints(2).x
             pubImpAreaPoints(1).y = pubImpAreaPoints(2).y
             pubImpAreaPoints(1).ID = pubImpAreaPoints(2).ID
@@ -635,15 +635,15 @@ Module ModuleGridFunctions
             ThPnt(1).y = ThPnt(2).y
         Next ptr
 
-        ' Index 0 of arrc_x and arrc_y holds the vertex count; entries 1..j hold the IDs handed to
+        ' Index 0 of hullPIDs and hullLIDs holds the vertex count; entries 1..j hold the IDs handed to
         ' saveArea.
-        arrc_x(0) = j
-        arrc_y(0) = j
+        hullPIDs(0) = j
+        hullLIDs(0) = j
 
         ' IDa is used below to test each contour point against the hull.
         pubCountMultiArea += 1
         pubCountMultiArea2 += 1
-        IDa = saveArea("A-CHULL#" & pubCountMultiArea, arrc_x, arrc_y, 9, 0, 1, _
+        IDa = saveArea("A-CHULL#" & pubCountMultiArea, hullPIDs, hullLIDs, 9, 0, 1, _
             False, pubCountMultiArea, pubCountMultiArea2)
 
         'region plot
@@ -688,7 +688,7 @@ Module ModuleGridFunctions
                             IDp2, ThPnt(1).x, ThPnt(1).y, ThPnt(2).x, ThPnt(2).y, 11, 3, pubActiveLayer, locIncluded, _
                             pubCountMultiLine, pubCountMultiLine2)
                         pubImpAreaLines(1).ID = locIndices.line
-                        pointnumber = 2
+                        graphTyp = 2
                         locClass = selToClass
                         ' aNames(0) holds the attribute count of the target class; all attributes
                         ' are blanked, and only selToAttr receives the contour height.
@@ -697,7 +697,7 @@ Module ModuleGridFunctions
                             stringSplit(jit) = ""
                         Next
                         stringSplit(selToAttr) = ContourLines(ptr - 1).height.ToString   'height values set to points on plotfile
-                        IDb = saveData(pointnumber, pubCountLine, locClass, stringSplit)
+                        IDb = saveData(graphTyp, pubCountLine, locClass, stringSplit)
                     Else
                         If locIncluded = True Then
                             setMarkerLine(uv.u, uv.v, uvPrev.u, uvPrev.v, True)
@@ -741,7 +741,7 @@ Module ModuleGridFunctions
         Dim ptr1 As Long
         Dim denom As Double
         Dim sumn As Double
-        Dim grr As Double
+        Dim weight As Double
 
         ' -9999 marks an unusable result; callers drop any value outside hmin..hmax.
         If hMin = hMax Then
@@ -758,8 +758,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / pNext.distances(ptr1) / denom
-                sumn = sumn + pNext.heights(ptr1) * grr
+                weight = 1 / pNext.distances(ptr1) / denom
+                sumn = sumn + pNext.heights(ptr1) * weight
             Next ptr1
             calInterpolPoints = sumn
         ElseIf method = 3 Then  ' inverse distance
@@ -769,8 +769,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / pNext.distances(ptr1) / denom
-                sumn = sumn + pNext.heights(ptr1) * grr
+                weight = 1 / pNext.distances(ptr1) / denom
+                sumn = sumn + pNext.heights(ptr1) * weight
             Next ptr1
             calInterpolPoints = sumn
         ElseIf method = 4 Then  ' inverse distance squared 
@@ -781,8 +781,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
-                sumn = sumn + pNext.heights(ptr1) * grr
+                weight = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
+                sumn = sumn + pNext.heights(ptr1) * weight
             Next ptr1
             calInterpolPoints = sumn
         ElseIf method = 5 Then  ' inverse distance squared 
@@ -792,8 +792,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
-                sumn = sumn + pNext.heights(ptr1) * grr
+                weight = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
+                sumn = sumn + pNext.heights(ptr1) * weight
             Next ptr1
             calInterpolPoints = sumn
         End If
@@ -1023,7 +1023,7 @@ Module ModuleGridFunctions
         Dim i As Integer
         Dim j As Integer
         Dim nextCentrum As New mgisPOINTXY
-        Dim heightStep As New mgisHEIGHTcontour
+        Dim nextPnts As New mgisHEIGHTcontour
         Dim level As Short
         Dim pointUV As New mgisPOINTUV
         Dim ptr As Integer
@@ -1059,8 +1059,8 @@ Module ModuleGridFunctions
                 ' Application.DoEvents runs stops the run within one column.
                 If pubCalContourLevels = True Then
                     nextCentrum = scrn2math(i, j)
-                    heightStep = getNextPoints(selClass, selAttr, nextCentrum, method)
-                    level = calInterpolLevel(heightStep, HeightLimit.hmin, HeightLimit.hmax, method)
+                    nextPnts = getNextPoints(selClass, selAttr, nextCentrum, method)
+                    level = calInterpolLevel(nextPnts, HeightLimit.hmin, HeightLimit.hmax, method)
                     pubHeightGrid(i, j) = level
                 Else
                     Return False
@@ -1100,7 +1100,7 @@ Module ModuleGridFunctions
         Dim ptr1 As Long
         Dim denom As Double
         Dim sumn As Double
-        Dim grr As Double
+        Dim weight As Double
 
 
         ' 255 is also the value rdHeightGrid fills every cell with.
@@ -1120,8 +1120,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / pNext.distances(ptr1) / denom
-                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * grr
+                weight = 1 / pNext.distances(ptr1) / denom
+                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * weight
             Next ptr1
             calInterpolLevel = sumn
         ElseIf method = 3 Then  ' inverse distance
@@ -1131,8 +1131,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / pNext.distances(ptr1) / denom
-                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * grr
+                weight = 1 / pNext.distances(ptr1) / denom
+                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * weight
             Next ptr1
             calInterpolLevel = sumn
         ElseIf method = 4 Then  ' inverse distance squared 
@@ -1142,8 +1142,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
-                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * grr
+                weight = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
+                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * weight
             Next ptr1
             calInterpolLevel = sumn
         ElseIf method = 5 Then  ' inverse distance squared 
@@ -1153,8 +1153,8 @@ Module ModuleGridFunctions
             Next ptr1
             sumn = 0
             For ptr1 = 1 To CLng(pNext.heights(0))
-                grr = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
-                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * grr
+                weight = 1 / (pNext.distances(ptr1) * pNext.distances(ptr1)) / denom
+                sumn = sumn + (hMax - pNext.heights(ptr1)) / (hMax - hMin) * 255 * weight
             Next ptr1
             calInterpolLevel = sumn
         End If
@@ -1169,7 +1169,7 @@ Module ModuleGridFunctions
         As mgisHEIGHTcontour
 
         Dim locCnt As Long
-        Dim locPoints(ModuleBaseData.pubNumberOfNextPoints + 1) As Double
+        Dim locDist(ModuleBaseData.pubNumberOfNextPoints + 1) As Double
         Dim locIDpoint() As Long
         Dim ptr As Long
         Dim locRES() As Double
@@ -1181,7 +1181,7 @@ Module ModuleGridFunctions
         ReDim locIDpoint(ModuleBaseData.pubNumberOfNextPoints + 1)
         ReDim locRES(ModuleBaseData.pubNumberOfNextPoints)
         For ptr = 1 To ModuleBaseData.pubNumberOfNextPoints
-            locPoints(ptr) = 1.0E+20
+            locDist(ptr) = 1.0E+20
             locIDpoint(ptr) = -1
             locRES(ptr) = -1
         Next
@@ -1200,17 +1200,17 @@ Module ModuleGridFunctions
                     currentDistance = 0.0000000001
                 End If
                 'Get index of refinement point coordinates
-                If currentDistance < locPoints(pubNumberOfNextPoints) Then
+                If currentDistance < locDist(pubNumberOfNextPoints) Then
                     'number of correct refinement points increases by 1
                     locCnt = locCnt + 1
-                    ' Insertion from the tail keeps locPoints(1..N) sorted ascending, with N =
+                    ' Insertion from the tail keeps locDist(1..N) sorted ascending, with N =
                     ' pubNumberOfNextPoints. The entry pushed out lands in slot N + 1, which is
                     ' why these arrays reach N + 1.
                     For kiter = pubNumberOfNextPoints To 1 Step -1
-                        If currentDistance < locPoints(kiter) Then
-                            locPoints(kiter + 1) = locPoints(kiter)
+                        If currentDistance < locDist(kiter) Then
+                            locDist(kiter + 1) = locDist(kiter)
                             locIDpoint(kiter + 1) = locIDpoint(kiter)
-                            locPoints(kiter) = currentDistance
+                            locDist(kiter) = currentDistance
                             locIDpoint(kiter) = ptr
                         End If
                     Next kiter
@@ -1236,7 +1236,7 @@ Module ModuleGridFunctions
 
         ' Index 0 of both arrays carries the neighbour count. Entries 1..count are the nearest
         ' points, nearest first, with their distances and their selAttr values.
-        locPoints(0) = locCnt
+        locDist(0) = locCnt
         locRES(0) = locCnt
         For ptr = 1 To CLng(locRES(0))
             ' With no points in the class, method 1 still asks for one neighbour, finds slot 1
@@ -1259,7 +1259,7 @@ Module ModuleGridFunctions
         Next ptr
 
         heightcontour.heights = locRES
-        heightcontour.distances = locPoints
+        heightcontour.distances = locDist
 
         Return heightcontour
 
@@ -1305,7 +1305,7 @@ Module ModuleGridFunctions
     ''' </summary>
     Public Function getHeightLim(ByVal selClass As Integer, ByVal selAttr As Integer) As mgisHEIGHTlimits
 
-        Dim locID As Long
+        Dim locCount As Long
         Dim locAttr As Long
         Dim locVal As Double
         Dim locZMAX As Double
@@ -1313,7 +1313,7 @@ Module ModuleGridFunctions
         Dim ptr As Long
         Dim locHeight As New mgisHEIGHTlimits
 
-        locID = 0
+        locCount = 0
         ' With no points in the class, hmin stays 999999.9, hmax stays -999999.9 and count is 0.
         locZMIN = 999999.9
         locZMAX = -999999.9
@@ -1321,7 +1321,7 @@ Module ModuleGridFunctions
         For ptr = 1 To pubCountPoint
             locAttr = pubPlotPoint(ptr).attr
             If pubPlotData(locAttr).cls = selClass Then
-                locID = locID + 1
+                locCount = locCount + 1
                 locVal = Val(pubPlotData(locAttr).attr(selAttr))
                 If locVal < locZMIN Then
                     locZMIN = locVal
@@ -1333,7 +1333,7 @@ Module ModuleGridFunctions
         Next ptr
         locHeight.hmin = locZMIN
         locHeight.hmax = locZMAX
-        locHeight.count = locID
+        locHeight.count = locCount
         ' Val gives 0 for text, so an attribute without numbers yields 0 and 0. A class whose
         ' heights are all 0 gets the same message, and callers stop on it.
         If locHeight.hmin = 0 And locHeight.hmax = 0 Then
