@@ -101,9 +101,9 @@ Public Class FormAbfrage
 
     Private Sub ComboBoxClass_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxClass.SelectedIndexChanged
 
-        Dim i, ngezeichnet As Long
+        Dim i, classIndex As Long
 
-        ngezeichnet = ComboBoxClass.SelectedIndex
+        classIndex = ComboBoxClass.SelectedIndex
 
         ComboBoxAttrName.Items.Clear()
         ComboBoxAttrName2.Items.Clear()
@@ -115,10 +115,10 @@ Public Class FormAbfrage
 
         ' aNames(0) holds the attribute count. The "-----" entry at index 0 keeps each combo index
         ' equal to the attribute number.
-        For i = 1 To pubDataSchema(ngezeichnet).aNames(0)
-            ComboBoxAttrName.Items.Add(pubDataSchema(ngezeichnet).aNames(i))
-            ComboBoxAttrName2.Items.Add(pubDataSchema(ngezeichnet).aNames(i))
-            ComboBoxAttrNameSel.Items.Add(pubDataSchema(ngezeichnet).aNames(i))
+        For i = 1 To pubDataSchema(classIndex).aNames(0)
+            ComboBoxAttrName.Items.Add(pubDataSchema(classIndex).aNames(i))
+            ComboBoxAttrName2.Items.Add(pubDataSchema(classIndex).aNames(i))
+            ComboBoxAttrNameSel.Items.Add(pubDataSchema(classIndex).aNames(i))
         Next i
         If pubLanguage = 1 Then
             ComboBoxAttrName.Text = "Bitte wählen!"
@@ -144,7 +144,7 @@ Public Class FormAbfrage
 
     Private Sub ButtonQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonQuery.Click
 
-        Dim attrId1, j, ngezeichnet, icomb, attrId2, icomb2, icomb1 As Integer
+        Dim selAttr, attrId1, classIndex, comp1, attrId2, comp2, combine As Integer
         Dim attrValue, attrValue2 As String
         Dim nfound As Long
         Dim p1, p2 As mgisPOINTXY
@@ -178,8 +178,8 @@ Public Class FormAbfrage
 
         unselect(0)
         If pubActiveQuery = 1 Then
-            attrId1 = ComboBoxAttrNameSel.SelectedIndex
-            ngezeichnet = ComboBoxClass.SelectedIndex
+            selAttr = ComboBoxAttrNameSel.SelectedIndex
+            classIndex = ComboBoxClass.SelectedIndex
             ' Val reads only the leading number with "." as the decimal point, whatever the
             ' culture. Text that does not start with a number gives 0.
             p1.x = Val(TextBoxXmin.Text)
@@ -187,26 +187,26 @@ Public Class FormAbfrage
             p2.x = Val(TextBoxXmax.Text)
             p2.y = Val(TextBoxYmax.Text)
             unselect(0)
-            nfound = queryGeometry(attrId1, ngezeichnet, p1, p2, True)
+            nfound = queryGeometry(selAttr, classIndex, p1, p2, True)
             LabelAnzahl.Text = nfound
         ElseIf pubActiveQuery = 2 Then
-            attrId1 = ComboBoxAttrNameSel.SelectedIndex
-            ngezeichnet = ComboBoxClass.SelectedIndex
-            j = ComboBoxAttrName.SelectedIndex
-            icomb = ComboBoxOperator.SelectedIndex + 1 - pubCompListOffset
+            selAttr = ComboBoxAttrNameSel.SelectedIndex
+            classIndex = ComboBoxClass.SelectedIndex
+            attrId1 = ComboBoxAttrName.SelectedIndex
+            comp1 = ComboBoxOperator.SelectedIndex + 1 - pubCompListOffset
             attrValue = TextBoxAttrValue.Text
-            icomb1 = ComboBoxVerknuepf.SelectedIndex
+            combine = ComboBoxVerknuepf.SelectedIndex
             attrId2 = ComboBoxAttrName2.SelectedIndex
-            icomb2 = ComboBoxOperator2.SelectedIndex + 1 - pubCompListOffset
+            comp2 = ComboBoxOperator2.SelectedIndex + 1 - pubCompListOffset
             attrValue2 = TextBoxAttrValue2.Text
             unselect(0)
             ' With a combination chosen, the first condition runs with -1 and the second call gets
             ' the combination index. The count shown therefore comes from the second call.
-            If icomb1 = 0 Then
-                nfound = queryAttribute(attrId1, ngezeichnet, j, icomb, attrValue, -2, True)
-            ElseIf icomb1 > 0 Then
-                nfound = queryAttribute(attrId1, ngezeichnet, j, icomb, attrValue, -1, True)
-                nfound = queryAttribute(attrId1, ngezeichnet, attrId2, icomb2, attrValue2, icomb1, True)
+            If combine = enumQUERYCOMBINE.COMBoff Then
+                nfound = queryAttribute(selAttr, classIndex, attrId1, comp1, attrValue, enumQUERYCOMBINE.COMBsingle, True)
+            ElseIf combine > 0 Then
+                nfound = queryAttribute(selAttr, classIndex, attrId1, comp1, attrValue, enumQUERYCOMBINE.COMB1st, True)
+                nfound = queryAttribute(selAttr, classIndex, attrId2, comp2, attrValue2, combine, True)
             End If
             LabelAnzahl.Text = nfound
         End If

@@ -173,8 +173,8 @@ Public Class FormAtlasViewer
             ' Lines are numbered from 1. "000.00" pads 7.5 to "007.50", and "00.00" pads 5.1 to
             ' "05.10".
             RichTextBoxQueryResult.Text = RichTextBoxQueryResult.Text + (n + 1).ToString + " L: " + Format(pubAtlasListSelection.Item(n).boundary.xmin, "000.00") _
-                + "<" + Format(pubAtlasListSelection.Item(n).boundary.xmax, "000.00").ToString _
-                + ", B: " + Format(pubAtlasListSelection.Item(n).boundary.ymin, "00.00").ToString + "<" + Format(pubAtlasListSelection.Item(n).boundary.ymax, "00.00").ToString + vbNewLine
+                + "<" + Format(pubAtlasListSelection.Item(n).boundary.xmax, "000.00") _
+                + ", B: " + Format(pubAtlasListSelection.Item(n).boundary.ymin, "00.00") + "<" + Format(pubAtlasListSelection.Item(n).boundary.ymax, "00.00") + vbNewLine
         Next n
     End Sub
 

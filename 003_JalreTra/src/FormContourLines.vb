@@ -128,9 +128,9 @@ Public Class FormContourLines
         ' ---- local variables
         Dim fromAttr, toAttr, fromClass, toClass,
         interMethod, interIntervall, rasterResol As Int32
-        Dim height, raster As Double
+        Dim heightStep, raster As Double
         Dim result As Int32
-        Dim decide As Boolean
+        Dim saveMode As Boolean
 
 
         fromClass = ComboBoxFromClass.SelectedIndex
@@ -143,9 +143,9 @@ Public Class FormContourLines
         rasterResol = ComboBoxRaster.SelectedIndex + 1
         ' Val always reads "." as the decimal point, so "2.5" parses the same under any culture.
         ' The values stay in the unit shown on the labels.
-        height = Val(ComboBoxIntervall.SelectedItem)
+        heightStep = Val(ComboBoxIntervall.SelectedItem)
         raster = Val(ComboBoxRaster.SelectedItem)
-        decide = RadioButtonStorage.Checked
+        saveMode = RadioButtonStorage.Checked
 
 
         ' Index 0 is the "-----" placeholder and -1 means nothing chosen; neither is a real class
@@ -189,7 +189,7 @@ Public Class FormContourLines
             pubCalContourLines = True
 
             ' generate the contour lines
-            result = calContourLines(fromClass, fromAttr, toClass, toAttr, interMethod, height, raster, decide)
+            result = calContourLines(fromClass, fromAttr, toClass, toAttr, interMethod, heightStep, raster, saveMode)
             ' show in a label the results
             If (pubLanguage = ModuleGlobal.eLanguage.LANGUAGE_GERMAN) Then
                 LabelResult.Text = result.ToString + " Höhenlinien generiert!"

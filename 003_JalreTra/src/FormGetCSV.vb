@@ -92,8 +92,7 @@ Public Class FormGetCSV
 
             For c As Integer = 0 To rowAttr.Count - 1
                 countAttr = countAttr + 1
-                Dim attStr As String = rowAttr(c)
-                ListBoxCSVdaten.Items.Add(attStr)
+                ListBoxCSVdaten.Items.Add(rowAttr(c))
                 ListBoxIndexCSV.Items.Add(c + 1)
             Next
 
@@ -240,14 +239,14 @@ Public Class FormGetCSV
 
     Private Sub ButtonClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClear.Click
         'Delete all Entries in DataGridView
-        Dim Ergebnis As Integer = 7
+        Dim Ergebnis As Integer = vbNo
         If pubLanguage = 1 Then
             Ergebnis = MsgBox("Wollen Sie alle Eingaben im DataView löschen?", MsgBoxStyle.YesNoCancel, "Löschen!")
         Else
             Ergebnis = MsgBox("Do you want to delete all Entries in DataView?", MsgBoxStyle.YesNoCancel, "Delete!")
         End If
-        ' 6 is the Yes result; the default of 7 (No) keeps the grid.
-        If Ergebnis = 6 Then
+        ' The default of No keeps the grid.
+        If Ergebnis = vbYes Then
             DataGridViewZuordnung.Rows.Clear()
             countPairs = 0
             indexCSV(0) = countPairs
@@ -258,11 +257,11 @@ Public Class FormGetCSV
     Private Sub ButtonLesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLesen.Click
         'Start Import
 
-        Dim currentrow(pubSizeData) As String
-        Dim CSVidenttest(pubSizeData) As Boolean
+        Dim attrNames(pubSizeData) As String
+        Dim attrBounded(pubSizeData) As Boolean
         Dim counter As Integer
         Dim faktor(2) As Double
-        Dim strtail(pubSizeData, 2) As String
+        Dim attrBounds(pubSizeData, 2) As String
         Dim firstrow As Boolean
         Dim sumPoints As Int64
 
@@ -293,20 +292,20 @@ Public Class FormGetCSV
             firstrow = CheckBoxErsteZeile.Checked
 
             counter = 0
-            ' Walking the grid rows from countPairs down to 1 restores add order, so currentrow(k)
+            ' Walking the grid rows from countPairs down to 1 restores add order, so attrNames(k)
             ' matches indexCSV(k) and indexAttr(k).
             For i As Integer = countPairs To 1 Step -1
                 counter = counter + 1
-                currentrow(counter) = (DataGridViewZuordnung.Item(1, i).Value).ToString
+                attrNames(counter) = (DataGridViewZuordnung.Item(1, i).Value).ToString
             Next
 
             ' As with the index arrays, slot 0 holds the count of entries.
-            currentrow(0) = CStr(counter)
+            attrNames(0) = CStr(counter)
 
             For i As Integer = 1 To counter
-                CSVidenttest(i) = False
-                strtail(i, 1) = ""
-                strtail(i, 2) = ""
+                attrBounded(i) = False
+                attrBounds(i, 1) = ""
+                attrBounds(i, 2) = ""
             Next
 
             Try
@@ -318,9 +317,9 @@ Public Class FormGetCSV
                                         indexCSV, _
                                         indexAttr, _
                                         classID, _
-                                        currentrow, _
-                                        CSVidenttest, _
-                                        strtail, _
+                                        attrNames, _
+                                        attrBounded, _
+                                        attrBounds, _
                                         faktor, _
                                         firstrow, _
                                         pubCSVidenttest)

@@ -69,7 +69,7 @@ Public Class FormIconManager
 
     Private Sub ComboBoxThema_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxThema.SelectedIndexChanged
 
-        Dim i, icontheme, iconvert1, iconvert2 As Integer
+        Dim i, icontheme, iconFirstRow, iconRowCount As Integer
         Dim igefunden As Boolean
         Dim iconbitmap As Bitmap
         Dim rec As Rectangle
@@ -79,15 +79,15 @@ Public Class FormIconManager
         ' 0.
         icontheme = ComboBoxThema.SelectedIndex + 1
 
-        iconvert1 = pubIconIndex(icontheme, 1)
-        iconvert2 = pubIconIndex(icontheme, 2)
+        iconFirstRow = pubIconIndex(icontheme, 1)
+        iconRowCount = pubIconIndex(icontheme, 2)
 
         igefunden = False
         ComboBoxAttribut.Items.Clear()
         ' Rows for a theme run from pubIconIndex(theme, 1) for pubIconIndex(theme, 2) entries. For
         ' example, a start of 5 and a count of 3 gives rows 5, 6 and 7, and a count of 0 gives no
         ' rows.
-        For i = iconvert1 To iconvert1 + iconvert2 - 1
+        For i = iconFirstRow To iconFirstRow + iconRowCount - 1
             igefunden = True
             ComboBoxAttribut.Items.Add(pubIconName(i, 2))
         Next i
@@ -118,12 +118,12 @@ Public Class FormIconManager
 
     Private Sub ComboBoxAttribut_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxAttribut.SelectedIndexChanged
 
-        Dim iconvert1, iconvert2, iconattr, i As Integer
+        Dim iconFirstRow, iconRowCount, iconattr, i As Integer
         Dim igefunden As Boolean
 
         Dim icontheme As Integer = ComboBoxThema.SelectedIndex + 1
-        iconvert1 = pubIconIndex(icontheme, 1)
-        iconvert2 = pubIconIndex(icontheme, 2)
+        iconFirstRow = pubIconIndex(icontheme, 1)
+        iconRowCount = pubIconIndex(icontheme, 2)
 
         iconattr = ComboBoxAttribut.SelectedIndex + 1
 
@@ -131,12 +131,12 @@ Public Class FormIconManager
         For i = 0 To ComboBoxIconFile.Items.Count - 1
             ' The loop does not stop at the first match, so the last matching file wins. Setting
             ' SelectedIndex raises ComboBoxIconFile_SelectedIndexChanged, which draws the preview.
-            If ComboBoxIconFile.Items(i) = pubIconName(iconvert1 + iconattr - 1, 1) Then
+            If ComboBoxIconFile.Items(i) = pubIconName(iconFirstRow + iconattr - 1, 1) Then
                 igefunden = True
                 ComboBoxIconFile.SelectedIndex = i
                 ' Column 0 of pubIconName holds the transparency flag as "1" or "0", column 1 the
                 ' file name and column 2 the attribute value.
-                If pubIconName(iconvert1 + iconattr - 1, 0) = "1" Then
+                If pubIconName(iconFirstRow + iconattr - 1, 0) = "1" Then
                     CheckBoxTransparenz.Checked = True
                 Else
                     CheckBoxTransparenz.Checked = False
@@ -179,14 +179,14 @@ Public Class FormIconManager
 
     Private Sub ButtonSpeichern_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSaveAssign.Click
 
-        Dim iconvert1, iconvert2, iconattr As Integer
+        Dim iconFirstRow, iconRowCount, iconattr As Integer
         Dim iconbitmap As Bitmap
         Dim iconfilesel As String
         Dim rec As Rectangle
 
         Dim icontheme As Integer = ComboBoxThema.SelectedIndex + 1
-        iconvert1 = pubIconIndex(icontheme, 1)
-        iconvert2 = pubIconIndex(icontheme, 2)
+        iconFirstRow = pubIconIndex(icontheme, 1)
+        iconRowCount = pubIconIndex(icontheme, 2)
 
         iconattr = ComboBoxAttribut.SelectedIndex + 1
 
@@ -195,11 +195,11 @@ Public Class FormIconManager
             ' The file is loaded before anything is written, so an unreadable file leaves the
             ' stored assignment unchanged.
             iconbitmap = New Bitmap(pubIconDir & IO.Path.DirectorySeparatorChar & iconfilesel)
-            pubIconName(iconvert1 + iconattr - 1, 1) = iconfilesel
+            pubIconName(iconFirstRow + iconattr - 1, 1) = iconfilesel
             If CheckBoxTransparenz.Checked = True Then
-                pubIconName(iconvert1 + iconattr - 1, 0) = "1"
+                pubIconName(iconFirstRow + iconattr - 1, 0) = "1"
             Else
-                pubIconName(iconvert1 + iconattr - 1, 0) = "0"
+                pubIconName(iconFirstRow + iconattr - 1, 0) = "0"
             End If
             plotall(0)
         Catch
@@ -218,28 +218,28 @@ Public Class FormIconManager
     End Sub
     Private Sub ComboBoxThema2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxThema2.SelectedIndexChanged
 
-        Dim iconvert1, iconvert2 As Integer
+        Dim iconFirstRow, iconRowCount As Integer
 
         Dim icontheme As Integer = ComboBoxThema2.SelectedIndex + 1
-        iconvert1 = pubIconIndex(icontheme, 1)
-        iconvert2 = pubIconIndex(icontheme, 2)
+        iconFirstRow = pubIconIndex(icontheme, 1)
+        iconRowCount = pubIconIndex(icontheme, 2)
 
 
         ' Stored values are 1-based, so 1 selects the first entry and 0 clears the selection. Only
         ' the theme's first row is read, since ButtonSaveGeo writes the same values to every row.
-        ComboBoxSkalierung.SelectedIndex = pubIconGeoSel(iconvert1, 1) - 1
-        ComboBoxOrientierung.SelectedIndex = pubIconGeoSel(iconvert1, 2) - 1
+        ComboBoxSkalierung.SelectedIndex = pubIconGeoSel(iconFirstRow, 1) - 1
+        ComboBoxOrientierung.SelectedIndex = pubIconGeoSel(iconFirstRow, 2) - 1
 
     End Sub
     Private Sub ButtonSaveGeo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSaveGeo.Click
 
-        Dim i, iconvert1, iconvert2 As Integer
+        Dim i, iconFirstRow, iconRowCount As Integer
 
         Dim icontheme As Integer = ComboBoxThema2.SelectedIndex + 1
-        iconvert1 = pubIconIndex(icontheme, 1)
-        iconvert2 = pubIconIndex(icontheme, 2)
+        iconFirstRow = pubIconIndex(icontheme, 1)
+        iconRowCount = pubIconIndex(icontheme, 2)
 
-        For i = iconvert1 To iconvert1 + iconvert2 - 1
+        For i = iconFirstRow To iconFirstRow + iconRowCount - 1
             ' No selection stores 0 here.
             pubIconGeoSel(i, 1) = ComboBoxSkalierung.SelectedIndex + 1
             pubIconGeoSel(i, 2) = ComboBoxOrientierung.SelectedIndex + 1

@@ -107,19 +107,19 @@ Public Class FormObjektart
 
         Dim strAttributName(CountAttr) As String
         Dim blAttributBound(CountAttr) As Boolean
-        Dim dblAttr(CountAttr, 2) As String
+        Dim strAttributBounds(CountAttr, 2) As String
         For i = 1 To CountAttr
             ' Grid row i-1 fills array index i, in the order the attributes were added.
             strAttributName(i) = DataGridViewAttributes.Rows(i - 1).Cells(0).Value
             blAttributBound(i) = DataGridViewAttributes.Rows(i - 1).Cells(1).Value
-            dblAttr(i, 1) = DataGridViewAttributes.Rows(i - 1).Cells(2).Value
-            dblAttr(i, 2) = DataGridViewAttributes.Rows(i - 1).Cells(3).Value
+            strAttributBounds(i, 1) = DataGridViewAttributes.Rows(i - 1).Cells(2).Value
+            strAttributBounds(i, 2) = DataGridViewAttributes.Rows(i - 1).Cells(3).Value
         Next i
         ' Slot 0 of the name array carries the attribute count, as text; names start at index 1,
         ' and index 0 of the other two arrays stays unused.
         strAttributName(0) = CountAttr
 
-        savedSchema = saveSchema(intGraphTyp, 0, strClassName, strAttributName, blAttributBound, dblAttr)
+        savedSchema = saveSchema(intGraphTyp, 0, strClassName, strAttributName, blAttributBound, strAttributBounds)
         If pubLanguage = 1 Then
             MsgBox("Objektart " & strClassName & " gespeichert!", vbInformation, "Speichern")
         Else

@@ -120,7 +120,7 @@ Public Class FormProfile
         inter = ComboBoxMethode.SelectedIndex + 1 ' hat 0 basis ==> 1 = invers distance proportional
         ' Val always reads a period as the decimal sign, whatever the culture, and gives 0 for
         ' empty or non-numeric text, which counts as no resolution.
-        resolut = CDbl(Val(TextBoxResolution.Text))
+        resolut = Val(TextBoxResolution.Text)
         ' The picked line's index is read from this button's caption. Val takes only leading
         ' digits and returns 0 for a caption that does not start with a number, such as the
         ' designer text; only a caption of -1 stops the calculation below.

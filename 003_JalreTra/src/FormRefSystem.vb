@@ -170,7 +170,7 @@ Public Class FormRefSystem
     End Sub
 
     Private Sub ButtonSave_Click(sender As Object, e As EventArgs) Handles ButtonSave.Click
-        Dim test As String
+        Dim projSuffix As String
         ' Only the projected type needs the meridian or code box to be filled.
         If Me.ComboBoxTyp.SelectedIndex = 0 And Me.TextBoxMeridian.Text = "" Then
             MsgBox("Please enter all input values!")
@@ -252,9 +252,9 @@ Public Class FormRefSystem
         End If
         ' The plot labels always show the main system, even after the import/export system is
         ' saved. The projection name is appended after ":" only for type 1.
-        test = ""
-        If pubCRSMainTyp = 1 Then test = ":" & pubCRSproj(pubCRSMainProj)
-        frmplot.LabelCStypeText.Text = pubCRStyp(pubCRSMainTyp) & test
+        projSuffix = ""
+        If pubCRSMainTyp = 1 Then projSuffix = ":" & pubCRSproj(pubCRSMainProj)
+        frmplot.LabelCStypeText.Text = pubCRStyp(pubCRSMainTyp) & projSuffix
         frmplot.LabelCSdatumText.Text = pubCRSdatum(pubCRSMainDatum)
         frmplot.LabelCSunitText.Text = pubCRSunit(pubCRSMainUnit)
         Me.Close()

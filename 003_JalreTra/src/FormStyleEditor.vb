@@ -242,7 +242,7 @@ Public Class FormStyleEditor
     Private Sub ComboBoxLayerOrClass_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxLayerOrClass.SelectedIndexChanged
 
         'define local variables
-        Dim ocls, iattends As Long
+        Dim ocls, iattr As Long
 
         'build OBJECT CLASS Entries
         If ComboBoxTarget.SelectedIndex = 1 Then 'OBJECT CLASS
@@ -256,8 +256,8 @@ Public Class FormStyleEditor
             ' of the class.
             ComboBoxAttributeName.Items.Add(">WHOLE_CLASS<")
             ' aNames(0) holds the number of attribute names, which are stored at 1..count.
-            For iattends = 1 To pubDataSchema(ocls).aNames(0)
-                ComboBoxAttributeName.Items.Add(pubDataSchema(ocls).aNames(iattends))
+            For iattr = 1 To pubDataSchema(ocls).aNames(0)
+                ComboBoxAttributeName.Items.Add(pubDataSchema(ocls).aNames(iattr))
             Next
             ComboBoxAttributeName.SelectedIndex = -1
             If pubLanguage = 1 Then
@@ -288,7 +288,7 @@ Public Class FormStyleEditor
         'Define local variables
         Dim ocls, attr, icat, count, i As Long
         Dim fldvalue As String
-        Dim atyp, lty, sz, col, lyr, areatyp As Integer
+        Dim attrIndex, lty, sz, col, lyr, areatyp As Integer
 
         'check whether all entries have been done in the form
         If ComboBoxGraphTyp.SelectedIndex = -1 Or ComboBoxGraphStyle.SelectedIndex = -1 Or ComboBoxTarget.SelectedIndex = -1 Then
@@ -339,10 +339,10 @@ Public Class FormStyleEditor
             'define local variables based on OBJECT CLASS change
             'if not whole class AND attribute empty, but value filled => no valid change
             ocls = ComboBoxLayerOrClass.SelectedIndex + 1
-            ' atyp equals the attribute list index. 0 is the ">WHOLE_CLASS<" entry, and n selects
+            ' attrIndex equals the attribute list index. 0 is the ">WHOLE_CLASS<" entry, and n selects
             ' attribute n of the object's data record. For example, the third entry (index 2)
             ' filters on attr(2).
-            atyp = ComboBoxAttributeName.SelectedIndex + 1 - 1
+            attrIndex = ComboBoxAttributeName.SelectedIndex + 1 - 1
             fldvalue = TextBoxAttributeValue.Text
             col = ComboBoxGraphColor.SelectedIndex + 1
 
@@ -393,7 +393,7 @@ Public Class FormStyleEditor
                     If pubPlotPoint(i).activ = True And icat = ocls Then
                         attr = pubPlotPoint(i).attr
                         'any attribute and not the while Object Class
-                        If atyp > 0 And pubPlotData(attr).attr(atyp) = fldvalue Then
+                        If attrIndex > 0 And pubPlotData(attr).attr(attrIndex) = fldvalue Then
                             ' The value is compared with the = operator, so it must match the text
                             ' exactly and no wildcard matching happens. With an attribute
                             ' selected, an empty value box matches only empty attribute values.
@@ -401,7 +401,7 @@ Public Class FormStyleEditor
                             pubPlotPoint(i).col = col
                             count = count + 1
                             'the whole Object Class and not any specific attribute
-                        ElseIf atyp = 0 Then
+                        ElseIf attrIndex = 0 Then
                             pubPlotPoint(i).size = sz
                             pubPlotPoint(i).col = col
                             count = count + 1
@@ -432,12 +432,12 @@ Public Class FormStyleEditor
                     If pubPlotLine(i).activ = True And icat = ocls Then
                         attr = pubPlotLine(i).attr
                         'any attribute and not the while Object Class
-                        If atyp > 0 And pubPlotData(attr).attr(atyp) = fldvalue Then
+                        If attrIndex > 0 And pubPlotData(attr).attr(attrIndex) = fldvalue Then
                             pubPlotLine(i).ltyp = lty
                             pubPlotLine(i).col = col
                             count = count + 1
                             'the whole Object Class and not any specific attribute
-                        ElseIf atyp = 0 Then
+                        ElseIf attrIndex = 0 Then
                             pubPlotLine(i).ltyp = lty
                             pubPlotLine(i).col = col
                             count = count + 1
@@ -459,13 +459,13 @@ Public Class FormStyleEditor
                     If pubPlotArea(i).activ = True And icat = ocls Then
                         attr = pubPlotArea(i).attr
                         'any attribute and not the while Object Class
-                        If atyp > 0 And pubPlotData(attr).attr(atyp) = fldvalue Then
+                        If attrIndex > 0 And pubPlotData(attr).attr(attrIndex) = fldvalue Then
                             ' For areas only the fill type and colour are set. There is no size.
                             pubPlotArea(i).atyp = areatyp
                             pubPlotArea(i).col = col
                             count = count + 1
                             'the whole Object Class and not any specific attribute
-                        ElseIf atyp = 0 Then
+                        ElseIf attrIndex = 0 Then
                             pubPlotArea(i).atyp = areatyp
                             pubPlotArea(i).col = col
                             count = count + 1

@@ -69,7 +69,7 @@ Public Class FormText
 
     Private Sub ButtonCreate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCreate.Click
         Dim c, at, col, s, l, t, h, v As Integer
-        Dim typ As Long
+        Dim textCount As Long
         Dim a As Double
 
         If ComboBoxClasses.SelectedIndex = -1 Or _
@@ -95,13 +95,12 @@ Public Class FormText
         ' and index 2 gives 2.
         h = ComboBoxAlignHor.SelectedIndex + 1 - pubTextAlignOffset
         v = ComboBoxAlignVer.SelectedIndex + 1 - pubTextAlignOffset
-        Dim a1 As Integer = ComboBoxOrientAngle.SelectedIndex + 1
         ' Val reads the leading number of the orientation entry, and gives 0 if there is none.
-        a = Val(pubTextOrientAng(a1))
+        a = Val(pubTextOrientAng(ComboBoxOrientAngle.SelectedIndex + 1))
 
 
-        typ = createText(t, c, at, col, s, h, v, a, l)
-        LabelNumber.Text = CStr(typ)
+        textCount = createText(t, c, at, col, s, h, v, a, l)
+        LabelNumber.Text = CStr(textCount)
 
         ' Clears the canvas before redrawing everything, so the new labels appear.
         objgr.Clear(Color.White)
