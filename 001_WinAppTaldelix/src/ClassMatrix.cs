@@ -173,7 +173,7 @@ namespace WinAppTaldelix
             double[,] A = new double[2 * n + 1, 2 * n + 1];
             double[,] M2 = new double[n + 1, n + 1];
             int l = 0;
-            double tmp = 0, amax = 0, q = 0;
+            double tmp = 0, pivot = 0, q = 0;
             try
             {
                 int i = 1;
@@ -230,10 +230,10 @@ namespace WinAppTaldelix
                         }
                     }
                     // After this division, A[i,i] is 1, so q equals A[j,i].
-                    amax = A[i, i];
+                    pivot = A[i, i];
                     for (int j = i; j <= 2 * n; j++)
                     {
-                        A[i, j] = A[i, j] / amax;
+                        A[i, j] = A[i, j] / pivot;
                     }
                     for (int j = 1; j <= n; j++)
                     {
