@@ -272,7 +272,7 @@ Public Class MenuTests
         Town("A", 0, 0) : Town("B", 100, 100)
         main.ButtonFit.PerformClick()
         Dim p = math2scrn(100, 100)
-        GetType(FormJalreTra).GetMethod("PictureBoxPlot_MouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.None, 0, CInt(p.u), CInt(p.v), 0)})
+        GetType(FormJalreTra).GetMethod("PictureBoxPlot_MouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.PicturePlot, New MouseEventArgs(MouseButtons.None, 0, p.u, p.v, 0)})
         Assert.IsTrue(main.LabelQuickInfoText.Visible)
         Assert.AreEqual("B", main.LabelQuickInfoText.Text)
         ClickLabel(main.LabelQuickInfo)

@@ -28,8 +28,8 @@ Public Class ViewTests
     Private Shared Function Ink(ByVal bmp As Bitmap, ByVal x As Double, ByVal y As Double, Optional ByVal r As Integer = 3) As Integer
         Dim p = math2scrn(x, y)
         Dim n = 0
-        For u = CInt(p.u) - r To CInt(p.u) + r
-            For v = CInt(p.v) - r To CInt(p.v) + r
+        For u = p.u - r To p.u + r
+            For v = p.v - r To p.v + r
                 If u >= 0 AndAlso v >= 0 AndAlso u < bmp.Width AndAlso v < bmp.Height AndAlso bmp.GetPixel(u, v).ToArgb() <> Color.White.ToArgb() Then n += 1
             Next
         Next
@@ -750,8 +750,8 @@ Public Class ViewTests
             form.ButtonBerechne.PerformClick()
             Assert.IsTrue(pubPlotContourLevels)
             Dim low = math2scrn(40, 20), high = math2scrn(42, 22)
-            Assert.AreEqual(255, pubHeightGrid(CInt(low.u), CInt(low.v)), "lowest height")
-            Assert.AreEqual(0, pubHeightGrid(CInt(high.u), CInt(high.v)), "highest height")
+            Assert.AreEqual(255, pubHeightGrid(low.u, low.v), "lowest height")
+            Assert.AreEqual(0, pubHeightGrid(high.u, high.v), "highest height")
 
             main.ContourLevelsOffToolStripMenuItem.PerformClick()
             Assert.IsFalse(pubPlotContourLevels)
