@@ -175,8 +175,8 @@ Module ModuleGeodFunctions
         Dim locPout As mgisPOINTXY
         ' Multiplies by feet per meter: 1000 m gives 3280.84 ft. convFeet2Meter divides by the
         ' same factor, so the two undo each other up to rounding.
-        locPout.x = koord1 * 3.280839895013123
-        locPout.y = koord2 * 3.280839895013123
+        locPout.x = koord1 * m2feet
+        locPout.y = koord2 * m2feet
 
         Return locPout
     End Function
@@ -184,8 +184,8 @@ Module ModuleGeodFunctions
     Function convFeet2Meter(ByVal koord1 As Double, ByVal koord2 As Double) As mgisPOINTXY
         Dim locPout As mgisPOINTXY
         ' Divides by the factor used in convMeter2Feet: 3280.84 ft gives 1000 m.
-        locPout.x = koord1 / 3.280839895013123
-        locPout.y = koord2 / 3.280839895013123
+        locPout.x = koord1 / m2feet
+        locPout.y = koord2 / m2feet
 
         Return locPout
     End Function
@@ -261,7 +261,7 @@ Module ModuleGeodFunctions
         '--------------------------------------------------------------------------
 
         Dim CONSTell As mgisUTellconst
-        Dim FussArgB, bg, beta, bta, NQ, NQF, JBG, HWarg, HWargs As Double
+        Dim FussArgB, bg, beta, bta, NQ, NQF, JBG, RWarg, RWargs As Double
         Dim nug As mgisUTkoeffBG
         Dim zone As Integer ' Streifennummer
 
@@ -328,12 +328,12 @@ Module ModuleGeodFunctions
         ' ============ Rechts- und Hochwert gemaess 8.2.26f. ============================
 
         NQF = CONSTell.EQZ * Cos(FussArgB) * Cos(FussArgB)
-        HWarg = Tan(bta) * Cos(FussArgB) / Sqrt(1 + NQF) * ((NQF / 6 + 0.1 * bta * bta) * NQ * bta * bta * Cos(FussArgB) ^ 2 + 1)
-        HWargs = asinh(HWarg)
+        RWarg = Tan(bta) * Cos(FussArgB) / Sqrt(1 + NQF) * ((NQF / 6 + 0.1 * bta * bta) * NQ * bta * bta * Cos(FussArgB) ^ 2 + 1)
+        RWargs = asinh(RWarg)
 
         ' C = a²/b from ellConstDef. Zone 32, Faktor 0.9996 and a point 12 345.6 m east of the
         ' meridian give about 32 512 345.6.
-        XY.x = HWargs * Faktor * CONSTell.C + zone * 1000000 + 500000
+        XY.x = RWargs * Faktor * CONSTell.C + zone * 1000000 + 500000
 
         trafoLB2RH = XY
 
@@ -359,11 +359,11 @@ Module ModuleGeodFunctions
         '--------------------------------------------------------------------------
 
         Dim CONSTell As mgisUTellconst
-        Dim FussArgB, Dummy, bg, NQ, YC, BtauX, QBS As Double
+        Dim FussArgB, Dummy, bg, NQ, YC, dLamR, lamR As Double
         Dim nug As mgisUTkoeffBG
         Dim zone As Integer  'Streifennummer
 
-        Dim Faktor, CtUD, X0 As Double
+        Dim Faktor, lo, X0 As Double
         Dim PLB As mgisPOINTLB
         ' ============ Ellipsoid definieren  ==========================================
 
@@ -375,12 +375,11 @@ Module ModuleGeodFunctions
 
         ' ============ Rechtswert abhängig vom vorliegenden Kartensystem ==================
 
-        If Proj = 1 Or Proj = 2 Then 'CRSUTM oder CRSUTMgeneral
-            ' The literals 1 and 2, like 3 to 5 below, stand for the enum members named in the
-            ' trailing comments. The zone prefix and the 500 000 m offset are removed, so 32 512
+        If Proj = enumCRSprojection.CRSUTM Or Proj = enumCRSprojection.CRSUTMgeneral Then
+            ' The zone prefix and the 500 000 m offset are removed, so 32 512
             ' 345.6 becomes 12 345.6.
             Y = Y - (zone * 1000000) - 500000
-        ElseIf Proj = 3 Or Proj = 4 Or Proj = 5 Then 'CRSossi = OSGB oder CRScssi ode CRSvoel sonst.
+        ElseIf Proj = enumCRSprojection.CRSossi Or Proj = enumCRSprojection.CRScssi Or Proj = enumCRSprojection.CRSvoel Then
             ' Other projections keep the sign and strip whole millions: -1 234 567 becomes -234
             ' 567.
             Y = Sign(Y) * (Abs(Y) - (zone * 1000000))
@@ -389,26 +388,26 @@ Module ModuleGeodFunctions
         ' === Verzerrung des Systems Proj: Faktor -----------------------------------
         If Proj = enumCRSprojection.CRSUTM Then
             ' This mirrors the forward zone formula: zone 32 gives 32·6 - 183 = 9 degrees.
-            CtUD = zone * 6 - 183
+            lo = zone * 6 - 183
             Faktor = 0.9996
         ElseIf Proj = enumCRSprojection.CRSUTMgeneral Then
             ' Zone 3 gives a central meridian of 9 degrees.
-            CtUD = zone * 3
+            lo = zone * 3
             Faktor = 1
         ElseIf Proj = enumCRSprojection.CRSossi Then
-            CtUD = 0
+            lo = 0
             Faktor = 1
         ElseIf Proj = enumCRSprojection.CRScssi Then
-            CtUD = 0
+            lo = 0
             Faktor = 0.9999
         ElseIf Proj = enumCRSprojection.CRSvoel Then
-            CtUD = 0
+            lo = 0
             Faktor = 0.9996
         End If
 
         ' === Umwandeln von Grad in Bogenmass
 
-        CtUD = CtUD * (PI / 180)
+        lo = lo * (PI / 180)
 
         ' ============ Geodätische Breite der Fusspunkt gemaess 8.2.50 =================
         X0 = X / Faktor
@@ -425,18 +424,18 @@ Module ModuleGeodFunctions
 
         ' ============ Geodätische Länge und Breite gemaess 8.2.49 ====================
         YC = Y / (Faktor * CONSTell.C)
-        ' BtauX is the longitude difference from the central meridian in radians.
-        BtauX = Atan(Sqrt(1 + NQ) / Cos(bg) * Sinh(YC) * (1 - NQ * NQ * YC * YC / 6 - 0.1 * CONSTell.EQZ * YC ^ 4))
+        ' dLamR is the longitude difference from the central meridian in radians.
+        dLamR = Atan(Sqrt(1 + NQ) / Cos(bg) * Sinh(YC) * (1 - NQ * NQ * YC * YC / 6 - 0.1 * CONSTell.EQZ * YC ^ 4))
 
-        Dummy = Atan(Tan(bg) * Cos(Sqrt(1 + NQ) * BtauX) * (1 - NQ * BtauX ^ 4 / 6))
+        Dummy = Atan(Tan(bg) * Cos(Sqrt(1 + NQ) * dLamR) * (1 - NQ * dLamR ^ 4 / 6))
 
-        QBS = CtUD + BtauX
+        lamR = lo + dLamR
 
         ' ============ Ergebnis in Grad ***********************************************
         PLB.phi = (Dummy) / (PI / 180)
-        PLB.lambda = (QBS) / (PI / 180)
+        PLB.lambda = (lamR) / (PI / 180)
         ' The central meridian is returned as well, in degrees.
-        PLB.lo = CtUD / (PI / 180)
+        PLB.lo = lo / (PI / 180)
 
         Return PLB
 
@@ -460,7 +459,7 @@ Module ModuleGeodFunctions
         '--------------------------------------------------------------------------
 
         Dim CONSTell As mgisUTellconst      'ellipsoid constants
-        Dim BtauX, KtauX, WestEast, NorthSouth, NUE, R As Double
+        Dim phiR, lamR, eta2, NorthSouth, NUE, R As Double
         Dim cosBg, sinBg, cosBg3, cosBg5, slam, slam2, slam3, slam4, slam5, slam6, stBg2, stBg4 As Double
         Dim Ma, Mb, Mc, Md As Double
         Dim termI, termII, termIII, termIIIA, termIV, termV, termVI As Double
@@ -482,42 +481,42 @@ Module ModuleGeodFunctions
 
         ' ============ Geodätische Breite und Länge in Bogenmass gemaess 8.2.28 ==========
 
-        BtauX = Bin * (PI / 180)
-        KtauX = Lin * (PI / 180)
+        phiR = Bin * (PI / 180)
+        lamR = Lin * (PI / 180)
 
-        cosBg = Cos(BtauX)
-        sinBg = Sin(BtauX)
+        cosBg = Cos(phiR)
+        sinBg = Sin(phiR)
 
         ' NUE and R are the prime vertical and meridional radii, both already scaled by F0OSGB.
         NUE = CONSTell.A * F0OSGB / Sqrt(1.0# - CONSTell.EQ * sinBg * sinBg)
         R = CONSTell.A * F0OSGB * (1 - CONSTell.EQ) / (1.0# - CONSTell.EQ * sinBg * sinBg) ^ 1.5
-        ' WestEast is η² = ν/ρ - 1, which the higher-order terms need.
-        WestEast = NUE / R - 1
+        ' eta2 is η² = ν/ρ - 1, which the higher-order terms need.
+        eta2 = NUE / R - 1
         ' The Ma..Md series give the meridian arc measured from PhiO, so NorthSouth is 0 at the
         ' origin latitude.
-        Ma = (1.0# + CONSTell.N + 1.25 * CONSTell.NQ + 1.25 * CONSTell.N * CONSTell.NQ) * (BtauX - PhiO)
-        Mb = (3.0# * CONSTell.N + 3.0# * CONSTell.N * CONSTell.N + 2.625 * CONSTell.N * CONSTell.NQ) * Sin(BtauX - PhiO) * Cos(BtauX + PhiO)
-        Mc = (1.875 * CONSTell.NQ + 1.875 * CONSTell.N * CONSTell.NQ) * Sin(2.0# * (BtauX - PhiO)) * Cos(2.0# * (BtauX + PhiO))
-        Md = 1.4583333333333333 * CONSTell.N * CONSTell.NQ * Sin(3.0# * (BtauX - PhiO)) * Cos(3.0# * (BtauX + PhiO))
+        Ma = (1.0# + CONSTell.N + 1.25 * CONSTell.NQ + 1.25 * CONSTell.N * CONSTell.NQ) * (phiR - PhiO)
+        Mb = (3.0# * CONSTell.N + 3.0# * CONSTell.N * CONSTell.N + 2.625 * CONSTell.N * CONSTell.NQ) * Sin(phiR - PhiO) * Cos(phiR + PhiO)
+        Mc = (1.875 * CONSTell.NQ + 1.875 * CONSTell.N * CONSTell.NQ) * Sin(2.0# * (phiR - PhiO)) * Cos(2.0# * (phiR + PhiO))
+        Md = 1.4583333333333333 * CONSTell.N * CONSTell.NQ * Sin(3.0# * (phiR - PhiO)) * Cos(3.0# * (phiR + PhiO))
         NorthSouth = CONSTell.B * F0OSGB * (Ma - Mb + Mc - Md)
         cosBg3 = cosBg * cosBg * cosBg
         cosBg5 = cosBg3 * cosBg * cosBg
 
-        stBg2 = Tan(BtauX) * Tan(BtauX)
+        stBg2 = Tan(phiR) * Tan(phiR)
         stBg4 = stBg2 * stBg2
 
         ' termI is the northing on the central meridian including the false northing.
         termI = NorthSouth + FnOSGB
         termII = NUE / 2.0# * sinBg * cosBg
-        termIII = NUE / 24.0# * sinBg * cosBg3 * (5.0# - stBg2 + 9.0# * WestEast)
+        termIII = NUE / 24.0# * sinBg * cosBg3 * (5.0# - stBg2 + 9.0# * eta2)
         termIIIA = NUE / 720.0# * sinBg * cosBg5 * (61.0# - 58.0# * stBg2 + stBg4)
         termIV = NUE * cosBg
         termV = NUE / 6.0# * cosBg3 * (NUE / R - stBg2)
-        termVI = NUE / 120.0# * cosBg5 * (5.0# - 18.0# * stBg2 + stBg4 + 14.0# * WestEast - 58.0# * stBg2 * WestEast)
+        termVI = NUE / 120.0# * cosBg5 * (5.0# - 18.0# * stBg2 + stBg4 + 14.0# * eta2 - 58.0# * stBg2 * eta2)
 
         ' slam is the longitude difference from LamdaO in radians. Odd powers feed the easting and
         ' even powers the northing.
-        slam = KtauX - LamdaO
+        slam = lamR - LamdaO
         slam2 = slam * slam
         slam3 = slam2 * slam
         slam4 = slam3 * slam
@@ -549,7 +548,7 @@ Module ModuleGeodFunctions
         '                                       DOUBLEs fuer Übergabe lambda [Grad]: geodätische Laenge
         '--------------------------------------------------------------------------
         Dim CONSTell As mgisUTellconst
-        Dim BtauX, KtauX, WestEast, NorthSouth, NUE, R, X0, Y0, sec As Double
+        Dim phiR, lamR, eta2, NorthSouth, NUE, R, X0, Y0, sec As Double
         Dim cosBg, sinBg, slam, slam2, slam3, slam4, slam5, slam6, slam7, stBg, stBg2, stBg4, stBg6 As Double
         Dim nue3, nue5, nue7 As Double
         Dim Ma, Mb, Mc, Md As Double
@@ -576,7 +575,7 @@ Module ModuleGeodFunctions
         X0 = X
 
         ' ============ Geodätische Breite iterativ bestimmen =========
-        BtauX = PhiO
+        phiR = PhiO
         ' Starting with NorthSouth = 0 makes the first step measure the whole northing from PhiO.
         NorthSouth = 0
 
@@ -586,21 +585,21 @@ Module ModuleGeodFunctions
         While ((X0 - FnOSGB - NorthSouth) >= 0.00001)
             ' Each pass moves the latitude by the remaining northing divided by a·F0, then
             ' recomputes the arc from PhiO.
-            BtauX = (X0 - FnOSGB - NorthSouth) / (CONSTell.A * F0OSGB) + BtauX
-            Ma = (1.0# + CONSTell.N + 1.25 * CONSTell.NQ + 1.25 * CONSTell.N * CONSTell.NQ) * (BtauX - PhiO)
-            Mb = (3.0# * CONSTell.N + 3.0# * CONSTell.N * CONSTell.N + 2.625 * CONSTell.N * CONSTell.NQ) * Sin(BtauX - PhiO) * Cos(BtauX + PhiO)
-            Mc = (1.875 * CONSTell.NQ + 1.875 * CONSTell.N * CONSTell.NQ) * Sin(2.0# * (BtauX - PhiO)) * Cos(2.0# * (BtauX + PhiO))
-            Md = 1.4583333333333333 * CONSTell.N * CONSTell.NQ * Sin(3.0# * (BtauX - PhiO)) * Cos(3.0# * (BtauX + PhiO))
+            phiR = (X0 - FnOSGB - NorthSouth) / (CONSTell.A * F0OSGB) + phiR
+            Ma = (1.0# + CONSTell.N + 1.25 * CONSTell.NQ + 1.25 * CONSTell.N * CONSTell.NQ) * (phiR - PhiO)
+            Mb = (3.0# * CONSTell.N + 3.0# * CONSTell.N * CONSTell.N + 2.625 * CONSTell.N * CONSTell.NQ) * Sin(phiR - PhiO) * Cos(phiR + PhiO)
+            Mc = (1.875 * CONSTell.NQ + 1.875 * CONSTell.N * CONSTell.NQ) * Sin(2.0# * (phiR - PhiO)) * Cos(2.0# * (phiR + PhiO))
+            Md = 1.4583333333333333 * CONSTell.N * CONSTell.NQ * Sin(3.0# * (phiR - PhiO)) * Cos(3.0# * (phiR + PhiO))
             NorthSouth = CONSTell.B * F0OSGB * (Ma - Mb + Mc - Md)
         End While
 
-        cosBg = Cos(BtauX)
-        sinBg = Sin(BtauX)
+        cosBg = Cos(phiR)
+        sinBg = Sin(phiR)
         NUE = CONSTell.A * F0OSGB / Sqrt(1.0# - CONSTell.EQ * sinBg * sinBg)
         R = CONSTell.A * F0OSGB * (1 - CONSTell.EQ) / (1 - CONSTell.EQ * sinBg * sinBg) ^ 1.5
-        WestEast = NUE / R - 1
+        eta2 = NUE / R - 1
 
-        stBg = Tan(BtauX)
+        stBg = Tan(phiR)
         stBg2 = (stBg * stBg)
         stBg4 = (stBg2 * stBg2)
         stBg6 = (stBg4 * stBg2)
@@ -610,7 +609,7 @@ Module ModuleGeodFunctions
         nue5 = nue3 * NUE * NUE
         nue7 = nue5 * NUE * NUE
         termVII = stBg / (2.0# * R * NUE)
-        termVIII = stBg / (24.0# * R * nue3) * (5.0# + 3.0# * stBg2 + WestEast - 9.0# * stBg2 * WestEast)
+        termVIII = stBg / (24.0# * R * nue3) * (5.0# + 3.0# * stBg2 + eta2 - 9.0# * stBg2 * eta2)
         termIX = stBg / (720.0# * R * nue5) * (61.0# + 90.0# * stBg2 + 45.0# * stBg4)
         termX = sec / NUE
         termXI = sec / (6.0# * nue3) * (NUE / R + 2.0# * stBg2)
@@ -628,12 +627,12 @@ Module ModuleGeodFunctions
 
         ' The latitude correction uses even powers of the easting offset, starting from the
         ' iterated latitude.
-        BtauX = BtauX - termVII * slam2 + termVIII * slam4 - termIX * slam6
+        phiR = phiR - termVII * slam2 + termVIII * slam4 - termIX * slam6
         ' The longitude is LamdaO plus odd powers of the easting offset, in radians.
-        KtauX = LamdaO + termX * slam - termXI * slam3 + termXII * slam5 - termXIIA * slam7
+        lamR = LamdaO + termX * slam - termXI * slam3 + termXII * slam5 - termXIIA * slam7
 
-        PLB.phi = BtauX / (PI / 180)
-        PLB.lambda = KtauX / (PI / 180)
+        PLB.phi = phiR / (PI / 180)
+        PLB.lambda = lamR / (PI / 180)
 
         Return PLB
     End Function
@@ -649,7 +648,6 @@ Module ModuleGeodFunctions
         'Coordinates for the state plane zone given by ICODE.
         '-------------------------------------------------------------------------------------------
         Dim CONSTell As mgisUTellconst
-        Dim LAM, PHI As Double
         Dim LCARHE As mgisUTStPlTab
         Dim CPARM As mgisUTStPlCon
         Dim PXY As mgisPOINTXY
@@ -659,12 +657,10 @@ Module ModuleGeodFunctions
 
         ' The whole zone table is rebuilt on every conversion.
         LCARHE = s83tblspc(0)
-        LAM = Lin
-        PHI = Bin
 
         ' A zero, unknown or "N" zone code comes back as -999 in both coordinates. The message
         ' text is not passed on from here.
-        CPARM = s83gppc83(PHI, LAM, ICODE, LCARHE.IZC, LCARHE.SPCC, LCARHE.UTMC, LCARHE.AP, LCARHE.ZN, CONSTell.A, CONSTell.F, CONSTell.EQ)
+        CPARM = s83gppc83(Bin, Lin, ICODE, LCARHE.IZC, LCARHE.SPCC, LCARHE.UTMC, LCARHE.AP, LCARHE.ZN, CONSTell.A, CONSTell.F, CONSTell.EQ)
         PXY.x = CPARM.EAST
         PXY.y = CPARM.NORTH
 
@@ -2315,7 +2311,7 @@ Module ModuleGeodFunctions
         '----------------------------------------------------------------
 
         Const Convert As Double = 180 / PI
-        Dim PHI, LAM, PHI1, RCM, BTA, TPHI, LBTA, PHIO, EO, RLAM, LONC, LATC As Double
+        Dim PHI, LAM, CM, FE, BTA, FIS, FIN, PHIO, FN, GAMC, LONC, LATC As Double
         Dim NZN, I As Integer
         Dim ZNS As String
         Dim LAPRHE As mgisUTlconst
@@ -2369,58 +2365,58 @@ Module ModuleGeodFunctions
             Exit Function
 
         ElseIf (AP(NZN) = "L") Then            'FOR A LAMBERT PROJECTION
-            ' Lambert rows: column 1 is the central meridian (CM), column 2 the false easting (EO)
+            ' Lambert rows: column 1 is the central meridian (CM), column 2 the false easting (FE)
             ' and column 3 the false northing at the base parallel (NB). Columns 4, 5 and 6 are
             ' the southern and northern standard parallels and the base parallel, all in degrees.
-            PHI1 = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS
-            RCM = SPCC(NZN, 2)
+            CM = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS
+            FE = SPCC(NZN, 2)
             BTA = SPCC(NZN, 3)
-            TPHI = SPCC(NZN, 4) / Convert
-            LBTA = SPCC(NZN, 5) / Convert
+            FIS = SPCC(NZN, 4) / Convert
+            FIN = SPCC(NZN, 5) / Convert
             PHIO = SPCC(NZN, 6) / Convert
             ZNS = ZN(NZN)
 
-            LAPRHE = s83lconst(BTA, TPHI, LBTA, PHIO, A, F)
+            LAPRHE = s83lconst(BTA, FIS, FIN, PHIO, A, F)
 
-            CPRES = s83lamd1(PHI, LAM, PHI1, RCM, BTA, A, F, LAPRHE.E, LAPRHE.ESQ, LAPRHE.SINFO, LAPRHE.RB, LAPRHE.K)
+            CPRES = s83lamd1(PHI, LAM, CM, FE, BTA, A, F, LAPRHE.E, LAPRHE.ESQ, LAPRHE.SINFO, LAPRHE.RB, LAPRHE.K)
 
         ElseIf (AP(NZN) = "T") Then            'FOR A TRANSVERSE MERCATOR PROJECTION
             ' Transverse Mercator rows: column 1 is the central meridian, 2 the false easting, 3
             ' the latitude of origin and 5 the false northing. s83tmgrid receives them as CM, FE
             ' and FN.
-            PHI1 = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS WHERE NEEDED
-            RCM = SPCC(NZN, 2)
+            CM = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS WHERE NEEDED
+            FE = SPCC(NZN, 2)
             PHIO = SPCC(NZN, 3) / Convert
             ' For "T" rows column 4 holds the denominator of the scale reduction, so the scale
             ' factor is 1 - 1/SPCC(,4). A value of 25000 gives 0.99996 and 10000 gives 0.9999.
             BTA = 1.0 - (1.0 / SPCC(NZN, 4))
-            EO = SPCC(NZN, 5)
+            FN = SPCC(NZN, 5)
             ZNS = ZN(NZN)
             ' The rows named "HI 5" and "GU  " store 1 in column 4, which would give a scale
             ' factor of 1 - 1/1 = 0. Forcing 1.0 keeps their projection from collapsing to a
             ' point.
             If (ZNS = "HI 5") Or (ZNS = "GU  ") Then BTA = 1.0
             TPRHE = s83tconst(BTA, PHIO, A, F)
-            CPRES = s83tmgrid(PHI, LAM, BTA, PHI1, RCM, EO, A, F, TPRHE.EPS, TPRHE.R, TPRHE.A, TPRHE.B, TPRHE.C, TPRHE.SO)
+            CPRES = s83tmgrid(PHI, LAM, BTA, CM, FE, FN, A, F, TPRHE.EPS, TPRHE.R, TPRHE.A, TPRHE.B, TPRHE.C, TPRHE.SO)
 
         ElseIf (AP(NZN) = "O") Then            'FOR AN OBLIQUE MERCATOR
             ' Oblique rows: column 1 is the centre longitude, 2 the false easting, 3 the false
             ' northing, 5 the centre latitude in degrees, and 6 a scale denominator read the same
             ' way as in "T" rows.
             LONC = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS WHERE NEEDED
-            RCM = SPCC(NZN, 2)
-            EO = SPCC(NZN, 3)
+            FE = SPCC(NZN, 2)
+            FN = SPCC(NZN, 3)
             ' Unlike the other angles in this branch, column 4 is passed on without a
             ' degree-to-radian conversion. "O" rows must therefore store it in radians, as row 3
             ' does with Atan(-0.75).
-            RLAM = SPCC(NZN, 4)
+            GAMC = SPCC(NZN, 4)
             LATC = SPCC(NZN, 5) / Convert
             BTA = 1.0 - (1.0 / SPCC(NZN, 6))
             ZNS = ZN(NZN)
 
-            SO_ocon = s83oconst(LONC, LATC, RLAM, BTA, A, F)
+            SO_ocon = s83oconst(LONC, LATC, GAMC, BTA, A, F)
 
-            CPRES = s83skewd(PHI, LAM, RLAM, EO, RCM, A, F, SO_ocon.A, SO_ocon.B, SO_ocon.C, SO_ocon.D, SO_ocon.SGO, SO_ocon.CGO, SO_ocon.SGC, SO_ocon.CGC, SO_ocon.XI, SO_ocon.LONO)
+            CPRES = s83skewd(PHI, LAM, GAMC, FN, FE, A, F, SO_ocon.A, SO_ocon.B, SO_ocon.C, SO_ocon.D, SO_ocon.SGO, SO_ocon.CGO, SO_ocon.SGC, SO_ocon.CGC, SO_ocon.XI, SO_ocon.LONO)
 
         End If
 
@@ -2475,7 +2471,7 @@ Module ModuleGeodFunctions
 
         Const Convert As Double = 180 / PI
         Dim NZN, I As Integer
-        Dim PHI1, RCM, BTA, TPHI, LBTA, PHIO, EO, RLAM, LONC, LATC As Double
+        Dim CM, FE, BTA, FIS, FIN, PHIO, FN, GAMC, LONC, LATC As Double
         Dim ZNS As String
         Dim LAPR As mgisUTlconst
         Dim ERC As mgisUToconst
@@ -2519,43 +2515,43 @@ Module ModuleGeodFunctions
             Exit Function
 
         ElseIf (AP(NZN) = "L") Then            'FOR A LAMBERT PROJECTION
-            PHI1 = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS WHERE NEEDED
-            RCM = SPCC(NZN, 2)
+            CM = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS WHERE NEEDED
+            FE = SPCC(NZN, 2)
             BTA = SPCC(NZN, 3)
-            TPHI = SPCC(NZN, 4) / Convert
-            LBTA = SPCC(NZN, 5) / Convert
+            FIS = SPCC(NZN, 4) / Convert
+            FIN = SPCC(NZN, 5) / Convert
             PHIO = SPCC(NZN, 6) / Convert
             ZNS = ZN(NZN)
 
-            LAPR = s83lconst(BTA, TPHI, LBTA, PHIO, A, F)
-            CPRES = s83lamr1(NORTH, EAST, PHI1, RCM, BTA, A, F, LAPR.E, LAPR.ESQ, LAPR.SINFO, LAPR.RB, LAPR.K)
+            LAPR = s83lconst(BTA, FIS, FIN, PHIO, A, F)
+            CPRES = s83lamr1(NORTH, EAST, CM, FE, BTA, A, F, LAPR.E, LAPR.ESQ, LAPR.SINFO, LAPR.RB, LAPR.K)
 
         ElseIf (AP(NZN) = "T") Then            'FOR A TRANSVERSE MERCATOR PROJECTION
-            PHI1 = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS WHERE NEEDED
-            RCM = SPCC(NZN, 2)
+            CM = SPCC(NZN, 1) / Convert      'CONVERT PARAMETERS TO RADIANS WHERE NEEDED
+            FE = SPCC(NZN, 2)
             PHIO = SPCC(NZN, 3) / Convert
             BTA = 1.0 - (1.0 / SPCC(NZN, 4))
-            EO = SPCC(NZN, 5)
+            FN = SPCC(NZN, 5)
             ZNS = ZN(NZN)
             ' Same override as in the forward direction: a stored denominator of 1 would otherwise
             ' give a scale factor of 0.
             If (ZNS = "HI 5") Or (ZNS = "GU  ") Then BTA = 1.0
             TPRH = s83tconpc(BTA, PHIO, A, F)
-            CPRES = s83tmgeod(NORTH, EAST, BTA, PHIO, PHI1, RCM, EO, A, F, TPRH.EPS, TPRH.R, TPRH.V0, TPRH.V2, TPRH.V4, TPRH.V6, TPRH.SO)
+            CPRES = s83tmgeod(NORTH, EAST, BTA, PHIO, CM, FE, FN, A, F, TPRH.EPS, TPRH.R, TPRH.V0, TPRH.V2, TPRH.V4, TPRH.V6, TPRH.SO)
 
         ElseIf (AP(NZN) = "O") Then            'FOR AN OBLIQUE MERCATOR
             LONC = SPCC(NZN, 1) / Convert
-            RCM = SPCC(NZN, 2)
-            EO = SPCC(NZN, 3)
-            RLAM = SPCC(NZN, 4)
+            FE = SPCC(NZN, 2)
+            FN = SPCC(NZN, 3)
+            GAMC = SPCC(NZN, 4)
             LATC = SPCC(NZN, 5) / Convert
             BTA = 1.0 - (1.0 / SPCC(NZN, 6))
             ZNS = ZN(NZN)
 
-            ERC = s83oconst(LONC, LATC, RLAM, BTA, A, F)
+            ERC = s83oconst(LONC, LATC, GAMC, BTA, A, F)
             ' The false easting and false northing columns reach s83skewr swapped into its FN/FE
             ' slots by position, exactly as in the forward call, so both directions agree.
-            CPRES = s83skewr(NORTH, EAST, RLAM, EO, RCM, A, F, ERC.A, ERC.B, ERC.C, ERC.D, ERC.SGO, ERC.CGO, ERC.SGC, ERC.CGC, ERC.XI, ERC.LONO, ERC.F0, ERC.F2, ERC.F4, ERC.F6)
+            CPRES = s83skewr(NORTH, EAST, GAMC, FN, FE, A, F, ERC.A, ERC.B, ERC.C, ERC.D, ERC.SGO, ERC.CGO, ERC.SGC, ERC.CGC, ERC.XI, ERC.LONO, ERC.F0, ERC.F2, ERC.F4, ERC.F6)
         End If
 
         'convert angles from radians to degrees
@@ -2724,7 +2720,7 @@ Module ModuleGeodFunctions
         'k     -  mapping radius constant
 
         Dim LAC3 As mgisUTStPlCon
-        Dim FI, LAM, LAMR As Double
+        Dim FI, LAMR As Double
         Dim TE1, TE2, TE3, BETA, RO, QT, TAN, TAN1, TAN2, TAU, STH, CTH, TH, R, PHIM, KP As Double
         Dim I As Integer
         LAC3 = New mgisUTStPlCon
@@ -2758,13 +2754,12 @@ Module ModuleGeodFunctions
         Next I
         TAU = Asin(TAN)
         FI = TAU                               'RAD
-        LAM = LAMR
 
         ' Convergence and scale are recomputed at the solved latitude with the forward formulas of
         ' s83lamd1.
         STH = Sin(FI)
         CTH = Cos(FI)
-        TH = (CM - LAM) * SINFO
+        TH = (CM - LAMR) * SINFO
         QT = (Log((1.0 + STH) / (1.0 - STH)) - (E * Log((1.0 + (E * STH)) / (1.0 - (E * STH))))) / 2.0
         R = K / Exp(SINFO * QT)
         PHIM = Sqrt(1.0 - (ESQ * STH ^ 2))
@@ -2869,7 +2864,7 @@ Module ModuleGeodFunctions
 
         Dim CGRID As mgisUTStPlCon   ' returned constantlist
 
-        Dim ESQ, MS, TB, LAC, LACSQ, TPHI, W, DLAM, DLASQ, NORTHSOUTH, EPS2 As Double
+        Dim ESQ, MS, SINFI, COSFI, TPHISQ, TPHI, W, DLAM, DLASQ, NORTHSOUTH, EPS2 As Double
         Dim AA, BB, E, CC, D, EE, F_, NORTH, EAST, RC, S, T, U, V As Double
         Dim SCONV, KP As Double
         '      ************************************************************
@@ -2878,26 +2873,26 @@ Module ModuleGeodFunctions
         ' and SF it becomes the scaled meridian arc from the equator.
         MS = FI + (A * Sin(2.0 * FI)) + (B * Sin(4.0 * FI)) + (C * Sin(6.0 * FI))
         NORTHSOUTH = R * MS * SF
-        TB = Sin(FI)
-        LAC = Cos(FI)
-        TPHI = TB / LAC
-        LACSQ = TPHI ^ 2
-        EPS2 = EPS * LAC ^ 2              ' SECOND ECCENTRIC. SQUARED TIMES COS(FI)SQUARED
+        SINFI = Sin(FI)
+        COSFI = Cos(FI)
+        TPHI = SINFI / COSFI
+        TPHISQ = TPHI ^ 2
+        EPS2 = EPS * COSFI ^ 2              ' SECOND ECCENTRIC. SQUARED TIMES COS(FI)SQUARED
 
         ' LAM and CM are both west-positive, so DLAM is positive for points west of the central
         ' meridian.
-        DLAM = (LAM - CM) * LAC
+        DLAM = (LAM - CM) * COSFI
         DLASQ = DLAM * DLAM
-        W = SF * ER / Sqrt(1.0 - ESQ * TB ^ 2)
+        W = SF * ER / Sqrt(1.0 - ESQ * SINFI ^ 2)
         AA = W * TPHI / 2.0
-        BB = ((5.0 - LACSQ) + (EPS2 * (9.0 + (4.0 * EPS2)))) / 12.0
-        E = (61.0 + (LACSQ * (LACSQ - 58.0)) + (EPS2 * (270.0 - (330.0 * LACSQ)))) / 360.0
+        BB = ((5.0 - TPHISQ) + (EPS2 * (9.0 + (4.0 * EPS2)))) / 12.0
+        E = (61.0 + (TPHISQ * (TPHISQ - 58.0)) + (EPS2 * (270.0 - (330.0 * TPHISQ)))) / 360.0
         ' The negative sign turns a west-positive offset into an easting that grows to the east of
         ' the central meridian.
         CC = -W
-        D = (1.0 - LACSQ + EPS2) / 6.0
-        EE = (5.0 + LACSQ * (LACSQ - 18.0) + EPS2 * (14.0 - 58.0 * LACSQ)) / 120.0
-        F_ = (61.0 - 479.0 * LACSQ + 179.0 * LACSQ ^ 2 - LACSQ ^ 3) / 5040.0
+        D = (1.0 - TPHISQ + EPS2) / 6.0
+        EE = (5.0 + TPHISQ * (TPHISQ - 18.0) + EPS2 * (14.0 - 58.0 * TPHISQ)) / 120.0
+        F_ = (61.0 - 479.0 * TPHISQ + 179.0 * TPHISQ ^ 2 - TPHISQ ^ 3) / 5040.0
 
         ' The arc from the equator minus SO plus FN: the latitude of origin on the central
         ' meridian gets the northing FN.
@@ -2907,12 +2902,12 @@ Module ModuleGeodFunctions
 
         RC = -TPHI
         S = (1.0 + (3.0 * EPS2) + (2.0 * EPS2 ^ 2)) / 3.0
-        T = (2.0 - LACSQ) / 15.0
+        T = (2.0 - TPHISQ) / 15.0
 
         SCONV = RC * DLAM * (1.0 + (DLASQ * (S + (T * DLASQ))))
 
         U = (1.0 + EPS2) / 2.0
-        V = (5.0 - 4.0 * LACSQ + EPS2 * (9.0 - (24.0 * LACSQ))) / 12.0
+        V = (5.0 - 4.0 * TPHISQ + EPS2 * (9.0 - (24.0 * TPHISQ))) / 12.0
 
         ' Point scale factor: SF on the central meridian, growing with the square of the longitude
         ' offset.
@@ -2951,21 +2946,21 @@ Module ModuleGeodFunctions
         ' - constants and temporarylist variables
         Dim CFEAT As mgisUTtconpc   ' returned constantlist
 
-        Dim ESQ, D, FD, E, EPS, RBE, DLP, ARA, U, V, W, X As Double
+        Dim ESQ, D, FD, E, EPS, D2, D3, D4, U, V, W, X As Double
         Dim V0, V2, V4, V6, X1, Y1, W1, Z1, COSOR, TOR, SO As Double
 
         ESQ = F + F - F ^ 2
         EPS = ESQ / (1.0 - ESQ)                ' - SECOND ECCENTRICITY SQUARED
         FD = (1.0 - F) * ER
         D = (ER - FD) / (ER + FD)
-        RBE = D * D
-        DLP = D * D * D
+        D2 = D * D
+        D3 = D * D * D
 
-        ARA = RBE * RBE
-        U = -3.0 * D / 2.0 + 9.0 * DLP / 16.0
-        V = 15.0 * RBE / 16.0 - 15.0 * ARA / 32.0
-        W = -35.0 * DLP / 48.0
-        X = 315.0 * ARA / 512.0
+        D4 = D2 * D2
+        U = -3.0 * D / 2.0 + 9.0 * D3 / 16.0
+        V = 15.0 * D2 / 16.0 - 15.0 * D4 / 32.0
+        W = -35.0 * D3 / 48.0
+        X = 315.0 * D4 / 512.0
         ' This first V0..V6 set is the series from geodetic to rectifying latitude. It is used
         ' only for TOR and SO below, not returned.
         V0 = 2.0 * (U - 2.0 * V + 3.0 * W - 4.0 * X)
@@ -2974,15 +2969,15 @@ Module ModuleGeodFunctions
         V6 = 128.0 * X
         ' U, V, W and X are overwritten with the inverse-series coefficients. These second values
         ' are what the structure returns as V0..V6 for the footprint latitude in s83tmgeod.
-        U = 3.0 * D / 2.0 - 27.0 * DLP / 32.0
-        V = 21.0 * RBE / 16.0 - 55.0 * ARA / 32.0
-        W = 151.0 * DLP / 96.0
-        X = 1097.0 * ARA / 512.0
+        U = 3.0 * D / 2.0 - 27.0 * D3 / 32.0
+        V = 21.0 * D2 / 16.0 - 55.0 * D4 / 32.0
+        W = 151.0 * D3 / 96.0
+        X = 1097.0 * D4 / 512.0
         X1 = 2.0 * (U - 2.0 * V + 3.0 * W - 4.0 * X)
         Y1 = 8.0 * (V - 4.0 * W + 10.0 * X)
         W1 = 32.0 * (W - 6.0 * X)
         Z1 = 128.0 * X
-        E = ER * (1.0 - D) * (1.0 - D * D) * (1.0 + 2.25 * D * D + 3.515625 * ARA)
+        E = ER * (1.0 - D) * (1.0 - D * D) * (1.0 + 2.25 * D * D + 3.515625 * D4)
         COSOR = Cos(OR_)
         TOR = OR_ + Sin(OR_) * COSOR * (V0 + V2 * COSOR * COSOR + V4 * COSOR ^ 4.0 + V6 * COSOR ^ 6.0)
 
@@ -3032,18 +3027,18 @@ Module ModuleGeodFunctions
         ' ********************************************************************
         Dim TMEOUT As mgisUTStPlCon
 
-        Dim ESQ, CONST_, CalpX, FPLAT, SING, CSING, TSING, TSSQ, EPS1, CRC, QX, ALP As Double
-        Dim U, DW, V, SU, Cal, USQ, X, NLPh, VAQ, LAMALTA, NLP, VAL As Double
+        Dim ESQ, CONST_, COSOM, FPLAT, SING, CSING, TSING, TSSQ, EPS1, CRC, QX, ALP As Double
+        Dim U, DW, V, SU, Cal, USQ, X, LAT, VAQ, LON As Double
         Dim DLP, CDLP, W, SCONV, S, T, K As Double
 
         ESQ = F + F - F ^ 2
         ' The northing minus the false northing plus SO, divided by R*SF, gives the rectifying
         ' latitude in radians.
         CONST_ = (NORTH - FN + SO) / (R * SF)
-        CalpX = Cos(CONST_)
+        COSOM = Cos(CONST_)
         ' The footprint latitude is the latitude on the central meridian whose arc equals that
         ' northing. It is obtained from a series in its cosine, not by iteration.
-        FPLAT = CONST_ + Sin(CONST_) * CalpX * (V0 + V2 * CalpX * CalpX + V4 * CalpX ^ 4.0 + V6 * CalpX ^ 6.0)
+        FPLAT = CONST_ + Sin(CONST_) * COSOM * (V0 + V2 * COSOM * COSOM + V4 * COSOM ^ 4.0 + V6 * COSOM ^ 6.0)
         SING = Sin(FPLAT)
         CSING = Cos(FPLAT)
         TSING = SING / CSING
@@ -3062,17 +3057,15 @@ Module ModuleGeodFunctions
         USQ = (5.0 + TSSQ * (28.0 + 24.0 * TSSQ) + EPS1 * (6.0 + 8.0 * TSSQ)) / 120.0
         X = -(61.0 + 662.0 * TSSQ + 1320.0 * TSSQ * TSSQ + 720.0 * TSSQ ^ 3.0) / 5040.0
 
-        NLPh = FPLAT + U * ALP * (1.0 + ALP * (DW + V * ALP))
+        LAT = FPLAT + U * ALP * (1.0 + ALP * (DW + V * ALP))
         VAQ = SU * QX * (1.0 + ALP * (Cal + ALP * (USQ + X * ALP)))
 
         ' CM minus the offset, because longitudes here are west-positive: a point east of the
         ' central meridian (QX > 0) gets a smaller west longitude.
-        LAMALTA = -VAQ / CSING + CM
-        NLP = NLPh
-        VAL = LAMALTA
+        LON = -VAQ / CSING + CM
         '***********************************************************************
-        CSING = Cos(NLP)
-        DLP = (VAL - CM) * CSING
+        CSING = Cos(LAT)
+        DLP = (LON - CM) * CSING
         CDLP = DLP * DLP
         U = -TSING
         V = (1.0 + (3.0 * EPS1) + 2.0 * EPS1 ^ 2) / 3.0
@@ -3081,8 +3074,8 @@ Module ModuleGeodFunctions
         S = (1.0 + EPS1) / 2.0
         T = (5.0 - (4.0 * TSSQ) + (EPS1 * (9.0 - (24.0 * TSSQ)))) / 12.0
         K = SF * (1.0 + (S * CDLP * (1.0 + (T * CDLP))))
-        TMEOUT.Lat = NLPh ' radian
-        TMEOUT.Lon = LAMALTA  ' radian
+        TMEOUT.Lat = LAT ' radian
+        TMEOUT.Lon = LON  ' radian
         TMEOUT.CONV = SCONV
         TMEOUT.KP = K
         TMEOUT.IZ = 0
