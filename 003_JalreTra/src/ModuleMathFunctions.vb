@@ -34,11 +34,11 @@ Module ModuleMathFunctions
             aux=Math.Abs(x)
             aux1=Math.Abs(y)
             ' Dividing the smaller magnitude by the larger keeps the Atan argument within [0, 1].
-            ' Dividing by 0.017453292519943295 (pi/180) converts radians to degrees.
+            ' Dividing by rho (pi/180) converts radians to degrees.
             If (aux>aux1) Then
-                atn2=Math.Atan(aux1/aux)/0.017453292519943295
+                atn2=Math.Atan(aux1/aux)/rho
             Else
-                atn2=90-Math.Atan(aux/aux1)/0.017453292519943295
+                atn2=90-Math.Atan(aux/aux1)/rho
             End If
             ' Quadrant fix-up, for example atn2(-1, 1): 45 becomes 180 - 45 = 135.
             If (x<0) Then

@@ -668,7 +668,7 @@ errExit:
                 it = psize - 80
                 objgr.DrawRectangle(pen, CInt(u - it / 2), CInt(v - it / 2), it, it)
             ElseIf psize > 100 And psize <= 199 Then ' von Anderen
-                objgr.FillEllipse(brush, CInt(u - 2), CInt(v - 2), 4, 4)
+                objgr.FillEllipse(brush, u - 2, v - 2, 4, 4)
             Else
                 ' This covers 21 to 30, multiples of ten, 90 to 100 and values above 199. A
                 ' fallback circle is drawn and then a message is shown for every such point.
@@ -1145,7 +1145,7 @@ exitPlotPointIcon:
         Next i
 
         ' pubCRSMainTyp 2 shows the bare number. Otherwise unit 2 adds " m" and unit 3 adds " ft".
-        If pubCRSMainTyp = 2 Then ' Ist geographisch
+        If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' Ist geographisch
             text = distGrid
         Else
             text = distGrid
@@ -1276,7 +1276,7 @@ errExit:
             den = koeffy
         End If
 
-        If pubCRSMainTyp = 1 Then ' cartesisch
+        If pubCRSMainTyp = enumCRStyp.CRStProjected Then ' cartesisch
             faktorMeter = 1
         Else ' Geographisch
             faktorMeter = 111194.92664455873#
@@ -2062,7 +2062,7 @@ exitPrintText:
         Dim sf As Double ' Scalefactor zu Windows-Bild-Funktionen
         Dim phi As Double ' orientElementDegree
         Dim bmp As Drawing.Bitmap
-        Dim w, h As Double
+        Dim heightPt, widthPt As Double
 
         Dim ww, hh As Integer
         Dim scp As PdfSharp.Drawing.XPoint
@@ -2157,12 +2157,11 @@ exitPrintText:
                 If bmp.HorizontalResolution = 0 Then bmp.SetResolution(96, 96)
 
                 ' Converts pixels to points through the image's dpi, then scales by 0.75. Example:
-                ' 32 pixels at 96 dpi give 32 x 72 / 96 x 0.75 = 18 points. h holds the width and
-                ' w the height, and rectPrinter uses them that way.
-                h = bmp.Width * 72 / bmp.HorizontalResolution * 0.75 '72 für 4000 dpi * 72 pixel pro Inch to Printer-Points (72dpi) Publication quality
-                w = bmp.Height * 72 / bmp.VerticalResolution * 0.75
-                ww = CInt(Fix(0.5 * h))
-                hh = CInt(Fix(0.5 * w))
+                ' 32 pixels at 96 dpi give 32 x 72 / 96 x 0.75 = 18 points.
+                widthPt = bmp.Width * 72 / bmp.HorizontalResolution * 0.75 '72 für 4000 dpi * 72 pixel pro Inch to Printer-Points (72dpi) Publication quality
+                heightPt = bmp.Height * 72 / bmp.VerticalResolution * 0.75
+                ww = CInt(Fix(0.5 * widthPt))
+                hh = CInt(Fix(0.5 * heightPt))
                 sf = Val(pubIconGeoDef(1, pubIconGeoSel(psize - 100, 1)))
                 phi = Val(pubIconGeoDef(2, pubIconGeoSel(psize - 100, 2)))
 
@@ -2181,7 +2180,7 @@ exitPrintText:
                 gfx.RotateAtTransform(phi, scp)
                 If pubIconName(psize - 100, 0) = "1" Then bmp.MakeTransparent(Color.White)
                 Dim rectPrinter As PdfSharp.Drawing.XRect
-                rectPrinter = New PdfSharp.Drawing.XRect(0, 0, CInt(sf * h), CInt(sf * w))
+                rectPrinter = New PdfSharp.Drawing.XRect(0, 0, CInt(sf * widthPt), CInt(sf * heightPt))
                 Dim bmpStream As New IO.MemoryStream
                 bmp.Save(bmpStream, Drawing.Imaging.ImageFormat.Png)
                 gfx.DrawImage(PdfSharp.Drawing.XImage.FromStream(bmpStream), rectPrinter)
@@ -2339,7 +2338,7 @@ exitPrintPointIcon:
             i = i + 2
         Loop Until i > 7
 
-        If pubCRSMainTyp = 2 Then ' Ist geographisch
+        If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' Ist geographisch
             text = distGrid
         Else
             ' Here every non-geographic system gets " m", whatever pubCRSMainUnit says.
