@@ -16,13 +16,13 @@ Public Class FormAbfrage
         ' Load reads the global mode, so it must already be set before the window is shown. Any
         ' value other than 1 or 2 leaves the title and all controls unchanged.
         If pubActiveQuery = 1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "geometrische Abfrage"
             Else
                 Me.Text = "geometric Query"
             End If
         ElseIf pubActiveQuery = 2 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "attributive Abfrage"
             Else
                 Me.Text = "attibutive Query"
@@ -70,7 +70,7 @@ Public Class FormAbfrage
                 ComboBoxOperator.Items.Add(pubQueryComp(i))
             Next i
             ComboBoxOperator.SelectedIndex = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxOperator.Text = "Bitte wählen!"
             Else
                 ComboBoxOperator.Text = "Please select!"
@@ -89,7 +89,7 @@ Public Class FormAbfrage
                 ComboBoxOperator2.Items.Add(pubQueryComp(i))
             Next i
             ComboBoxOperator2.SelectedIndex = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxOperator2.Text = "Ggf. wählen!"
             Else
                 ComboBoxOperator2.Text = "Select optionally!"
@@ -120,17 +120,17 @@ Public Class FormAbfrage
             ComboBoxAttrName2.Items.Add(pubDataSchema(classIndex).aNames(i))
             ComboBoxAttrNameSel.Items.Add(pubDataSchema(classIndex).aNames(i))
         Next i
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrName.Text = "Bitte wählen!"
         Else
             ComboBoxAttrName.Text = "Please select!"
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrName2.Text = "Bitte ggf. wählen!"
         Else
             ComboBoxAttrName2.Text = "Please select optionally!"
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrNameSel.Text = "Nach Objektart wählen!"
         Else
             ComboBoxAttrNameSel.Text = "Select after Object Class!"

@@ -26,12 +26,12 @@ Public Class FormAtlasViewer
         ComboBoxFeatureCateg.Items.Add("Cities")
         ComboBoxFeatureCateg.Items.Add("Peaks")
         ComboBoxFeatureCateg.Items.Add("Sanctuaries")
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxFeatureCateg.Text = "Bitte Kategorie wählen!"
         Else
             ComboBoxFeatureCateg.Text = "Please select Category!"
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             LabelRemarkQuery.Text = "Nach Auswahl im Abfrage-Fenster Query drücken!"
             LabelRemark1.Text = "Text-Layer Capitals, BigCities, AllCities, "
             LabelRemark2.Text = "PeaksNames, PeaksHeights und Sanctuaries "
@@ -60,7 +60,7 @@ Public Class FormAtlasViewer
             For i = 1 To pubAtlasListCountries.Count - 1
                 ComboBoxNameList.Items.Add(pubAtlasListCountries.Item(i))
             Next
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxNameList.Text = "Bitte Land wählen!"
             Else
                 ComboBoxNameList.Text = "Please select Country!"
@@ -69,7 +69,7 @@ Public Class FormAtlasViewer
             For i = 1 To pubAtlasListLakes.Count - 1
                 ComboBoxNameList.Items.Add(pubAtlasListLakes.Item(i))
             Next
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxNameList.Text = "Bitte See wählen!"
             Else
                 ComboBoxNameList.Text = "Please select Lake!"
@@ -78,7 +78,7 @@ Public Class FormAtlasViewer
             For i = 1 To pubAtlasListRivers.Count - 1
                 ComboBoxNameList.Items.Add(pubAtlasListRivers.Item(i))
             Next
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxNameList.Text = "Bitte Fluss wählen!"
             Else
                 ComboBoxNameList.Text = "Please select River!"
@@ -87,7 +87,7 @@ Public Class FormAtlasViewer
             For i = 1 To pubAtlasListCities.Count - 1
                 ComboBoxNameList.Items.Add(pubAtlasListCities.Item(i))
             Next
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxNameList.Text = "Bitte Stadt wählen!"
             Else
                 ComboBoxNameList.Text = "Please select City!"
@@ -96,7 +96,7 @@ Public Class FormAtlasViewer
             For i = 1 To pubAtlasListPeaks.Count - 1
                 ComboBoxNameList.Items.Add(pubAtlasListPeaks.Item(i))
             Next
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxNameList.Text = "Bitte Berggipfel wählen!"
             Else
                 ComboBoxNameList.Text = "Please select Peak!"
@@ -105,7 +105,7 @@ Public Class FormAtlasViewer
             For i = 1 To pubAtlasListSanctuaries.Count - 1
                 ComboBoxNameList.Items.Add(pubAtlasListSanctuaries.Item(i))
             Next
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxNameList.Text = "Bitte Heiligtum wählen!"
             Else
                 ComboBoxNameList.Text = "Please select Sanctuary!"

@@ -45,7 +45,7 @@ Public Class FormAttribute
         z = LabelVirtuellGraphTyp.Text
         'Check out to which kind of object should be connected
         If pubDataSchema(m).grtyp <> z And m > 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Diese Objektart ist nicht für diesen graphischen Typ bestimmt!", MsgBoxStyle.Exclamation, "Objektart")
             Else
                 MsgBox("This Object Class is not defined for this graphical Type!", MsgBoxStyle.Exclamation, "Object Class")
@@ -53,7 +53,7 @@ Public Class FormAttribute
             Exit Sub
         Else
             If m = 0 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     n = MsgBox("Wollen Sie wirklich die Verknüpfung mit einer Objektart entfernen?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.ApplicationModal, "Keine Objektart")
                 Else
                     n = MsgBox("Do you really want to delete the Connection with an Object Class?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.ApplicationModal, "No Object Class")

@@ -20,7 +20,7 @@ Partial Public Class FormAusgleichung
 
         'Netzart
         ComboBoxNetzart.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxNetzart.Items.Add("Höhennetz")
             ComboBoxNetzart.Items.Add("Lagenetz")
             ComboBoxNetzart.Items.Add("Raumnetz")
@@ -64,7 +64,7 @@ Partial Public Class FormAusgleichung
         ' Koordinaten-Datei
         countKoord = 0
         ComboBoxKoordStatus.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxKoordStatus.Items.Add("unbekannt")
             ComboBoxKoordStatus.Items.Add("bekannt")
             ComboBoxKoordStatus.Text = "Bitte wählen!"
@@ -78,7 +78,7 @@ Partial Public Class FormAusgleichung
         ' Beob-Datei
         countBeob = 0
         ComboBoxBeobTyp.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' Both language lists keep the same order, so an index names the same observation type
             ' in either language.
             ComboBoxBeobTyp.Items.Add("Höhenanschluss")
@@ -131,7 +131,7 @@ Partial Public Class FormAusgleichung
 
         OpenFileDialog1.InitialDirectory = pubNetzDir
         OpenFileDialog1.FileName = "-"
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             OpenFileDialog1.Filter = "Koordinaten (*.kin)|*.kin"
             OpenFileDialog1.Title = "Koordinaten-Datei laden"
         Else
@@ -183,7 +183,7 @@ Partial Public Class FormAusgleichung
                 DataGridViewKoord.Rows.Insert(0, 1)
 
             Else
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Formatierungsfehler in " & RichTextBoxKoordinaten.Text & "?", MsgBoxStyle.Information, "Datei")
                 Else
                     MsgBox("Formattieng Error in " & RichTextBoxKoordinaten.Text & "?", MsgBoxStyle.Information, "File")
@@ -198,7 +198,7 @@ Partial Public Class FormAusgleichung
         ' This is also reached after Exit Do, so the file is closed on a format error.
         FileClose(fileNum)   ' Datei schließen.	
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             LabelKoordCounter.Text = Me.countKoord & " Punkte"
         Else
             LabelKoordCounter.Text = Me.countKoord & " Points"

@@ -6,7 +6,7 @@ Partial Public Class FormAusgleichung
     Private Sub ButtonOrientierungen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOrientierungen.Click
         OpenFileDialog1.InitialDirectory = pubNetzDir
         OpenFileDialog1.FileName = "-"
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             OpenFileDialog1.Filter = "Orientierungen (*.oin)|*.oin"
             OpenFileDialog1.Title = "Orientierungs-Datei laden"
         Else
@@ -57,7 +57,7 @@ Partial Public Class FormAusgleichung
                 ' lists entries in reverse file order with a blank row on top.
                 DataGridViewOrient.Rows.Insert(0, 1)
             Else
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Formatierungsfehler in " & RichTextBoxOrientierungen.Text & "?", MsgBoxStyle.Information, "Datei")
                 Else
                     MsgBox("Formattieng Error in " & RichTextBoxOrientierungen.Text & "?", MsgBoxStyle.Information, "File")
@@ -70,7 +70,7 @@ Partial Public Class FormAusgleichung
         Loop
         FileClose(File)
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             LabelOrientCounter.Text = CStr(countOrient) & " Orientierungen"
         Else
             LabelOrientCounter.Text = CStr(countOrient) & " Orientations"
@@ -86,7 +86,7 @@ Partial Public Class FormAusgleichung
 
         OpenFileDialog1.InitialDirectory = pubNetzDir
         OpenFileDialog1.FileName = "-"
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             OpenFileDialog1.Filter = "Beobachtungen (*.min)|*.min"
             OpenFileDialog1.Title = "Beobachtungs-Datei laden (Messungen)"
         Else
@@ -206,7 +206,7 @@ Partial Public Class FormAusgleichung
                 DataGridViewBeob.Item(5, 0).Value = felder(5)
                 DataGridViewBeob.Rows.Insert(0, 1)
             Else
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Formatierungsfehler in " & RichTextBoxBeobachtungen.Text & "?", MsgBoxStyle.Information, "Datei")
                 Else
                     MsgBox("Formattieng Error in " & RichTextBoxBeobachtungen.Text & "?", MsgBoxStyle.Information, "File")
@@ -218,7 +218,7 @@ Partial Public Class FormAusgleichung
         Loop
         FileClose(File)
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             LabelBeobCounter.Text = CStr(countBeob) & " Beobachtungen"
         Else
             LabelBeobCounter.Text = CStr(countBeob) & " Observations"

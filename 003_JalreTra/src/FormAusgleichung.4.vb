@@ -26,7 +26,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
     ' appears.
     If RichTextBoxKoordinaten.Text = "-" Then
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Koordinaten-Datei wählen!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please choose Coordinate File!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -34,7 +34,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If RichTextBoxBeobachtungen.Text = "-" Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Beobachtungs-Datei wählen!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please choose Observation File!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -42,7 +42,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If ComboBoxNetzart.SelectedIndex = -1 Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Netz-Dimension wählen!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please choose Net Dimension!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -50,7 +50,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If TextBoxGewichtseinheit.Text = "" Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Gewichtseinheit angeben!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please enter Gewichtseinheit!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -58,7 +58,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If TextBoxRefraktion.Text = "" Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Refraktionskoeffizient angeben!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please enter Refraction Coefficient!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -66,7 +66,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If TextBoxVarianzfaktor.Text = "" Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Varianzfaktor a priori angeben!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please enter Variance Factor a priori!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -74,7 +74,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If TextBoxDeltaX.Text = "" Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Änderung Delta x angeben!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please enter Change of Delta x!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -82,7 +82,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If TextBoxIterationen.Text = "" Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte maximale Anzahl Iterationen angeben!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please enter maximum Number of Iterations!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -90,7 +90,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         Exit Sub
     End If
     If TextBoxRegeFaktor.Text = "" Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MessageBox.Show("Bitte Regewichtungs-Faktor angeben!", "Eingaben", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Please enter Factor of Regewichtung!", "Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -148,7 +148,7 @@ Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.E
         ' untouched.
         succ = netAdj.in_verm(pubLanguage)
     Catch
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             RichTextBoxStatus.Text = "Fehler" & vbCrLf & "Runtime Error in DLL. Bitte Eingaben überprüfen (Dateien/Maske)!"
         Else
             RichTextBoxStatus.Text = "Error" & vbCrLf & "Runtime Error in DLL. Please check Input (Files/Mask)"
@@ -314,7 +314,7 @@ End Sub
 Private Sub ButtonKoordUebernehmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonKoordUebernehmen.Click
 
     If ComboBoxKoordStatus.SelectedIndex = -1 Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte Status wählen!", MsgBoxStyle.Information, "Eingabe")
         Else
             MsgBox("Please choose State!", MsgBoxStyle.Information, "Input")
@@ -325,7 +325,7 @@ Private Sub ButtonKoordUebernehmen_Click(ByVal sender As System.Object, ByVal e 
     ' All three values are required, including the height for 2D nets. IsNumeric accepts the
     ' current culture's decimal separator.
     If Not IsNumeric(TextBoxX.Text) Or Not IsNumeric(TextBoxY.Text) Or Not IsNumeric(TextBoxH.Text) Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Koordinaten müssen numerisch sein!", MsgBoxStyle.Information, "Eingabe")
         Else
             MsgBox("Coordinates must be numeric!", MsgBoxStyle.Information, "Input")
@@ -334,7 +334,7 @@ Private Sub ButtonKoordUebernehmen_Click(ByVal sender As System.Object, ByVal e 
     End If
 
     If Not IsNumeric(TextBoxKoordNummer.Text) Then
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punktnummer (numerisch) muss eingegeben werden!", MsgBoxStyle.Information, "Eingabe")
         Else
             MsgBox("Point Number (numeric) must be entered!", MsgBoxStyle.Information, "Input")
@@ -359,7 +359,7 @@ Private Sub ButtonKoordUebernehmen_Click(ByVal sender As System.Object, ByVal e 
     ' stays the empty input row, and entries run from newest at row 1 to oldest at row countKoord.
     DataGridViewKoord.Rows.Insert(0, 1)
 
-    If pubLanguage = 1 Then
+    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
         LabelKoordCounter.Text = countKoord & " Punkte"
     Else
         LabelKoordCounter.Text = countKoord & " Points"
@@ -374,7 +374,7 @@ Private Sub ButtonKoordReset_Click(ByVal sender As System.Object, ByVal e As Sys
     TextBoxY.Text = ""
     TextBoxH.Text = ""
     ComboBoxKoordStatus.SelectedIndex = -1
-    If pubLanguage = 1 Then
+    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
         ComboBoxKoordStatus.Text = "Bitte wählen!"
     Else
         ComboBoxKoordStatus.Text = "Please choose!"
@@ -386,7 +386,7 @@ Private Sub ButtonKoordLoeschen_Click(ByVal sender As System.Object, ByVal e As 
 
     Dim RetVal As Integer = 7
 
-    If pubLanguage = 1 Then
+    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
         RetVal = MsgBox("Wollen Sie alle Eingaben im DataView löschen?", MsgBoxStyle.YesNoCancel, "Löschen!")
     Else
         RetVal = MsgBox("Do you want to delete all Entries in DataView?", MsgBoxStyle.YesNoCancel, "Delete!")
@@ -397,7 +397,7 @@ Private Sub ButtonKoordLoeschen_Click(ByVal sender As System.Object, ByVal e As 
         DataGridViewKoord.Rows.Clear()
         countKoord = 0
     End If
-    If pubLanguage = 1 Then
+    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
         LabelKoordCounter.Text = countKoord & " Punkte"
     Else
         LabelKoordCounter.Text = countKoord & " Points"

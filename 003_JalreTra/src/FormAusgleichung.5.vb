@@ -176,42 +176,42 @@ Partial Public Class FormAusgleichung
     Private Sub ButtonBeobUebernehmen_Click(sender As Object, e As EventArgs) Handles ButtonBeobUebernehmen.Click
 
         If ComboBoxBeobTyp.SelectedIndex = -1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Beobachtungstyp wählen!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Please choose Observation Type!", MsgBoxStyle.Information, "Input")
             End If
             Exit Sub
         ElseIf Not IsNumeric(TextBoxBeobSigmaOrWert1.Text) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Werte müssen numerisch sein!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Values must be numeric!", MsgBoxStyle.Information, "Input")
             End If
             Exit Sub
         ElseIf TextBoxBeobSigmaOrWert2.Enabled And Not IsNumeric(TextBoxBeobSigmaOrWert2.Text) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Werte müssen numerisch sein!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Values must be numeric!", MsgBoxStyle.Information, "Input")
             End If
             Exit Sub
         ElseIf TextBoxBeobIn.Enabled And Not IsNumeric(TextBoxBeobIn.Text) And Not ComboBoxBeobTyp.SelectedIndex = 4 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Punktnummer in (numerisch) muss eingegeben werden!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Point Number in (numeric) must be entered!", MsgBoxStyle.Information, "Input")
             End If
             Exit Sub
         ElseIf TextBoxBeobVon.Enabled And Not IsNumeric(TextBoxBeobVon.Text) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Punktnummer von (numerisch) muss eingegeben werden!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Point Number from (numeric) must be entered!", MsgBoxStyle.Information, "Input")
             End If
             Exit Sub
         ElseIf TextBoxBeobNach.Enabled And Not IsNumeric(TextBoxBeobNach.Text) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Punktnummer nach (numerisch) muss eingegeben werden!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Point Number to must (numeric) be entered!", MsgBoxStyle.Information, "Input")
@@ -259,7 +259,7 @@ Partial Public Class FormAusgleichung
             ' row, which is the layout the save loop expects.
             DataGridViewBeob.Rows.Insert(0, 1)
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelBeobCounter.Text = CStr(countBeob) & " Beobachtungen"
             Else
                 LabelBeobCounter.Text = CStr(countBeob) & " Observations"
@@ -273,7 +273,7 @@ Partial Public Class FormAusgleichung
         ' Setting -1 raises SelectedIndexChanged, which clears the inputs. No branch matches -1,
         ' so the enabled states stay as they were for the last type.
         ComboBoxBeobTyp.SelectedIndex = -1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' The prompt is placed as combo text without any item being selected.
             ComboBoxBeobTyp.Text = "Bitte wählen!"
         Else
@@ -292,7 +292,7 @@ Partial Public Class FormAusgleichung
         ' refreshed either way.
         Dim MsgAns As MsgBoxResult = vbNo
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgAns = MsgBox("Wollen Sie alle Eingaben im DataView löschen?", MsgBoxStyle.YesNoCancel, "Löschen!")
         Else
             MsgAns = MsgBox("Do you want to delete all Entries in DataView?", MsgBoxStyle.YesNoCancel, "Delete!")
@@ -304,7 +304,7 @@ Partial Public Class FormAusgleichung
             countBeob = 0
         End If
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             LabelBeobCounter.Text = CStr(countBeob) & " Beobachtungen"
         Else
             LabelBeobCounter.Text = CStr(countBeob) & " Observations"
@@ -400,14 +400,14 @@ Partial Public Class FormAusgleichung
     Private Sub ButtonOrientUebernehmen_Click(sender As Object, e As EventArgs) Handles ButtonOrientUebernehmen.Click
 
         If Not IsNumeric(TextBoxOrientUnbekannte.Text) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Winkelangaben müssen numerisch sein!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Angle Values must be numeric!", MsgBoxStyle.Information, "Input")
             End If
             Exit Sub
         ElseIf Not IsNumeric(TextBoxOrientNummer.Text) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Punktnummer (numerisch) muss eingegeben werden!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Point Number (numeric) must be entered!", MsgBoxStyle.Information, "Input")
@@ -425,7 +425,7 @@ Partial Public Class FormAusgleichung
 
             DataGridViewOrient.Rows.Insert(0, 1)
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelOrientCounter.Text = CStr(countOrient) & " Orientierungen"
             Else
                 LabelOrientCounter.Text = CStr(countOrient) & " Orientations"
@@ -444,7 +444,7 @@ Partial Public Class FormAusgleichung
 
         Dim MsgAns As MsgBoxResult = vbNo
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgAns = MsgBox("Wollen Sie alle Eingaben im DataView löschen?", MsgBoxStyle.YesNoCancel, "Löschen!")
         Else
             MsgAns = MsgBox("Do you want to delete all Entries in DataView?", MsgBoxStyle.YesNoCancel, "Delete!")
@@ -456,7 +456,7 @@ Partial Public Class FormAusgleichung
             countOrient = 0
         End If
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             LabelOrientCounter.Text = CStr(countOrient) & " Orientierungen"
         Else
             LabelOrientCounter.Text = CStr(countOrient) & " Orientations"

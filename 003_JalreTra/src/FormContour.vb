@@ -11,7 +11,7 @@ Public Class FormContour
         For i = 1 To pubCountSchema
             ComboBoxClass.Items.Add(pubDataSchema(i).name)
         Next
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxClass.Text = "Bitte wählen!"
         Else
             ComboBoxClass.Text = "Please choose!"
@@ -22,7 +22,7 @@ Public Class FormContour
         For i = 1 To 5
             ComboBoxMethode.Items.Add(pubInterMethods(i))
         Next
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxMethode.Text = "Bitte wählen!"
         Else
             ComboBoxMethode.Text = "Please choose!"
@@ -65,7 +65,7 @@ Public Class FormContour
         For i = 1 To CLng(pubDataSchema(j).aNames(0))
             ComboBoxAttrName.Items.Add(pubDataSchema(j).aNames(i))
         Next
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrName.Text = "Bitte wählen!"
         Else
             ComboBoxAttrName.Text = "Please choose!"
@@ -91,7 +91,7 @@ Public Class FormContour
         Kontrast = 1 / (ComboBoxKontrast.SelectedIndex + 1)
 
         If classIndex <= 0 Or nameIndex <= 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Objektart und dann Attribut wählen, " & _
                        "das die Höhen-Information enthält!", vbInformation, _
                        "Information")
@@ -101,7 +101,7 @@ Public Class FormContour
             End If
 
         ElseIf methode = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Interpolationsmethode für die Höhen-Information wählen!", _
                        vbInformation, "Methode")
             Else
@@ -110,7 +110,7 @@ Public Class FormContour
             End If
 
         ElseIf SchichtStufen = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Anzahl Stufen für das Threesholding wählen!", _
                        vbInformation, "Threeshold")
             Else
@@ -119,7 +119,7 @@ Public Class FormContour
             End If
 
         ElseIf Kontrast = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Skalierungs-Faktor für den Kontrast wählen!", _
                        vbInformation, "Kontrast")
             Else
@@ -141,7 +141,7 @@ Public Class FormContour
                 pubPlotContourLevels = True
                 Call plotall(0)
             ElseIf Not success Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Bitte Auswahl von Objektart und Attribut überprüfen!", _
                            vbInformation, "Fehler")
                 Else
@@ -166,7 +166,7 @@ Public Class FormContour
         ' The button text names the action the next click will take, not the current state.
         If pubPlotContourLevels = True Then
             pubPlotContourLevels = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ButtonHoehenAus.Text = "Höhenplot EIN"
             Else
                 ButtonHoehenAus.Text = "Height Plot ON"
@@ -175,7 +175,7 @@ Public Class FormContour
 
         ElseIf pubPlotContourLevels = False Then
             pubPlotContourLevels = True
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ButtonHoehenAus.Text = "Höhenplot AUS"
             Else
                 ButtonHoehenAus.Text = "Height Plot OFF"
@@ -200,7 +200,7 @@ Public Class FormContour
         Kontrast = 1 / (ComboBoxKontrast.SelectedIndex + 1)
 
         If SchichtStufen = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Anzahl Stufen für das Threesholding wählen!", _
                        vbInformation, "Threeshold")
             Else
@@ -209,7 +209,7 @@ Public Class FormContour
             End If
 
         ElseIf Kontrast = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Skalierungs-Faktor für den Kontrast wählen!", _
                        vbInformation, "Kontrast")
             Else

@@ -18,7 +18,7 @@ Public Class FormGetCSV
         ComboBoxSeparator.Text = ""
 
         ComboBoxClasses.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxClasses.Items.Add("Neue Objektart erzeugen")
         Else
             ComboBoxClasses.Items.Add("Create new Object Class")
@@ -55,14 +55,14 @@ Public Class FormGetCSV
         'Prescan - Start
 
         If ComboBoxSeparator.SelectedIndex = -1 And ComboBoxSeparator.Text = "" Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte zuerst Trennzeichen wählen oder eingeben!", MsgBoxStyle.Information, "Auswahl")
             Else
                 MsgBox("Please choose or enter Separator at first!", MsgBoxStyle.Information, "Choice")
             End If
 
         ElseIf ComboBoxSeparator.SelectedIndex = -1 And ComboBoxSeparator.Text.Length > 1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte nur ein Zeichen als Trennzeichen eingeben!", MsgBoxStyle.Information, "Separator")
             Else
                 MsgBox("Please enter just one Character as Separator!", MsgBoxStyle.Information, "Separator")
@@ -105,7 +105,7 @@ Public Class FormGetCSV
 
                 'Determine number of columns
                 If rowAttr.Count <> countAttr Then
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Nicht alle Zeilen haben die gleiche Anzahl Spalten!", MsgBoxStyle.Information, "CSV Daten")
                     Else
                         MsgBox("Not all Rows have the same Number of Columns!", MsgBoxStyle.Information, "CSV Data")
@@ -144,13 +144,13 @@ Public Class FormGetCSV
                 ListBoxIndexAttr.Items.Add(i)
             Next
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ListBoxAttribute.Items.Add("X (L/Rechts)")
             Else
                 ListBoxAttribute.Items.Add("X (Long/Easting)")
             End If
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ListBoxAttribute.Items.Add("Y (B/Hoch)")
             Else
                 ListBoxAttribute.Items.Add("Y (Lat/Northing)")
@@ -175,12 +175,12 @@ Public Class FormGetCSV
             Next
 
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ListBoxAttribute.Items.Add("X (L/Rechts)")
             Else
                 ListBoxAttribute.Items.Add("X (Long/Easting)")
             End If
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ListBoxAttribute.Items.Add("Y (B/Hoch)")
             Else
                 ListBoxAttribute.Items.Add("Y (Lat/Northing)")
@@ -197,7 +197,7 @@ Public Class FormGetCSV
     Private Sub ButtonAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAdd.Click
         'Copy from ListBox to DataGridView and delete ListBox Entry
         If ListBoxCSVdaten.SelectedIndex = -1 Or ListBoxAttribute.SelectedIndex = -1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte zuerst je ein Element wählen!", MsgBoxStyle.Information, "Auswahl")
             Else
                 MsgBox("Please choose an Element at first!", MsgBoxStyle.Information, "Choice")
@@ -240,7 +240,7 @@ Public Class FormGetCSV
     Private Sub ButtonClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClear.Click
         'Delete all Entries in DataGridView
         Dim Ergebnis As Integer = vbNo
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             Ergebnis = MsgBox("Wollen Sie alle Eingaben im DataView löschen?", MsgBoxStyle.YesNoCancel, "Löschen!")
         Else
             Ergebnis = MsgBox("Do you want to delete all Entries in DataView?", MsgBoxStyle.YesNoCancel, "Delete!")
@@ -268,7 +268,7 @@ Public Class FormGetCSV
         ' An X or Y entry still left in the list means that coordinate has not been paired yet.
         For i As Integer = 0 To ListBoxAttribute.Items.Count - 1
             If ListBoxAttribute.Items(i).ToString.Substring(0, 1) = "X" Or ListBoxAttribute.Items(i).ToString.Substring(0, 1) = "Y" Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Die Koordinaten X und Y müssen zugeordnet werden!", MsgBoxStyle.Information, "Koordinaten")
                 Else
                     MsgBox("The Coordinates X and Y must be assigned!", MsgBoxStyle.Information, "Coordinates")
@@ -283,7 +283,7 @@ Public Class FormGetCSV
         faktor(2) = Val(TextBoxFaktorY.Text.Replace(",", "."))
 
         If faktor(1) <= 0 Or faktor(2) <= 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Die Faktoren der Koordinaten X und Y müssen größer als Null sein!", MsgBoxStyle.Information, "Faktoren")
             Else
                 MsgBox("The Factors of the Coordinates X and Y must be greater than Zero!", MsgBoxStyle.Information, "Factors")
@@ -328,14 +328,14 @@ Public Class FormGetCSV
             Catch ex As Exception
                 sumPoints = 0
                 initDone = True
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Die Datei konnte nicht importiert werden!", MsgBoxStyle.Information, "Import")
                 Else
                     MsgBox("The File could not be imported!", MsgBoxStyle.Information, "Import")
                 End If
             End Try
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelErgebnis.Text = sumPoints & " Punkte importiert."
             Else
                 LabelErgebnis.Text = sumPoints & " Points imported."

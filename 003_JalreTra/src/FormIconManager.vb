@@ -14,7 +14,7 @@ Public Class FormIconManager
             ComboBoxThema.Items.Add(pubIconThema(i))
         Next i
         ComboBoxThema.SelectedIndex = -1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxThema.Text = "Bitte zuerst wählen!"
         Else
             ComboBoxThema.Text = "Please choose first!"
@@ -45,7 +45,7 @@ Public Class FormIconManager
             ComboBoxThema2.Items.Add(pubIconThema(i))
         Next i
         ComboBoxThema2.SelectedIndex = -1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxThema2.Text = "Bitte zuerst wählen!"
         Else
             ComboBoxThema2.Text = "Please choose first!"
@@ -93,13 +93,13 @@ Public Class FormIconManager
         Next i
         If igefunden = True Then
             ComboBoxAttribut.SelectedIndex = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxAttribut.Text = "Bitte wählen!"
             Else
                 ComboBoxAttribut.Text = "Please choose!"
             End If
         Else
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxAttribut.Text = "Kein Wert!"
             Else
                 ComboBoxAttribut.Text = "No Value!"
@@ -161,7 +161,7 @@ Public Class FormIconManager
             iconbitmap = New Bitmap(pubIconDir & IO.Path.DirectorySeparatorChar & iconfilesel)
             ButtonSaveAssign.Enabled = True
         Catch
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Angegebene Datei nicht vorhanden oder Dateiformat nicht lesbar!", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Icon Datei")
             Else
                 MsgBox("Entered File not existent or File Format not readable!", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Icon File")
@@ -203,7 +203,7 @@ Public Class FormIconManager
             End If
             plotall(0)
         Catch
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Angegebene Datei nicht vorhanden oder Dateiformat nicht lesbar!", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Icon Datei")
             Else
                 MsgBox("Entered File not existent or File Format not readable!", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Icon File")

@@ -68,16 +68,16 @@ Partial Public Class FormJalreTra
                         Application.CurrentCulture.TextInfo.CultureName = "de-LU" Then
             ' Only these five exact culture names select German (1); every other culture,
             ' including neutral "de", gets English (2).
-            pubLanguage = 1
+            pubLanguage = eLanguage.LANGUAGE_GERMAN
         Else
-            pubLanguage = 2
+            pubLanguage = eLanguage.LANGUAGE_ENGLISH
         End If
 
         ' Must run after pubLanguage is decided above.
         setLanguage(0)
 
         'Durchführung Voreinstellungen vom Benutzer
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' Only No loads pubPrefsFile; the Boolean result of readPreferences is not checked.
             Dim answer As MsgBoxResult = MsgBox _
                     ("Mit Standard-Einstellungen starten?", MsgBoxStyle.YesNo, _
@@ -190,7 +190,7 @@ Partial Public Class FormJalreTra
 
         initTools(0)   'Arbeitsmodus und Digitizer-Einstellungen festlegen 
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxDigitizer.Text = "Bitte wählen!"
         Else
             ComboBoxDigitizer.Text = "Please select!"
@@ -313,7 +313,7 @@ Partial Public Class FormJalreTra
         Dim prefix As String
         ' The prefix picks the default file names by language, for example "neupnt.xml" in German
         ' or "newpnt.xml" in English, and also names the window title.
-        If pubLanguage = 1 Then prefix = "neu" Else prefix = "new"
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then prefix = "neu" Else prefix = "new"
         pubDataDir = Application.StartupPath & "\Data"
         pointFile = prefix & "pnt.xml" : lineFile = prefix & "lin.xml"
         areaFile = prefix & "are.xml" : textFile = prefix & "txt.xml"
@@ -359,7 +359,7 @@ Partial Public Class FormJalreTra
         pubMAT.zmax = 0
 
         'File-Status anzeigen
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             frmplot.LabelFileStatus.Text = "Datei-Status"
         Else
             frmplot.LabelFileStatus.Text = "File Status"
@@ -447,7 +447,7 @@ Partial Public Class FormJalreTra
     ''' </summary>
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
         Dim auswahl As Object
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             auswahl = MsgBox("Wollen Sie den vorhandenen Datenbestand aus dem Speicher entfernen?", MsgBoxStyle.YesNoCancel, "Neu")
         Else
             auswahl = MsgBox("Do you want to delete the displayed Data from JalreTra?", MsgBoxStyle.YesNoCancel, "New")

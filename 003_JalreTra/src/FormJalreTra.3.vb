@@ -22,7 +22,7 @@ Partial Public Class FormJalreTra
         ' is enough to refuse, and nothing is loaded.
         If pubCountPoint > 0 Or pubCountLine > 0 Or pubCountArea > 0 Or pubCountText > 0 Then
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte zuerst das aktuelle Projekt speichern, ein neues Projekt anlegen und dann öffnen!", MsgBoxStyle.Information, "Projekt")
             Else
                 MsgBox("Please save the current Project at first, create a new Project and then open!", MsgBoxStyle.Information, "Project")
@@ -205,7 +205,7 @@ Partial Public Class FormJalreTra
             Exit Sub
         End If
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             intIdentity = MsgBox("Soll eine Identitätsprüfung durchgeführt werden?", MsgBoxStyle.YesNo, "CSV Import")
         Else
             intIdentity = MsgBox("Should be made an Identity Check?", MsgBoxStyle.YesNo, "CSV Import")
@@ -256,7 +256,7 @@ Partial Public Class FormJalreTra
             Exit Sub
         End If
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             intIdentity = MsgBox("Soll eine Identitätsprüfung durchgeführt werden?", MsgBoxStyle.YesNo, "GPX Import")
         Else
             intIdentity = MsgBox("Should be made an Identity Check?", MsgBoxStyle.YesNo, "GPX Import")
@@ -302,7 +302,7 @@ Partial Public Class FormJalreTra
             Exit Sub
         End If
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             intIdentity = MsgBox("Soll eine Identitätsprüfung durchgeführt werden?", MsgBoxStyle.YesNo, "KML Import")
         Else
             intIdentity = MsgBox("Should be made an Identity Check?", MsgBoxStyle.YesNo, "KML Import")
@@ -348,7 +348,7 @@ Partial Public Class FormJalreTra
             Exit Sub
         End If
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             intIdentity = MsgBox("Soll eine Identitätsprüfung durchgeführt werden?", MsgBoxStyle.YesNo, "OpenCartoDB Import")
         Else
             intIdentity = MsgBox("Should be made an Identity Check?", MsgBoxStyle.YesNo, "OpenCartoDB Import")
@@ -402,7 +402,7 @@ Partial Public Class FormJalreTra
 
         ' Class 0 cannot be exported as a shapefile. The handler stops before any dialog is shown.
         If pubActiveClass = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Export in ShapeFile nur für Objektarten möglich!", MsgBoxStyle.Information, "Shape Output")
             Else
                 MsgBox("Export in ShapeFile only possible for Object Classes!", MsgBoxStyle.Information, "Shape Output")
@@ -505,7 +505,7 @@ Partial Public Class FormJalreTra
             ' number, including 0 from non-numeric text, asks again. An empty answer leaves
             ' without writing the SVG.
             Do While vIntOpt < 1 Or (vIntOpt > 1 And vIntOpt < 11) Or (vIntOpt > 15 And vIntOpt < 21) Or (vIntOpt > 24 And vIntOpt < 31) Or vIntOpt > 34
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     vOption = InputBox("Bitte Karten-Projektion wählen: " & vbNewLine & s, "Projektion", 12)
                 Else
                     vOption = InputBox("Please choose Mapping Projection: " & vbNewLine & s, "Projection", 12)
@@ -552,7 +552,7 @@ Partial Public Class FormJalreTra
         ' 1 writes a track, 2 a route and 3 waypoints. Other numbers ask again, and an empty
         ' answer cancels the export.
         Do While optType < 1 Or optType > 3
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 msg = InputBox("Als (1) GPX Track oder " & vbNewLine & "als (2) GPX Route oder " & vbNewLine & "als (3) GPX Waypoints speichern?", "GPX Export Option", "1")
             Else
                 msg = InputBox("Save as (1) GPX Track or " & vbNewLine & "as (2) GPX Route or " & vbNewLine & "as (3) GPX Waypoints?", "GPX Export Option", "1")
@@ -621,7 +621,7 @@ Partial Public Class FormJalreTra
         ' 1 asks for a UTM central meridian next, and 2 writes geographic coordinates. An empty
         ' answer cancels the export.
         Do While optType < 1 Or optType > 2
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 msg = InputBox("Koordinaten (1) mit Projektion(UTM) oder " & vbNewLine & "(2) Geographisch speichern?", "openCartoDB Export Option", "2")
             Else
                 msg = InputBox("Save Coordinates (1) with Projection(UTM) or " & vbNewLine & "(2) Geographic?", "openCartoDB Export Option", "2")
@@ -639,7 +639,7 @@ Partial Public Class FormJalreTra
             ' dividend, so -9 gives -6 Mod 6 = 0 and is accepted. The default 0 fails the test, so
             ' the dialog cannot be confirmed unchanged.
             Do While optL0 < -180 Or optL0 > 180 Or ((optL0 + 3) Mod 6 <> 0)
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     msg = InputBox("Bitte Bezugsmeridian für UTM-Projektion eingeben: ", "In/Out-System: L0", 0)
                 Else
                     msg = InputBox("Please enter Central Meridian for UTM Projection: ", "In/Out-System: L0", 0)
@@ -685,7 +685,7 @@ Partial Public Class FormJalreTra
         ' 0 prints the PDF upright and 1 prints it crosswise. Other numbers ask again, and an
         ' empty answer cancels without writing.
         Do While optOrient < 0 Or optOrient > 1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 msg = InputBox("Bitte Orientierung eingeben: (0) senkrecht (1) quer!", "Orientierung", "0")
             Else
                 msg = InputBox("Please enter Orientation: (0) vertical (1) crosswise!", "Orientation", "0")

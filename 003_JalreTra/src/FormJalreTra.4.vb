@@ -80,7 +80,7 @@ Partial Public Class FormJalreTra
         Dim count As Long = changeColorByLayer(pubActiveColor, pubActiveLayer)
         ' pubLanguage 1 selects German text. Any other value gives English. All messages in this
         ' form follow this rule.
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Farbe nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Color by Layer")
@@ -94,7 +94,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Farbe nach Objektart
         '
         Dim count As Long = changeColorByClass(pubActiveColor, pubActiveClass)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Farbe nach Objektart")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Color by Object Class")
@@ -108,7 +108,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Punktgröße nach Layer
         '
         Dim count As Long = changePsizeByLayer(pubActivePSize, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Punktgröße nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Point Size by Layer")
@@ -122,7 +122,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Punktgröße nach Objektart
         '
         Dim count As Long = changePsizeByClass(pubActivePSize, pubActiveClass)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Punktgröße nach Objektart")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Point Size by Object Class")
@@ -136,7 +136,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Linientyp nach Layer 
         '
         Dim count As Long = changeLinTypByLayer(pubActiveLinTyp, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Linientyp nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Linen Type by Layer")
@@ -150,7 +150,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Linientyp nach Objektart 
         '
         Dim count As Long = changeLinTypByClass(pubActiveLinTyp, pubActiveClass)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Linientyp nach Objektart")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Linen Type by Object Class")
@@ -164,7 +164,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Flaechenmuster nach Layer 
         '
         Dim count As Long = changeAreaHatchByLayer(pubActiveAreaHatch, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Flächenmuster nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Area Hatch by Layer")
@@ -178,7 +178,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Flaechenmuster nach Objektart 
         '
         Dim count As Long = changeAreaHatchByClass(pubActiveAreaHatch, pubActiveClass)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Flächenmuster nach Objektart")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Area Hatch by Object Class")
@@ -192,7 +192,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Text-Farbe nach Layer
         '
         Dim count As Long = changeTcolorByLayer(pubActiveColor, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Text-Farbe nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Text Color by Layer")
@@ -225,7 +225,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Text-Size nach Layer
         '
         Dim count As Long = changeTsizeByLayer(pubActivePSize, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Text-Größe nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Text Size by Layer")
@@ -271,7 +271,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Text-Sichtbarkeit ON nach Layer
         '
         Dim count As Long = changeTextVisibleByLayer(True, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Text-Sichtbarkeit nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Text Visibility by Layer")
@@ -285,7 +285,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Text-Sichtbarkeit OFF nach Layer
         '
         Dim count As Long = changeTextVisibleByLayer(False, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Text-Sichtbarkeit nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Text Visibility by Layer")
@@ -300,7 +300,7 @@ Partial Public Class FormJalreTra
         '
         pubActiveTextAlignHor = (pubActiveTextAlignHor + 1 + 1) Mod 3 - 1
         Dim count As Long = changeTextAlignHorByLayer(pubActiveTextAlignHor, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Text-Alignment Hor nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Text Alignment Hor by Layer")
@@ -315,7 +315,7 @@ Partial Public Class FormJalreTra
         '
         pubActiveTextAlignVer = (pubActiveTextAlignVer + 1 + 1) Mod 3 - 1
         Dim count As Long = changeTextAlignVerByLayer(pubActiveTextAlignVer, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Text-Alignment Ver nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Text Alignment Ver by Layer")
@@ -350,7 +350,7 @@ Partial Public Class FormJalreTra
         Dim count As Long
         '
         Do While (orientation < -180 Or orientation > 180)
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 orientationIN = InputBox("Bitte neuen Orientierungswinkel eingeben " & vbNewLine & " (-180.0 < 0.0 < +180.0) !", "Text Orientierung", "0.0")
             Else
                 orientationIN = InputBox("Please enter new Orientation Angle " & vbNewLine & " (-180.0 < 0.0 < +180.0) !", "Text Orientation", "0.0")
@@ -366,7 +366,7 @@ Partial Public Class FormJalreTra
         ' The stored angle changes only after an in-range value has been entered.
         pubActiveTextOrientAng = orientation
         count = changeTextOrientAngleByLayer(pubActiveTextOrientAng, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Text-Orientierung nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Text Orientation by Layer")
@@ -396,7 +396,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Erzeuge Texte nach AttributMapping
         '
         If pubCountSchema = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Es ist keine Objektart vorhanden!", MsgBoxStyle.Information, "Texte erzeugen")
             Else
                 MsgBox("There is no Object Class available!", MsgBoxStyle.Information, "Create Texts")
@@ -452,7 +452,7 @@ Partial Public Class FormJalreTra
         '
         Dim layerIN As String
         '
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' The suggested name is the next layer number as text. For example, with 4 layers the
             ' default is "5".
             layerIN = InputBox("Bitte Name für den neuen Layer eingeben: ", "Neuer Layer", CStr(pubCountLayer + 1))
@@ -466,7 +466,7 @@ Partial Public Class FormJalreTra
         ' A False result from saveLayer is reported as a name that already exists. A True result
         ' shows no message.
         If Not saveLayer(layerIN) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Layer " & layerIN & " existiert schon!", MsgBoxStyle.Information, "Neuer Layer")
             Else
                 MsgBox("Layer " & layerIN & " exists already!", MsgBoxStyle.Information, "New Layer")
@@ -481,7 +481,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Layer nach Objektart 
         '
         Dim count As Long = changeLayerByClass(pubActiveLayer, pubActiveClass)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Layer nach Objektart")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Layer by Object Class")
@@ -504,7 +504,7 @@ Partial Public Class FormJalreTra
         pubActiveTopo = 0
         pubActiveVK = 0
         pubActiveGeoEdit = 1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte Punkt anklicken.", MsgBoxStyle.Information, "Punkt-Lage")
         Else
             MsgBox("Please click Point.", MsgBoxStyle.Information, "Point-Location")
@@ -522,7 +522,7 @@ Partial Public Class FormJalreTra
         pubActiveTopo = 0
         pubActiveVK = 0
         pubActiveGeoEdit = 2
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte PolyLinie anklicken.", MsgBoxStyle.Information, "Chaikin-plus")
         Else
             MsgBox("Please click PolyLine.", MsgBoxStyle.Information, "Chaikin-plus")
@@ -540,7 +540,7 @@ Partial Public Class FormJalreTra
         pubActiveTopo = 0
         pubActiveVK = 0
         pubActiveGeoEdit = 3
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' The message tells the user that attributes of the clicked polyline are not copied to
             ' the result.
             MsgBox("Bitte PolyLinie anklicken. Vorhandene Attribute werden nicht übertragen!", MsgBoxStyle.Information, "Chaikin-minus")
@@ -560,7 +560,7 @@ Partial Public Class FormJalreTra
         pubActiveTopo = 0
         pubActiveVK = 0
         pubActiveGeoEdit = 4
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte PolyLinie anklicken. Vorhandene Attribute werden nicht übertragen!", MsgBoxStyle.Information, "Chaikin-minus")
         Else
             MsgBox("Please click PolyLine. Existing Attributes are not transferred!", MsgBoxStyle.Information, "Chaikin-minus")
@@ -646,13 +646,13 @@ Partial Public Class FormJalreTra
             ' classes. That number can be 0, which is still reported as a success.
             schoutput = If(kind = "XSD", readXSD(FileName), readSchema(FileName))
             If schoutput = -1 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Das " & kind & "-Schema konnte nicht gelesen werden.", MsgBoxStyle.Information, "XSD-Import")
                 Else
                     MsgBox("The " & kind & " Schema could not be read.", MsgBoxStyle.Information, "XSD Import")
                 End If
             Else
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Es wurden " + schoutput.ToString + " Objektarten importiert.", MsgBoxStyle.Information, "XSD-Import")
                 Else
                     MsgBox(schoutput.ToString + " Object Classes were imported.", MsgBoxStyle.Information, "XSD Import")
@@ -684,7 +684,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Objektart nach Layer
         '
         Dim count As Long = changeClassByLayer(pubActiveClass, pubActiveLayer)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es wurden " & count & " Objekte geändert.", MsgBoxStyle.Information, "Objektart nach Layer")
         Else
             MsgBox(count & " Objects were changed.", MsgBoxStyle.Information, "Object Class by Layer")

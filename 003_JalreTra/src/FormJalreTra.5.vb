@@ -273,7 +273,7 @@ Partial Public Class FormJalreTra
         ' and its controls are enabled from the existing pubAtlasTexts state.
         If Not pubAtlasImport Then
             Dim resp
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 resp = MsgBox("Wollen Sie den vorhandenen Datenbestand aus dem Speicher entfernen?", MsgBoxStyle.YesNoCancel, "Neu")
             Else
                 resp = MsgBox("Do you want to delete the displayed Data from JalreTra?", MsgBoxStyle.YesNoCancel, "New")
@@ -370,7 +370,7 @@ Partial Public Class FormJalreTra
         Dim ergebnis As Boolean
         Dim numins As String
         Dim resp
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             resp = MsgBox("Wollen Sie den vorhandenen Datenbestand aus dem Speicher entfernen?", MsgBoxStyle.YesNoCancel, "Neu")
         Else
             resp = MsgBox("Do you want to delete the displayed Data from JalreTra?", MsgBoxStyle.YesNoCancel, "New")
@@ -381,7 +381,7 @@ Partial Public Class FormJalreTra
         End If
 
         ' Inform user about the download
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Es muessen Daten aus dem Internet geladen werden. Bitte öffnen Sie Ihre Web-Verbindung!", MsgBoxStyle.Information, "Verteilte Daten")
         Else
             MsgBox("Data from the Internet have to be downloaded. Please open your Internet Connection!", MsgBoxStyle.Information, "Distributed Data")
@@ -394,7 +394,7 @@ Partial Public Class FormJalreTra
         Dim maxAirports As Integer = 105
         While airportCount <= 0 Or airportCount > maxAirports
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numins = InputBox("Bitte Anzahl Flughäfen eingeben (max. " + CStr(maxAirports) + ")!", "Anzahl Datensätze", "50")
             Else
                 numins = InputBox("Please enter Number of Airports (max. " + CStr(maxAirports) + ")!", "Number of Datasets", "50")
@@ -435,7 +435,7 @@ Partial Public Class FormJalreTra
         ergebnis = makeContents(filename)
         ' Success is only reported when makeContents returns True.
         If ergebnis Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Die Datei " + filename + " wurde erzeugt!", MsgBoxStyle.Information, "Übersicht")
             Else
                 MsgBox("File " + filename + " was created!", MsgBoxStyle.Information, "Overview")
@@ -455,7 +455,7 @@ Partial Public Class FormJalreTra
         ' re-prompts, and CInt rounds fractions, so "2.5" gives 2.
         While number <= 0
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ' The current value is offered as the default, not the 5 named in the prompt.
                 numins = InputBox("Bitte Fang-Radius in Bildschirm-Einheiten (Pixel) eingeben (Default = 5)!", "Fang-Radius", pubEqualPoint.ToString)
             Else
@@ -480,7 +480,7 @@ Partial Public Class FormJalreTra
         ' Same rule as the snap radius: positive integers only, Cancel keeps the old zoom factor.
         While number <= 0
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numins = InputBox("Bitte Zoom-Faktor eingeben (Default = 5)!", "Zoom-Faktor", pubZOOMscale.ToString)
             Else
                 numins = InputBox("Please enter Zooming Factor (Default = 5)!", "Zooming Factor", pubZOOMscale.ToString)
@@ -503,7 +503,7 @@ Partial Public Class FormJalreTra
         number = 0
         While Abs(number) > 90 Or Abs(number) = 0
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numins = InputBox("Bitte Poldistanz der Hauptbreite eingeben (Default = 45Grad)!" + vbCrLf + _
                 "(SVG-Export bei Azimutal- und Kegelentwürfen)", _
                 "Poldistanz der Hauptbreite", pubDelta0.ToString)
@@ -530,7 +530,7 @@ Partial Public Class FormJalreTra
         number = 360
         While Abs(number) < -180 Or Abs(number) > 180
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numins = InputBox("Bitte Länge des Hauptmeridians eingeben (Default = 0Grad)!" + vbCrLf + _
                  "(SVG-Export bei Azimutal- und Kegelentwürfen)", _
                  "Länge Hauptmeridian", pubLambda0.ToString)
@@ -552,7 +552,7 @@ Partial Public Class FormJalreTra
 
     Private Sub DataDirToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataDirToolStripMenuItem.Click
         '  Define a new data directory
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' The current folder is offered as the default, and the returned text is stored
             ' unchanged.
             pubDataDir = InputBox("Bitte Daten-Verzeichnis eintragen: ", "Daten-Verzeichnis festlegen", pubDataDir)
@@ -564,7 +564,7 @@ Partial Public Class FormJalreTra
 
     Private Sub NetDataDirToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NetDataDirToolStripMenuItem.Click
         '  Define a new net data directory
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             pubNetzDir = InputBox("Bitte Netzdaten-Verzeichnis eintragen: ", "Netzdaten-Verzeichnis festlegen", pubNetzDir)
         Else
             pubNetzDir = InputBox("Please type in Net Data Directory: ", "Define Net Data Directory", pubNetzDir)
@@ -574,7 +574,7 @@ Partial Public Class FormJalreTra
 
     Private Sub IconDirToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles IconDirToolStripMenuItem.Click
         '  Define a new Icon directory
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             pubIconDir = InputBox("Bitte Icon-Verzeichnis eintragen: ", "Icon-Verzeichnis festlegen", pubIconDir)
         Else
             pubIconDir = InputBox("Please type in Icon Directory: ", "Define con Directory", pubIconDir)
@@ -607,7 +607,7 @@ Partial Public Class FormJalreTra
 
         While number <= 0 Or number > Integer.MaxValue
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numero = InputBox("Bitte Anzahl speicherbarer Farben eingeben !", "Redim Farben", pubSizeColor.ToString)
             Else
                 numero = InputBox("Please enter Number of Colors !", "Redim Colors", pubSizeColor.ToString)
@@ -630,7 +630,7 @@ Partial Public Class FormJalreTra
             initColor(0)
         Catch
             pubSizeColor = OldPubSizeColor
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Farben")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Colors")
@@ -646,7 +646,7 @@ Partial Public Class FormJalreTra
 
         While number <= 0 Or number > Integer.MaxValue
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numero = InputBox("Bitte Anzahl speicherbarer Layer eingeben !", "Redim Layer", pubSizeLayer.ToString)
             Else
                 numero = InputBox("Please enter Number of Layers !", "Redim Layers", pubSizeLayer.ToString)
@@ -665,7 +665,7 @@ Partial Public Class FormJalreTra
             ReDim pubLayerOnOff(pubSizeLayer)
         Catch
             pubSizeLayer = OldPubSizeLayer
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Layer")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Layers")
@@ -681,7 +681,7 @@ Partial Public Class FormJalreTra
 
         While number <= 0 Or number > Long.MaxValue
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numero = InputBox("Bitte Anzahl importierbarer Objektarten eingeben !", "Redim Import Objektarten", pubSizeSchemaImport.ToString)
             Else
                 numero = InputBox("Please enter Number of importable Object Classes !", "Redim Import Object Classes", pubSizeSchemaImport.ToString)
@@ -706,7 +706,7 @@ Partial Public Class FormJalreTra
 
         While number <= 0 Or number > Long.MaxValue
             ' query user input
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 numero = InputBox("Bitte Anzahl speicherbarer Attribute eingeben !", "Redim Attribute", pubSizeData.ToString)
             Else
                 numero = InputBox("Please enter Number of Attributes !", "Redim Attributes", pubSizeData.ToString)
@@ -728,7 +728,7 @@ Partial Public Class FormJalreTra
             Next i
         Catch
             pubSizeData = OldPubSizeData
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Attribute")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Attributes")

@@ -16,7 +16,7 @@ Partial Public Class FormJalreTra
         Dim NewSizeIDRef As Long = -1
 
         While NewSizeIDRef <= 0 Or NewSizeIDRef > Long.MaxValue
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 FlaechReferenz = InputBox("Bitte Anzahl speicherbarer Punkte/Linien je Fläche eingeben !", "Redim Flächen-Referenzen", pubSizeIDref)
             Else
                 FlaechReferenz = InputBox("Please enter Number of Points/Lines per Area !", "Redim Area References", pubSizeIDref)
@@ -51,7 +51,7 @@ Partial Public Class FormJalreTra
 
         Catch
             pubSizeIDref = OldSizeIDref
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Flächen-Referenzen")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Area References")
@@ -69,7 +69,7 @@ Partial Public Class FormJalreTra
         Dim NewSizeIDRef2 As Long = -1
 
         While NewSizeIDRef2 <= 0 Or NewSizeIDRef2 > Long.MaxValue
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ReferenzTopo = InputBox("Bitte Anzahl speicherbarer Topologischer Verweise je Objekt eingeben !", "Redim Topologie-Referenzen", pubSizeIDref2)
             Else
                 ReferenzTopo = InputBox("Please enter Number of Topological References per Object !", "Redim Topology References", pubSizeIDref2)
@@ -109,7 +109,7 @@ Partial Public Class FormJalreTra
             End If
         Catch
             pubSizeIDref2 = OldSizeIDref2
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Topologie-Referenzen")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Topology References")
@@ -128,7 +128,7 @@ Partial Public Class FormJalreTra
 
         ' -------------------------------------------------------------------------------------------------------
         While NewSizeVertices <= 0 Or NewSizeVertices > Long.MaxValue
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 NeuePunkte = InputBox("Bitte Anzahl speicherbarer Triangulationspunkte eingeben !", "Redim Triangulationspunkte", pubSizeVertices)
             Else
                 NeuePunkte = InputBox("Please enter Number of Triangulation Points !", "Redim Triangulation Points", pubSizeVertices)
@@ -151,7 +151,7 @@ Partial Public Class FormJalreTra
 
         Catch
             pubSizeVertices = OldSizeVertices
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Triangulationspunkte")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Triangulation Points")
@@ -167,7 +167,7 @@ Partial Public Class FormJalreTra
 
         ' -------------------------------------------------------------------------------------------------------
         While NewSizeTriangles <= 0 Or NewSizeTriangles > Long.MaxValue
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 NeueDreiecke = InputBox("Bitte Anzahl speicherbarer Triangulationsdreiecke eingeben !", "Redim Triangulationsdreiecke", pubSizeTriangles)
             Else
                 NeueDreiecke = InputBox("Please enter Number of Triangulation Triangles !", "Redim Triangulation Triangles", pubSizeTriangles)
@@ -189,7 +189,7 @@ Partial Public Class FormJalreTra
 
         Catch
             pubSizeTriangles = OldSizeTriangles
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Triangulationsdreiecke")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Triangulation Triangles")
@@ -204,7 +204,7 @@ Partial Public Class FormJalreTra
         Dim NewSizeVKPoly As Integer = -1
         ' -------------------------------------------------------------------------------------------------------
         While NewSizeVKPoly <= 0 Or NewSizeVKPoly > Integer.MaxValue
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 PolyVK = InputBox("Bitte Anzahl speicherbarer Polygonzugspunkte eingeben !", "Redim Polygonzugspunkte", pubSizeVKPolygon)
             Else
                 PolyVK = InputBox("Please enter Number of Traverse Points !", "Redim Traverse Points", pubSizeVKPolygon)
@@ -226,7 +226,7 @@ Partial Public Class FormJalreTra
 
         ' -------------------------------------------------------------------------------------------------------
         While NewSizeLocations <= 0 Or NewSizeLocations > Integer.MaxValue
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Locations = InputBox("Bitte Anzahl speicherbarer Ortsmarkierungen eingeben !", "Redim Ortsmarkierungen", pubSizeLocations)
             Else
                 Locations = InputBox("Please enter Number of Place Markers!", "Redim Place Markers", pubSizeLocations)
@@ -251,7 +251,7 @@ Partial Public Class FormJalreTra
             pubCountLocations = 0
         Catch
             pubSizeLocations = OldSizeLocations
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Redimensionierung konnte nicht ausgeführt werden!", MsgBoxStyle.Exclamation, "Redim Ortsmarkierungen")
             Else
                 MsgBox("Redimensioning could not be executed!", MsgBoxStyle.Exclamation, "Redim Place Markers")
@@ -426,7 +426,7 @@ Partial Public Class FormJalreTra
         If pubCountSchema = 0 Then
             ' Text creation needs at least one object class. With pubCountSchema at 0 the form is
             ' not opened.
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Es ist keine Objektart vorhanden!", MsgBoxStyle.Information, "Texte erzeugen")
             Else
                 MsgBox("There is no Object Class available!", MsgBoxStyle.Information, "Create Texts")

@@ -44,7 +44,7 @@ Partial Public Class FormJalreTra
                     ' handler on Cancel.
                     Do While poskom = -1
 
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                         Else
                             strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -108,7 +108,7 @@ Partial Public Class FormJalreTra
                         poskom = -1
                         Do While poskom = -1
 
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                             Else
                                 strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -168,7 +168,7 @@ Partial Public Class FormJalreTra
                         poskom = -1
                         Do While poskom = -1
 
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                             Else
                                 strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -263,7 +263,7 @@ Partial Public Class FormJalreTra
                         poskom = -1
                         Do While poskom = -1
 
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                             Else
                                 strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -356,7 +356,7 @@ Partial Public Class FormJalreTra
 
                     'finished 
                     If ModuleGlobal.pubDigAreaCount < 3 Then
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             MsgBox("Es müssen mindestens 3 Punkte digitalisiert werden!", MsgBoxStyle.Information, "Polylinie")
                         Else
                             MsgBox("At least 3 Points must be digitized!", MsgBoxStyle.Information, "Polyline")
@@ -381,7 +381,7 @@ Partial Public Class FormJalreTra
                     ModulePlotFunctions.plotall(0)
                     ModuleGlobal.frmplot.LabelScaleText.Text = "1:" + ModulePlotFunctions.calScale(0).ToString
                     Me.LabelNumMLines.Text = ModuleBaseGeom.pubCountMultiLine
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Polylinie fertig!", MsgBoxStyle.Information, "Polylinie")
                     Else
                         MsgBox("Polyline finished!", MsgBoxStyle.Information, "Polyline")
@@ -401,7 +401,7 @@ Partial Public Class FormJalreTra
                         poskom = -1
                         Do While poskom = -1
 
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                             Else
                                 strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -465,7 +465,7 @@ Partial Public Class FormJalreTra
                         poskom = -1
                         Do While poskom = -1
 
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                             Else
                                 strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -560,7 +560,7 @@ Partial Public Class FormJalreTra
                         poskom = -1
                         Do While poskom = -1
 
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                             Else
                                 strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -639,7 +639,7 @@ Partial Public Class FormJalreTra
                     'finished
                     'check minimum nr of points
                     If ModuleGlobal.pubDigAreaCount < 3 Then
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             MsgBox("Es müssen mindestens 3 Punkte digitalisiert werden!", MsgBoxStyle.Information, "Fläche")
                         Else
                             MsgBox("At least 3 Points must be digitized!", MsgBoxStyle.Information, "Area")
@@ -709,7 +709,7 @@ Partial Public Class FormJalreTra
                     objgr.Clear(Color.White) 'back to default
                     ModulePlotFunctions.plotall(0)
                     ModuleGlobal.frmplot.LabelScaleText.Text = "1:" + ModulePlotFunctions.calScale(0).ToString
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Fläche fertig!", MsgBoxStyle.Information, "Fläche")
                     Else
                         MsgBox("Area finished!", MsgBoxStyle.Information, "Area")
@@ -726,7 +726,7 @@ Partial Public Class FormJalreTra
                     poskom = -1
                     Do While poskom = -1
 
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                         Else
                             strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -769,7 +769,7 @@ Partial Public Class FormJalreTra
                     ' An empty answer prompts again. Cancel also returns "", so this prompt cannot
                     ' be cancelled. It ends only when some text is entered.
                     Do While strTxt = ""
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             strTxt = (InputBox("Bitte Text eingeben:", "Text-Inhalt neu"))
                         Else
                             strTxt = (InputBox("Please type in Text:", "Text Contents new"))
@@ -810,7 +810,7 @@ Partial Public Class FormJalreTra
                 ' All four IDs are 0 only when nothing was hit in the active mode. The IDs of
                 ' untested kinds stay at their start value 0.
                 If ID = 0 And ID2 = 0 And IDa = 0 And IDt = 0 Then
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Kein Element gefunden!", MsgBoxStyle.Information, "Daten")
                     Else
                         MsgBox("No Element found!", MsgBoxStyle.Information, "Data")
@@ -825,7 +825,7 @@ Partial Public Class FormJalreTra
                     ' sees what was removed.
                     ret = ModuleDataEdit.deletePoint(ID)
                 ElseIf elemType = 2 Then
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         Res = MsgBox("Option Multilinie?", MsgBoxStyle.YesNo, "Löschen")
                     Else
                         Res = MsgBox("Option MultiLine?", MsgBoxStyle.YesNo, "Delete")
@@ -910,7 +910,7 @@ Partial Public Class FormJalreTra
                 End If
 
 
-                If ModuleGlobal.pubLanguage = 1 Then
+                If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Abstand [" & s1 & "]: " & (l).ToString("0.000"), MsgBoxStyle.Information, "Abstand")
                 Else
                     MsgBox("Distance [" & s1 & "]: " & (l).ToString("0.000"), MsgBoxStyle.Information, "Distance")
@@ -937,7 +937,7 @@ Partial Public Class FormJalreTra
                     'finished
                     'check minimum nr of points
                     If pubDigAreaCount < 3 Then
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             MsgBox("Es müssen mindestens 3 Punkte digitalisiert werden!", MsgBoxStyle.Information, "Fläche")
                         Else
                             MsgBox("At least 3 Points must be digitized!", MsgBoxStyle.Information, "Area")
@@ -966,7 +966,7 @@ Partial Public Class FormJalreTra
                     End If
 
                     ' The "s" prefix turns the unit label into square units, "skm" or "skft".
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Fläche [s" & s1 & "]: " & (areaSize).ToString("0.000"), MsgBoxStyle.Information, "Flächeninhalt")
                     Else
                         MsgBox("Area [s" & s1 & "]: " & (areaSize).ToString("0.000"), MsgBoxStyle.Information, "Area Measure")
@@ -1022,7 +1022,7 @@ Partial Public Class FormJalreTra
                 ' both modes.
                 If hitPoints(0) = 0 And hitLines(0) = 0 And hitAreas(0) = 0 And hitTexts(0) = 0 Then
                     'error no element found
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Kein Element gefunden!", MsgBoxStyle.Information, "Daten/Text")
                     Else
                         MsgBox("No Element found!", MsgBoxStyle.Information, "Data/Text")
@@ -1060,7 +1060,7 @@ Partial Public Class FormJalreTra
                         ' Example: 2 points, 1 line and 3 areas give 1 and 2 for points, 3 for the
                         ' line and 4 to 6 for areas.
                         hitList = ""
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             For i = 1 To hitPoints(0)
                                 i2 = i2 + 1
                                 attr = pubPlotPoint(hitPoints(i)).attr
@@ -1165,7 +1165,7 @@ Partial Public Class FormJalreTra
                         ' The prompt shows the current content as default. Cancel returns "" and
                         ' prompts again, so an empty text cannot be stored.
                         Do While strTxt = ""
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 strTxt = (InputBox("Neuen Text eingeben:", "Text-Inhalt ändern", ModuleGlobal.pubPlotText(IDt).inhalt))
                             Else
                                 strTxt = (InputBox("Please type in Text:", "Change Text Contents", ModuleGlobal.pubPlotText(IDt).inhalt))
@@ -1177,7 +1177,7 @@ Partial Public Class FormJalreTra
 
                     ElseIf ModuleGlobal.pubActiveData = 6 Then
 
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text in Farbe " & pubColor(ModuleBaseGeom.pubActiveColor) & " ändern?", MsgBoxStyle.YesNo, "Text-Farbe ändern")
                         Else
                             Res = MsgBox("Change Text Color in " & pubColor(ModuleBaseGeom.pubActiveColor) & " ?", MsgBoxStyle.YesNo, "Change Text Color")
@@ -1189,7 +1189,7 @@ Partial Public Class FormJalreTra
                         ModuleGlobal.pubPlotText(IDt).col = ModuleBaseGeom.pubActiveColor
 
                     ElseIf ModuleGlobal.pubActiveData = 7 Then
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Größe in " & ModuleBaseGeom.pubActivePSize & " ändern?", MsgBoxStyle.YesNo, "Text-Größe ändern")
                         Else
                             Res = MsgBox("Change Text Size in " & ModuleBaseGeom.pubActivePSize & " ?", MsgBoxStyle.YesNo, "Change Text Size")
@@ -1200,7 +1200,7 @@ Partial Public Class FormJalreTra
                         ModuleGlobal.pubPlotText(IDt).size = ModuleBaseGeom.pubActivePSize
 
                     ElseIf ModuleGlobal.pubActiveData = 8 Then
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Layer in " & pubLayer(pubActiveLayer) & " ändern?", MsgBoxStyle.YesNo, "Text-Layer ändern")
                         Else
                             Res = MsgBox("Change Text Layer in " & pubLayer(pubActiveLayer) & " ?", MsgBoxStyle.YesNo, "Change Text Layer")
@@ -1210,7 +1210,7 @@ Partial Public Class FormJalreTra
                         End If
                         ModuleGlobal.pubPlotText(IDt).layer = ModuleGlobal.pubActiveLayer
                     ElseIf ModuleGlobal.pubActiveData = 9 Then
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Alignment ändern?", MsgBoxStyle.YesNo, "Text-Alignment ändern")
                         Else
                             Res = MsgBox("Change Text Alignment?", MsgBoxStyle.YesNo, "Change Text Alignment")
@@ -1223,7 +1223,7 @@ Partial Public Class FormJalreTra
                         ' Only -1, 0 or +1 pass. CInt rounds half to even, so "0.5" gives 0 and is
                         ' accepted, "1.5" gives 2 and is asked again, and "-0.6" gives -1.
                         Do While nval < -1.0 Or nval > +1.0
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 ParTxt = InputBox("Bitte neues  H o r i z o n t a l e s  Alignment eingeben " & vbCrLf & " (-1 < 0 < +1) !", "Text Alignment Hor", "1")
                             Else
                                 ParTxt = InputBox("Please enter new  H o r i z o n t a l  Alignment " & vbCrLf & " (-1 < 0 < +1) !", "Text Alignment Hor", "1")
@@ -1239,7 +1239,7 @@ Partial Public Class FormJalreTra
                         nval = -9
 
                         Do While nval < -1.0 Or nval > +1.0
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 ParTxt = InputBox("Bitte neues  V e r t i k a l e s  Alignment eingeben " & vbCrLf & " (-1 < 0 < +1) !", "Text Alignment Ver", "1")
                             Else
                                 ParTxt = InputBox("Please enter new  V e r t i k a l  Alignment " & vbCrLf & " (-1 < 0 < +1) !", "Text Alignment Ver", "1")
@@ -1253,7 +1253,7 @@ Partial Public Class FormJalreTra
                         ModuleGlobal.pubPlotText(IDt).alignhor = ModuleGlobal.pubActiveTextAlignHor
                         ModuleGlobal.pubPlotText(IDt).alignver = ModuleGlobal.pubActiveTextAlignVer
                     ElseIf ModuleGlobal.pubActiveData = 10 Then
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Orientierung ändern?", MsgBoxStyle.YesNo, "Text-Orientierung ändern")
                         Else
                             Res = MsgBox("Change Text Orientation?", MsgBoxStyle.YesNo, "Change Text Orientation")
@@ -1266,7 +1266,7 @@ Partial Public Class FormJalreTra
                         ' The angle is kept in whole degrees from -180 to 180. For example "45.6"
                         ' is stored as 46.
                         Do While nval < -180 Or nval > 180
-                            If ModuleGlobal.pubLanguage = 1 Then
+                            If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                                 ParTxt = InputBox("Bitte neuen Orientierungswinkel eingeben " & vbCrLf & " (-180.0 < 0.0 < +180.0) !", "Text Orientierung", "0.0")
                             Else
                                 ParTxt = InputBox("Please enter new Orientation Angle " & vbCrLf & " (-180.0 < 0.0 < +180.0) !", "Text Orientation", "0.0")
@@ -1342,7 +1342,7 @@ Partial Public Class FormJalreTra
                     poskom = -1
                     Do While poskom = -1
 
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             strDigKey1 = InputBox("Bitte Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                         Else
                             strDigKey1 = InputBox("Please type in Coordinates separated by Comma!", "Coordinates Input")
@@ -1369,7 +1369,7 @@ Partial Public Class FormJalreTra
 
                 ' The marker name is asked after the position is fixed. An empty name or Cancel
                 ' ends before anything is drawn or stored.
-                If ModuleGlobal.pubLanguage = 1 Then
+                If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     strTxt = InputBox("Bitte Bezeichnung für die Ortsmarkierung eingeben!", "Bezeichnung")
                 Else
                     strTxt = InputBox("Please type in Name for the Place Marker!", "Definition")
@@ -1391,7 +1391,7 @@ Partial Public Class FormJalreTra
                     ModuleGlobal.pubLocationCoords(pubCountLocations).y = b.y
                     ModuleGlobal.pubLocationNames(pubCountLocations) = strTxt
                 Else
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Es können keine weiteren Ortsmarkierungen gespeichert werden!", MsgBoxStyle.Information, "Speicher")
                     Else
                         MsgBox("No more Place Markers can be saved!", MsgBoxStyle.Information, "Memory")
@@ -1456,7 +1456,7 @@ Partial Public Class FormJalreTra
                 poskom = -1
                 Do While poskom = -1
 
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         strDigKey1 = InputBox("Die bisherigen Koordinaten sind X= " & old.x.ToString & ", Y= " & old.y.ToString & vbCrLf & "Bitte neue Koordinaten durch Komma getrennt eingeben!", "Koordinaten-Eingabe")
                     Else
                         strDigKey1 = InputBox("The current Coordinates are X= " & old.x.ToString & ", Y= " & old.y.ToString & vbCrLf & "Please type in new Coordinates separated by Comma!", "Coordinates Input")
@@ -1490,7 +1490,7 @@ Partial Public Class FormJalreTra
                     ModulePlotFunctions.highlightMultiline(ID3, True)
                 Else
                     'error
-                    If ModuleGlobal.pubLanguage = 1 Then
+                    If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Keine PolyLinie gewählt!", MsgBoxStyle.Information, "MultiLinien-LOD")
                     Else
                         MsgBox("No PolyLine selected!", MsgBoxStyle.Information, "MultiLine-LOD")
@@ -1501,7 +1501,7 @@ Partial Public Class FormJalreTra
 
 
                 'polyline old delete 
-                If ModuleGlobal.pubLanguage = 1 Then
+                If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     Res = MsgBox("Soll die alte PolyLinie gelöscht werden?", MsgBoxStyle.YesNo, "MultiLinien-LOD")
                 Else
                     Res = MsgBox("Should the old PolyLine be deleted?", MsgBoxStyle.YesNo, "MultiLine-LOD")
@@ -1531,7 +1531,7 @@ Partial Public Class FormJalreTra
                     ' repeats until a positive value is entered.
                     Do While l <= 0
 
-                        If ModuleGlobal.pubLanguage = 1 Then
+                        If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             strTxt = InputBox("Diese Funktion benötigt eine Angabe für die maximale metrische Abweichung. Bitte Toleranz eingeben!", "Douglas-Peucker", "")
                         Else
                             strTxt = InputBox("This Function needs an Input for the maximal metric Distance. Please type in Tolerance Value!", "Douglas-Peucker", "")
@@ -1842,7 +1842,7 @@ Partial Public Class FormJalreTra
                 pubActiveVK = 0
             Else
                 ' No mode is active, so the click only produces a prompt to choose a tool.
-                If ModuleGlobal.pubLanguage = 1 Then
+                If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Bitte Werkzeug wählen!", MsgBoxStyle.Information, "Digitzer")
                 Else
                     MsgBox("Please select Tool!", MsgBoxStyle.Information, "Digitzer")

@@ -26,7 +26,7 @@ Public Class FormLimiten
                 Next
 
                 Me.ComboBoxLocations.Visible = True
-                If pubLanguage = 1 Then Me.ComboBoxLocations.Text = "Ortsmarkierung wählen!" Else _
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.ComboBoxLocations.Text = "Ortsmarkierung wählen!" Else _
                 Me.ComboBoxLocations.Text = "Select Place Marker!"
             Case 5 ' Import nicht anklicken:
                 'Auswahl von Imports-Stufen und Skalierung ändern nach Auswahl in comboboxLocation
@@ -44,7 +44,7 @@ Public Class FormLimiten
                 Next
 
                 Me.ComboBoxLocations.Visible = True
-                If pubLanguage = 1 Then Me.ComboBoxLocations.Text = "Import-Satz wählen!" Else _
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.ComboBoxLocations.Text = "Import-Satz wählen!" Else _
                 Me.ComboBoxLocations.Text = "Select Import Set!"
 
             Case Else

@@ -10,12 +10,12 @@ Public Class FormObjektart
         Next i
 
         ComboBoxAttrBounded.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrBounded.Items.Add("nicht beschränkt")
         Else
             ComboBoxAttrBounded.Items.Add("not limited")
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrBounded.Items.Add("beschränkt")
         Else
             ComboBoxAttrBounded.Items.Add("limited")
@@ -120,7 +120,7 @@ Public Class FormObjektart
         strAttributName(0) = CountAttr
 
         savedSchema = saveSchema(intGraphTyp, 0, strClassName, strAttributName, blAttributBound, strAttributBounds)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Objektart " & strClassName & " gespeichert!", vbInformation, "Speichern")
         Else
             MsgBox("Object Class " & strClassName & " saved!", vbInformation, "Save")

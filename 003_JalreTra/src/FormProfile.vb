@@ -13,7 +13,7 @@ Public Class FormProfile
         ' Form einstellen auf pubLanguage ==> Englisch oder Deutsch
         ' ==========================================================
         If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelStaticResolution.Text = "Linien-Auflösung in [m]"
                 LabelStaticLength.Text = "Länge in [m]"
                 LabelStaticHeight.Text = "Höhe in [m]"
@@ -23,7 +23,7 @@ Public Class FormProfile
                 LabelStaticHeight.Text = "Height in [m]"
             End If
         ElseIf pubCRSMainUnit = 3 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelStaticResolution.Text = "Linien-Auflösung in [ft]"
                 LabelStaticLength.Text = "Länge in [ft]"
                 LabelStaticHeight.Text = "Höhe in [ft]"
@@ -45,7 +45,7 @@ Public Class FormProfile
         For ix = 1 To pubCountSchema
             ComboBoxClass.Items.Add(pubDataSchema(ix).name)
         Next ix
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxClass.Text = "Bitte wählen!"
         Else
             ComboBoxClass.Text = "Please choose!"
@@ -59,7 +59,7 @@ Public Class FormProfile
         For ix = 1 To 5
             ComboBoxMethode.Items.Add(pubInterMethods(ix))
         Next ix
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxMethode.Text = "Bitte wählen!"
         Else
             ComboBoxMethode.Text = "Please choose!"
@@ -91,7 +91,7 @@ Public Class FormProfile
         For ix = 1 To ixmax
             ComboBoxAttrName.Items.Add(pubDataSchema(classnr).aNames(ix))
         Next ix
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrName.Text = "Bitte wählen!"
         Else
             ComboBoxAttrName.Text = "Please choose!"
@@ -130,28 +130,28 @@ Public Class FormProfile
         ' Test of correct values
         ' ======================
         If classnr <= 0 Or attrnr <= 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Objektart und dann Attribut wählen, das die Höhen-Information enthält!", MsgBoxStyle.Information, "Höhen-Information")
             Else
                 MsgBox("Please choose Object Class and then Attribute which contains Height Information!", MsgBoxStyle.Information, "Height Information")
             End If
             Exit Sub
         ElseIf inter = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Interpolationsmethode für die Höhen-Information wählen!", MsgBoxStyle.Information, "Methode")
             Else
                 MsgBox("Please choose Interpolation Method for the Height Information!", MsgBoxStyle.Information, "Method")
             End If
             Exit Sub
         ElseIf resolut = 0.0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Auflösung für das Profil-Linien wählen!", MsgBoxStyle.Information, "Profil-Linien")
             Else
                 MsgBox("Please choose Resolution for the Profile Lines!", MsgBoxStyle.Information, "Profile Lines")
             End If
             Exit Sub
         ElseIf polyindex = -1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte eine PolyLinie anklicken!", MsgBoxStyle.Information, "Pick PolyLinie")
             Else
                 MsgBox("Please click a PolyLine!", MsgBoxStyle.Information, "Pick PolyLine")
@@ -164,7 +164,7 @@ Public Class FormProfile
         ' =================================
         hret = calHeightProfile(classnr, attrnr, inter, resolut, polyindex, locgr)
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             LabelResult.Text = hret & " Punkte interpoliert!"
         Else
             LabelResult.Text = hret & " Points interpolated!"

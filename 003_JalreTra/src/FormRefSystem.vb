@@ -7,13 +7,13 @@ Public Class FormRefSystem
     Private Sub FormRefSystem_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'START--initialisation -------------------------------------------------------------------
         If pubActiveCRS = 1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "Haupt-Referenzsystem"
             Else
                 Me.Text = "Main System"
             End If
         ElseIf pubActiveCRS = 2 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "Import-/Export-System"
             Else
                 Me.Text = "Import/Export System"
@@ -153,7 +153,7 @@ Public Class FormRefSystem
             ComboBoxUnit.SelectedIndex = 2
             ComboBoxDatum.SelectedIndex = 6
         Else
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelStaticMeridian.Text = "Hauptmeridian"
             Else
                 LabelStaticMeridian.Text = "Main Meridian"

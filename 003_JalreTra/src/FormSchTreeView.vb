@@ -50,12 +50,12 @@ Public Class FormSchTreeView
         Next
 
         ComboBoxAttrBounded.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrBounded.Items.Add("nicht beschränkt")
         Else
             ComboBoxAttrBounded.Items.Add("not limited")
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxAttrBounded.Items.Add("beschränkt")
         Else
             ComboBoxAttrBounded.Items.Add("limited")
@@ -91,12 +91,12 @@ Public Class FormSchTreeView
             ' The one combo box serves both cases, so its items are rebuilt here. Index 0 must
             ' mean "not limited" because the save handler maps index 0 to bounded False.
             ComboBoxAttrBounded.Items.Clear()
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxAttrBounded.Items.Add("nicht beschränkt")
             Else
                 ComboBoxAttrBounded.Items.Add("not limited")
             End If
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxAttrBounded.Items.Add("beschränkt")
             Else
                 ComboBoxAttrBounded.Items.Add("limited")
@@ -110,7 +110,7 @@ Public Class FormSchTreeView
             TextBoxAttrMinBound.Text = pubDataSchema(classID).minBound(attrID).ToString
             TextBoxAttrMaxBound.Text = pubDataSchema(classID).maxBound(attrID).ToString
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelStaticAttrName.Text = "Attribut: Name"
                 LabelStaticAttrBounded.Text = "Einschränkungen"
                 LabelStaticAttrMinBound.Text = "untere Grenze"
@@ -134,12 +134,12 @@ Public Class FormSchTreeView
 
             ' For classes index 0 means active, and the save handler maps it back the same way.
             ComboBoxAttrBounded.Items.Clear()
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxAttrBounded.Items.Add("aktiv")
             Else
                 ComboBoxAttrBounded.Items.Add("active")
             End If
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxAttrBounded.Items.Add("inaktiv")
             Else
                 ComboBoxAttrBounded.Items.Add("inactive")
@@ -153,7 +153,7 @@ Public Class FormSchTreeView
             TextBoxAttrMinBound.Text = ""
             TextBoxAttrMaxBound.Text = ""
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelStaticAttrName.Text = "Objektart: Name"
                 LabelStaticAttrBounded.Text = "Status"
                 LabelStaticAttrMinBound.Text = "-"

@@ -30,7 +30,7 @@ Public Class FormStyleEditor
         ' The prompt is set as plain Text, not as an item, so SelectedIndex stays -1. The input
         ' checks rely on -1 meaning that nothing was chosen.
         ComboBoxGraphTyp.SelectedIndex = -1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxGraphTyp.Text = "Bitte wählen!"
         Else
             ComboBoxGraphTyp.Text = "Please select!"
@@ -51,7 +51,7 @@ Public Class FormStyleEditor
         ComboBoxGraphColor.Items.Add(pubColor(9))
         ComboBoxGraphColor.Items.Add(pubColor(10))
         ComboBoxGraphColor.SelectedIndex = -1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxGraphColor.Text = "Bitte wählen!"
         Else
             ComboBoxGraphColor.Text = "Please select!"
@@ -59,7 +59,7 @@ Public Class FormStyleEditor
 
         'Target = LAYER, OBJECT CLASS
         ComboBoxTarget.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' Index 0 must stay the layer entry and index 1 the object class entry. The other
             ' handlers branch on these indices, not on the text.
             ComboBoxTarget.Items.Add("Layer")
@@ -69,7 +69,7 @@ Public Class FormStyleEditor
             ComboBoxTarget.Items.Add("Object Class")
         End If
         ComboBoxTarget.SelectedIndex = -1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxTarget.Text = "Bitte wählen!"
         Else
             ComboBoxTarget.Text = "Please select!"
@@ -156,7 +156,7 @@ Public Class FormStyleEditor
 
         'Initialise Entries
         ComboBoxGraphStyle.SelectedIndex = -1
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxGraphStyle.Text = "Bitte wählen!"
         Else
             ComboBoxGraphStyle.Text = "Please select!"
@@ -187,7 +187,7 @@ Public Class FormStyleEditor
                 ComboBoxLayerOrClass.Items.Add(pubLayer(indx))
             Next
             ComboBoxLayerOrClass.SelectedIndex = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxLayerOrClass.Text = "Bitte wählen!"
             Else
                 ComboBoxLayerOrClass.Text = "Please select!"
@@ -211,13 +211,13 @@ Public Class FormStyleEditor
             ' With no classes the list stays empty, and ButtonChangeStyle_Click then reports that
             ' only layer changes are possible.
             If pubCountSchema > 0 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     ComboBoxLayerOrClass.Text = "Objektart wählen!"
                 Else
                     ComboBoxLayerOrClass.Text = "Select Obj.Class!"
                 End If
             Else
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     ComboBoxLayerOrClass.Text = "------"
                 Else
                     ComboBoxLayerOrClass.Text = "------"
@@ -260,7 +260,7 @@ Public Class FormStyleEditor
                 ComboBoxAttributeName.Items.Add(pubDataSchema(ocls).aNames(iattr))
             Next
             ComboBoxAttributeName.SelectedIndex = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 ComboBoxAttributeName.Text = "Attribut wählen!"
             Else
                 ComboBoxAttributeName.Text = "Select Attribute!"
@@ -535,7 +535,7 @@ Public Class FormStyleEditor
 
         'output of the message
         '---------------------
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' The count includes objects that already had the same style.
             MsgBox("Es wurden " + CStr(count) + " Objekte geändert.", MsgBoxStyle.Information, "Stil-Änderung")
         Else

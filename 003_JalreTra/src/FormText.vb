@@ -63,7 +63,7 @@ Public Class FormText
             ComboBoxAttributes.Items.Add(pubDataSchema(n).aNames(i))
         Next i
 
-        If (pubLanguage = 1) Then ComboBoxAttributes.Text = "Bitte wählen!" Else ComboBoxAttributes.Text = "Please select!"
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then ComboBoxAttributes.Text = "Bitte wählen!" Else ComboBoxAttributes.Text = "Please select!"
         ComboBoxAttributes.SelectedIndex = -1
     End Sub
 

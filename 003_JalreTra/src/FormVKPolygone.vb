@@ -11,7 +11,7 @@ Public Class FormVKPolygone
     End Sub
     Private Sub FormVKPolygone_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If pubActiveVK = 21 Then
-            If pubLanguage = 1 Then Me.Text = "Polygonzug einseitig" Else Me.Text = "One-Sided Traverse"
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.Text = "Polygonzug einseitig" Else Me.Text = "One-Sided Traverse"
             ButtonPunktN.Visible = False
             ButtonPunktM.Visible = False
             LabelStaticPN.Visible = False
@@ -21,7 +21,7 @@ Public Class FormVKPolygone
             TextBoxPMx.Visible = False
             TextBoxPMy.Visible = False
         ElseIf pubActiveVK = 22 Then
-            If pubLanguage = 1 Then Me.Text = "Polygonzug beidseitig" Else Me.Text = "Two-Sided Traverse"
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.Text = "Polygonzug beidseitig" Else Me.Text = "Two-Sided Traverse"
             ButtonPunktN.Visible = True
             ButtonPunktM.Visible = True
             LabelStaticPN.Visible = True
@@ -84,7 +84,7 @@ Public Class FormVKPolygone
             ' Extra rows are ignored after the message.
             If runde > pubSizeVKPolygon Then
                 runde = pubSizeVKPolygon
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Es können maximal " & pubSizeVKPolygon & " Polygonpunkte bestimmt werden!", MsgBoxStyle.Information, "Anzahl Polygonpunkte")
                 Else : MsgBox("Only maximal " & pubSizeVKPolygon & " Polygon Points can be defined!", MsgBoxStyle.Information, "Number of Polygon Points")
                 End If
@@ -100,13 +100,13 @@ Public Class FormVKPolygone
                 Winkel(i) = Val(stext.Replace(",", "."))
                 ' The first invalid row ends the click before anything is computed or drawn.
                 If Distanz(i) <= 0 Then
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Strecken müssen größer als Null sein!", MsgBoxStyle.Information, "Eingabe")
                     Else : MsgBox("Distances must be greater than Zero!", MsgBoxStyle.Information, "Input")
                     End If
                     Exit Sub
                 ElseIf Winkel(i) < 0 Or Winkel(i) > 400 Then
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Brechungswinkel müssen im Bereich 0 ... 400 gon liegen!", MsgBoxStyle.Information, "Eingabe")
                     Else : MsgBox("Angles must be between 0 ... 400 gon!", MsgBoxStyle.Information, "Input")
                     End If
@@ -121,7 +121,7 @@ Public Class FormVKPolygone
             runde = DataGridViewStreckenWinkel.Rows.Count - 1
             If runde > pubSizeVKPolygon Then
                 runde = pubSizeVKPolygon
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Es können maximal " & pubSizeVKPolygon & " Polygonpunkte bestimmt werden!", MsgBoxStyle.Information, "Anzahl Polygonpunkte")
                 Else : MsgBox("Only maximal " & pubSizeVKPolygon & " Polygon Points can be defined!", MsgBoxStyle.Information, "Number of Polygon Points")
                 End If
@@ -134,13 +134,13 @@ Public Class FormVKPolygone
                 stext = Convert.ToString(cellwert)
                 Winkel(i) = Val(stext.Replace(",", "."))
                 If Distanz(i) <= 0 Then
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Strecken müssen größer als Null sein!", MsgBoxStyle.Information, "Eingabe")
                     Else : MsgBox("Distances must be greater than Zero!", MsgBoxStyle.Information, "Input")
                     End If
                     Exit Sub
                 ElseIf Winkel(i) < 0 Or Winkel(i) > 400 Then
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Brechungswinkel müssen im Bereich 0 ... 400 gon liegen!", MsgBoxStyle.Information, "Eingabe")
                     Else : MsgBox("Angles must be between 0 ... 400 gon!", MsgBoxStyle.Information, "Input")
                     End If

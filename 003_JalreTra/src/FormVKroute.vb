@@ -47,7 +47,7 @@ Public Class FormVKroute
             unitStr = "ft"
         End If
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             LabelHinweisElemente.Text = "Bitte zuerst Typ wählen, dann Parameter eigeben, Button Übernehmen drücken, Button Reset drücken, Button Berechnen drücken."
         Else
             LabelHinweisElemente.Text = "Please choose Type first, then enter Parameters, press Button Register, press Button Reset, press Button Calculate."
@@ -55,7 +55,7 @@ Public Class FormVKroute
 
         'Listenfelder Typ aufüllen und setzen
         ComboBoxEleTyp.Items.Clear()
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' The list index becomes the element's type code: 0 straight, 1 and 2 arc by length
             ' right and left, 3 and 4 arc by angle right and left. It is stored in the grid, so
             ' both language lists must keep this order.
@@ -83,7 +83,7 @@ Public Class FormVKroute
         TextBoxParam4.Visible = False
 
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             LabelHinweisTrafo.Text = "Bitte zwei unterschiedliche Punkte wählen, die entsprechenden Punkte im Hauptfenster anpicken, Button Transformation drücken."
 
         Else
@@ -117,7 +117,7 @@ Public Class FormVKroute
         If (locCmb = -1) Then
             Exit Sub
         ElseIf (locCmb = 0) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 'Gerade
                 LabelParam1.Text = "Strecke [" & unitStr & "]"
                 LabelParam2.Text = "---"
@@ -139,7 +139,7 @@ Public Class FormVKroute
             TextBoxParam4.Enabled = False
 
         ElseIf (locCmb = 1) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 'Kreisbogen mit Bogenlänge rechts
                 LabelParam1.Text = "Radius [" & unitStr & "]"
                 LabelParam2.Text = "Bogenlänge [" & unitStr & "]"
@@ -158,7 +158,7 @@ Public Class FormVKroute
             TextBoxParam3.Enabled = False
             TextBoxParam4.Enabled = False
         ElseIf (locCmb = 2) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 'Kreisbogen mit Bogenlänge links
                 LabelParam1.Text = "Radius [" & unitStr & "]"
                 LabelParam2.Text = "Bogenlänge [" & unitStr & "]"
@@ -177,7 +177,7 @@ Public Class FormVKroute
             TextBoxParam3.Enabled = False
             TextBoxParam4.Enabled = False
         ElseIf (locCmb = 3) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 'Kreisbogen mit Winkel rechts
                 LabelParam1.Text = "Radius [" & unitStr & "]"
                 LabelParam2.Text = "Zentriwinkel [gon]"
@@ -196,7 +196,7 @@ Public Class FormVKroute
             TextBoxParam3.Enabled = False
             TextBoxParam4.Enabled = False
         ElseIf (locCmb = 4) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 'Kreisbogen mit Winkel links
                 LabelParam1.Text = "Radius [" & unitStr & "]"
                 LabelParam2.Text = "Zentriwinkel [gon]"
@@ -223,7 +223,7 @@ Public Class FormVKroute
         If (countElements = maxElements - 1) Then
             ' Input stops once countElements reaches maxElements - 1, that is at 19 elements,
             ' which keeps every element index within the arrays.
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Es können maximal " & maxElements.ToString & " Elemente festgelegt werden!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("A Maximum of " & maxElements.ToString & " Elements can be determined!", MsgBoxStyle.Information, "Input")
@@ -233,7 +233,7 @@ Public Class FormVKroute
 
         'Überprüfen, ob Element-Typ gewählt wurde
         If (ComboBoxEleTyp.SelectedIndex = -1) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Bitte zuerst Element-Typ wählen!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Please choose Element Type first!", MsgBoxStyle.Information, "Input")
@@ -243,7 +243,7 @@ Public Class FormVKroute
 
         'Überprüfen, ob bei einer Geraden der erste Parameter numerisch ist
         If (ComboBoxEleTyp.SelectedIndex = 0) And (IsNumeric(TextBoxParam1.Text) = False) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Parameter müssen numerisch sein!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Parameters must be numeric!", MsgBoxStyle.Information, "Input")
@@ -253,7 +253,7 @@ Public Class FormVKroute
 
         'Überprüfen, ob bei Kreiselementen beide Parameter numerisch sind
         If (ComboBoxEleTyp.SelectedIndex > 0) And ((IsNumeric(TextBoxParam1.Text) = False) Or (IsNumeric(TextBoxParam2.Text) = False)) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Parameter müssen numerisch sein!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Parameters must be numeric!", MsgBoxStyle.Information, "Input")
@@ -279,7 +279,7 @@ Public Class FormVKroute
         ' ButtonBerechnen relies on this order.
         DataGridViewElements.Rows.Insert(0, 1)
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             LabelEleCounter.Text = countElements & " Elemente"
 
         Else
@@ -291,7 +291,7 @@ Public Class FormVKroute
     Private Sub ButtonReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonReset.Click
         ' Only the input fields are reset; grid rows and countElements stay as they are.
         ComboBoxEleTyp.SelectedIndex = -1
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ComboBoxEleTyp.Text = "Bitte wählen!"
         Else
             ComboBoxEleTyp.Text = "Please choose!"
@@ -314,7 +314,7 @@ Public Class FormVKroute
         ' MsgBox returns 6 for Yes and 7 for No; Cancel returns 2 and is treated like No.
         Dim locresult As Integer = 7 'Vorbelegung Nein
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             locresult = MsgBox("Wollen Sie alle Eingaben im DataView löschen?", MsgBoxStyle.YesNoCancel, "Löschen!")
         Else
             locresult = MsgBox("Do you want to delete all Entries in DataView?", MsgBoxStyle.YesNoCancel, "Delete!")
@@ -328,7 +328,7 @@ Public Class FormVKroute
             countElements = 0
 
         End If
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             LabelEleCounter.Text = countElements & " Elemente"
         Else
             LabelEleCounter.Text = countElements & " Elements"
@@ -817,7 +817,7 @@ Public Class FormVKroute
             ComboBoxPunkt1.Items.Add(icount.ToString)
         Next
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ComboBoxPunkt1.Text = "Wählen!"
         Else
             ComboBoxPunkt1.Text = "Choose!"
@@ -829,7 +829,7 @@ Public Class FormVKroute
             ComboBoxPunkt2.Items.Add(icount.ToString)
         Next
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ComboBoxPunkt2.Text = "Wählen!"
         Else
             ComboBoxPunkt2.Text = "Choose!"
@@ -1093,7 +1093,7 @@ Public Class FormVKroute
         tstIntPkt(2) = Val(ButtonPunkt2.Text)
 
         If (testpkt(1) = -1 Or testpkt(2) = -1) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Bitte zwei Punkte auswählen!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Please choice two Points!", MsgBoxStyle.Information, "Input")
@@ -1102,7 +1102,7 @@ Public Class FormVKroute
         End If
 
         If (tstIntPkt(1) = 0 Or tstIntPkt(2) = 0) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Bitte zwei Punkte anklicken!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Please pick two Points!", MsgBoxStyle.Information, "Input")
@@ -1113,7 +1113,7 @@ Public Class FormVKroute
         ' Equal route points or equal map points give no direction between the two, so a two-point
         ' Helmert transformation cannot be formed.
         If (testpkt(1) = testpkt(2) Or tstIntPkt(1) = tstIntPkt(2)) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Die 2 Punkte müssen unterschiedlich sein!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("The 2 Points must be different!", MsgBoxStyle.Information, "Input")
@@ -1167,13 +1167,13 @@ Public Class FormVKroute
         ' The message reflects only triTrPr.done; the scale limit above decides separately whether
         ' points were saved.
         If (triTrPr.done = True) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 LabelCalcMeldung.Text = "Trafo erfolgreich!"
             Else
                 LabelCalcMeldung.Text = "Trafo successful!"
             End If
         Else
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 LabelCalcMeldung.Text = "Trafo fehlerhaft!"
             Else
                 LabelCalcMeldung.Text = "Trafo failed!"

@@ -24,7 +24,7 @@ Public Class FormVKtransform
     Private Sub FormVKtransform_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Index 0 is cartesian, 1 polar. Nothing is selected until the user chooses.
         ComboBoxCoordType.Items.Clear()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ComboBoxCoordType.Items.Add("Kartesisch (X/Y)")
             ComboBoxCoordType.Items.Add("Polar (Strecke/Richtung)")
             ComboBoxCoordType.Text = "Bitte wählen!"
@@ -35,13 +35,13 @@ Public Class FormVKtransform
         End If
 
         If pubActiveVK = enumVK.StationingMeasure Then
-            If pubLanguage = 1 Then Me.Text = "Freie Stationierung: Aufnahme" Else Me.Text = "Free Stationing: Measurement"
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.Text = "Freie Stationierung: Aufnahme" Else Me.Text = "Free Stationing: Measurement"
             ButtonMeasPntSave.Visible = True
         ElseIf pubActiveVK = enumVK.StationingStakeOut Then
-            If pubLanguage = 1 Then Me.Text = "Freie Stationierung: Absteckung" Else Me.Text = "Free Stationing: Stake-Out"
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.Text = "Freie Stationierung: Absteckung" Else Me.Text = "Free Stationing: Stake-Out"
             ' The stake-out points are picked from the map, which already holds them, so there is
             ' no file to load and nothing to save.
-            If pubLanguage = 1 Then ButtonMeasPntLoadPick.Text = "Pick Neupkt." Else ButtonMeasPntLoadPick.Text = "Pick New Pnt."
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then ButtonMeasPntLoadPick.Text = "Pick Neupkt." Else ButtonMeasPntLoadPick.Text = "Pick New Pnt."
             ButtonMeasPntSave.Visible = False
         End If
     End Sub
@@ -60,19 +60,19 @@ Public Class FormVKtransform
             cunit = "ft"
         End If
         If ComboBoxCoordType.SelectedIndex = 1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 sX = "Strecke [" & cunit & "]" : sY = "Richtung [gon]"
             Else
                 sX = "Distance [" & cunit & "]" : sY = "Direction [gon]"
             End If
         Else
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 sX = "X (Rechts)" : sY = "Y (Hoch)"
             Else
                 sX = "X (Easting)" : sY = "Y (Northing)"
             End If
         End If
-        If pubLanguage = 1 Then LabelIdentPntSys1.Text = "Mess-System: " & sX & " / " & sY Else LabelIdentPntSys1.Text = "Meas-System: " & sX & " / " & sY
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then LabelIdentPntSys1.Text = "Mess-System: " & sX & " / " & sY Else LabelIdentPntSys1.Text = "Meas-System: " & sX & " / " & sY
         ' Measurement: the new points are typed in system 1. Stake-out: they are GIS points and
         ' the results are system-1 values.
         If CInt(Me.Tag) = enumVK.StationingStakeOut Then
@@ -120,7 +120,7 @@ Public Class FormVKtransform
         trafoPar = VKhelmert2Dpar(x1, y1, x2, y2, use, n)
         LabelTrafoPar.Text = ""
         If Not trafoPar.done Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Mindestens 2 verschiedene identische Punkte erforderlich!", MsgBoxStyle.Information, "Parameter")
             Else
                 MsgBox("At least 2 different Identical Points are needed!", MsgBoxStyle.Information, "Parameters")
@@ -153,7 +153,7 @@ Public Class FormVKtransform
 
         ' One point a line: number, X or distance, Y or direction and an optional height.
         dlg.InitialDirectory = pubNetzDir
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             dlg.Filter = "Messpunkte (*.txt)|*.txt|Alle Dateien (*.*)|*.*"
             dlg.Title = "Messpunkte laden"
         Else
@@ -171,7 +171,7 @@ Public Class FormVKtransform
                 If wortsplit.Length = 4 Then DataGridViewMeasPnt.Rows(DataGridViewMeasPnt.Rows.Count - 1).Cells(3).Value = Val(wortsplit(3).Replace(",", "."))
             Else
                 ' Reading stops at the first bad line; the rows read before it stay.
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Formatierungsfehler in " & dlg.FileName & "?", MsgBoxStyle.Information, "Datei")
                 Else
                     MsgBox("Formatting Error in " & dlg.FileName & "?", MsgBoxStyle.Information, "File")
@@ -203,7 +203,7 @@ Public Class FormVKtransform
         Dim ri As mgisUTdirAngle
 
         If Not trafoPar.done Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte zuerst die Parameter berechnen!", MsgBoxStyle.Information, "Parameter")
             Else
                 MsgBox("Please calculate the Parameters first!", MsgBoxStyle.Information, "Parameters")
@@ -256,7 +256,7 @@ Public Class FormVKtransform
             End If
         Next
         If ids.Count = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte zuerst die Neupunkte berechnen!", MsgBoxStyle.Information, "Neupunkte")
             Else
                 MsgBox("Please calculate the New Points first!", MsgBoxStyle.Information, "New Points")
@@ -281,14 +281,14 @@ Public Class FormVKtransform
     Private Function readSys1(ByVal xOrDist As Double, ByVal yOrDir As Double, ByRef x As Double, ByRef y As Double) As Boolean
         If ComboBoxCoordType.SelectedIndex = 1 Then
             If xOrDist <= 0 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Strecken müssen größer als Null sein!", MsgBoxStyle.Information, "Eingabe")
                 Else
                     MsgBox("Distances must be greater than Zero!", MsgBoxStyle.Information, "Input")
                 End If
                 Return False
             ElseIf yOrDir < 0 Or yOrDir > 400 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Richtungen müssen im Bereich 0 ... 400 gon liegen!", MsgBoxStyle.Information, "Eingabe")
                 Else
                     MsgBox("Directions must be between 0 ... 400 gon!", MsgBoxStyle.Information, "Input")
@@ -304,7 +304,7 @@ Public Class FormVKtransform
 
     Private Function coordTypeChosen() As Boolean
         If ComboBoxCoordType.SelectedIndex < 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Bitte Koordinaten-Typ wählen!", MsgBoxStyle.Information, "Eingabe")
             Else
                 MsgBox("Please choose Coordinate Type!", MsgBoxStyle.Information, "Input")
@@ -319,7 +319,7 @@ Public Class FormVKtransform
     End Function
 
     Private Sub numberMessage()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte alle Werte numerisch eingeben!", MsgBoxStyle.Information, "Eingabe")
         Else
             MsgBox("Please enter all Values as Numbers!", MsgBoxStyle.Information, "Input")

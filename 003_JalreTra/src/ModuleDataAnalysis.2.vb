@@ -81,7 +81,7 @@ Partial Module ModuleDataAnalysis
         valid = cls >= 1 And cls <= pubCountSchema And comp >= enumQUERYCOMP.COMPnotequ And comp <= enumQUERYCOMP.COMPdistinct
         If valid Then valid = attr >= 1 And attr <= CInt(pubDataSchema(cls).aNames(0))
         If Not valid And verbose Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Die Bedingung ist unvollständig und wird nicht angewendet!", MsgBoxStyle.Information, "Abfrage")
             Else
                 MsgBox("The Condition is incomplete and is not applied!", MsgBoxStyle.Information, "Query")

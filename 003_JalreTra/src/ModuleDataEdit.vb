@@ -439,7 +439,7 @@ Module ModuleDataEdit
     ''' </summary>
     Public Function deletePoint(ByVal index As Long) As Boolean
         ' pubLanguage 1 selects the German prompt.
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             If MsgBox("Wollen Sie Punkt " & index & " wirklich löschen?", MsgBoxStyle.YesNoCancel, "Punkt löschen") = MsgBoxResult.Yes Then
                 pubPlotPoint(index).activ = False
 
@@ -458,7 +458,7 @@ Module ModuleDataEdit
     End Function   ' deletePoint
 
     Public Function deleteLine(ByVal index As Long) As Boolean
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             If MsgBox("Wollen Sie Linie " & index & " wirklich löschen?", MsgBoxStyle.YesNoCancel, "Linie löschen") = MsgBoxResult.Yes Then
                 pubPlotLine(index).activ = False
 
@@ -476,7 +476,7 @@ Module ModuleDataEdit
     End Function   ' deleteLine
 
     Public Function deleteArea(ByVal index As Long) As Boolean
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             If MsgBox("Wollen Sie Fläche " & index & " wirklich löschen?", MsgBoxStyle.YesNoCancel, "Flaeche löschen") = MsgBoxResult.Yes Then
                 pubPlotArea(index).activ = False
 
@@ -500,7 +500,7 @@ Module ModuleDataEdit
     Public Function deleteMultiLine(ByVal index As Long) As Boolean
 
         Dim indMultiLineAttr, i, n2 As Long
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             If MsgBox("Wollen Sie die Multilinie " & index & " wirklich löschen?", MsgBoxStyle.YesNoCancel, "MultiLinie löschen") = MsgBoxResult.Yes Then
                 ' delete all Lines of MultiLine
                 n2 = pubCountLine
@@ -525,7 +525,7 @@ Module ModuleDataEdit
     End Function   ' deleteMultiLine
 
     Public Function deleteText(ByVal index As Long) As Boolean
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             If MsgBox("Wollen Sie Text " & index & " wirklich löschen?", MsgBoxStyle.YesNoCancel, "Text löschen") = MsgBoxResult.Yes Then
                 pubPlotText(index).activ = False
 
@@ -728,7 +728,7 @@ Module ModuleDataEdit
         ' pubActiveData 1 (new) and 3 (delete) offer a class change. 2 (change) allows saving
         ' only, and 4 (view) is read-only.
         If pubActiveData = 1 Or pubActiveData = 3 Then   ' Neu oder Löschen
-            If pubLanguage = 1 Then ' German
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then ' German
                 If pubActiveData = 1 Then
                     frmattr.Text = "Attribute: Neu"
                 Else
@@ -753,7 +753,7 @@ Module ModuleDataEdit
             frmattr.ListBoxChangClass.SelectedIndex = pubPlotData(indAttribute).cls
         ElseIf pubActiveData = 2 Then ' Ändern
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 frmattr.Text = "Attribute: Ändern"
             Else
                 frmattr.Text = "Attributes: Change"
@@ -762,7 +762,7 @@ Module ModuleDataEdit
             frmattr.ButtonChangeClass.Visible = False
             frmattr.ListBoxChangClass.Visible = False
         ElseIf pubActiveData = 4 Then ' Anzeige
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 frmattr.Text = "Attribute: Anzeige"
             Else
                 frmattr.Text = "Attribute: View"
@@ -824,7 +824,7 @@ Module ModuleDataEdit
                     pubPlotData(indAttribute).attr(iRow) = CType(txt, String)
                     valid = 1
                 Else
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Der Attributewert von " & pubDataSchema(cls).aNames(iRow) & " muss zwischen " & pubDataSchema(cls).minBound(iRow) & " und " & pubDataSchema(cls).maxBound(iRow) & " liegen!", MsgBoxStyle.Information, "Attributwert")
                     Else
                         MsgBox("The Attribute Value of " & pubDataSchema(cls).aNames(iRow) & " must be between " & pubDataSchema(cls).minBound(iRow) & " and " & pubDataSchema(cls).maxBound(iRow) & " !", MsgBoxStyle.Information, "Attribute Value")
@@ -1211,7 +1211,7 @@ Module ModuleDataEdit
         ' changed.
         If countL < 4 Then
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Anzahl Punkte muss >= 4 sein!", MsgBoxStyle.Information, "Chaikin-minus")
             Else
                 MsgBox("Number of Points must be >= 4!", MsgBoxStyle.Information, "Chaikin-minus")
@@ -1275,7 +1275,7 @@ Module ModuleDataEdit
                     ' than the segment's own end. Points and lines made or deactivated before this
                     ' stay as they are, and the function still redraws and returns True.
                     If abstand2 > 5 * abstand3 Then
-                        If pubLanguage = 1 Then
+                        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             MsgBox("Chaikin-minus ist für diese Geometry nicht geeignet!", MsgBoxStyle.Information, "Abbruch")
                         Else
                             MsgBox("Chaikin-minus for this geometry not suitable!", MsgBoxStyle.Information, "Abort")

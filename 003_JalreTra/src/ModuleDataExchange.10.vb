@@ -137,7 +137,7 @@ Partial Module ModuleDataExchange
                 Next
             End If
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox(pubPlotData(pa).attr(0) & " Attribute exportiert", MsgBoxStyle.Information, "DBF out")
             Else
                 MsgBox(pubPlotData(pa).attr(0) & " Attributes exported", MsgBoxStyle.Information, "DBF out")
@@ -307,7 +307,7 @@ Partial Module ModuleDataExchange
 
             ' The number shown is attr(0) of the last feature visited, meaning its attribute
             ' count, not the number of rows inserted.
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox(pubPlotData(pa).attr(0) & " Attribute exportiert", MsgBoxStyle.Information, "DBF out")
             Else
                 MsgBox(pubPlotData(pa).attr(0) & " Attributes exported", MsgBoxStyle.Information, "DBF out")

@@ -86,7 +86,7 @@ Partial Module ModuleDataExchange
         result = readXSD(xsdFile)
 
         If result = -1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Das XSD-Schema konnte nicht gelesen werden.", MsgBoxStyle.Information, "GML-Import")
             Else
                 MsgBox("The XSD Schema could not be read.", MsgBoxStyle.Information, "GML Import")
@@ -94,7 +94,7 @@ Partial Module ModuleDataExchange
             readGML = False
             Exit Function
         Else
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Es wurden " & result.ToString & " Objektarten importiert.", MsgBoxStyle.Information, "GML-Import")
             Else
                 MsgBox(result.ToString & " Object Classes were imported.", MsgBoxStyle.Information, "GML Import")
@@ -107,7 +107,7 @@ Partial Module ModuleDataExchange
                 readGML = True
             Catch ex As Exception
                 readGML = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Datei " & filename & " konnte nicht gelesen werden: " & vbNewLine & ex.ToString, MsgBoxStyle.Critical, "GML")
                 Else
                     MsgBox("File " & filename & " could not be read: " & vbNewLine & ex.ToString, MsgBoxStyle.Critical, "GML")
@@ -127,7 +127,7 @@ Partial Module ModuleDataExchange
 
             Catch ex As Exception
                 readGML = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Features konnten nicht gelesen werden: " & vbNewLine & ex.ToString, MsgBoxStyle.Critical, "Features")
                 Else
                     MsgBox("Features could not be read: " & vbNewLine & ex.ToString, MsgBoxStyle.Critical, "Features")
@@ -682,7 +682,7 @@ Partial Module ModuleDataExchange
 
             Catch ex As Exception
 
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("GML-Daten konnten nicht interpretiert werden: " & vbNewLine & ex.ToString, MsgBoxStyle.Critical, "GML In")
                 Else
                     MsgBox("GML Data could not be interpreted: " & vbNewLine & ex.ToString, MsgBoxStyle.Critical, "GML In")
@@ -694,7 +694,7 @@ Partial Module ModuleDataExchange
             ' shown.
             fitToExtent(0)
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Punkte: " & countpoints & vbNewLine & "Linien: " & countlines & "(" & countmultilines & ")" & vbNewLine & _
                 "Flächen: " & countareas & "(" & countmultiareas & ")" & vbNewLine, MsgBoxStyle.Information, "Import-Ergebnis")
             Else

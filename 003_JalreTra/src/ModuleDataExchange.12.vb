@@ -63,7 +63,7 @@ Partial Module ModuleDataExchange
             readXSD = 0
         Catch ex As Exception
             readXSD = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Datei " & filename & " konnte nicht gelesen werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD")
             Else
                 MsgBox("File " & filename & " could not be read: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD")
@@ -79,7 +79,7 @@ Partial Module ModuleDataExchange
             If (SchemaElemC.Count = 0) Then SchemaElemC = gisdoc.GetElementsByTagName(pubXSDsequenceXS)
         Catch ex As Exception
             readXSD = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("sequence tags konnten nicht gelesen werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: sequence tags")
             Else
                 MsgBox("sequence tags could not be read: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: sequence tags")
@@ -127,7 +127,7 @@ Partial Module ModuleDataExchange
                 aSchema(iPropC, 0) = iAttrCount
             Next i
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("XSD-Schema konnte nicht interpretiert werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: Attribute")
             Else
                 MsgBox("XSD Schema could not be interpreted: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: Attributes")
@@ -141,7 +141,7 @@ Partial Module ModuleDataExchange
             If (SchemaElemC.Count = 0) Then SchemaElemC = gisdoc.GetElementsByTagName(pubXSDelementXS)
         Catch ex As Exception
             readXSD = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("element tags konnten nicht gelesen werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: element tags")
             Else
                 MsgBox("element tags could not be read: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: element tags")
@@ -182,7 +182,7 @@ Partial Module ModuleDataExchange
             sSchema(0) = iClassID
 
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("XSD-Schema konnte nicht interpretiert werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: Objektarten")
             Else
                 MsgBox("XSD Schema could not be interpreted: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "XSD: Object Classes")

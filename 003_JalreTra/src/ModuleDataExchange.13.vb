@@ -440,7 +440,7 @@ Partial Module ModuleDataExchange
         ' ############################
         ' Check auf richtige Datentypwahl
         If ierr = False Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Warnung: Der Graphische Typ ist im vorhandenen Datenschema nicht festgelegt!", _
                        MsgBoxStyle.Exclamation, "XSD-Export")
             Else
@@ -449,7 +449,7 @@ Partial Module ModuleDataExchange
             End If
         End If
         ' ############################
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & zc2 & vbNewLine & _
                  "Linien: " & Cperim & " (" & ML & ")" & vbNewLine & _
                  "Flächen: " & frid & vbNewLine, MsgBoxStyle.Information, "Export-Ergebnis")

@@ -121,7 +121,7 @@ Partial Module ModuleDataExchange
 
                 ' Polare Projektionen
                 If Not (Math.Sign(KartenReihe.ymin) = Math.Sign(KartenReihe.ymax)) Then
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Diese Projektion kann nur für die Nord- oder die Süd-Halbkugel verwendet werden!", MsgBoxStyle.Information, "Speichern als SVG")
                     Else
                         MsgBox("This Projection can be used only for either the North or the South Hemisphere!", MsgBoxStyle.Information, "Save as SVG")
@@ -515,7 +515,7 @@ Partial Module ModuleDataExchange
                     ElseIf (pubPlotPoint(pIndex).size > 100) And (pubPlotPoint(pIndex).size <= 199) Then
                         pointsize = 4
                     Else
-                        If pubLanguage = 1 Then
+                        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PlotPoint")
                         Else
                             MsgBox("Point: size not defined!", MsgBoxStyle.Critical, "PlotPoint")
@@ -655,7 +655,7 @@ Partial Module ModuleDataExchange
         ' Print leaves no line break after the closing tag.
         Print(outRec, "</svg>")
         FileClose(outRec)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & pAnz & vbNewLine & "Linien: " & lAnz & " (" & mlAnz & ")" & vbNewLine & "Flächen: " & fAnz & vbNewLine & "Texte: " & txtAnz, MsgBoxStyle.Information, "Export-Ergebnis")
         Else
             MsgBox("Points: " & pAnz & vbNewLine & "Lines: " & lAnz & " (" & mlAnz & ")" & vbNewLine & "Areas: " & fAnz & vbNewLine & "Texts: " & txtAnz, MsgBoxStyle.Information, "Export Result")

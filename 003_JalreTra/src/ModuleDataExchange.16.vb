@@ -84,7 +84,7 @@ Partial Module ModuleDataExchange
             readGPXdata = True
         Catch ex As Exception
             readGPXdata = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Datei " & filename & " konnte nicht gelesen werden: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX")
             Else
                 MsgBox("File" & filename & " could not be read: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX")
@@ -99,7 +99,7 @@ Partial Module ModuleDataExchange
             geoList = xmlDoc.GetElementsByTagName("metadata")
         Catch ex As Exception
             readGPXdata = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Features konnten nicht gelesen werden: " & vbNewLine & ex.ToString, vbOKOnly + vbInformation, "Metadata")
             Else
                 MsgBox("Features could not be read: " & vbNewLine & ex.ToString, vbOKOnly + vbInformation, "Metadata")
@@ -128,7 +128,7 @@ Partial Module ModuleDataExchange
             End If
             fitToExtent(0)
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("GPX-Metadaten konnten nicht interpretiert werden: " & vbNewLine & ex.ToString, vbOKOnly + vbInformation, "Metadata")
             Else
                 MsgBox("GPX Metadata could not be interpreted: " & vbNewLine & ex.ToString, vbOKOnly + vbInformation, "Metadata")
@@ -148,7 +148,7 @@ Partial Module ModuleDataExchange
             geoList = xmlDoc.GetElementsByTagName("trk")
         Catch ex As Exception
             readGPXdata = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Features konnten nicht gelesen werden: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "Features (Tracks)")
             Else
                 MsgBox("Features could not be read: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "Features (Tracks)")
@@ -347,7 +347,7 @@ Partial Module ModuleDataExchange
             End If
 
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("GPX-Daten konnten nicht interpretiert werden: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Tracks)")
             Else
                 MsgBox("GPX Data could not be interpreted: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Tracks)")
@@ -369,7 +369,7 @@ Partial Module ModuleDataExchange
             geoList = xmlDoc.GetElementsByTagName("rte")
         Catch ex As Exception
             readGPXdata = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Features konnten nicht gelesen werden: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "Features (Routes)")
             Else
                 MsgBox("Features could not be read: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "Features (Routes)")
@@ -535,7 +535,7 @@ Partial Module ModuleDataExchange
             End If
 
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("GPX-Daten konnten nicht interpretiert werden: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Routes)")
             Else
                 MsgBox("GPX Data could not be interpreted: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Routes)")
@@ -553,7 +553,7 @@ Partial Module ModuleDataExchange
             geoList = xmlDoc.GetElementsByTagName("wpt")
         Catch ex As Exception
             readGPXdata = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Features konnten nicht gelesen werden: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "Features (Waypoints)")
             Else
                 MsgBox("Features could not be read: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "Features (Waypoints)")
@@ -648,7 +648,7 @@ Partial Module ModuleDataExchange
             End If
 
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("GPX-Daten konnten nicht interpretiert werden: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Waypoints)")
             Else
                 MsgBox("GPX Data could not be interpreted: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Waypoints)")
@@ -658,7 +658,7 @@ Partial Module ModuleDataExchange
 
         ' Fits the view again so that it includes everything imported.
         fitToExtent(0)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' Points counts new and reused points. Lines shows the created lines and, in brackets,
             ' the number of segments and routes.
             MsgBox("Punkte: " & j & vbNewLine & "Linien: " & l1 & "(" & l2 & ")" & vbNewLine, vbOKOnly + vbInformation, "Import-Ergebnis")

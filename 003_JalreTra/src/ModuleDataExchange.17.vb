@@ -322,7 +322,7 @@ Partial Module ModuleDataExchange
 
         ' pct counts every exported line element or segment, lpt counts the multi-line groups, and
         ' pcta counts the areas.
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & ctpt & vbCrLf & "Linien: " & pct & " (" & lpt & ")" & vbCrLf & _
                    "Flächen: " & pcta & vbCrLf, MsgBoxStyle.Information, "Export-Ergebnis")
         Else

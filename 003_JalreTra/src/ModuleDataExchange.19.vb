@@ -454,7 +454,7 @@ Partial Module ModuleDataExchange
 
         ' lineNr counts every segment written, including each part of a multiline. pntNr, shown in
         ' brackets, counts multiline elements.
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & nrP & vbCrLf & "Linien: " & lineNr & " " & "(" & pntNr & ")" & vbCrLf & "Flächen: " & areaNr & vbCrLf, MsgBoxStyle.Information, "Export-Ergebnis")
         Else
             MsgBox("Points: " & nrP & vbCrLf & "Lines: " & lineNr & " " & "(" & pntNr & ")" & vbCrLf & "Areas: " & areaNr & vbCrLf, MsgBoxStyle.Information, "Export Result")

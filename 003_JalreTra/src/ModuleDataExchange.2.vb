@@ -185,7 +185,7 @@ Partial Module ModuleDataExchange
                 loaderror = True
             Catch
                 loaderror = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Datei " & pointFile & " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Nutzerdaten")
                 Else
                     MsgBox("File " & pointFile & " could not be read!", MsgBoxStyle.Critical, "User Data")
@@ -215,12 +215,12 @@ Partial Module ModuleDataExchange
                 pubPlotPoint(kpoint).vis = xmlNodeListVis.Item(kpoint - 1).InnerText
                 pubPlotPoint(kpoint).ID = xmlNodeListid.Item(kpoint - 1).InnerText
                 pubPlotPoint(kpoint).name = xmlNodeListname.Item(kpoint - 1).InnerText
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     pubPlotPoint(kpoint).x = xmlNodeListx.Item(kpoint - 1).InnerText.Replace(".", ",")
                 Else
                     pubPlotPoint(kpoint).x = xmlNodeListx.Item(kpoint - 1).InnerText
                 End If
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     pubPlotPoint(kpoint).y = xmlNodeListy.Item(kpoint - 1).InnerText.Replace(".", ",")
                 Else
                     pubPlotPoint(kpoint).y = xmlNodeListy.Item(kpoint - 1).InnerText
@@ -264,7 +264,7 @@ Partial Module ModuleDataExchange
                 loaderror = True
             Catch
                 loaderror = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Datei " & lineFile & " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Nutzerdaten")
                 Else
                     MsgBox("File " & lineFile & " could not be read!", MsgBoxStyle.Critical, "User Data")
@@ -334,7 +334,7 @@ Partial Module ModuleDataExchange
                 loaderror = True
             Catch
                 loaderror = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Datei " & areaFile & " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Nutzerdaten")
                 Else
                     MsgBox("File " & areaFile & " could not be read!", MsgBoxStyle.Critical, "User Data")
@@ -418,7 +418,7 @@ Partial Module ModuleDataExchange
                 loaderror = True
             Catch
                 loaderror = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Datei " & textFile & " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Nutzerdaten")
                 Else
                     MsgBox("File " & textFile & " could not be read!", MsgBoxStyle.Critical, "User Data")
@@ -460,12 +460,12 @@ Partial Module ModuleDataExchange
                 pubPlotText(ktext).vis = xmlNodeListVis.Item(ktext - 1).InnerText
                 pubPlotText(ktext).ID = xmlNodeListid.Item(ktext - 1).InnerText
                 pubPlotText(ktext).name = xmlNodeListname.Item(ktext - 1).InnerText
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     pubPlotText(ktext).x = xmlNodeListx.Item(ktext - 1).InnerText.Replace(".", ",")
                 Else
                     pubPlotText(ktext).x = xmlNodeListx.Item(ktext - 1).InnerText
                 End If
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     pubPlotText(ktext).y = xmlNodeListy.Item(ktext - 1).InnerText.Replace(".", ",")
                 Else
                     pubPlotText(ktext).y = xmlNodeListy.Item(ktext - 1).InnerText
@@ -476,7 +476,7 @@ Partial Module ModuleDataExchange
                 If loaderror = True Then
                     pubPlotText(ktext).alignhor = xmlNodeListalhor.Item(ktext - 1).InnerText
                     pubPlotText(ktext).alignver = xmlNodeListalver.Item(ktext - 1).InnerText
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         pubPlotText(ktext).orient = xmlNodeListorient.Item(ktext - 1).InnerText.Replace(".", ",")
                     Else
                         pubPlotText(ktext).orient = xmlNodeListorient.Item(ktext - 1).InnerText
@@ -528,7 +528,7 @@ Partial Module ModuleDataExchange
             loaderror = True
         Catch
             loaderror = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Datei " & cfgFile & " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Nutzerdaten")
             Else
                 MsgBox("File " & cfgFile & " could not be read!", MsgBoxStyle.Critical, "User Data")
@@ -542,22 +542,22 @@ Partial Module ModuleDataExchange
         xmlNodeListname = xmlDoc4.GetElementsByTagName("ymin")
         xmlNodeListx = xmlDoc4.GetElementsByTagName("xmax")
         xmlNodeListy = xmlDoc4.GetElementsByTagName("ymax")
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             pubMAT.xmin = xmlNodeListid.Item(0).InnerText.Replace(".", ",")
         Else
             pubMAT.xmin = xmlNodeListid.Item(0).InnerText
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             pubMAT.ymin = xmlNodeListname.Item(0).InnerText.Replace(".", ",")
         Else
             pubMAT.ymin = xmlNodeListname.Item(0).InnerText
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             pubMAT.xmax = xmlNodeListx.Item(0).InnerText.Replace(".", ",")
         Else
             pubMAT.xmax = xmlNodeListx.Item(0).InnerText
         End If
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             pubMAT.ymax = xmlNodeListy.Item(0).InnerText.Replace(".", ",")
         Else
             pubMAT.ymax = xmlNodeListy.Item(0).InnerText
@@ -672,13 +672,13 @@ Partial Module ModuleDataExchange
                 locnam = xmlDoc4.GetElementsByTagName("locname" & klimit)
                 pubLocationNames(klimit) = locnam.Item(0).InnerText
                 locx = xmlDoc4.GetElementsByTagName("locxcoord" & klimit)
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     pubLocationCoords(klimit).x = locx.Item(0).InnerText.Replace(".", ",")
                 Else
                     pubLocationCoords(klimit).x = locx.Item(0).InnerText
                 End If
                 locy = xmlDoc4.GetElementsByTagName("locycoord" & klimit)
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     pubLocationCoords(klimit).y = locy.Item(0).InnerText.Replace(".", ",")
                 Else
                     pubLocationCoords(klimit).y = locy.Item(0).InnerText
@@ -721,7 +721,7 @@ Partial Module ModuleDataExchange
                 loaderror = True
             Catch
                 loaderror = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Datei " & dataFile & " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Nutzerdaten")
                 Else
                     MsgBox("File " & dataFile & " could not be read!", MsgBoxStyle.Critical, "User Data")
@@ -799,14 +799,14 @@ Partial Module ModuleDataExchange
         loaderror = True
 
         'Programmabschluss
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             frmplot.LabelFileStatus.Text = "Datei-Status"
         Else
             frmplot.LabelFileStatus.Text = "File State"
         End If
         frmplot.ProgressBar1.Value = 100
         System.Windows.Forms.Application.DoEvents()
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Einlesen beendet!", MsgBoxStyle.Information, "Laden")
         Else
             MsgBox("Reading finished!", MsgBoxStyle.Information, "Load")

@@ -136,7 +136,7 @@ Partial Module ModuleDataExchange
     Public Function loadAtlasData(ByVal arg As Integer) As Boolean
         Dim fName1, fName2, fName3, fName4 As String
         Dim res As Boolean
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Einige Datenbestände werden geladen. Bitte bestätigen Sie die Meldungen!", MsgBoxStyle.Information, "Laden")
         Else
             MsgBox("Some Datasets are loaded. Please confirm the Messages!", MsgBoxStyle.Information, "Load")
@@ -279,7 +279,7 @@ Partial Module ModuleDataExchange
         frmplot.LabelScaleText.Text = "1:" + calScale(0).ToString
 
         frmatlasview.RichTextBoxDataLoad.Text += "Loading Done!" + vbCrLf
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Atlas Viewer hat alle Datenbestände geladen!", MsgBoxStyle.Information, "Fertig")
         Else
             MsgBox("Atlas Viewer has loaded all Datasets!", MsgBoxStyle.Information, "Done")
@@ -389,7 +389,7 @@ Partial Module ModuleDataExchange
         Dim fName1, fName2, fName3, fName5 As String
         Dim res As Boolean
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Einige Basis-Datenbestände werden geladen. Bitte bestätigen Sie die Meldungen!", MsgBoxStyle.Information, "Laden")
         Else
             MsgBox("Some Base Datasets are loaded. Please confirm the Messages!", MsgBoxStyle.Information, "Load")
@@ -521,7 +521,7 @@ Partial Module ModuleDataExchange
         frmplot.LabelScaleText.Text = "1:" + calScale(0).ToString
 
         frmatlasview.RichTextBoxDataLoad.Text += "Loading Done!" + vbCrLf
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Wetter Viewer hat alle Basis-Datenbestände geladen!", MsgBoxStyle.Information, "Fertig")
         Else
             MsgBox("Weather Viewer has loaded all Base datasets!", MsgBoxStyle.Information, "Done")

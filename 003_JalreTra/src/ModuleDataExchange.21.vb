@@ -31,7 +31,7 @@ Partial Module ModuleDataExchange
         mySave = New ModuleBaseData.mgisSAVESCH
 
         'Bubble Message Box
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Wetterdaten von Flughäfen werden heruntergeladen. Bitte warten Sie auf die nächste Meldung!", MsgBoxStyle.Information, "Herunterladen")
         Else
             MsgBox("Some Weather Datasets of Airports are downloaded. Please wait for the next Message!", MsgBoxStyle.Information, "Download")
@@ -111,7 +111,7 @@ Partial Module ModuleDataExchange
                 Else
                 End If
                 dataOk = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Herunterladen von " & htmlPath & " fehlgeschlagen!" & vbCrLf & "Fehler: " & tmwsl, MsgBoxStyle.Information, "Web-Fehler")
                 Else
                     MsgBox("Download of " & htmlPath & " failed!" & vbCrLf & "Error: " & tmwsl, MsgBoxStyle.Information, "Web-Error")
@@ -337,7 +337,7 @@ Partial Module ModuleDataExchange
                     dataOk = saveData(schemaNr, pubImpAreaPoints(2).ID, schemaID, textvalues)
 
                 Else
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Position in Datei " & htmlPath & " konnte nicht gelesen werden!", MsgBoxStyle.Exclamation, "Daten")
                     Else
                         MsgBox("Position in File " & htmlPath & " could not be read/parsed!", MsgBoxStyle.Exclamation, "Data")
@@ -360,7 +360,7 @@ Partial Module ModuleDataExchange
         FileClose(filenr)
 
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Wetter Viewer hat alle Wetter-Daten heruntergeladen!", MsgBoxStyle.Information, "Fertig")
         Else
             MsgBox("Weather Viewer has downloaded all Weather Datasets!", MsgBoxStyle.Information, "Done")
@@ -368,7 +368,7 @@ Partial Module ModuleDataExchange
 
         Return True
 errLine:
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Datei " & htmlPath & " konnte nicht gelesen werden!", MsgBoxStyle.Exclamation, "Daten")
         Else
             MsgBox("File " & htmlPath & " could not be read/parsed!", MsgBoxStyle.Exclamation, "Data")

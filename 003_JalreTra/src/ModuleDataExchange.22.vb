@@ -97,7 +97,7 @@ Partial Module ModuleDataExchange
             readKML = True
         Catch ex As Exception
             readKML = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Datei " & filename & " konnte nicht gelesen werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "KML")
             Else
                 MsgBox("File" & filename & " could not be read: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "KML")
@@ -110,7 +110,7 @@ Partial Module ModuleDataExchange
             nodelist = kmlDoc.GetElementsByTagName("description")
         Catch ex As Exception
             readKML = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Features konnten nicht gelesen werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Information, "Metadata")
             Else
                 MsgBox("Features could not be read: " & vbCrLf & ex.ToString, MsgBoxStyle.Information, "Metadata")
@@ -126,7 +126,7 @@ Partial Module ModuleDataExchange
                 normString = normString & nodelist(j - 1).InnerText & vbCrLf
             Next j
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("KML-Metadaten konnten nicht interpretiert werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Information, "Metadata")
             Else
                 MsgBox("KML Metadata could not be interpreted: " & vbCrLf & ex.ToString, MsgBoxStyle.Information, "Metadata")
@@ -148,7 +148,7 @@ Partial Module ModuleDataExchange
             nodelist = kmlDoc.GetElementsByTagName("Placemark")
         Catch ex As Exception
             readKML = False
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Features konnten nicht gelesen werden: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "Features (Placemarks)")
             Else
                 MsgBox("Features could not be read: " & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "Features (Placemarks)")
@@ -454,7 +454,7 @@ Partial Module ModuleDataExchange
             pubCountImportExtents = pubCountImportExtents - 1
         End If
         fitToExtent(0)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("3 Objektarten wurden erzeugt: " & vbCrLf & "Punkte: " & CStr(countpy) & vbCrLf & "Linien: " & CStr(counttl) & "(" & CStr(countlx) & ")" & vbCrLf & "Flächen: " & CStr(countpz) & "(" & CStr(counttp) & ")" & vbCrLf, MsgBoxStyle.Information, "Import-Ergebnis")
         Else
             MsgBox("3 Object Classes were created: " & vbCrLf & "Points: " & CStr(countpy) & vbCrLf & "Lines: " & CStr(counttl) & "(" & CStr(countlx) & ")" & vbCrLf & "Areas: " & CStr(countpz) & "(" & CStr(counttp) & ")" & vbCrLf, MsgBoxStyle.Information, "Import Result")

@@ -310,7 +310,7 @@ Partial Module ModuleDataExchange
         FileClose(fnum)
         Kill(fid)
         FileClose(fnum3)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' l counts all written line segments. pocountLine counts the multi-part lines among
             ' them.
             MsgBox("Punkte: " & k & vbCrLf & _

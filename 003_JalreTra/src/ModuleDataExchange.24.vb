@@ -34,7 +34,7 @@ Partial Module ModuleDataExchange
             ocdbDoc.XmlResolver = Nothing
             ocdbDoc.Load(filename)
         Catch ex As Exception
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Datei " & filename & " konnte nicht gelesen werden: " & vbCrLf & ex.Message, MsgBoxStyle.Critical, "openCartoDB")
             Else
                 MsgBox("File " & filename & " could not be read: " & vbCrLf & ex.Message, MsgBoxStyle.Critical, "openCartoDB")
@@ -47,7 +47,7 @@ Partial Module ModuleDataExchange
             Case "Lines" : grtyp = 2
             Case "Areas" : grtyp = 3
             Case Else
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Datei " & filename & " enthält keine openCartoDB-Punkte, -Linien oder -Flächen!", MsgBoxStyle.Critical, "openCartoDB")
                 Else
                     MsgBox("File " & filename & " contains no openCartoDB Points, Lines or Areas!", MsgBoxStyle.Critical, "openCartoDB")
@@ -98,7 +98,7 @@ Partial Module ModuleDataExchange
                     pubCRSInOutTyp = 1
                     optL0 = -1
                     Do While optL0 < -180 Or optL0 > 180 Or ((optL0 + 3) Mod 6 <> 0)
-                        If pubLanguage = 1 Then
+                        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             msg = InputBox("Bitte Bezugsmeridian für UTM-Projektion eingeben: ", "In/Out-System: L0", pubCRSInOutL0)
                         Else
                             msg = InputBox("Please enter Central Meridian for UTM Projection: ", "In/Out-System: L0", pubCRSInOutL0)
@@ -204,7 +204,7 @@ Partial Module ModuleDataExchange
             pubCountImportExtents = pubCountImportExtents - 1
         End If
         fitToExtent(0)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox(classIDs.Count & " Objektarten wurden gelesen: " & vbCrLf & "Punkte: " & CStr(countP) & vbCrLf & "Linien: " & CStr(countL) & " (" & CStr(countML) & ")" & vbCrLf & "Flächen: " & CStr(countA), MsgBoxStyle.Information, "Import-Ergebnis")
         Else
             MsgBox(classIDs.Count & " Object Classes were read: " & vbCrLf & "Points: " & CStr(countP) & vbCrLf & "Lines: " & CStr(countL) & " (" & CStr(countML) & ")" & vbCrLf & "Areas: " & CStr(countA), MsgBoxStyle.Information, "Import Result")
@@ -255,7 +255,7 @@ importAbort:
         fileNr = FreeFile()
         Try
             FileOpen(fileNr, filename, OpenMode.Output)
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 PrintLine(fileNr, MGISlogo & MGISvers & " - Projektübersicht vom " & Now.ToString)
                 PrintLine(fileNr, "")
                 PrintLine(fileNr, "Dateien:")
@@ -287,7 +287,7 @@ importAbort:
             PrintLine(fileNr, txt & ", " & pubCRSunit(pubCRSMainUnit) & ", L0 = " & pubCRSMainL0)
             PrintLine(fileNr, "Extent: x " & pubMAT.xmin & " .. " & pubMAT.xmax & ", y " & pubMAT.ymin & " .. " & pubMAT.ymax)
             PrintLine(fileNr, "")
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 PrintLine(fileNr, "Punkte: " & getVisiblePoints(0) & ", Linien: " & getActiveLines(0) & " (Polylinien: " & getActiveMultiLines(0) & ")" & _
                           ", Flächen: " & getActiveAreas(0) & ", Texte: " & getActiveTexts(0) & ", Objektarten: " & getActiveClasses(0) & ", Layer: " & pubCountLayer)
                 PrintLine(fileNr, "")
@@ -299,11 +299,11 @@ importAbort:
                 PrintLine(fileNr, "Layers:")
             End If
             For i = 1 To pubCountLayer
-                If pubLanguage = 1 Then txt = IIf(pubLayerOnOff(i), " (an)", " (aus)") Else txt = IIf(pubLayerOnOff(i), " (on)", " (off)")
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then txt = IIf(pubLayerOnOff(i), " (an)", " (aus)") Else txt = IIf(pubLayerOnOff(i), " (on)", " (off)")
                 PrintLine(fileNr, "  " & i & " " & pubLayer(i) & txt)
             Next i
             PrintLine(fileNr, "")
-            If pubLanguage = 1 Then PrintLine(fileNr, "Objektarten:") Else PrintLine(fileNr, "Object Classes:")
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then PrintLine(fileNr, "Objektarten:") Else PrintLine(fileNr, "Object Classes:")
             For i = 1 To pubCountSchema
                 If Not pubDataSchema(i).activ Then Continue For
                 txt = ""
@@ -317,7 +317,7 @@ importAbort:
             makeContents = True
         Catch ex As Exception
             FileClose(fileNr)
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Datei " & filename & " konnte nicht geschrieben werden: " & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Übersicht")
             Else
                 MsgBox("File " & filename & " could not be written: " & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Overview")

@@ -45,7 +45,7 @@ Partial Module ModuleDataExchange
         Catch
             n = 0
             readSchema = -1
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Datei " & schemaFile & " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Nutzerdaten")
             Else
                 MsgBox("File " & schemaFile & " could not be read!", MsgBoxStyle.Critical, "User Data")
@@ -73,7 +73,7 @@ Partial Module ModuleDataExchange
                     cn = clsnam.Item(clss - 1).InnerText
                     If pubDataSchema(cix).name = cn Then
                         adda = False
-                        If pubLanguage = 1 Then
+                        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             ergebnis = MsgBox("Objektart mit Bezeichnung '" & cn & "' vorhanden" & vbNewLine & "Soll diese nochmals ergänzt werden?", MsgBoxStyle.YesNo, "Datenschema")
                         Else
                             ergebnis = MsgBox("Object Class with Name '" & cn & "' existent" & vbNewLine & "Should it added again?", MsgBoxStyle.YesNo, "Data Schema")

@@ -1000,13 +1000,13 @@ Partial Module ModuleDataExchange
         saveFiles = True
 
         ' pubLanguage 1 selects German texts; any other value selects English.
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             frmplot.LabelFileStatus.Text = "Datei-Status"
         Else
             frmplot.LabelFileStatus.Text = "File State"
         End If
         OP = pubCountPoint + pubCountLine + pubCountArea + pubCountText + pubCountSchema + pubCountData 'progressbar
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Speichern beendet!", MsgBoxStyle.Information, "Speichern")
         Else
             MsgBox("Saving finished!", MsgBoxStyle.Information, "Save")

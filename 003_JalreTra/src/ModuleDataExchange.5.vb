@@ -487,7 +487,7 @@ ende:
         FileClose(FileNr)
         ' Zooms to pubMAT, which the extent markers may have widened.
         fitToExtent(0)
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & anz1 & vbNewLine & "Linien: " & anz2 & " (" & anz5 & ")" & vbNewLine & "Flächen: " & anz3 & vbNewLine & _
                    "Texte: " & anz4, MsgBoxStyle.Information, "Import-Ergebnis")
         Else

@@ -563,7 +563,7 @@ Partial Module ModuleDataExchange
         ' shown.
         FileClose(ihandle)
         ' pubLanguage = 1 selects German text; any other value selects English.
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & PunktzahlPkt & vbNewLine _
                        & "Linien: " & PunktzahlLin & " (" & PunktLin & ")" & vbNewLine _
                        & "Flächen: " & PunktzahlFH & vbNewLine _

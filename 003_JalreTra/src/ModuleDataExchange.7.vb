@@ -459,7 +459,7 @@ Partial Module ModuleDataExchange
 
                 Next partsLoop
             Else
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Dieses Shape-Datenmodell wird nicht unterstützt.", _
                        MsgBoxStyle.Information, "Shape in")
                 Else
@@ -485,7 +485,7 @@ Partial Module ModuleDataExchange
         End If
         fitToExtent(0)
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & countPoints & vbNewLine & _
                    "Linien: " & countLines & "(" & appendToMultiLine & ")" & vbNewLine & "Flächen: " & _
                    countAreas & "(" & appendToMultiArea & ")" & vbNewLine, _

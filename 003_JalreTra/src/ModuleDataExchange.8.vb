@@ -121,7 +121,7 @@ Partial Module ModuleDataExchange
                 ' ---------------------------------------------
             End While
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 i = oRead.FieldCount
                 MsgBox(i.ToString & " Attribute importiert", vbInformation, "DBF in")
             Else
@@ -286,7 +286,7 @@ Partial Module ModuleDataExchange
                 ' ---------------------------------------------
             End While
 
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 i = oRead.FieldCount
                 ' The count shown is the number of columns, not of rows.
                 MsgBox(i.ToString & " Attribute importiert", vbInformation, "DBF in")

@@ -436,7 +436,7 @@ Partial Module ModuleDataExchange
         Else
             ' Both files have already been created and keep only their headers. The function still
             ' returns True.
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Dieses Shape-Datenmodell wird nicht unterstützt.", MsgBoxStyle.Information, "Shape out")
             Else
                 MsgBox("This Shape Data Model is not supported.", MsgBoxStyle.Information, "Shape out")
@@ -448,7 +448,7 @@ Partial Module ModuleDataExchange
         bwIndex.Close()
         fsIndex.Close()
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Punkte: " & lngCountPartsPT & vbCrLf & "Linien: " & lngCountPartsPL & _
                     "(" & lngCountFeatPL & ")" & vbCrLf & "Flächen: " & lngCountPartsPA & "(" & lngCountFeatPA & _
                     ")" & vbCrLf, MsgBoxStyle.Information, "Export-Ergebnis")

@@ -150,7 +150,7 @@ Partial Module ModuleDataExchange
             ' Only the first class with the same name is handled.
             If pubDataSchema(ls).name = name Then
                 add = False
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     answer = MsgBox("Objektart mit Bezeichnung '" & name & "' vorhanden" & vbCrLf & "Soll diese nochmals ergänzt werden?", MsgBoxStyle.YesNo, "Datenschema")
                 Else
                     answer = MsgBox("Object Class with Name '" & name & "' exists" & vbCrLf & "Should it be added again?", MsgBoxStyle.YesNo, "Date Schema")
@@ -191,7 +191,7 @@ Partial Module ModuleDataExchange
                     schem.maxBound(ls) = bounds(ls, 2)
                 Else
                     schem.aNames(0) = pubSizeData
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Anzahl Attribute je Objekte (pubSizeData = " & pubSizeData.ToString & _
                                         ") zu klein!", MsgBoxStyle.Exclamation, "Voreinstellungen")
                     Else
@@ -232,7 +232,7 @@ Partial Module ModuleDataExchange
         ' A record number above pubCountData has no stored record. The import is stopped through
         ' pubStopImport.
         If set_ > pubCountData Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Es können keinen Attribute mehr gespeichert werden!", MsgBoxStyle.Exclamation, "Speicher")
             Else
                 MsgBox("No more Attributes can be saved!", MsgBoxStyle.Exclamation, "Memory")
@@ -309,7 +309,7 @@ Partial Module ModuleDataExchange
             frmplot.CheckedListBoxLayer.SetItemChecked(pubCountLayer - 1, True)
             saveLayer = True
         ElseIf add And pubCountLayer >= pubSizeLayer Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Es kann kein Layer mehr gespeichert werden!", MsgBoxStyle.Exclamation, "Speicher")
             Else
                 MsgBox("No more Layers can be saved!", MsgBoxStyle.Exclamation, "Memory")

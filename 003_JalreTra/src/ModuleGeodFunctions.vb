@@ -3524,7 +3524,7 @@ Module ModuleGeodFunctions
 
         ' Fewer than 3 angles give a message and an empty result array.
         If N < 3 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("N muss mindestens 3 sein!", MsgBoxStyle.Exclamation, "polybei")
             Else
                 MsgBox("N must be at least 3!", MsgBoxStyle.Exclamation, "polybei")

@@ -1248,7 +1248,7 @@ Module ModuleGridFunctions
                 locRES(ptr) = Val(pubPlotData(locIDatr).attr(selAttr))
             Else
                 locRES(0) = -1
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Gewählte Objektart ist enthält keine Punkte!", _
                             MsgBoxStyle.Exclamation, "getNextPoints")
                 Else
@@ -1337,7 +1337,7 @@ Module ModuleGridFunctions
         ' Val gives 0 for text, so an attribute without numbers yields 0 and 0. A class whose
         ' heights are all 0 gets the same message, and callers stop on it.
         If locHeight.hmin = 0 And locHeight.hmax = 0 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Gewähltes Attribut ist nicht numerisch!", _
                     MsgBoxStyle.Exclamation, "getHeightLim")
             Else

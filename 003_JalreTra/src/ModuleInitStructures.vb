@@ -18,7 +18,7 @@ Module ModuleInitStructures
     End Enum
 
     Sub initTools(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' Index 0 is the "off" entry; the tools follow at 1 to 9.
             pubDigitizer(0) = "Digitizer Aus"
             pubDigitizer(1) = "Punkt"
@@ -45,7 +45,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initDataEdit(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' Index 0 is the "off" entry; attribute actions follow at 1 to 4 and text actions at 5
             ' to 10.
             pubDataEdit(0) = "Attr-Edit Aus"
@@ -75,7 +75,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initZoom(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' Indices 4 and 5 are not set here in either language; Pan sits at 6.
             pubZoom(0) = "Zoom Aus"
             pubZoom(1) = "Zoom In"
@@ -96,7 +96,7 @@ Module ModuleInitStructures
     ''' the RGB table is filled the same in both. Each channel lies in 0 to 255.
     ''' </summary>
     Sub initColor(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             pubColor(0) = "Weiß"
             pubColor(1) = "Rot"
             pubColor(2) = "Grün"
@@ -297,7 +297,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initLinTyp(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' The line types start at index 1; index 0 is not set here.
             pubLinTyp(1) = "durchgehend"
             pubLinTyp(2) = "gestrichelt"
@@ -321,7 +321,7 @@ Module ModuleInitStructures
 
     Sub initAreaHatch(ByVal arg As Integer)
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' Indices 1 to 6 are line or check patterns. Indices 7 to 14 are signatures backed by
             ' the hatch bitmaps in initAreFile.
             pubAreaHatch(0) = "kein Muster"
@@ -360,7 +360,7 @@ Module ModuleInitStructures
 
     Sub initTextAlignments(ByVal arg As Integer)
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' The alignment runs from -1 to +1 and is shifted by pubTextAlignOffset into the
             ' array; the offset must be at least 1. Horizontally +1 is left and -1 right;
             ' vertically +1 is bottom and -1 top. With an offset of 1, "right" sits at 0, "center"
@@ -405,7 +405,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initGraphTyps(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             pubGraphTyp(1) = "Punkt"
             pubGraphTyp(2) = "Linie"
             pubGraphTyp(3) = "Fläche"
@@ -417,7 +417,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initCRStyp(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             pubCRStyp(1) = "projiziert"
             pubCRStyp(2) = "geographisch"
         Else
@@ -469,7 +469,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initKartenProj(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' The index encodes the family: 0 and 1 are single entries, 11 to 15 cylinder, 21 to
             ' 24 cone, 31 to 34 azimuthal projections. The numbers between the groups stay empty.
             pubKartenProj(0) = "rechtwinklige Koordinaten"
@@ -507,7 +507,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initTopoAnalayse(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             pubTopoAnalyse(0) = "Topo aus"
             pubTopoAnalyse(1) = "Routing"
             pubTopoAnalyse(2) = "Ausbreitung"
@@ -528,7 +528,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initQueryComp(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             ' Codes -3 to 4 are shifted by pubCompListOffset, which must be at least 3. The
             ' less-type operators are negative, equal is 0 and the greater-type operators are
             ' positive; -3 is "not equal", and 3 and 4 are LIKE and DISTINCT. With an offset of 3,
@@ -554,7 +554,7 @@ Module ModuleInitStructures
     End Sub
 
     Sub initQueryCombine(ByVal arg As Integer)
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             pubQueryCombine(0) = "-----"
             pubQueryCombine(1) = "AND"
             pubQueryCombine(2) = "OR"
@@ -567,7 +567,7 @@ Module ModuleInitStructures
 
     Sub initInterMeth(ByVal arg As Integer)
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             pubInterMethods(1) = "Nächste Nachbarschaft"
             pubInterMethods(2) = "Inverser Abstand (4)"
             pubInterMethods(3) = "Inverser Abstand (9)"
@@ -663,7 +663,7 @@ Module ModuleInitStructures
         ' While the project holds any point, line, area or text, nothing is loaded. Only a message
         ' is shown and the function returns False, the default of Result.
         If (pubCountPoint > 0 Or pubCountLine > 0 Or pubCountArea > 0 Or pubCountText > 0) Then
-            If (pubLanguage = 1) Then
+            If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                 MsgBox("Bitte zuerst das aktuelle Projekt speichern und ein neues Projekt anlegen!", MsgBoxStyle.Information, "Projekt")
             Else
                 MsgBox("Please save the current Project at first and create a new Project!", MsgBoxStyle.Information, "Project")
@@ -677,7 +677,7 @@ Module ModuleInitStructures
                 Result = True
             Catch
                 Result = False
-                If (pubLanguage = 1) Then
+                If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                     MsgBox("Datei " + filename + " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Einstellungen")
                 Else
                     MsgBox("File " + filename + " could not be read!", MsgBoxStyle.Critical, "Preferences")
@@ -691,7 +691,7 @@ Module ModuleInitStructures
             ' unreadable one.
             If (prefnodes.Count = 0) Then
                 Result = False
-                If (pubLanguage = 1) Then
+                If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                     MsgBox("Datei " + filename + " konnte nicht gelesen werden!", MsgBoxStyle.Critical, "Einstellungen")
                 Else
                     MsgBox("File " + filename + " could not be read!", MsgBoxStyle.Critical, "Preferences")
@@ -713,7 +713,7 @@ Module ModuleInitStructures
             ' refused and every preference stays as it was.
             If (Not (Prefsversion = pubPrefsVersion)) Then
                 Result = False
-                If (pubLanguage = 1) Then
+                If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
                     displmsg = {"Datei ", filename, " hat nicht die richtige Version(", pubPrefsVersion, ")!"}
                     MsgBox(String.Concat(displmsg), MsgBoxStyle.Critical, "Einstellungen")
                 Else
@@ -946,7 +946,7 @@ Module ModuleInitStructures
         Kill(tmpname)
         FileClose(iFile2)
 
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             MsgBox("Einstellungen exportiert!", MsgBoxStyle.Information, "Export")
         Else
             MsgBox("Preferences exported!", MsgBoxStyle.Information, "Export")
@@ -977,7 +977,7 @@ Module ModuleInitStructures
 
         ' Unlike the init* routines, which give English for every value other than 1, English
         ' captions are set only for exactly 2.
-        If (pubLanguage = 1) Then
+        If (pubLanguage = eLanguage.LANGUAGE_GERMAN) Then
             '  G E R M A N ------------------------------------
             ' MAIN frame ***************************************************
 
@@ -1539,7 +1539,7 @@ Module ModuleInitStructures
             frmatlasview.ButtonOpenQuery.Text = "Abfrage öffnen"
             frmatlasview.ButtonZoomToResult.Text = "Zoom zu Abfrage-Ergebnis"
 
-        ElseIf (pubLanguage = 2) Then
+        ElseIf (pubLanguage = eLanguage.LANGUAGE_ENGLISH) Then
 
             ' MAIN frame ***************************************************
 

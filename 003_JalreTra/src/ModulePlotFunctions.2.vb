@@ -26,7 +26,7 @@ Partial Module ModulePlotFunctions
         br = areaBrush(col, atyp, pen, im)
         If br Is Nothing Then
             br = New SolidBrush(pen.Color)
-            If pubLanguage = 1 Then MsgBox("Fläche: type nicht definiert!", MsgBoxStyle.Critical, "PlotArea") Else MsgBox("Area: type not defined!", MsgBoxStyle.Critical, "PlotArea")
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Fläche: type nicht definiert!", MsgBoxStyle.Critical, "PlotArea") Else MsgBox("Area: type not defined!", MsgBoxStyle.Critical, "PlotArea")
         End If
 
         objgr.FillPolygon(br, pts)

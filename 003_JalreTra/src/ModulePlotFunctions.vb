@@ -297,7 +297,7 @@ errExit:
         Else
             ' pubLanguage 1 selects German texts, and every other value selects English. The same
             ' rule applies to all messages in this module.
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Projektions-Code nicht bekannt!", MsgBoxStyle.Exclamation, "Karten-Projektion")
             Else
                 MsgBox("Projection Code not known!", MsgBoxStyle.Exclamation, "Map Projection")
@@ -673,7 +673,7 @@ errExit:
                 ' This covers 21 to 30, multiples of ten, 90 to 100 and values above 199. A
                 ' fallback circle is drawn and then a message is shown for every such point.
                 objgr.FillEllipse(brush, CInt(u - psize / 2), CInt(v - psize / 2), psize, psize)
-                If pubLanguage = 1 Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PlotPoint") Else MsgBox("Point: size not defined!", MsgBoxStyle.Critical, "PlotPoint")
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PlotPoint") Else MsgBox("Point: size not defined!", MsgBoxStyle.Critical, "PlotPoint")
             End If
         End If
 
@@ -759,7 +759,7 @@ exitPlotPoint:
                 pen.Width = 9
             Else
                 pen.Width = 1
-                If pubLanguage = 1 Then MsgBox("Linie: type nicht definiert!", MsgBoxStyle.Critical, "PlotLine") Else MsgBox("Line: type not defined!", MsgBoxStyle.Critical, "PlotLine")
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Linie: type nicht definiert!", MsgBoxStyle.Critical, "PlotLine") Else MsgBox("Line: type not defined!", MsgBoxStyle.Critical, "PlotLine")
             End If
         End If
 
@@ -1066,7 +1066,7 @@ exitPlotText:
                 bmp.Dispose()
                 mx.Dispose()
             Else
-                If pubLanguage = 1 Then MsgBox("Punkt/Icon: size nicht definiert!", MsgBoxStyle.Critical, "PlotPointIcon") Else MsgBox("Point/Icon: size not defined!", MsgBoxStyle.Critical, "PlotPointIcon")
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Punkt/Icon: size nicht definiert!", MsgBoxStyle.Critical, "PlotPointIcon") Else MsgBox("Point/Icon: size not defined!", MsgBoxStyle.Critical, "PlotPointIcon")
             End If
         End If
 
@@ -1749,7 +1749,7 @@ errExit:
             doc.Save(fname)
             System.Diagnostics.Process.Start(fname)
         Catch
-            If pubLanguage = 1 Then MsgBox("PDF-Dokument konnte nicht erstellt werden. Dokument möglicherweise durch andere Anwendung geöffnet!", MsgBoxStyle.Exclamation, "Save PDF") Else MsgBox("PDF Document could not be created. Document may be opened by another Application!", MsgBoxStyle.Exclamation, "Save PDF")
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("PDF-Dokument konnte nicht erstellt werden. Dokument möglicherweise durch andere Anwendung geöffnet!", MsgBoxStyle.Exclamation, "Save PDF") Else MsgBox("PDF Document could not be created. Document may be opened by another Application!", MsgBoxStyle.Exclamation, "Save PDF")
         End Try
 
         Return (True)
@@ -1866,7 +1866,7 @@ errExit:
                 brush = New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(rgbCol.red, rgbCol.grn, rgbCol.blu))
                 gfx.DrawEllipse(pen, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
                 gfx.DrawEllipse(brush, CInt(u - psize ^ 1.25 / 2 / factor), CInt(v - psize ^ 1.25 / 2 / factor), psize ^ 1.25 / factor, psize ^ 1.25 / factor)
-                If pubLanguage = 1 Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PrintPoint") _
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PrintPoint") _
                 Else MsgBox("Point: size not defined!", MsgBoxStyle.Critical, "PrintPoint")
             End If
         End If
@@ -1954,7 +1954,7 @@ exitPrintPoint:
                 pen.Width = 9 / factor
             Else
                 pen.Width = 1 / factor
-                If pubLanguage = 1 Then MsgBox("Linie: type nicht definiert!", MsgBoxStyle.Critical, "PrintLine_") _
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Linie: type nicht definiert!", MsgBoxStyle.Critical, "PrintLine_") _
                 Else MsgBox("Line: type not defined!", MsgBoxStyle.Critical, "PrintLine_")
             End If
         End If
@@ -2192,7 +2192,7 @@ exitPrintText:
                 gfx.TranslateTransform(-u, -v)
 
             Else
-                If pubLanguage = 1 Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PrintPoint") Else MsgBox("Point: size not defined!", MsgBoxStyle.Critical, "PrintPoint")
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PrintPoint") Else MsgBox("Point: size not defined!", MsgBoxStyle.Critical, "PrintPoint")
             End If
         End If
 

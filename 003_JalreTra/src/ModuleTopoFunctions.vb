@@ -53,7 +53,7 @@ Module ModuleTopoFunctions
         ok = False
 
         If (getActiveLines(0) = 0 And getActiveAreas(0) = 0) Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 MsgBox("Zur Erstellung von Topologien sind Linien und/oder Flächen notwendig! Topologie kann nicht erstellt werden!", MsgBoxStyle.Exclamation, "Vorbedingung")
                 stext = "teilweise"
             Else
@@ -64,7 +64,7 @@ Module ModuleTopoFunctions
         Else
             stext = ""
             If getActivePoints(0) = 0 Or getActiveLines(0) = 0 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Warnung: Für Routing sind Punkte und Linien notwendig! Topologie wird unvollständig erstellt!", MsgBoxStyle.Exclamation, "Vorbedingung")
                     stext = "teilweise"
                 Else
@@ -75,7 +75,7 @@ Module ModuleTopoFunctions
 
             stext = ""
             If getActiveAreas(0) = 0 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Warnung: Für flächenhafte Analysen sind Flächen notwendig! Topologie wird unvollständig erstellt!", MsgBoxStyle.Exclamation, "Vorbedingung")
                     stext = "teilweise"
                 Else
@@ -104,7 +104,7 @@ Module ModuleTopoFunctions
             ' If a duplicate exists, no topology list is rebuilt and the function returns False,
             ' so lists from an earlier run stay as they were.
             If point2 <> 0 Then
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Punkte und Linien dürfen nicht doppelt sein!" & _
                             ControlChars.CrLf & _
                             " Datensatz bereinigen oder mittels der Option 'Soll eine Identitätsprüfung durchgeführt werden' mit 'JA' einlesen!", _
@@ -316,7 +316,7 @@ Module ModuleTopoFunctions
                 ' The flag is set only on this path, that is, when no duplicate points were found.
                 pubTopoCreated = True
 
-                If pubLanguage = 1 Then
+                If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Topologien " & stext & " erzeugt!" & vbCrLf & _
                            CStr(Result(1)) & " Punkt-Punkt" & vbCrLf & _
                            CStr(Result(2)) & " Punkt-Linie" & vbCrLf & _
@@ -378,7 +378,7 @@ Module ModuleTopoFunctions
                     ' The triangulation is planar, so z is always zero here.
                     pubVertex(nvert).z = 0.0#
                 Else
-                    If pubLanguage = 1 Then
+                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                         MsgBox("Dimensionierung für Dreieckspunkte zu klein!", MsgBoxStyle.Information, "prepareTriang")
 
                     Else
@@ -571,7 +571,7 @@ Module ModuleTopoFunctions
                         pubTriangle(ntrisum).vv2 = vert
                         complete(ntrisum) = False
                     Else
-                        If pubLanguage = 1 Then
+                        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             MsgBox("Dimensionierung für Dreiecke zu klein!", MsgBoxStyle.Exclamation, "Triangulate")
 
                         Else
@@ -1750,7 +1750,7 @@ Module ModuleTopoFunctions
         End If
         'Ausgabe Routing
         If topoAnalyse = 1 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 vlabel1(1) = "Standardstrasse"
                 vlabel1(2) = "Hauptstrasse"
                 vlabel1(3) = "Bundesstrasse"
@@ -1856,7 +1856,7 @@ Module ModuleTopoFunctions
             result.numpoints = Dijkstra.Oi(0)
             'Ausgabe Spreading
         ElseIf topoAnalyse = 2 Then
-            If pubLanguage = 1 Then
+            If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 vlabel1(1) = "Standardstrasse"
                 vlabel1(2) = "Hauptstrasse"
                 vlabel1(3) = "Bundesstrasse"
@@ -2044,7 +2044,7 @@ Module ModuleTopoFunctions
             result.numpoints = 0
         End If
 
-        If pubLanguage = 1 Then
+        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox(datei & " wurde erzeugt!", _
                                 MsgBoxStyle.Information, "Topologische Analyse")
         Else

@@ -82,7 +82,7 @@ Public Class VermausTests
         Dim points = pubCountPoint
         Start2D(frm)
 
-        Dim finished = If(pubLanguage = 1, "Ausgleichung beendet,", "Adjustment finished,")
+        Dim finished = If(pubLanguage = eLanguage.LANGUAGE_GERMAN, "Ausgleichung beendet,", "Adjustment finished,")
         StringAssert.StartsWith(finished, frm.RichTextBoxStatus.Text)
         StringAssert.Contains("Iteration(s)", frm.RichTextBoxStatus.Text)
         StringAssert.Contains("s0 = ", frm.RichTextBoxStatus.Text)
@@ -123,7 +123,7 @@ Public Class VermausTests
         File.WriteAllText(Path.Combine(dir, "net1d.kin"), File.ReadAllText(Path.Combine(dir, "net1d.kin")).Replace(" 1" & vbCr, " 0" & vbCr))
         File.WriteAllText(Path.Combine(dir, "net1d.min"), "hu 10 11 1.234 1 500" & vbCrLf & "hu 11 12 0.800 1 400" & vbCrLf)
         frm.ButtonStart.PerformClick()
-        StringAssert.Contains(If(pubLanguage = 1, "Datum fehlt", "datum missing"), frm.RichTextBoxStatus.Text)
+        StringAssert.Contains(If(pubLanguage = eLanguage.LANGUAGE_GERMAN, "Datum fehlt", "datum missing"), frm.RichTextBoxStatus.Text)
         frm.Close()
     End Sub
 

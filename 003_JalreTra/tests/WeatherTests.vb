@@ -68,7 +68,7 @@ Public Class WeatherTests
         ' The base map: coastlines and boundary lines are polylines of 70 and 19 segments.
         Assert.GreaterOrEqual(pubCountLine, 89)
 
-        Dim failed = If(pubLanguage = 1, "Herunterladen von ", "Download of ") & url & "/data/observations/metar/decoded/EHAM.TXT"
+        Dim failed = If(pubLanguage = eLanguage.LANGUAGE_GERMAN, "Herunterladen von ", "Download of ") & url & "/data/observations/metar/decoded/EHAM.TXT"
         Assert.IsNotNull(LastMessage(failed))
         Assert.IsNull(Airport(1))
         Assert.AreEqual("AirportWeather", pubLayer(pubCountLayer))
@@ -106,7 +106,7 @@ Public Class WeatherTests
 
         Assert.IsTrue(getWeatherData(2))
 
-        Dim unread = If(pubLanguage = 1, "Position in Datei ", "Position in File ") & url & "/data/observations/metar/decoded/XXXX.TXT"
+        Dim unread = If(pubLanguage = eLanguage.LANGUAGE_GERMAN, "Position in Datei ", "Position in File ") & url & "/data/observations/metar/decoded/XXXX.TXT"
         Assert.IsNotNull(LastMessage(unread))
         Assert.IsNull(Airport(1))
         Assert.AreEqual(-(77 + 6 / 60), Airport(2).x, 0.000001)
