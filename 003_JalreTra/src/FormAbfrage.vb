@@ -15,13 +15,13 @@ Public Class FormAbfrage
 
         ' Load reads the global mode, so it must already be set before the window is shown. Any
         ' value other than 1 or 2 leaves the title and all controls unchanged.
-        If pubActiveQuery = 1 Then
+        If pubActiveQuery = enumQUERYTYPE.QUERYgeom Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "geometrische Abfrage"
             Else
                 Me.Text = "geometric Query"
             End If
-        ElseIf pubActiveQuery = 2 Then
+        ElseIf pubActiveQuery = enumQUERYTYPE.QUERYattr Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "attributive Abfrage"
             Else
@@ -38,7 +38,7 @@ Public Class FormAbfrage
             ComboBoxClass.Items.Add(pubDataSchema(i).name)
         Next i
 
-        If pubActiveQuery = 1 Then
+        If pubActiveQuery = enumQUERYTYPE.QUERYgeom Then
             ComboBoxAttrName.Visible = False
             ComboBoxOperator.Visible = False
             TextBoxAttrValue.Visible = False
@@ -47,7 +47,7 @@ Public Class FormAbfrage
             ComboBoxOperator2.Visible = False
             TextBoxAttrValue2.Visible = False
             LabelStaticAnd.Visible = True
-        ElseIf pubActiveQuery = 2 Then
+        ElseIf pubActiveQuery = enumQUERYTYPE.QUERYattr Then
             TextBoxXmin.Visible = False
             LabelStaticX.Visible = False
             TextBoxXmax.Visible = False
@@ -149,7 +149,7 @@ Public Class FormAbfrage
         Dim nfound As Long
         Dim p1, p2 As mgisPOINTXY
 
-        If pubActiveQuery = 1 Then
+        If pubActiveQuery = enumQUERYTYPE.QUERYgeom Then
 
             If ComboBoxAttrNameSel.SelectedIndex = -1 Or ComboBoxClass.SelectedIndex = -1 Or TextBoxXmin.Text = "" _
                     Or TextBoxYmin.Text = "" Or TextBoxXmax.Text = "" Or TextBoxYmax.Text = "" Then
@@ -157,7 +157,7 @@ Public Class FormAbfrage
                 MsgBox("Please enter all input values!", vbInformation, "Query")
                 Exit Sub
             End If
-        ElseIf pubActiveQuery = 2 Then
+        ElseIf pubActiveQuery = enumQUERYTYPE.QUERYattr Then
             If ComboBoxAttrNameSel.SelectedIndex = -1 Or ComboBoxClass.SelectedIndex = -1 Or ComboBoxAttrName.SelectedIndex = -1 _
                     Or ComboBoxOperator.SelectedIndex = -1 Or TextBoxAttrValue.Text = "" Then
 
@@ -177,7 +177,7 @@ Public Class FormAbfrage
         End If
 
         unselect(0)
-        If pubActiveQuery = 1 Then
+        If pubActiveQuery = enumQUERYTYPE.QUERYgeom Then
             selAttr = ComboBoxAttrNameSel.SelectedIndex
             classIndex = ComboBoxClass.SelectedIndex
             ' Val reads only the leading number with "." as the decimal point, whatever the
@@ -189,7 +189,7 @@ Public Class FormAbfrage
             unselect(0)
             nfound = queryGeometry(selAttr, classIndex, p1, p2, True)
             LabelAnzahl.Text = nfound
-        ElseIf pubActiveQuery = 2 Then
+        ElseIf pubActiveQuery = enumQUERYTYPE.QUERYattr Then
             selAttr = ComboBoxAttrNameSel.SelectedIndex
             classIndex = ComboBoxClass.SelectedIndex
             attrId1 = ComboBoxAttrName.SelectedIndex

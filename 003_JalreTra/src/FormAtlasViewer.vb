@@ -151,7 +151,7 @@ Public Class FormAtlasViewer
     End Sub
 
     Private Sub ButtonOpenQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOpenQuery.Click
-        pubActiveQuery = 2
+        pubActiveQuery = enumQUERYTYPE.QUERYattr
         ' Each click replaces the query window with a new one, so settings made in the previous
         ' window are lost.
         frmquery = Nothing

@@ -15,8 +15,8 @@ Partial Public Class FormAusgleichung
         Dim unitName As String = ""
         ' Units 1 and 2 give metres and 3 gives feet. Any other value leaves the name empty, so
         ' the metric list shows only the bare prefixes.
-        If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then unitName = "m"
-        If pubCRSMainUnit = 3 Then unitName = "ft"
+        If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg Then unitName = "m"
+        If pubCRSMainUnit = enumCRSunit.CRSfeet Then unitName = "ft"
 
         'Netzart
         ComboBoxNetzart.Items.Clear()

@@ -306,8 +306,8 @@ End Sub
 
 Private Sub ButtonPickPoint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPickPoint.Click
 
-    pubActiveData = 0 'False: reserved for UserInput in all Forms Data-Functions
-    pubActiveVK = 41
+    pubActiveData = enumDATA.AttrOff 'False: reserved for UserInput in all Forms Data-Functions
+    pubActiveVK = enumVK.NetworkAdjustment
 
 End Sub
 

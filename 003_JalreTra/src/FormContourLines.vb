@@ -8,10 +8,10 @@ Public Class FormContourLines
 
         ' Unit codes 1 and 2 are labelled as metres and 3 as feet; any other code keeps the
         ' designer text. Only the labels change, so the chosen numbers are passed on as they are.
-        If (pubCRSMainUnit = 2 Or pubCRSMainUnit = 1) Then
+        If (pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg) Then
             LabelStaticIntervall.Text = "Intervall in [m]"
             If (pubLanguage = ModuleGlobal.eLanguage.LANGUAGE_GERMAN) Then LabelStaticRaster.Text = "Raster-Auflösung in [m]" Else LabelStaticRaster.Text = "Raster Resolutiong in [m]"
-        ElseIf (pubCRSMainUnit = 3) Then
+        ElseIf (pubCRSMainUnit = enumCRSunit.CRSfeet) Then
             LabelStaticIntervall.Text = "Intervall in [ft]"
             If (pubLanguage = ModuleGlobal.eLanguage.LANGUAGE_GERMAN) Then LabelStaticRaster.Text = "Raster-Auflösung in [ft]" Else LabelStaticRaster.Text = "Raster Resolution in [ft]"
         End If

@@ -167,7 +167,7 @@ Partial Public Class FormJalreTra
         '-
 
         ' Setzen Umgebung für aktives Datenset (absoluter Neustart)
-        pubActiveData = 0
+        pubActiveData = enumDATA.AttrOff
 
         pubCountSchema = 0
         pubCountText = 0
@@ -210,11 +210,11 @@ Partial Public Class FormJalreTra
 
         pubDigiKeyInput = False 'Tastatur-Digitalisierung ausgeschaltet 
         ButtonTextInput.BackColor = Color.Orange
-        pubActiveDigitzer = 0   'Editierwerkzeug: Digitizer
+        pubActiveDigitzer = enumDIGITIZER.Off   'Editierwerkzeug: Digitizer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveGeoEdit = 0    'Editierwerkzeug: Abgrenzung Geometrie
+        pubActiveGeoEdit = enumEDITgeo.EditOff    'Editierwerkzeug: Abgrenzung Geometrie
         initZoom(0)
-        pubZoomState = 0        'Plot-Ausschnitt wird NICHT vergrößert oder verkleinert 
+        pubZoomState = enumZOOM.ZoomOff        'Plot-Ausschnitt wird NICHT vergrößert oder verkleinert 
         pubZoomDepth = 1        'Plot-Ausschnitt gleich Mass-Bereich 
         initColor(0)
 
@@ -240,7 +240,7 @@ Partial Public Class FormJalreTra
         For count = 1 To 4
             ComboBoxLineType.Items.Add(pubLinTyp(count))
         Next
-        pubActiveLinTyp = 1               'aktueller Linientyp = durchgezogen 
+        pubActiveLinTyp = enumLINTYP.solid               'aktueller Linientyp = durchgezogen 
         ' Line types 1 to 4 fill the box from index 0, so line type 1 is index 0.
         ComboBoxLineType.SelectedIndex = pubActiveLinTyp - 1
 
@@ -251,7 +251,7 @@ Partial Public Class FormJalreTra
         For count = 0 To 6
             ComboBoxAreaHatch.Items.Add(pubAreaHatch(count))
         Next
-        pubActiveAreaHatch = 0       'Area-Schraffur gefüllt = 0
+        pubActiveAreaHatch = enumAREAHATCH.noHatchSolid       'Area-Schraffur gefüllt = 0
         ' Unlike the other boxes, hatches start at 0, so the hatch number is the index itself.
         ComboBoxAreaHatch.SelectedIndex = pubActiveAreaHatch
         initTextAlignments(0)
@@ -282,25 +282,25 @@ Partial Public Class FormJalreTra
         initTopoAnalayse(0)
         initTopoRelation(0)
         pubTopoCreated = False
-        pubActiveTopo = 0                                'Nur erster Punkt ist Pflichtpunkt 
+        pubActiveTopo = enumTOPO.TOPOOff                                'Nur erster Punkt ist Pflichtpunkt 
         initQueryComp(0)
         initQueryCombine(0)
-        pubActiveQuery = 0                               'Erste Phase: Query-Kriterium eingeben 
+        pubActiveQuery = enumQUERYTYPE.QUERYoff                               'Erste Phase: Query-Kriterium eingeben 
         initCRStyp(0)   ' Typen-Box befüllen
         initCRSdatum(0)    ' Datum-Box befüllen
         initCRSproj(0)  ' Projektion-Box befüllen
         initCRSunit(0)   ' Einheiten-Box befüllen
         initEPSGcodes(0) ' EPSG-Codes für welt.GIS bereitstellen
-        pubCRSMainTyp = 2       ' Standardeinstellung: geogr. Koordinaten
-        pubCRSInOutTyp = 2      ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
+        pubCRSMainTyp = enumCRStyp.CRStGeographic       ' Standardeinstellung: geogr. Koordinaten
+        pubCRSInOutTyp = enumCRStyp.CRStGeographic      ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
         pubCRSMainL0 = 0        ' Standard Meridian Umrechnung ellips. Koordinaten
         pubCRSInOutL0 = 0       ' Standardmäßig gleiches Datum ein- wie auslesen
-        pubCRSMainDatum = 1     ' Standardeinstellung: WGS84
-        pubCRSInOutDatum = 1    ' Standardmäßig gleiches Datum ein- wie auslesen
+        pubCRSMainDatum = enumCRSdatum.CRSwgs84     ' Standardeinstellung: WGS84
+        pubCRSInOutDatum = enumCRSdatum.CRSwgs84    ' Standardmäßig gleiches Datum ein- wie auslesen
         pubCRSMainProj = 1      ' Standardeinstellung: WGS84-Geodätisch, Kugelkoord.
         pubCRSInOutProj = 1     ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
-        pubCRSMainUnit = 1      ' Standardeinstellung: radiant in WGS84-Kugelkoord. (geogr.) 
-        pubCRSInOutUnit = 1     ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
+        pubCRSMainUnit = enumCRSunit.CRSdeg      ' Standardeinstellung: radiant in WGS84-Kugelkoord. (geogr.) 
+        pubCRSInOutUnit = enumCRSunit.CRSdeg     ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
         ' Refernzsystem-Infos aus Arry ausgeben und am Label anzeigen
         LabelCStypeText.Text = pubCRStyp(pubCRSMainTyp)
         LabelCSdatumText.Text = pubCRSdatum(pubCRSMainDatum)
@@ -482,7 +482,7 @@ Partial Public Class FormJalreTra
             initText(0)
             initData(0)
             initSchema(0)
-            pubActiveDigitzer = 0      'Editierwerkzeug: Digitizer 
+            pubActiveDigitzer = enumDIGITIZER.Off      'Editierwerkzeug: Digitizer 
             ' Setting SelectedIndex to 0 selects the first digitizer entry, in step with
             ' pubActiveDigitzer.
             ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
@@ -491,23 +491,23 @@ Partial Public Class FormJalreTra
             ComboBoxColor.SelectedIndex = pubActiveColor - 1
             pubActivePSize = 3          'aktuelle Strichstärke = 3 
             ComboBoxPSize.SelectedIndex = pubActivePSize - 1
-            pubActiveLinTyp = 1         'aktueller Linientyp = durchgezogen 
+            pubActiveLinTyp = enumLINTYP.solid         'aktueller Linientyp = durchgezogen 
             ComboBoxLineType.SelectedIndex = pubActiveLinTyp - 1
             pubGetActiveML = True       'bei Mehrfachlinien: Gesamtlinie editieren
-            pubActiveAreaHatch = 0       'Area-Schraffur gefüllt 
+            pubActiveAreaHatch = enumAREAHATCH.noHatchSolid       'Area-Schraffur gefüllt 
             ComboBoxAreaHatch.SelectedIndex = pubActiveAreaHatch
             pubActiveLayer = 1          'Aktive Ebene = 1 
             pubActiveClass = 0          'Noch kein Datensatz als aktiv gewählt
-            pubCRSMainTyp = 2       ' Standardeinstellung: geogr. Koordinaten
-            pubCRSInOutTyp = 2      ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
+            pubCRSMainTyp = enumCRStyp.CRStGeographic       ' Standardeinstellung: geogr. Koordinaten
+            pubCRSInOutTyp = enumCRStyp.CRStGeographic      ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
             pubCRSMainL0 = 0        ' Standard Meridian Umrechnung ellips. Koordinaten
             pubCRSInOutL0 = 0       ' Standardmäßig gleiches Datum ein- wie auslesen
-            pubCRSMainDatum = 1     ' Standardeinstellung: WGS84
-            pubCRSInOutDatum = 1    ' Standardmäßig gleiches Datum ein- wie auslesen
+            pubCRSMainDatum = enumCRSdatum.CRSwgs84     ' Standardeinstellung: WGS84
+            pubCRSInOutDatum = enumCRSdatum.CRSwgs84    ' Standardmäßig gleiches Datum ein- wie auslesen
             pubCRSMainProj = 1      ' Standardeinstellung: WGS84-Geodätisch, Kugelkoord.
             pubCRSInOutProj = 1     ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
-            pubCRSMainUnit = 1      ' Standardeinstellung: radiant in WGS84-Kugelkoord. (geogr.) 
-            pubCRSInOutUnit = 1     ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
+            pubCRSMainUnit = enumCRSunit.CRSdeg      ' Standardeinstellung: radiant in WGS84-Kugelkoord. (geogr.) 
+            pubCRSInOutUnit = enumCRSunit.CRSdeg     ' Standardmäßig gleiches Referenzsystem ein- wie auslesen
             ' Massstab auf gesamte Erde, umzeichnen 
             pubMAT.xmin = -180
             pubMAT.xmax = 180

@@ -499,7 +499,7 @@ Partial Public Class FormJalreTra
             End If
         Next z
         s = s & "   "
-        If pubCRSMainTyp = 2 Then
+        If pubCRSMainTyp = enumCRStyp.CRStGeographic Then
             vIntOpt = 0
             ' For this CRS type only projections 1, 11-15, 21-24 and 31-34 end the loop. Any other
             ' number, including 0 from non-numeric text, asks again. An empty answer leaves
@@ -730,12 +730,12 @@ Partial Public Class FormJalreTra
         ' Before the limits form opens for a subset, the digitizer and the active data, topo and
         ' VK selections are reset to 0. Zoom state 5 is then set so that subset mode is shown in
         ' the tool label.
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        pubActiveData = 0
-        pubActiveTopo = 0
-        pubActiveVK = 0
-        pubZoomState = 5
+        pubActiveData = enumDATA.AttrOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveVK = enumVK.VKoff
+        pubZoomState = enumZOOM.ZoomSet
         LabelToolFunction.Text = pubZoom(pubZoomState)
 
         ' A new FormLimiten replaces the previous reference each time, and it is shown modeless.
@@ -753,14 +753,14 @@ Partial Public Class FormJalreTra
         ' by pushActiveTask is not used.
         vOption = pushActiveTask(0)
 
-        pubZoomState = 1
+        pubZoomState = enumZOOM.ZoomIn
         LabelToolFunction.Text = pubZoom(pubZoomState)
 
     End Sub
 
     Private Sub ZoomOutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutToolStripMenuItem.Click
 
-        pubZoomState = 2
+        pubZoomState = enumZOOM.ZoomOut
         ' The backup must be taken before any pubMAT field changes, since the new limits below are
         ' derived from it.
         pubMATbackup.xmin = pubMAT.xmin
@@ -790,7 +790,7 @@ Partial Public Class FormJalreTra
 
         ' State 2 is held only while the redraw runs. The handler leaves the zoom state at 0,
         ' unlike zoom in, which leaves its state armed.
-        pubZoomState = 0
+        pubZoomState = enumZOOM.ZoomOff
 
     End Sub
 
@@ -800,7 +800,7 @@ Partial Public Class FormJalreTra
         vOption = pushActiveTask(0)
 
         ' State 4 is only armed here, and the view is not changed by this handler.
-        pubZoomState = 4
+        pubZoomState = enumZOOM.ZoomLoc
         LabelToolFunction.Text = pubZoom(pubZoomState)
 
     End Sub

@@ -10,18 +10,18 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Echtzeit-Zoom
         '
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ' Setting SelectedIndex raises SelectedIndexChanged when the index actually changes, so
         ' any handler on the combo box runs at this point.
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         '
-        pubActiveData = 0
-        pubActiveQuery = 0
-        pubActiveTopo = 0
-        pubActiveVK = 0
+        pubActiveData = enumDATA.AttrOff
+        pubActiveQuery = enumQUERYTYPE.QUERYoff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveVK = enumVK.VKoff
         '
-        pubZoomState = 3
+        pubZoomState = enumZOOM.ZoomTo
         LabelToolFunction.Text = pubZoom(pubZoomState)
         '
         frmlimits = Nothing
@@ -38,7 +38,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Pan
         '
         Dim i As Integer = pushActiveTask(0)
-        pubZoomState = 6   'Pan
+        pubZoomState = enumZOOM.Pan   'Pan
         ' pubFirst is set to True on every pan activation, whatever its earlier value.
         pubFirst = True
         LabelToolFunction.Text = pubZoom(pubZoomState)
@@ -205,15 +205,15 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Text-Farbe Einzelobjekt
         '
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         '
-        pubZoomState = 0
-        pubActiveTopo = 0
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
         ' The single-object text edits use pubActiveData codes 5 to 10, which also index
         ' pubDataEdit for the label. The digitizer, zoom and topo modes are set to 0 first, so a
         ' click goes only to the data edit.
-        pubActiveData = 6  'Text-Farbe geometrisch
+        pubActiveData = enumDATA.TextColor  'Text-Farbe geometrisch
         pubShowAnchors = True
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
 
@@ -238,12 +238,12 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Text-Groesse Einzelobjekt
         '
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         '
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveData = 7  'Text-Groesse geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveData = enumDATA.TextSize  'Text-Groesse geometrisch
         pubShowAnchors = True
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
 
@@ -254,12 +254,12 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Text-Layer Einzelobjekt
         '
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         '
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveData = 8  'Text-Layer geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveData = enumDATA.TextLayer  'Text-Layer geometrisch
         pubShowAnchors = True
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
 
@@ -328,12 +328,12 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Text-Align Einzelobjekt
         '
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         '
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveData = 9  'Text-Align geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveData = enumDATA.TextAlign  'Text-Align geometrisch
         pubShowAnchors = True
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
 
@@ -379,12 +379,12 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Text-Winkel Einzelobjekt
         '
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         '
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveData = 10  'Text-Winkel geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveData = enumDATA.TextOrient  'Text-Winkel geometrisch
         pubShowAnchors = True
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
 
@@ -417,12 +417,12 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Aendere Koordinaten Text
         '
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         '
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveData = 5  'Aendern Text
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveData = enumDATA.TextChange  'Aendern Text
         pubShowAnchors = True
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
 
@@ -433,10 +433,10 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Loesche Texte
         '
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveDigitzer = 7
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveDigitzer = enumDIGITIZER.Delete
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         ' After the combo box: choosing its tool 7 (delete element) clears pubDeleteText.
         pubDeleteText = True
@@ -499,11 +499,11 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Lage Punkte
         '
-        pubActiveData = 0   'geometrisch
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = 0
-        pubActiveGeoEdit = 1
+        pubActiveData = enumDATA.AttrOff   'geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveVK = enumVK.VKoff
+        pubActiveGeoEdit = enumEDITgeo.PointLOC
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte Punkt anklicken.", MsgBoxStyle.Information, "Punkt-Lage")
         Else
@@ -517,11 +517,11 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Chaikin Plus
         '
-        pubActiveData = 0   'geometrisch
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = 0
-        pubActiveGeoEdit = 2
+        pubActiveData = enumDATA.AttrOff   'geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveVK = enumVK.VKoff
+        pubActiveGeoEdit = enumEDITgeo.LineLODplus
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte PolyLinie anklicken.", MsgBoxStyle.Information, "Chaikin-plus")
         Else
@@ -535,11 +535,11 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Chaikin Minus
         '
-        pubActiveData = 0   'geometrisch
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = 0
-        pubActiveGeoEdit = 3
+        pubActiveData = enumDATA.AttrOff   'geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveVK = enumVK.VKoff
+        pubActiveGeoEdit = enumEDITgeo.LineLODminus
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' The message tells the user that attributes of the clicked polyline are not copied to
             ' the result.
@@ -555,11 +555,11 @@ Partial Public Class FormJalreTra
         '
         ' Aktion: Douglas-Peucker
         '
-        pubActiveData = 0   'geometrisch
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = 0
-        pubActiveGeoEdit = 4
+        pubActiveData = enumDATA.AttrOff   'geometrisch
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveVK = enumVK.VKoff
+        pubActiveGeoEdit = enumEDITgeo.LineDougPeu
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             MsgBox("Bitte PolyLinie anklicken. Vorhandene Attribute werden nicht übertragen!", MsgBoxStyle.Information, "Chaikin-minus")
         Else
@@ -574,7 +574,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Distanz
         '
         Dim i As Integer = pushActiveTask(0)
-        pubActiveDigitzer = 8
+        pubActiveDigitzer = enumDIGITIZER.MeasDistance
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
 
     End Sub
@@ -585,7 +585,7 @@ Partial Public Class FormJalreTra
         ' Aktion: Flächemaß
         '
         Dim i As Integer = pushActiveTask(0)
-        pubActiveDigitzer = 9
+        pubActiveDigitzer = enumDIGITIZER.MeasArea
         ' The area point count is reset to 0, so points from an earlier area measurement are not
         ' included.
         pubDigArea = True
@@ -666,7 +666,7 @@ Partial Public Class FormJalreTra
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 
-        pubActiveData = 1
+        pubActiveData = enumDATA.AttrNew
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
     End Sub
 
@@ -674,7 +674,7 @@ Partial Public Class FormJalreTra
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 
-        pubActiveData = 3
+        pubActiveData = enumDATA.AttrDelete
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
     End Sub
 
@@ -726,11 +726,11 @@ Partial Public Class FormJalreTra
     ''' MouseEnter.
     ''' </summary>
     Private Sub openTopoAnalyse(ByVal mode As Integer)
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveVK = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveVK = enumVK.VKoff
         pubActiveTopo = mode
         ' No result is drawn until this analysis has run.
         pubTopoDone = False

@@ -15,14 +15,14 @@ Partial Public Class FormJalreTra
     Private Sub ContourLinesCalcToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLinesCalcToolStripMenuItem.Click
         ' activate Height Contour Lines Dialogue
         ' activate Digitizer Tool
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         ' deactivate all data access
-        pubActiveData = 0
-        pubZoomState = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
         ' activate the topo scale
-        pubActiveTopo = 0
+        pubActiveTopo = enumTOPO.TOPOOff
         ' Call Initiation of Contour Lines Form
         frmcontlin = Nothing
         frmcontlin = New FormContourLines()
@@ -35,16 +35,16 @@ Partial Public Class FormJalreTra
     Private Sub ContourLevelsCalcToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLevelsCalcToolStripMenuItem.Click
         ' activate Height Contour Calculation Dialogue
         ' activate Digitizer Tool
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ' Every tool opener first resets the map state: digitizer 0, no data access, no zoom, and
         ' topo 0. The new tool form then starts from a known state.
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         ' deactivate all data access
-        pubActiveData = 0
-        pubZoomState = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
         ' activate the topo scale
-        pubActiveTopo = 0
+        pubActiveTopo = enumTOPO.TOPOOff
         ' Call Initiation of Contour Calculation Form
         frmcontour = Nothing
         ' A new form instance is created on each menu click rather than the previous one being
@@ -60,14 +60,14 @@ Partial Public Class FormJalreTra
     Private Sub HeightProfileCalcToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HeightProfileCalcToolStripMenuItem.Click
         ' activate Height Profile Calculation Dialogue
         ' activate Digitizer Tool
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         ' deactivate all data access
-        pubActiveData = 0
-        pubZoomState = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
         ' activate the topo scale
-        pubActiveTopo = 0
+        pubActiveTopo = enumTOPO.TOPOOff
         ' Call Initiation of Height Profile Calculation Form
         frmprofile = Nothing
         frmprofile = New FormProfile()
@@ -82,12 +82,12 @@ Partial Public Class FormJalreTra
     ''' forms; its Tag gives pubActiveVK again whenever the mouse enters it.
     ''' </summary>
     Private Sub openSurveying(ByVal frm As Form, ByVal mode As Integer)
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
         pubActiveVK = mode
         frm.Tag = mode
         setLanguage(0)
@@ -184,14 +184,14 @@ Partial Public Class FormJalreTra
     Private Sub IconManagerToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles IconManagerToolStripMenuItem.Click
         ' activate Icon Management Dialogue
         ' activate Digitizer Tool
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         ' deactivate all data access
-        pubActiveData = 0
-        pubZoomState = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
         ' activate the topo scale
-        pubActiveTopo = 0
+        pubActiveTopo = enumTOPO.TOPOOff
         ' Call Initiation of Icon Management Form
         frmiconman = Nothing
         frmiconman = New FormIconManager()
@@ -236,14 +236,14 @@ Partial Public Class FormJalreTra
     Private Sub StyleEditorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StyleEditorToolStripMenuItem.Click
         ' activate Style Editor Form
         ' activate Digitizer Tool
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         ' deactivate all data access
-        pubActiveData = 0
-        pubZoomState = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
         ' activate the topo scale
-        pubActiveTopo = 0
+        pubActiveTopo = enumTOPO.TOPOOff
         ' Call Initiation of Style Editor Form
         frmstyleedit = Nothing
         frmstyleedit = New FormStyleEditor()
@@ -255,14 +255,14 @@ Partial Public Class FormJalreTra
     Private Sub AtlasViewerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AtlasViewerToolStripMenuItem.Click
         ' Lade Atlasdaten
         ' activate Digitizer Tool
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         ' deactivate all data access
-        pubActiveData = 0
-        pubZoomState = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
         ' activate the topo scale
-        pubActiveTopo = 0
+        pubActiveTopo = enumTOPO.TOPOOff
         ' Call Initiation of Atlas Viewer Form
         frmatlasview = Nothing
         frmatlasview = New FormAtlasViewer()

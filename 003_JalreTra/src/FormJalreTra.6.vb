@@ -295,11 +295,11 @@ Partial Public Class FormJalreTra
 
     Private Sub ComboBoxDigitizer_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxDigitizer.SelectedIndexChanged
         ' indizieren der gewählten Funktion in der Liste ----------------------------------------
-        pubActiveData = 0
-        pubActiveQuery = 0
-        pubZoomState = 0
-        pubActiveTopo = 0
-        pubActiveVK = 0
+        pubActiveData = enumDATA.AttrOff
+        pubActiveQuery = enumQUERYTYPE.QUERYoff
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveTopo = enumTOPO.TOPOOff
+        pubActiveVK = enumVK.VKoff
         ' Choosing a digitizer function switches off data edit, query, zoom, topology and traverse
         ' modes, so only one tool is active at a time.
         pubActiveDigitzer = ComboBoxDigitizer.SelectedIndex
@@ -312,23 +312,23 @@ Partial Public Class FormJalreTra
             ' pubFirst marks the first pass of the chosen function. Functions 3, 5 and 9 also set
             ' pubDigArea and restart pubDigAreaCount at 0. Case 6 needs no preset, and case 7 only
             ' clears pubDeleteText.
-            Case 2
+            Case enumDIGITIZER.Line
                 pubFirst = True
-            Case 3
+            Case enumDIGITIZER.Polyline
                 pubFirst = True
                 pubDigArea = True
                 pubDigAreaCount = 0
-            Case 4
+            Case enumDIGITIZER.Rectangle
                 pubFirst = True
-            Case 5
+            Case enumDIGITIZER.Area
                 pubDigArea = True
                 pubDigAreaCount = 0
-            Case 6
-            Case 7
+            Case enumDIGITIZER.Text
+            Case enumDIGITIZER.Delete
                 pubDeleteText = False
-            Case 8
+            Case enumDIGITIZER.MeasDistance
                 pubFirst = True
-            Case 9
+            Case enumDIGITIZER.MeasArea
                 pubDigArea = True
                 pubDigAreaCount = 0
         End Select
@@ -452,7 +452,7 @@ Partial Public Class FormJalreTra
     Private Sub ButtonAttrQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAttrQuery.Click, QuByAttributeToolStripMenuItem.Click, QuByGeometryToolStripMenuItem.Click
 
         ' aktive Funktionen des Digitizers und des Zooms demaktivieren
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ' Setting SelectedIndex raises ComboBoxDigitizer_SelectedIndexChanged when the index
         ' changes, and that handler resets pubActiveQuery and the other modes to 0. pubActiveQuery
         ' must therefore be set only after this line.
@@ -460,10 +460,10 @@ Partial Public Class FormJalreTra
         LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
 
         ' Deactivate Tool 
-        pubActiveData = 0
-        pubZoomState = 0
-        pubActiveVK = 0
-        pubActiveTopo = 0
+        pubActiveData = enumDATA.AttrOff
+        pubZoomState = enumZOOM.ZoomOff
+        pubActiveVK = enumVK.VKoff
+        pubActiveTopo = enumTOPO.TOPOOff
 
         ' Mark Object modification: 1 query by geometry (Data > Query menu), 2 by attribute
         Dim byGeometry As Boolean = sender Is QuByGeometryToolStripMenuItem
@@ -494,7 +494,7 @@ Partial Public Class FormJalreTra
         Dim x As Integer = pushActiveTask(0)
 
         ' Funktion starten
-        pubActiveDigitzer = 8
+        pubActiveDigitzer = enumDIGITIZER.MeasDistance
         ' Function 8 gets the same preset as case 8 of the digitizer list. The combo box is not
         ' changed, so its handler does not run here.
         pubFirst = True
@@ -507,7 +507,7 @@ Partial Public Class FormJalreTra
         Dim x As Integer = pushActiveTask(0)
 
         ' Funktion starten
-        pubActiveDigitzer = 9
+        pubActiveDigitzer = enumDIGITIZER.MeasArea
         ' Function 9 gets the same preset as case 9 of the digitizer list: area digitizing on and
         ' the count back at 0.
         pubDigArea = True
@@ -524,7 +524,7 @@ Partial Public Class FormJalreTra
         Dim x As Integer = pushActiveTask(0)
 
         ' PARAMETER: starten der ZoomFunktion: PAN = 6, ZOOM IN = 1, ZOOM OUT = 2
-        pubZoomState = 6
+        pubZoomState = enumZOOM.Pan
         pubFirst = True
         LabelToolFunction.Text = pubZoom(pubZoomState)
 
@@ -535,14 +535,14 @@ Partial Public Class FormJalreTra
         Dim x As Integer = pushActiveTask(0)
 
         ' PARAMETER: starten der ZoomFunktion: OFF = 0, ZOOM IN = 1, ZOOM OUT = 2, PAN = 6
-        pubZoomState = 1
+        pubZoomState = enumZOOM.ZoomIn
         LabelToolFunction.Text = pubZoom(pubZoomState)
 
     End Sub
 
     Private Sub ButtonZoomOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonZoomOut.Click
 
-        pubZoomState = 2
+        pubZoomState = enumZOOM.ZoomOut
 
         ' backup the current zoom extent
         pubMATbackup.xmin = pubMAT.xmin
@@ -580,7 +580,7 @@ Partial Public Class FormJalreTra
         LabelScaleText.Text = "1:" + calScale(0).ToString
         ' pubZoomState stays 2 while plotall runs and returns to 0 afterwards. Zoom out therefore
         ' acts once and leaves no zoom mode active.
-        pubZoomState = 0
+        pubZoomState = enumZOOM.ZoomOff
     End Sub
 
     Private Sub ButtonFit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFit.Click
@@ -601,7 +601,7 @@ Partial Public Class FormJalreTra
 
         ' Data mode 4 shows attributes and mode 2 edits them. The label text is looked up with the
         ' same index in pubDataEdit.
-        pubActiveData = 4
+        pubActiveData = enumDATA.AttrShow
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
     End Sub
 
@@ -609,7 +609,7 @@ Partial Public Class FormJalreTra
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 
-        pubActiveData = 2
+        pubActiveData = enumDATA.AttrChange
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
     End Sub
 
@@ -623,7 +623,7 @@ Partial Public Class FormJalreTra
         Dim x As Integer = pushActiveTask(0)
 
         ' Pan is zoom state 6. pubFirst marks the first pan pass.
-        pubZoomState = 6
+        pubZoomState = enumZOOM.Pan
         ' OFF = 0, ZOOM IN = 1, ZOOM OUT = 2, Pan = 6
         ' Flag für den Ablaufsteuerindex auf ersten Pan-Searchdurchlauf setzen -----------
         pubFirst = True
@@ -637,7 +637,7 @@ Partial Public Class FormJalreTra
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 
-        pubZoomState = 1
+        pubZoomState = enumZOOM.ZoomIn
         ' OFF = 0, ZOOM IN = 1, ZOOM OUT = 2
         LabelToolFunction.Text = pubZoom(pubZoomState)
         pubCursorMenuActive = False
@@ -645,7 +645,7 @@ Partial Public Class FormJalreTra
 
     Private Sub ContextZoomOutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextZoomOutToolStripMenuItem.Click
         ' PARAMETER: Zoomstatus ZOOM OUT aktiv = 2
-        pubZoomState = 2
+        pubZoomState = enumZOOM.ZoomOut
         ' backup the current zoom extent
 
         pubMATbackup.xmin = pubMAT.xmin
@@ -679,7 +679,7 @@ Partial Public Class FormJalreTra
         plotall(0)
         LabelScaleText.Text = "1:" + calScale(0).ToString
         ' The mode returns to 0 after redrawing, so zoom out acts once.
-        pubZoomState = 0
+        pubZoomState = enumZOOM.ZoomOff
         pubCursorMenuActive = False
     End Sub
 
@@ -697,7 +697,7 @@ Partial Public Class FormJalreTra
         ' Puffer die letzte aktive Funktionalität
         Dim x As Integer = pushActiveTask(0)
 
-        pubActiveData = 4
+        pubActiveData = enumDATA.AttrShow
         LabelToolFunction.Text = pubDataEdit(pubActiveData)
         pubCursorMenuActive = False
     End Sub
@@ -706,7 +706,7 @@ Partial Public Class FormJalreTra
     Private Sub PicturePlot_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicturePlot.MouseDown
 
         ' The context menu opens only on a right click while no digitizer function is active.
-        If pubActiveDigitzer = 0 And (e.Button = MouseButtons.Right) Then
+        If pubActiveDigitzer = enumDIGITIZER.Off And (e.Button = MouseButtons.Right) Then
             pubCursorMenuActive = True
 
             ' The position is the form's Left and Top plus the picture box offset plus the click

@@ -34,7 +34,7 @@ Partial Public Class FormJalreTra
         If ModuleGlobal.pubCursorMenuActive = True Then
             'exit
         Else
-            If ModuleGlobal.pubActiveDigitzer = 1 Then
+            If ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Point Then
                 'Digitize via Keyboard
                 If ModuleGlobal.pubDigiKeyInput = True Then
                     strDigKey1 = ""
@@ -94,11 +94,11 @@ Partial Public Class FormJalreTra
                 End If
                 ' The point tool is single shot. Setting tool 0 and syncing the combo box and
                 ' label hands control back to tool selection.
-                ModuleGlobal.pubActiveDigitzer = 0
+                ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                 ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer 'Statusabfrage Immer
                 LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
 
-            ElseIf ModuleGlobal.pubActiveDigitzer = 2 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Line Then
                 'digitize line
                 If ModuleGlobal.pubFirst = True Then
                     'first Point
@@ -238,12 +238,12 @@ Partial Public Class FormJalreTra
                     ModulePlotFunctions.highlightPoint(ID, False)
                     pubFirstPoint.ID = 0
                     pubFirst = True
-                    ModuleGlobal.pubActiveDigitzer = 0
+                    ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                     ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer 'Statusabfrage Immer
                     LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
 
                 End If
-            ElseIf ModuleGlobal.pubActiveDigitzer = 3 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Polyline Then
                 'digitize polyline
                 ModuleGlobal.pubDigArea = True
                 ' The left button adds a vertex. Any other button finishes the polyline.
@@ -386,11 +386,11 @@ Partial Public Class FormJalreTra
                     Else
                         MsgBox("Polyline finished!", MsgBoxStyle.Information, "Polyline")
                     End If
-                    ModuleGlobal.pubActiveDigitzer = 0
+                    ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                     ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer 'Statusabfrage Immer
                     LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
                 End If
-            ElseIf ModuleGlobal.pubActiveDigitzer = 4 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Rectangle Then
                 'digitize rectangle
                 If ModuleGlobal.pubFirst = True Then
                     ' The rectangle tool takes two clicks, two opposite corners. The first click
@@ -545,11 +545,11 @@ Partial Public Class FormJalreTra
                     ModulePlotFunctions.highlightPoint(ID, False)
                     pubFirstPoint.ID = 0
                     pubFirst = True
-                    ModuleGlobal.pubActiveDigitzer = 0
+                    ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                     ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer 'Statusabfrage Immer
                     LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
                 End If
-            ElseIf ModuleGlobal.pubActiveDigitzer = 5 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Area Then
                 'digitize area
                 ModuleGlobal.pubDigArea = True
                 ' The left button adds an area vertex. Any other button closes the area.
@@ -714,11 +714,11 @@ Partial Public Class FormJalreTra
                     Else
                         MsgBox("Area finished!", MsgBoxStyle.Information, "Area")
                     End If
-                    ModuleGlobal.pubActiveDigitzer = 0
+                    ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                     ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer 'Statusabfrage Immer
                     LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
                 End If
-            ElseIf ModuleGlobal.pubActiveDigitzer = 6 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Text Then
                 'digitize text
                 If ModuleGlobal.pubDigiKeyInput = True Then
                     'Digitize via Keyboard
@@ -776,15 +776,15 @@ Partial Public Class FormJalreTra
                         End If
                     Loop
 
-                    IDt = ModuleDataExchange.saveText("P_" & ModuleBaseGeom.pubCountMultiPoint, b.x, b.y, strTxt, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActivePSize, 1, 1, 0, ModuleGlobal.pubActiveLayer, True, 0, 300000000)
+                    IDt = ModuleDataExchange.saveText("P_" & ModuleBaseGeom.pubCountMultiPoint, b.x, b.y, strTxt, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActivePSize, 1, 1, 0, ModuleGlobal.pubActiveLayer, True, 0, pubTextSclNivAll)
                     ModulePlotFunctions.plotText(IDt, mPS.u, mPS.v, strTxt, ModuleBaseGeom.pubActiveColor, ModuleBaseGeom.pubActivePSize, 1, 1, 0)
                 End If
                 ' The text tool is single shot, whether or not a text was created.
-                ModuleGlobal.pubActiveDigitzer = 0
+                ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                 ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer
                 LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
 
-            ElseIf ModuleGlobal.pubActiveDigitzer = 7 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Delete Then
                 'select point line or area
                 If pubDeleteText <> True Then
                     ' Hit priority is point, then line, then area. A lower kind is tested only
@@ -863,11 +863,11 @@ Partial Public Class FormJalreTra
 
 
                 End If
-                ModuleGlobal.pubActiveDigitzer = 0
+                ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                 ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer
                 LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
 
-            ElseIf ModuleGlobal.pubActiveDigitzer = 8 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.MeasDistance Then
                 'create distance
                 If ModuleGlobal.pubFirst = True Then
                     ' The first click only stores the start and sets a marker. Exit Sub keeps the
@@ -887,7 +887,7 @@ Partial Public Class FormJalreTra
                 b = ModulePlotFunctions.scrn2math(e.X, e.Y)
                 a = ModulePlotFunctions.scrn2math(pubFirstPoint.u, pubFirstPoint.v)
 
-                If pubCRSMainTyp = 1 Then
+                If pubCRSMainTyp = enumCRStyp.CRStProjected Then
                     fak = 1
                     fac = 0.001 'fixfaktor statt 1000
                 Else
@@ -903,9 +903,9 @@ Partial Public Class FormJalreTra
                 s1 = ""
                 ' Units 1 and 2 are labelled km and unit 3 kft. Any other unit shows an empty
                 ' label.
-                If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then
+                If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg Then
                     s1 = "km"
-                ElseIf pubCRSMainUnit = 3 Then
+                ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
                     s1 = "kft"
                 End If
 
@@ -915,13 +915,13 @@ Partial Public Class FormJalreTra
                 Else
                     MsgBox("Distance [" & s1 & "]: " & (l).ToString("0.000"), MsgBoxStyle.Information, "Distance")
                 End If
-                ModuleGlobal.pubActiveDigitzer = 0
+                ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                 ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer 'Statusabfrage Immer
                 LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
                 ' After one measurement the tool resets, pubFirst is True again and the active
                 ' task is popped.
                 t = ModuleInitStructures.popActiveTask(0)
-            ElseIf ModuleGlobal.pubActiveDigitzer = 9 Then
+            ElseIf ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.MeasArea Then
                 'create surface
                 pubDigArea = True
                 ' The area measure stores no features. The vertices exist only in
@@ -959,9 +959,9 @@ Partial Public Class FormJalreTra
                     'Calculation
                     areaSize = ModuleDataAnalysis.calAreaMeasure(0)
                     s1 = ""
-                    If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then
+                    If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg Then
                         s1 = "km"
-                    ElseIf pubCRSMainUnit = 3 Then
+                    ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
                         s1 = "kft"
                     End If
 
@@ -982,13 +982,13 @@ Partial Public Class FormJalreTra
                     ' A full redraw removes the vertex markers set during measuring.
                     objgr.Clear(Color.White) 'back to default
                     ModulePlotFunctions.plotall(0)
-                    ModuleGlobal.pubActiveDigitzer = 0
+                    ModuleGlobal.pubActiveDigitzer = enumDIGITIZER.Off
                     ComboBoxDigitizer.SelectedIndex = ModuleGlobal.pubActiveDigitzer 'Statusabfrage Immer
                     LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
                     t = ModuleInitStructures.popActiveTask(0)
                 End If
 
-            ElseIf ModuleGlobal.pubActiveData = 1 Or ModuleGlobal.pubActiveData = 2 Or ModuleGlobal.pubActiveData = 3 Or ModuleGlobal.pubActiveData = 4 Or ModuleGlobal.pubActiveData = 5 Or ModuleGlobal.pubActiveData = 6 Or ModuleGlobal.pubActiveData = 7 Or ModuleGlobal.pubActiveData = 8 Or ModuleGlobal.pubActiveData = 9 Or ModuleGlobal.pubActiveData = 10 Then
+            ElseIf ModuleGlobal.pubActiveData = enumDATA.AttrNew Or ModuleGlobal.pubActiveData = enumDATA.AttrChange Or ModuleGlobal.pubActiveData = enumDATA.AttrDelete Or ModuleGlobal.pubActiveData = enumDATA.AttrShow Or ModuleGlobal.pubActiveData = enumDATA.TextChange Or ModuleGlobal.pubActiveData = enumDATA.TextColor Or ModuleGlobal.pubActiveData = enumDATA.TextSize Or ModuleGlobal.pubActiveData = enumDATA.TextLayer Or ModuleGlobal.pubActiveData = enumDATA.TextAlign Or ModuleGlobal.pubActiveData = enumDATA.TextOrient Then
                 'select text and point line area via pick
 
                 'check, select , delete , data , text
@@ -1160,7 +1160,7 @@ Partial Public Class FormJalreTra
                     ' Text modes: 5 changes content, 6 colour, 7 size, 8 layer, 9 alignment and 10
                     ' orientation of the picked text IDt.
                     ModulePlotFunctions.setMarker(e.X, e.Y, True) 'reset marker
-                    If ModuleGlobal.pubActiveData = 5 Then
+                    If ModuleGlobal.pubActiveData = enumDATA.TextChange Then
                         strTxt = ""
                         ' The prompt shows the current content as default. Cancel returns "" and
                         ' prompts again, so an empty text cannot be stored.
@@ -1175,7 +1175,7 @@ Partial Public Class FormJalreTra
                         ModuleGlobal.pubPlotText(IDt).inhalt = strTxt
 
 
-                    ElseIf ModuleGlobal.pubActiveData = 6 Then
+                    ElseIf ModuleGlobal.pubActiveData = enumDATA.TextColor Then
 
                         If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text in Farbe " & pubColor(ModuleBaseGeom.pubActiveColor) & " ändern?", MsgBoxStyle.YesNo, "Text-Farbe ändern")
@@ -1188,7 +1188,7 @@ Partial Public Class FormJalreTra
                         End If
                         ModuleGlobal.pubPlotText(IDt).col = ModuleBaseGeom.pubActiveColor
 
-                    ElseIf ModuleGlobal.pubActiveData = 7 Then
+                    ElseIf ModuleGlobal.pubActiveData = enumDATA.TextSize Then
                         If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Größe in " & ModuleBaseGeom.pubActivePSize & " ändern?", MsgBoxStyle.YesNo, "Text-Größe ändern")
                         Else
@@ -1199,7 +1199,7 @@ Partial Public Class FormJalreTra
                         End If
                         ModuleGlobal.pubPlotText(IDt).size = ModuleBaseGeom.pubActivePSize
 
-                    ElseIf ModuleGlobal.pubActiveData = 8 Then
+                    ElseIf ModuleGlobal.pubActiveData = enumDATA.TextLayer Then
                         If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Layer in " & pubLayer(pubActiveLayer) & " ändern?", MsgBoxStyle.YesNo, "Text-Layer ändern")
                         Else
@@ -1209,7 +1209,7 @@ Partial Public Class FormJalreTra
                             Exit Sub
                         End If
                         ModuleGlobal.pubPlotText(IDt).layer = ModuleGlobal.pubActiveLayer
-                    ElseIf ModuleGlobal.pubActiveData = 9 Then
+                    ElseIf ModuleGlobal.pubActiveData = enumDATA.TextAlign Then
                         If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Alignment ändern?", MsgBoxStyle.YesNo, "Text-Alignment ändern")
                         Else
@@ -1252,7 +1252,7 @@ Partial Public Class FormJalreTra
                         ModuleGlobal.pubActiveTextAlignVer = nval
                         ModuleGlobal.pubPlotText(IDt).alignhor = ModuleGlobal.pubActiveTextAlignHor
                         ModuleGlobal.pubPlotText(IDt).alignver = ModuleGlobal.pubActiveTextAlignVer
-                    ElseIf ModuleGlobal.pubActiveData = 10 Then
+                    ElseIf ModuleGlobal.pubActiveData = enumDATA.TextOrient Then
                         If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                             Res = MsgBox("Text-Orientierung ändern?", MsgBoxStyle.YesNo, "Text-Orientierung ändern")
                         Else
@@ -1291,11 +1291,11 @@ Partial Public Class FormJalreTra
 
                 ' Only the geometry pick modes pop their task. The text edit modes stay active for
                 ' further picks.
-                If ModuleGlobal.pubActiveData = 1 Or ModuleGlobal.pubActiveData = 2 Or ModuleGlobal.pubActiveData = 3 Or ModuleGlobal.pubActiveData = 4 Then
+                If ModuleGlobal.pubActiveData = enumDATA.AttrNew Or ModuleGlobal.pubActiveData = enumDATA.AttrChange Or ModuleGlobal.pubActiveData = enumDATA.AttrDelete Or ModuleGlobal.pubActiveData = enumDATA.AttrShow Then
                     t = ModuleInitStructures.popActiveTask(0)
                 End If
 
-            ElseIf ModuleGlobal.pubZoomState = 1 Then
+            ElseIf ModuleGlobal.pubZoomState = enumZOOM.ZoomIn Then
                 'Zoom One level
                 'create new matrix
                 ModuleGlobal.pubMATbackup.xmin = ModuleGlobal.pubMAT.xmin
@@ -1329,12 +1329,12 @@ Partial Public Class FormJalreTra
                 ' The zoom is single shot. The depth counter goes up and the zoom state returns to
                 ' 0.
                 ModuleGlobal.pubZoomDepth = ModuleGlobal.pubZoomDepth + 1
-                ModuleGlobal.pubZoomState = 0
+                ModuleGlobal.pubZoomState = enumZOOM.ZoomOff
 
                 t = ModuleInitStructures.popActiveTask(0)
                 LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
 
-            ElseIf ModuleGlobal.pubZoomState = 4 Then
+            ElseIf ModuleGlobal.pubZoomState = enumZOOM.ZoomLoc Then
                 'Place Marker
                 If ModuleGlobal.pubDigiKeyInput = True Then
                     'Digitize via Keyboard
@@ -1397,9 +1397,9 @@ Partial Public Class FormJalreTra
                         MsgBox("No more Place Markers can be saved!", MsgBoxStyle.Information, "Memory")
                     End If
                 End If
-                ModuleGlobal.pubZoomState = 0
+                ModuleGlobal.pubZoomState = enumZOOM.ZoomOff
                 t = ModuleInitStructures.popActiveTask(0)
-            ElseIf ModuleGlobal.pubZoomState = 6 Then
+            ElseIf ModuleGlobal.pubZoomState = enumZOOM.Pan Then
                 'Move back from one level set first end last corner
                 ModuleGlobal.pubMATbackup.xmin = ModuleGlobal.pubMAT.xmin
                 ' The extent is copied to pubMATbackup on both clicks. The shift on the second
@@ -1432,12 +1432,12 @@ Partial Public Class FormJalreTra
                     'plot
                     objgr.Clear(Color.White)
                     ModulePlotFunctions.plotall(0)
-                    ModuleGlobal.pubZoomState = 0
+                    ModuleGlobal.pubZoomState = enumZOOM.ZoomOff
                     t = ModuleInitStructures.popActiveTask(0)
                     LabelToolFunction.Text = ModuleGlobal.pubDigitizer(ModuleGlobal.pubActiveDigitzer) 'Statusabfrage Immer
                 End If
 
-            ElseIf ModuleGlobal.pubActiveGeoEdit = 1 Then
+            ElseIf ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.PointLOC Then
                 'move point to new place
                 Dim old As ModuleBaseGeom.mgisPOINTXY, new1 As ModuleBaseGeom.mgisPOINTXY
                 'pick point element and get coords
@@ -1446,7 +1446,7 @@ Partial Public Class FormJalreTra
                 ' the move mode.
                 elemType = 1
                 If ID <= 0 Then
-                    ModuleGlobal.pubActiveGeoEdit = 0
+                    ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.EditOff
                     Exit Sub
                 End If
                 old.x = ModuleGlobal.pubPlotPoint(ID).x
@@ -1476,8 +1476,8 @@ Partial Public Class FormJalreTra
                 ' Only the point's coordinates are changed. No redraw is started by this handler.
                 ModuleGlobal.pubPlotPoint(ID).x = new1.x
                 ModuleGlobal.pubPlotPoint(ID).y = new1.y
-                ModuleGlobal.pubActiveGeoEdit = 0
-            ElseIf ModuleGlobal.pubActiveGeoEdit = 2 Or ModuleGlobal.pubActiveGeoEdit = 3 Or ModuleGlobal.pubActiveGeoEdit = 4 Then
+                ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.EditOff
+            ElseIf ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.LineLODplus Or ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.LineLODminus Or ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.LineDougPeu Then
                 'pick line
                 mAE = ModuleDataAnalysis.checkLine(e.X, e.Y)
                 ' Smoothing and simplifying work on whole polylines. The picked segment only
@@ -1495,7 +1495,7 @@ Partial Public Class FormJalreTra
                     Else
                         MsgBox("No PolyLine selected!", MsgBoxStyle.Information, "MultiLine-LOD")
                     End If
-                    ModuleGlobal.pubActiveGeoEdit = 0
+                    ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.EditOff
                     Exit Sub
                 End If
 
@@ -1515,15 +1515,15 @@ Partial Public Class FormJalreTra
                     delOldLine = True
                 End If
 
-                If ModuleGlobal.pubActiveGeoEdit = 2 Then
+                If ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.LineLODplus Then
                     'chaikinplus      
                     ret = ModuleDataEdit.chaikinPlus(ID3, delOldLine)
 
-                ElseIf ModuleGlobal.pubActiveGeoEdit = 3 Then
+                ElseIf ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.LineLODminus Then
                     'chaikinminus
                     ret = ModuleDataEdit.chaikinMinus(ID3, delOldLine)
 
-                ElseIf ModuleGlobal.pubActiveGeoEdit = 4 Then
+                ElseIf ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.LineDougPeu Then
                     'douglas-peucker
                     'input new
                     l = -1
@@ -1541,11 +1541,11 @@ Partial Public Class FormJalreTra
                     Loop
                     ret = ModuleDataEdit.douglasPeucker(ID3, delOldLine, l)
                 End If
-                ModuleGlobal.pubActiveGeoEdit = 0
-            ElseIf pubActiveTopo = 1 Or pubActiveTopo = 2 Or pubActiveTopo = 3 Or pubActiveTopo = 4 Then
+                ModuleGlobal.pubActiveGeoEdit = enumEDITgeo.EditOff
+            ElseIf pubActiveTopo = enumTOPO.TOPORouting Or pubActiveTopo = enumTOPO.TOPOSpreading Or pubActiveTopo = enumTOPO.TOPOPntBuffer Or pubActiveTopo = enumTOPO.TOPOLinBuffer Then
                 ' Routing takes two picks. pubFirst, which is not changed here, decides whether
                 ' the start or the destination button is filled.
-                If ModuleGlobal.pubActiveTopo = 1 Then
+                If ModuleGlobal.pubActiveTopo = enumTOPO.TOPORouting Then
                     'Routing: Start
                     If ModuleGlobal.pubFirst = True Then
                         'first Point
@@ -1578,7 +1578,7 @@ Partial Public Class FormJalreTra
                     End If
                 Else
                     ' Spreading needs only a start point, so it always fills the first button.
-                    If ModuleGlobal.pubActiveTopo = 2 Then
+                    If ModuleGlobal.pubActiveTopo = enumTOPO.TOPOSpreading Then
                     'Spreading: Start
                     'first Point
                     ID = ModuleDataAnalysis.checkPoint(e.X, e.Y)
@@ -1592,7 +1592,7 @@ Partial Public Class FormJalreTra
                     ModulePlotFunctions.highlightPoint(ID, True)
 
                     frmtopo.BringToFront()
-                ElseIf ModuleGlobal.pubActiveTopo = 3 Then
+                ElseIf ModuleGlobal.pubActiveTopo = enumTOPO.TOPOPntBuffer Then
                     'PointBuffer Pick
                     ID = ModuleDataAnalysis.checkPoint(e.X, e.Y)
                     If ID = 0 Then
@@ -1612,7 +1612,7 @@ Partial Public Class FormJalreTra
                     ModulePlotFunctions.highlightPoint(ID, True)
 
                     frmtopo.BringToFront()
-                ElseIf ModuleGlobal.pubActiveTopo = 4 Then
+                ElseIf ModuleGlobal.pubActiveTopo = enumTOPO.TOPOLinBuffer Then
                     'line Buffer Pick
                     mAE = ModuleDataAnalysis.checkLine(e.X, e.Y)
                     ID2 = mAE.index
@@ -1636,9 +1636,9 @@ Partial Public Class FormJalreTra
 
                     End If
                 End If
-            ElseIf ModuleGlobal.pubActiveVK = 11 Or ModuleGlobal.pubActiveVK = 12 Or ModuleGlobal.pubActiveVK = 13 Or ModuleGlobal.pubActiveVK = 21 Or ModuleGlobal.pubActiveVK = 22 Then
+            ElseIf ModuleGlobal.pubActiveVK = enumVK.ArcSection Or ModuleGlobal.pubActiveVK = enumVK.ForwardSection Or ModuleGlobal.pubActiveVK = enumVK.BackwardSection Or ModuleGlobal.pubActiveVK = enumVK.TraverseOneSided Or ModuleGlobal.pubActiveVK = enumVK.TraverseTwoSided Then
                 'Section SD trafoRD trafoTL trafoTA label text pick
-                If ModuleGlobal.pubActiveVK = 11 Or ModuleGlobal.pubActiveVK = 12 Or ModuleGlobal.pubActiveVK = 13 Then
+                If ModuleGlobal.pubActiveVK = enumVK.ArcSection Or ModuleGlobal.pubActiveVK = enumVK.ForwardSection Or ModuleGlobal.pubActiveVK = enumVK.BackwardSection Then
                     ' pubFirst and pubMean together pick the target slot. True/False means first
                     ' point, False/True means mid point, False/False means second point. True/True
                     ' is ignored for these tools.
@@ -1686,7 +1686,7 @@ Partial Public Class FormJalreTra
                     Else
                         'error
                     End If
-                ElseIf ModuleGlobal.pubActiveVK = 21 Or ModuleGlobal.pubActiveVK = 22 Then
+                ElseIf ModuleGlobal.pubActiveVK = enumVK.TraverseOneSided Or ModuleGlobal.pubActiveVK = enumVK.TraverseTwoSided Then
                     If ModuleGlobal.pubFirst = True And ModuleGlobal.pubMean = False Then
                         'first Point
                         ID = ModuleDataAnalysis.checkPoint(e.X, e.Y)
@@ -1746,7 +1746,7 @@ Partial Public Class FormJalreTra
                 Else
                     'error
                 End If
-            ElseIf ModuleGlobal.pubActiveVK = 31 Or ModuleGlobal.pubActiveVK = 32 Then
+            ElseIf ModuleGlobal.pubActiveVK = enumVK.StationingMeasure Or ModuleGlobal.pubActiveVK = enumVK.StationingStakeOut Then
                 'Free-Stationing: Pick Point
                 If ModuleGlobal.pubFirst = True And ModuleGlobal.pubMean = False Then
                     'first Point
@@ -1778,7 +1778,7 @@ Partial Public Class FormJalreTra
                 Else
                     'error
                 End If
-            ElseIf ModuleGlobal.pubActiveVK = 33 Then
+            ElseIf ModuleGlobal.pubActiveVK = enumVK.RouteMarkeOutDev Then
                 'free-stationing1d route developer route trafo pick text
                 If ModuleGlobal.pubFirst = True And ModuleGlobal.pubMean = False Then
                     'first Point
@@ -1805,7 +1805,7 @@ Partial Public Class FormJalreTra
                 Else
                     'error
                 End If
-            ElseIf ModuleGlobal.pubActiveVK = 41 Then
+            ElseIf ModuleGlobal.pubActiveVK = enumVK.NetworkAdjustment Then
                 '2d net adjustment pick point
                 ID = ModuleDataAnalysis.checkPoint(e.X, e.Y)
                 If ID = 0 Then
@@ -1820,8 +1820,8 @@ Partial Public Class FormJalreTra
                 frmnetzaus.BringToFront()
                 ' The net adjustment pick is single shot. Clearing pubActiveVK stops later clicks
                 ' from overwriting the form fields.
-                pubActiveVK = 0
-            ElseIf ModuleGlobal.pubActiveVK = 51 Then
+                pubActiveVK = enumVK.VKoff
+            ElseIf ModuleGlobal.pubActiveVK = enumVK.HeightProfile Then
                 'profile pick line
                 mAE = ModuleDataAnalysis.checkLine(e.X, e.Y)
                 ID2 = mAE.index
@@ -1839,7 +1839,7 @@ Partial Public Class FormJalreTra
                 frmprofile.BringToFront()
 
                 ' The profile pick is single shot, just like the net adjustment pick.
-                pubActiveVK = 0
+                pubActiveVK = enumVK.VKoff
             Else
                 ' No mode is active, so the click only produces a prompt to choose a tool.
                 If ModuleGlobal.pubLanguage = eLanguage.LANGUAGE_GERMAN Then

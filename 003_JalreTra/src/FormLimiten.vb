@@ -17,7 +17,7 @@ Public Class FormLimiten
         Dim importName As String
 
         Select Case pubZoomState
-            Case 3 ' Place nicht anklicken:
+            Case enumZOOM.ZoomTo ' Place nicht anklicken:
                 'Ortsnamen und Skalierung ändern nach Auswahl in comboboxLocation
                 Me.ComboBoxLocations.Items.Clear()
 
@@ -28,7 +28,7 @@ Public Class FormLimiten
                 Me.ComboBoxLocations.Visible = True
                 If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.ComboBoxLocations.Text = "Ortsmarkierung wählen!" Else _
                 Me.ComboBoxLocations.Text = "Select Place Marker!"
-            Case 5 ' Import nicht anklicken:
+            Case enumZOOM.ZoomSet ' Import nicht anklicken:
                 'Auswahl von Imports-Stufen und Skalierung ändern nach Auswahl in comboboxLocation
 
                 Me.ComboBoxLocations.Items.Clear()
@@ -115,7 +115,7 @@ Public Class FormLimiten
         ' The lists are filled from slot 1, so list entry 0 maps to array slot 1.
         selectedIndexplus = Me.ComboBoxLocations.SelectedIndex + 1
 
-        If pubZoomState = 3 Then
+        If pubZoomState = enumZOOM.ZoomTo Then
             Dim XY As mgisPOINTXY = Nothing, scale As Long
             'XY und Skalierung für Ort aus der Listbox holen
             XY = pubLocationCoords(selectedIndexplus)
@@ -141,7 +141,7 @@ Public Class FormLimiten
             Me.TextBoxXmax.Text = Format(XY.x + radius, "0.000000")
             Me.TextBoxYmax.Text = Format(XY.y + radius, "0.000000")
 
-        ElseIf pubZoomState = 5 Then
+        ElseIf pubZoomState = enumZOOM.ZoomSet Then
 
             Me.TextBoxXmin.Text = Format(pubImportExtents(selectedIndexplus).xmin, "0.000000")
             Me.TextBoxYmin.Text = Format(pubImportExtents(selectedIndexplus).ymin, "0.000000")

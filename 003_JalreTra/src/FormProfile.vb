@@ -12,7 +12,7 @@ Public Class FormProfile
 
         ' Form einstellen auf pubLanguage ==> Englisch oder Deutsch
         ' ==========================================================
-        If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then
+        If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelStaticResolution.Text = "Linien-Auflösung in [m]"
                 LabelStaticLength.Text = "Länge in [m]"
@@ -22,7 +22,7 @@ Public Class FormProfile
                 LabelStaticLength.Text = "Length in [m]"
                 LabelStaticHeight.Text = "Height in [m]"
             End If
-        ElseIf pubCRSMainUnit = 3 Then
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 LabelStaticResolution.Text = "Linien-Auflösung in [ft]"
                 LabelStaticLength.Text = "Länge in [ft]"
@@ -175,9 +175,9 @@ Public Class FormProfile
 
     Private Sub ButtonPickLine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPickLine.Click
 
-        pubActiveData = 0
+        pubActiveData = enumDATA.AttrOff
         ' Only sets global state; this handler neither waits for the pick nor reads its result.
-        pubActiveVK = 51
+        pubActiveVK = enumVK.HeightProfile
 
     End Sub
 
@@ -201,9 +201,9 @@ Public Class FormProfile
 
         geopt = profile2math(scrpt.u, scrpt.v, pubProfileMAT, pubProfileSCR)  ' Math-Koords fuer Profil bestimmen
         ' Any other unit value leaves laenge at 0.
-        If pubCRSMainUnit = 2 Or pubCRSMainUnit = 3 Then
+        If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSfeet Then
             laenge = geopt.x
-        ElseIf pubCRSMainUnit = 1 Then
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSdeg Then
             ' For unit 1, x is in degrees: 40030173.59 m / 360 ≈ 111194.93 m per degree, so 0.5°
             ' gives about 55597.5 m.
             laenge = geopt.x / 360 * 40030173.59204114 ' Erdumfang in [m]

@@ -6,13 +6,13 @@ Public Class FormRefSystem
     ''' </summary>
     Private Sub FormRefSystem_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'START--initialisation -------------------------------------------------------------------
-        If pubActiveCRS = 1 Then
+        If pubActiveCRS = enumCRS.CRSmain Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "Haupt-Referenzsystem"
             Else
                 Me.Text = "Main System"
             End If
-        ElseIf pubActiveCRS = 2 Then
+        ElseIf pubActiveCRS = enumCRS.CRSinout Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 Me.Text = "Import-/Export-System"
             Else
@@ -45,12 +45,12 @@ Public Class FormRefSystem
             Me.ComboBoxDatum.Items.Add(pubCRSdatum(i))
         Next
         '
-        If pubActiveCRS = 1 Then
+        If pubActiveCRS = enumCRS.CRSmain Then
             ' Setting this index fires ComboBoxTyp_SelectedIndexChanged, which resets the
             ' projection, meridian and unit. The stored values below must be assigned after it, or
             ' the handler's defaults would stay.
             Me.ComboBoxTyp.SelectedIndex = pubCRSMainTyp - 1
-            If pubCRSMainTyp = 1 Then
+            If pubCRSMainTyp = enumCRStyp.CRStProjected Then
                 ' This fires ComboBoxProjektion_SelectedIndexChanged, which overwrites the
                 ' meridian text, unit and datum. The meridian, unit and datum must therefore be
                 ' set after this line.
@@ -68,9 +68,9 @@ Public Class FormRefSystem
             ' The datum is set last so that the projection handler's default datum does not
             ' replace the stored one.
             Me.ComboBoxDatum.SelectedIndex = pubCRSMainDatum - 1
-        ElseIf pubActiveCRS = 2 Then
+        ElseIf pubActiveCRS = enumCRS.CRSinout Then
             Me.ComboBoxTyp.SelectedIndex = pubCRSInOutTyp - 1
-            If pubCRSInOutTyp = 1 Then
+            If pubCRSInOutTyp = enumCRStyp.CRStProjected Then
                 Me.ComboBoxProjektion.SelectedIndex = pubCRSInOutProj - 1
                 Me.ComboBoxProjektion.Enabled = True
                 Me.TextBoxMeridian.Text = pubCRSInOutL0.ToString
@@ -100,7 +100,7 @@ Public Class FormRefSystem
             Me.ComboBoxProjektion.Items.Add(pubCRSproj(i))
         Next
         '
-        If pubActiveCRS = 1 Then
+        If pubActiveCRS = enumCRS.CRSmain Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
                 Me.TextBoxMeridian.Text = pubCRSMainL0
                 Me.TextBoxMeridian.Enabled = True
@@ -116,7 +116,7 @@ Public Class FormRefSystem
                 Me.ComboBoxUnit.SelectedIndex = 0
                 Me.ComboBoxUnit.Enabled = False
             End If
-        ElseIf pubActiveCRS = 2 Then
+        ElseIf pubActiveCRS = enumCRS.CRSinout Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
                 Me.TextBoxMeridian.Text = pubCRSInOutL0
                 Me.TextBoxMeridian.Enabled = True
@@ -177,7 +177,7 @@ Public Class FormRefSystem
             Exit Sub
         End If
         'save MainCRS
-        If pubActiveCRS = 1 Then
+        If pubActiveCRS = enumCRS.CRSmain Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
                 pubCRSMainProj = Me.ComboBoxProjektion.SelectedIndex + 1 '0=pseudo, 1=UTM, TM 3deg, BB, ICODE
                 ' SelectedIndex is -1 when nothing is chosen, so a stored value of 0 means no
@@ -219,7 +219,7 @@ Public Class FormRefSystem
             pubCRSMainDatum = Me.ComboBoxDatum.SelectedIndex + 1            '0=--, 1=WGS84, 2=Krass
             pubCRSMainUnit = Me.ComboBoxUnit.SelectedIndex + 1            '0=--, 1=m, 2=Feet, 3=US-Feet
                                                                           ' save InOutCRS
-        ElseIf pubActiveCRS = 2 Then
+        ElseIf pubActiveCRS = enumCRS.CRSinout Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
                 pubCRSInOutProj = Me.ComboBoxProjektion.SelectedIndex + 1 '0=pseudo, 1=UTM, TM 3deg, BB, ICODE
                 If pubCRSInOutProj = 0 Then
@@ -253,7 +253,7 @@ Public Class FormRefSystem
         ' The plot labels always show the main system, even after the import/export system is
         ' saved. The projection name is appended after ":" only for type 1.
         projSuffix = ""
-        If pubCRSMainTyp = 1 Then projSuffix = ":" & pubCRSproj(pubCRSMainProj)
+        If pubCRSMainTyp = enumCRStyp.CRStProjected Then projSuffix = ":" & pubCRSproj(pubCRSMainProj)
         frmplot.LabelCStypeText.Text = pubCRStyp(pubCRSMainTyp) & projSuffix
         frmplot.LabelCSdatumText.Text = pubCRSdatum(pubCRSMainDatum)
         frmplot.LabelCSunitText.Text = pubCRSunit(pubCRSMainUnit)

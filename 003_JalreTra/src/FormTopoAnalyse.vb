@@ -435,8 +435,8 @@ Public Class FormTopoAnalyse
             ' would be drawn over the previous one.
             objgr.Clear(Color.White)
             plotall(0)
-            debug = showTopoGraph(1)
-            route = saveTopoHTML(1, rrelation1)
+            debug = showTopoGraph(Topology.RoutingTopology)
+            route = saveTopoHTML(Topology.RoutingTopology, rrelation1)
             ' Way and time are shown with three decimals, for example 12.3456 becomes "12.346".
             ' Their units are the distance unit and minutes, as labelled in Load.
             LabelPunkte2.Text = route.numpoints
@@ -487,8 +487,8 @@ Public Class FormTopoAnalyse
             debug = calTopoDIJKSTRA(enumTOPO.TOPOSpreading)
             objgr.Clear(Color.White)
             plotall(0)
-            debug = showTopoGraph(2)
-            route = saveTopoHTML(2, rrelation1)
+            debug = showTopoGraph(Topology.SpreadingTopology)
+            route = saveTopoHTML(Topology.SpreadingTopology, rrelation1)
             LabelPunkte2.Text = route.numpoints
             LabelLinien2.Text = "-"
             LabelFlaechen2.Text = "-"
@@ -564,19 +564,19 @@ Public Class FormTopoAnalyse
             ' with -1, and buffer 2 follows with the combine mode. Only the second call receives
             ' rqueryMode, so the order of the two calls must be kept.
             If rqueryMode = QueryMode.Seperated Then
-                debug = calPointBuffer(Puffer1, rindex, -2, True)
+                debug = calPointBuffer(Puffer1, rindex, enumQUERYCOMBINE.COMBsingle, True)
             ElseIf rqueryMode > QueryMode.Seperated Then
-                debug = calPointBuffer(Puffer1, rindex, -1, True)
+                debug = calPointBuffer(Puffer1, rindex, enumQUERYCOMBINE.COMB1st, True)
                 debug = calPointBuffer(Puffer2, rrelation2, rqueryMode, True)
             End If
             ' The map is cleared and replotted before showTopoGraph draws the buffer result, for
             ' the same reason as in routing.
             objgr.Clear(Color.White)
             plotall(0)
-            debug = showTopoGraph(3)
+            debug = showTopoGraph(Topology.WayBufferTopology)
             ' For buffers the query mode is passed in place of a relation. The counts shown come
             ' from Puffer, not from route.
-            route = saveTopoHTML(3, rqueryMode)
+            route = saveTopoHTML(Topology.WayBufferTopology, rqueryMode)
             LabelPunkte2.Text = Puffer.pcount.ToString
             LabelLinien2.Text = Puffer.lcount.ToString
             LabelFlaechen2.Text = Puffer.acount.ToString
@@ -642,15 +642,15 @@ Public Class FormTopoAnalyse
             ' This follows the same pattern as the point buffer: -2 for buffer 1 alone, or -1 for
             ' buffer 1 followed by buffer 2 with the combine mode.
             If rqueryMode = QueryMode.Seperated Then
-                debug = calLineBuffer(Puffer1, rindex, -2, True)
+                debug = calLineBuffer(Puffer1, rindex, enumQUERYCOMBINE.COMBsingle, True)
             ElseIf rqueryMode > QueryMode.Seperated Then
-                debug = calLineBuffer(Puffer1, rindex, -1, True)
+                debug = calLineBuffer(Puffer1, rindex, enumQUERYCOMBINE.COMB1st, True)
                 debug = calLineBuffer(Puffer2, rrelation2, rqueryMode, True)
             End If
             objgr.Clear(Color.White)
             plotall(0)
-            debug = showTopoGraph(4)
-            route = saveTopoHTML(4, rqueryMode)
+            debug = showTopoGraph(Topology.LineBufferTopology)
+            route = saveTopoHTML(Topology.LineBufferTopology, rqueryMode)
             LabelPunkte2.Text = Puffer.pcount.ToString
             LabelLinien2.Text = Puffer.lcount.ToString
             LabelFlaechen2.Text = Puffer.acount.ToString

@@ -10,7 +10,7 @@ Public Class FormVKPolygone
         pubActiveVK = CInt(Me.Tag)
     End Sub
     Private Sub FormVKPolygone_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If pubActiveVK = 21 Then
+        If pubActiveVK = enumVK.TraverseOneSided Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.Text = "Polygonzug einseitig" Else Me.Text = "One-Sided Traverse"
             ButtonPunktN.Visible = False
             ButtonPunktM.Visible = False
@@ -20,7 +20,7 @@ Public Class FormVKPolygone
             TextBoxPNy.Visible = False
             TextBoxPMx.Visible = False
             TextBoxPMy.Visible = False
-        ElseIf pubActiveVK = 22 Then
+        ElseIf pubActiveVK = enumVK.TraverseTwoSided Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then Me.Text = "Polygonzug beidseitig" Else Me.Text = "Two-Sided Traverse"
             ButtonPunktN.Visible = True
             ButtonPunktM.Visible = True
@@ -41,16 +41,16 @@ Public Class FormVKPolygone
         ' The pair (pubFirst, pubMean) is what tells the four point buttons apart: P0 = (True,
         ' False), P1 = (False, True), PN = (False, False), PN+1 = (True, True). Each combination
         ' must stay unique.
-        pubActiveData = 0 : pubFirst = True : pubMean = False
+        pubActiveData = enumDATA.AttrOff : pubFirst = True : pubMean = False
     End Sub
     Private Sub ButtonPunkt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPunkt1.Click
-        pubActiveData = 0 : pubFirst = False : pubMean = True
+        pubActiveData = enumDATA.AttrOff : pubFirst = False : pubMean = True
     End Sub
     Private Sub ButtonPunktN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPunktN.Click
-        pubActiveData = 0 : pubFirst = False : pubMean = False
+        pubActiveData = enumDATA.AttrOff : pubFirst = False : pubMean = False
     End Sub
     Private Sub ButtonPunktM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPunktM.Click
-        pubActiveData = 0 : pubFirst = True : pubMean = True
+        pubActiveData = enumDATA.AttrOff : pubFirst = True : pubMean = True
     End Sub
     Private Sub ButtonBerechne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBerechne.Click
         Dim runde As Integer
@@ -67,12 +67,12 @@ Public Class FormVKPolygone
         Dim Distanz(pubSizeVKPolygon), Winkel(pubSizeVKPolygon) As Double
         If TextBoxP0x.Text = "" Or TextBoxP0y.Text = "" Or TextBoxP1x.Text = "" Or TextBoxP1y.Text = "" Then
             MsgBox("Please choose all Points!", MsgBoxStyle.Information, "Input") : Exit Sub
-        ElseIf pubActiveVK = 22 Then
+        ElseIf pubActiveVK = enumVK.TraverseTwoSided Then
             If TextBoxPNx.Text = "" Or TextBoxPNy.Text = "" Or TextBoxPMx.Text = "" Or TextBoxPMy.Text = "" Then
                 MsgBox("Please choose all Points!", MsgBoxStyle.Information, "Input") : Exit Sub
             End If
         End If
-        If pubActiveVK = 21 Then
+        If pubActiveVK = enumVK.TraverseOneSided Then
             ' Val always reads '.' as the decimal point and stops at the first character it cannot
             ' parse, so "12,5" becomes "12.5" = 12.5. Empty or non-numeric text gives 0.
             x0 = Val(TextBoxP0x.Text.Replace(",", ".")) : y0 = Val(TextBoxP0y.Text.Replace(",", "."))
@@ -113,7 +113,7 @@ Public Class FormVKPolygone
                     Exit Sub
                 End If
             Next i
-        ElseIf pubActiveVK = 22 Then
+        ElseIf pubActiveVK = enumVK.TraverseTwoSided Then
             x0 = Val(TextBoxP0x.Text.Replace(",", ".")) : y0 = Val(TextBoxP0y.Text.Replace(",", "."))
             X = Val(TextBoxP1x.Text.Replace(",", ".")) : Y = Val(TextBoxP1y.Text.Replace(",", "."))
             xN = Val(TextBoxPNx.Text.Replace(",", ".")) : yN = Val(TextBoxPNy.Text.Replace(",", "."))
@@ -150,8 +150,8 @@ Public Class FormVKPolygone
         End If
         ' Only 21 and 22 produce results. mpunkt(1..runde) holds the new points with their
         ' residuals.
-        If pubActiveVK = 21 Then : mpunkt = VKpolyein(x0, y0, X, Y, runde, Distanz, Winkel)
-        ElseIf pubActiveVK = 22 Then : mpunkt = VKpolybei(x0, y0, X, Y, xN, yN, xM, yM, runde, Distanz, Winkel)
+        If pubActiveVK = enumVK.TraverseOneSided Then : mpunkt = VKpolyein(x0, y0, X, Y, runde, Distanz, Winkel)
+        ElseIf pubActiveVK = enumVK.TraverseTwoSided Then : mpunkt = VKpolybei(x0, y0, X, Y, xN, yN, xM, yM, runde, Distanz, Winkel)
         End If
         'Output der Neupunkt-Koordinaten + Klaffungen
         DataGridViewNeupunkte.Rows.Clear()
@@ -183,12 +183,12 @@ Public Class FormVKPolygone
         Dim mpunkt As mgisPOINTXY
         mpunkt = New mgisPOINTXY
         Dim pname As String = ""
-        If pubActiveVK = 21 Then : pname = "PZE"
-        ElseIf pubActiveVK = 22 Then : pname = "PZB"
+        If pubActiveVK = enumVK.TraverseOneSided Then : pname = "PZE"
+        ElseIf pubActiveVK = enumVK.TraverseTwoSided Then : pname = "PZB"
         End If
         ' The two-sided traverse lists its start and end point too, so only the rows between them
         ' are saved; the one-sided traverse lists new points only, and all are saved.
-        Dim first As Integer = If(pubActiveVK = 21, 1, 2)
+        Dim first As Integer = If(pubActiveVK = enumVK.TraverseOneSided, 1, 2)
         runde = DataGridViewNeupunkte.Rows.Count - 1
         For i = first To runde + 1 - first
             cellwert = DataGridViewNeupunkte.Rows(i - 1).Cells(0).Value

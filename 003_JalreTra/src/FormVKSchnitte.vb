@@ -88,19 +88,19 @@ Public Class FormVKSchnitte
     Private Sub ButtonPunkt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPunkt1.Click
         ' The three point buttons differ only in the pubFirst/pubMean pair: True/False for P1,
         ' False/True for PM and False/False for P2.
-        pubActiveData = 0       'inactivate Pskunkt, Pline, Parea
+        pubActiveData = enumDATA.AttrOff       'inactivate Pskunkt, Pline, Parea
         pubFirst = True
         pubMean = False
     End Sub
 
     Private Sub ButtonPunktM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPunktM.Click
-        pubActiveData = 0       'inactivate Pskunkt, Pline, Parea
+        pubActiveData = enumDATA.AttrOff       'inactivate Pskunkt, Pline, Parea
         pubFirst = False
         pubMean = True
     End Sub
 
     Private Sub ButtonPunkt2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPunkt2.Click
-        pubActiveData = 0       'inactivate Pskunkt, Pline, Parea
+        pubActiveData = enumDATA.AttrOff       'inactivate Pskunkt, Pline, Parea
         pubFirst = False
         pubMean = False
     End Sub

@@ -41,9 +41,9 @@ Public Class FormVKroute
         'Aktuelles Basissystem bestimmen
         unitStr = ""
         ' For any other pubCRSMainUnit, unitStr stays empty and the labels show "[]".
-        If (pubCRSMainUnit = 2) Or (pubCRSMainUnit = 1) Then
+        If (pubCRSMainUnit = enumCRSunit.CRSmeter) Or (pubCRSMainUnit = enumCRSunit.CRSdeg) Then
             unitStr = "m"
-        ElseIf (pubCRSMainUnit = 3) Then
+        ElseIf (pubCRSMainUnit = enumCRSunit.CRSfeet) Then
             unitStr = "ft"
         End If
 
@@ -1048,10 +1048,10 @@ Public Class FormVKroute
             Exit Sub
         End If
         'Wait on Click Point for Helmert Parameters
-        pubActiveData = 0
+        pubActiveData = enumDATA.AttrOff
         ' The two pick buttons differ only in pubFirst and pubMean, which they set opposite to
         ' each other.
-        pubActiveVK = 33
+        pubActiveVK = enumVK.RouteMarkeOutDev
         pubFirst = True
         pubMean = False
     End Sub
@@ -1061,8 +1061,8 @@ Public Class FormVKroute
             Exit Sub
         End If
         'Wait on Click Point for Helmert Parameters
-        pubActiveData = 0
-        pubActiveVK = 33
+        pubActiveData = enumDATA.AttrOff
+        pubActiveVK = enumVK.RouteMarkeOutDev
         pubFirst = False
         pubMean = True
 

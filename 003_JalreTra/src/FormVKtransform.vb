@@ -89,7 +89,7 @@ Public Class FormVKtransform
     Private Sub ButtonIdPntPick_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonIdPntPick.Click
         ' The next map clicks fill the GIS boxes of the identical point (FormJalreTra.8.vb).
         pubActiveVK = CInt(Me.Tag)
-        pubActiveData = 0 : pubFirst = True : pubMean = False
+        pubActiveData = enumDATA.AttrOff : pubFirst = True : pubMean = False
     End Sub
 
     Private Sub ButtonIdPntAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonIdPntAdd.Click
@@ -147,7 +147,7 @@ Public Class FormVKtransform
         If CInt(Me.Tag) = enumVK.StationingStakeOut Then
             ' The next map clicks fill the new point boxes (FormJalreTra.8.vb).
             pubActiveVK = CInt(Me.Tag)
-            pubActiveData = 0 : pubFirst = False : pubMean = True
+            pubActiveData = enumDATA.AttrOff : pubFirst = False : pubMean = True
             Exit Sub
         End If
 

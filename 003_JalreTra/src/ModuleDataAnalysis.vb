@@ -303,7 +303,7 @@ Partial Module ModuleDataAnalysis
     ''' degrees, the longitude difference shortened by cos of the mean latitude, x 111.19444 km.
     ''' </summary>
     Public Function calDistInKM(ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double) As Double
-        If pubCRSMainTyp = 1 Then
+        If pubCRSMainTyp = enumCRStyp.CRStProjected Then
             Return Sqrt((x2 - x1) ^ 2 + (y2 - y1) ^ 2) * 0.001
         Else
             Return Sqrt(((x2 - x1) * Cos((y1 + y2) / 2 * PI / 180)) ^ 2 + (y2 - y1) ^ 2) * 111.19444444444444
@@ -355,7 +355,7 @@ Partial Module ModuleDataAnalysis
             s = s + (P(i).x - P(1).x) * (P(i Mod n + 1).y - P(1).y) - (P(i Mod n + 1).x - P(1).x) * (P(i).y - P(1).y)
             ym = ym + P(i).y / n
         Next i
-        If pubCRSMainTyp = 1 Then
+        If pubCRSMainTyp = enumCRStyp.CRStProjected Then
             Return Abs(s) / 2 * 0.000001
         Else
             Return Abs(s) / 2 * Cos(ym * PI / 180) * 111.19444444444444 ^ 2

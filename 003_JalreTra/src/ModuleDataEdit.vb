@@ -557,9 +557,9 @@ Module ModuleDataEdit
         titleF = ""
         ' CRS units 1 and 2 show km, 3 shows kft, and any other value shows no unit. The area
         ' label prefixes "s", giving e.g. "Area [skm]".
-        If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then
+        If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg Then
             titleF = "km"
-        ElseIf pubCRSMainUnit = 3 Then
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
             titleF = "kft"
         End If
 
@@ -727,15 +727,15 @@ Module ModuleDataEdit
 
         ' pubActiveData 1 (new) and 3 (delete) offer a class change. 2 (change) allows saving
         ' only, and 4 (view) is read-only.
-        If pubActiveData = 1 Or pubActiveData = 3 Then   ' Neu oder Löschen
+        If pubActiveData = enumDATA.AttrNew Or pubActiveData = enumDATA.AttrDelete Then   ' Neu oder Löschen
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then ' German
-                If pubActiveData = 1 Then
+                If pubActiveData = enumDATA.AttrNew Then
                     frmattr.Text = "Attribute: Neu"
                 Else
                     frmattr.Text = "Attribute: Löschen"
                 End If
             Else    ' English
-                If pubActiveData = 1 Then
+                If pubActiveData = enumDATA.AttrNew Then
                     frmattr.Text = "Attribute: New"
                 Else
                     frmattr.Text = "Attribute: Delete"
@@ -751,7 +751,7 @@ Module ModuleDataEdit
                 frmattr.ListBoxChangClass.Items.Add(pubGraphSign(pubDataSchema(j).grtyp) & pubDataSchema(j).name)
             Next
             frmattr.ListBoxChangClass.SelectedIndex = pubPlotData(indAttribute).cls
-        ElseIf pubActiveData = 2 Then ' Ändern
+        ElseIf pubActiveData = enumDATA.AttrChange Then ' Ändern
 
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 frmattr.Text = "Attribute: Ändern"
@@ -761,7 +761,7 @@ Module ModuleDataEdit
             frmattr.ButtonSave.Visible = True
             frmattr.ButtonChangeClass.Visible = False
             frmattr.ListBoxChangClass.Visible = False
-        ElseIf pubActiveData = 4 Then ' Anzeige
+        ElseIf pubActiveData = enumDATA.AttrShow Then ' Anzeige
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 frmattr.Text = "Attribute: Anzeige"
             Else
@@ -880,7 +880,7 @@ Module ModuleDataEdit
                     ' Only attribute rows up to attr(0) are searched for the schema name
                     ' "inhabitants", and a non-numeric value counts as absent.
                     For iav = 1 To pubPlotData(indAttribute).attr(0)
-                        If pubDataSchema(classIndex).aNames(iav) = "inhabitants" Then
+                        If pubDataSchema(classIndex).aNames(iav) = pubTextSclNivAttName Then
                             If IsNumeric(pubPlotData(indAttribute).attr(iav)) Then
                                 inhabit = pubPlotData(indAttribute).attr(iav)
                             Else
@@ -889,14 +889,14 @@ Module ModuleDataEdit
                             Exit For
                         End If
                     Next iav
-                    max = 300000000
+                    max = pubTextSclNivAll
                     ' For points with inhabitants, the last saveText argument is inhabitants ×
                     ' 100, e.g. 5000 becomes 500000. Otherwise it is 300000000, as for all other
                     ' labels.
                     If inhabit <> 0 Then
                         max = inhabit * 100
                     Else
-                        max = 300000000
+                        max = pubTextSclNivAll
                     End If
 
 
@@ -984,7 +984,7 @@ Module ModuleDataEdit
                         'Textwert
                         valueString = pubPlotData(attMultiLine).attr(attrIndex)
 
-                        max = 300000000
+                        max = pubTextSclNivAll
                         saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, max)
                     End If
 
@@ -1008,7 +1008,7 @@ Module ModuleDataEdit
 
                     valueString = pubPlotData(attAreaIND).attr(attrIndex)
 
-                    max = 300000000
+                    max = pubTextSclNivAll
                     saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, max)
 
                 End If
@@ -1058,7 +1058,7 @@ Module ModuleDataEdit
                     'Textwert
                     valueString = pubPlotData(indAttribute).attr(attrIndex)
 
-                    saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, 300000000)
+                    saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, pubTextSclNivAll)
 
                 End If
             End If
@@ -1080,7 +1080,7 @@ Module ModuleDataEdit
                     'Textwert
                     valueString = pubPlotData(indAttribute).attr(attrIndex)
 
-                    saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, 300000000)
+                    saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, pubTextSclNivAll)
 
                 End If
             End If
@@ -1102,7 +1102,7 @@ Module ModuleDataEdit
                     'Textwert
                     valueString = pubPlotData(indAttribute).attr(attrIndex)
 
-                    saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, 300000000)
+                    saveText("T_Class_" & classIndex, posText.x, posText.y, valueString, col, size, alignHor, alignVer, orient, layer, True, 0, pubTextSclNivAll)
                 End If
             End If
         Next indMA

@@ -14,51 +14,51 @@ Partial Module ModuleDataExchange
         Dim strZone As String
         Dim strL0 As String
 
-        If pubCRSInOutTyp = 2 Then
-            If pubCRSInOutDatum = 1 Then
+        If pubCRSInOutTyp = enumCRStyp.CRStGeographic Then
+            If pubCRSInOutDatum = enumCRSdatum.CRSwgs84 Then
                 strEPSG = "EPSG:" & pubGMLepsg(1)
-            ElseIf pubCRSInOutDatum = 2 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSbessel Then
                 strEPSG = "EPSG:" & pubGMLepsg(3)
-            ElseIf pubCRSInOutDatum = 3 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRShayford Then
                 strEPSG = "EPSG:" & pubGMLepsg(5)
-            ElseIf pubCRSInOutDatum = 4 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSint1980 Then
                 strEPSG = "EPSG:" & pubGMLepsg(7)
-            ElseIf pubCRSInOutDatum = 5 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSkrass Then
                 strEPSG = "EPSG:" & pubGMLepsg(9)
-            ElseIf pubCRSInOutDatum = 6 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSairy Then
                 strEPSG = "EPSG:" & pubGMLepsg(11)
-            ElseIf pubCRSInOutDatum = 7 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSnad83 Then
                 strEPSG = "EPSG:" & pubGMLepsg(13)
             End If
 
-        ElseIf pubCRSInOutTyp = 1 Then
-            If pubCRSInOutDatum = 1 Then
+        ElseIf pubCRSInOutTyp = enumCRStyp.CRStProjected Then
+            If pubCRSInOutDatum = enumCRSdatum.CRSwgs84 Then
                 strZone = ""
                 If hemi = 1 Then : strZone = "6" : ElseIf hemi = 1 Then : strZone = "7" : End If
                 ' Zone number from the central meridian, e.g. L0 = 9 gives (9 + 183) / 6 = 32,
                 ' which is appended after the hemisphere digit.
                 strL0 = (pubCRSInOutL0 + 183) / 6
                 strEPSG = "EPSG:" & pubGMLepsg(2) & strZone & strL0
-            ElseIf pubCRSInOutDatum = 2 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSbessel Then
                 ' A 3-degree zone number, e.g. L0 = 9 gives "3".
                 strL0 = pubCRSInOutL0 / 3
                 strEPSG = "EPSG:" & pubGMLepsg(4) & strL0
-            ElseIf pubCRSInOutDatum = 3 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRShayford Then
                 ' A 6-degree zone number, e.g. L0 = 12 gives "2".
                 strL0 = pubCRSInOutL0 / 6
                 strEPSG = "EPSG:" & pubGMLepsg(6) & strL0
-            ElseIf pubCRSInOutDatum = 4 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSint1980 Then
                 strZone = ""
                 If hemi = 1 Then : strZone = "6" : ElseIf hemi = 1 Then : strZone = "7" : End If
                 strL0 = (pubCRSInOutL0 + 183) / 6
                 strEPSG = "EPSG:" & pubGMLepsg(8) & strZone & strL0
-            ElseIf pubCRSInOutDatum = 5 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSkrass Then
                 strL0 = pubCRSInOutL0 / 3
                 strEPSG = "EPSG:" & pubGMLepsg(10) & strL0
-            ElseIf pubCRSInOutDatum = 6 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSairy Then
                 strL0 = ""
                 strEPSG = "EPSG:" & pubGMLepsg(12) & strL0
-            ElseIf pubCRSInOutDatum = 7 Then
+            ElseIf pubCRSInOutDatum = enumCRSdatum.CRSnad83 Then
                 strL0 = ""
                 strEPSG = "EPSG:" & pubGMLepsg(14) & strL0
             End If

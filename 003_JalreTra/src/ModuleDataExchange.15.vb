@@ -100,7 +100,7 @@ Partial Module ModuleDataExchange
 
         KartenReihe = getExtent(0)
 
-        If pubCRSMainTyp = 2 Then ' geogr. Koordinatensystem
+        If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' geogr. Koordinatensystem
             mapname = pubKartenProj(kartoProj)
 
             ' Projections up to 15 take the frame from the extent projected along the equator (x)
@@ -239,7 +239,7 @@ Partial Module ModuleDataExchange
                 For i = 1 To pubPlotArea(lIndex).pIDS(0)
 
                     delZ = pubPlotArea(lIndex).pIDS(i)
-                    If pubCRSMainTyp = 2 Then ' geogr.
+                    If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' geogr.
                         ' SVG / Proj
                         xAux = pubPlotPoint(delZ).x - pubLambda0
                         ' Shifts by the central meridian pubLambda0 and wraps once into -180..180.
@@ -321,7 +321,7 @@ Partial Module ModuleDataExchange
                     lAnz = lAnz + 1
                     pIndex = pubPlotLine(lIndex).aID
                     pI = pubPlotLine(lIndex).eID
-                    If pubCRSMainTyp = 2 Then ' geogr.
+                    If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' geogr.
                         ' SVG / Proj
                         xAux = pubPlotPoint(pIndex).x - pubLambda0
                         If xAux < -180 Then xAux = xAux + 360
@@ -379,7 +379,7 @@ Partial Module ModuleDataExchange
                         ' SVG / Proj
                         pIndex = pubPlotLine(lIndex).aID
                         pI = pubPlotLine(lIndex).eID
-                        If pubCRSMainTyp = 2 Then ' geogr.
+                        If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' geogr.
                             xAux = pubPlotPoint(pIndex).x - pubLambda0
                             If xAux < -180 Then xAux = xAux + 360
                             If xAux > 180 Then xAux = xAux - 360
@@ -426,7 +426,7 @@ Partial Module ModuleDataExchange
                         lAnz = lAnz + 1
                         polAnz = polAnz + 1
                         pI = pubPlotLine(lIndex).eID
-                        If pubCRSMainTyp = 2 Then ' geogr.
+                        If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' geogr.
                             ' SVG / Proj
                             xAux = pubPlotPoint(pI).x - pubLambda0
                             If xAux < -180 Then xAux = xAux + 360
@@ -487,7 +487,7 @@ Partial Module ModuleDataExchange
         For pIndex = 1 To pubCountPoint
             If pubPlotPoint(pIndex).activ And pubPlotPoint(pIndex).vis And pubLayerOnOff(pubPlotPoint(pIndex).layer) Then
                 pAnz = pAnz + 1
-                If pubCRSMainTyp = 2 Then ' geogr.
+                If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' geogr.
                     ' SVG / Proj
                     xAux = pubPlotPoint(pIndex).x - pubLambda0
                     If xAux < -180 Then xAux = xAux + 360
@@ -550,7 +550,7 @@ Partial Module ModuleDataExchange
 
         ''''' Pol-Symbol "Kreuz aus Strichen"
 
-        If (pubCRSMainTyp = 2) And (kartoProj >= 21) Then
+        If (pubCRSMainTyp = enumCRStyp.CRStGeographic) And (kartoProj >= 21) Then
             ' MittP and DeltaA are only set in the polar branch (kartoProj above 15), so the cross
             ' is drawn only for kartoProj 21 and up.
             mgisPlotPoint_svg = proj2svg(mgisRahmenMin, mgisRahmenMax, MittP.x - DeltaA, MittP.y)
@@ -575,7 +575,7 @@ Partial Module ModuleDataExchange
         For pIndex = 1 To pubCountText
             If pubPlotText(pIndex).activ And pubPlotText(pIndex).vis And pubLayerOnOff(pubPlotText(pIndex).layer) Then
                 txtAnz = txtAnz + 1
-                If pubCRSMainTyp = 2 Then ' geogr.
+                If pubCRSMainTyp = enumCRStyp.CRStGeographic Then ' geogr.
                     ' SVG / Proj
                     xAux = pubPlotText(pIndex).x - pubLambda0
                     If xAux < -180 Then xAux = xAux + 360

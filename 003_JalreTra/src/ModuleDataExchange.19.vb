@@ -70,14 +70,14 @@ Partial Module ModuleDataExchange
         ' geoOrPrj = 2 selects geographic degrees, and any other value selects UTM with utmL0.
         ' These public settings remain changed after the function returns.
         If geoOrPrj = 2 Then 'Geodatics WGS84
-            pubCRSInOutTyp = 2
+            pubCRSInOutTyp = enumCRStyp.CRStGeographic
             pubCRSInOutL0 = 0
-            pubCRSInOutDatum = 1
+            pubCRSInOutDatum = enumCRSdatum.CRSwgs84
             pubCRSInOutProj = 1
         Else  'UTM
-            pubCRSInOutTyp = 1
+            pubCRSInOutTyp = enumCRStyp.CRStProjected
             pubCRSInOutL0 = utmL0
-            pubCRSInOutDatum = 1
+            pubCRSInOutDatum = enumCRSdatum.CRSwgs84
             pubCRSInOutProj = 1
         End If
 

@@ -619,7 +619,7 @@ Partial Module ModuleDataExchange
         If remunit.Count > 0 Then
             pubCRSMainUnit = remunit.Item(0).InnerText
         Else
-            pubCRSMainUnit = 2
+            pubCRSMainUnit = enumCRSunit.CRSmeter
         End If
         pubCRSMainDatum = remdatum.Item(0).InnerText
         pubCRSInOutTyp = atyp.Item(0).InnerText
@@ -628,13 +628,13 @@ Partial Module ModuleDataExchange
         If aunit.Count > 0 Then
             pubCRSInOutUnit = aunit.Item(0).InnerText
         Else
-            pubCRSInOutUnit = 2
+            pubCRSInOutUnit = enumCRSunit.CRSmeter
         End If
         pubCRSInOutDatum = adatum.Item(0).InnerText
 
         'Ausgabe
         strbez = ""
-        If pubCRSMainTyp = 1 Then
+        If pubCRSMainTyp = enumCRStyp.CRStProjected Then
             strbez = ":" & pubCRSproj(pubCRSMainProj)
         End If
         frmplot.LabelCStypeText.Text = pubCRStyp(pubCRSMainTyp) & strbez

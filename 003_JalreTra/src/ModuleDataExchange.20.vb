@@ -171,7 +171,7 @@ Partial Module ModuleDataExchange
         initData(0)
         initSchema(0)
 
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         ' The digitizer and hatch settings use 0-based values, while colour, point size and line
         ' type are stored 1-based, hence the "- 1".
         frmplot.ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
@@ -180,25 +180,25 @@ Partial Module ModuleDataExchange
         frmplot.ComboBoxColor.SelectedIndex = pubActiveColor - 1
         pubActivePSize = 3
         frmplot.ComboBoxPSize.SelectedIndex = pubActivePSize - 1
-        pubActiveLinTyp = 1
+        pubActiveLinTyp = enumLINTYP.solid
         frmplot.ComboBoxLineType.SelectedIndex = pubActiveLinTyp - 1
         pubGetActiveML = True
-        pubActiveAreaHatch = 0
+        pubActiveAreaHatch = enumAREAHATCH.noHatchSolid
         frmplot.ComboBoxAreaHatch.SelectedIndex = pubActiveAreaHatch
 
         pubActiveLayer = 1
         pubActiveClass = 0
 
-        pubCRSMainTyp = 2
-        pubCRSInOutTyp = 2
+        pubCRSMainTyp = enumCRStyp.CRStGeographic
+        pubCRSInOutTyp = enumCRStyp.CRStGeographic
         pubCRSMainL0 = 0
         pubCRSInOutL0 = 0
-        pubCRSMainDatum = 1
-        pubCRSInOutDatum = 1
+        pubCRSMainDatum = enumCRSdatum.CRSwgs84
+        pubCRSInOutDatum = enumCRSdatum.CRSwgs84
         pubCRSMainProj = 1
         pubCRSInOutProj = 1
-        pubCRSMainUnit = 1
-        pubCRSInOutUnit = 1
+        pubCRSMainUnit = enumCRSunit.CRSdeg
+        pubCRSInOutUnit = enumCRSunit.CRSdeg
 
         ' The extent is set to the whole globe in degrees, from -180 to 180 and from -90 to 90.
         pubMAT.xmin = -180.0
@@ -223,12 +223,12 @@ Partial Module ModuleDataExchange
 
         pubShowGrid = False
         pubPlotContourLevels = False
-        pubCRSInOutTyp = 2
-        pubCRSInOutUnit = 1
-        pubCRSInOutDatum = 1
-        pubCRSMainTyp = 2
-        pubCRSMainUnit = 1
-        pubCRSMainDatum = 1
+        pubCRSInOutTyp = enumCRStyp.CRStGeographic
+        pubCRSInOutUnit = enumCRSunit.CRSdeg
+        pubCRSInOutDatum = enumCRSdatum.CRSwgs84
+        pubCRSMainTyp = enumCRStyp.CRStGeographic
+        pubCRSMainUnit = enumCRSunit.CRSdeg
+        pubCRSMainDatum = enumCRSdatum.CRSwgs84
 
         ' Plain "=" clears the load log here, and the later lines append with "+=".
         frmatlasview.RichTextBoxDataLoad.Text = "Loading countries.shp" + vbCrLf
@@ -422,32 +422,32 @@ Partial Module ModuleDataExchange
         initData(0)
         initSchema(0)
 
-        pubActiveDigitzer = 0
+        pubActiveDigitzer = enumDIGITIZER.Off
         frmplot.ComboBoxDigitizer.SelectedIndex = pubActiveDigitzer
         frmplot.LabelToolFunction.Text = pubDigitizer(pubActiveDigitzer)
         pubActiveColor = 1
         frmplot.ComboBoxColor.SelectedIndex = pubActiveColor - 1
         pubActivePSize = 3
         frmplot.ComboBoxPSize.SelectedIndex = pubActivePSize - 1
-        pubActiveLinTyp = 1
+        pubActiveLinTyp = enumLINTYP.solid
         frmplot.ComboBoxLineType.SelectedIndex = pubActiveLinTyp - 1
         pubGetActiveML = True
-        pubActiveAreaHatch = 0
+        pubActiveAreaHatch = enumAREAHATCH.noHatchSolid
         frmplot.ComboBoxAreaHatch.SelectedIndex = pubActiveAreaHatch
 
         pubActiveLayer = 1
         pubActiveClass = 0
 
-        pubCRSMainTyp = 2
-        pubCRSInOutTyp = 2
+        pubCRSMainTyp = enumCRStyp.CRStGeographic
+        pubCRSInOutTyp = enumCRStyp.CRStGeographic
         pubCRSMainL0 = 0
         pubCRSInOutL0 = 0
-        pubCRSMainDatum = 1
-        pubCRSInOutDatum = 1
+        pubCRSMainDatum = enumCRSdatum.CRSwgs84
+        pubCRSInOutDatum = enumCRSdatum.CRSwgs84
         pubCRSMainProj = 1
         pubCRSInOutProj = 1
-        pubCRSMainUnit = 1
-        pubCRSInOutUnit = 1
+        pubCRSMainUnit = enumCRSunit.CRSdeg
+        pubCRSInOutUnit = enumCRSunit.CRSdeg
 
         pubMAT.xmin = -180.0
         pubMAT.xmax = +180.0
@@ -469,12 +469,12 @@ Partial Module ModuleDataExchange
 
         pubShowGrid = False
         pubPlotContourLevels = False
-        pubCRSInOutTyp = 2
-        pubCRSInOutUnit = 1
-        pubCRSInOutDatum = 1
-        pubCRSMainTyp = 2
-        pubCRSMainUnit = 1
-        pubCRSMainDatum = 1
+        pubCRSInOutTyp = enumCRStyp.CRStGeographic
+        pubCRSInOutUnit = enumCRSunit.CRSdeg
+        pubCRSInOutDatum = enumCRSdatum.CRSwgs84
+        pubCRSMainTyp = enumCRStyp.CRStGeographic
+        pubCRSMainUnit = enumCRSunit.CRSdeg
+        pubCRSMainDatum = enumCRSdatum.CRSwgs84
 
 
         ' The load log is not reset here, so "Loading Done!" is appended to whatever text is

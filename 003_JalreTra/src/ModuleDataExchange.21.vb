@@ -278,16 +278,16 @@ Partial Module ModuleDataExchange
 
                     newID = saveText("ICAOweather_CC_" & k.ToString, _
                                     xy1.x, xy1.y, values(2), 1, 4, -1, 1, 0, _
-                                    pubCountLayer, True, 0, 300000000)
+                                    pubCountLayer, True, 0, pubTextSclNivAll)
                     newID = saveText("ICAOweather_AC_" & k.ToString, _
                                     xy1.x, xy1.y, values(3), 1, 4, 1, 1, 0, _
-                                    pubCountLayer, True, 0, 300000000)
+                                    pubCountLayer, True, 0, pubTextSclNivAll)
                     newID = saveText("ICAOweather_WT_" & k.ToString, _
                                     xy1.x, xy1.y, assValues(3), 1, 4, -1, -1, 0, _
-                                    pubCountLayer, True, 0, 300000000)
+                                    pubCountLayer, True, 0, pubTextSclNivAll)
                     newID = saveText("ICAOweather_WP_" & k.ToString, _
                                     xy1.x, xy1.y, assValues(5), 1, 4, 1, -1, 0, _
-                                    pubCountLayer, True, 0, 300000000)
+                                    pubCountLayer, True, 0, pubTextSclNivAll)
 
 
                     ' Matching is case-sensitive and checked in this order. Text matching none of

@@ -89,13 +89,13 @@ Partial Module ModuleDataExchange
             ' In/Out system as saveOpenCartoDBxml sets it (WGS84, UTM); the file has no meridian
             If Not crsSet Then
                 crsSet = True
-                pubCRSInOutDatum = 1
+                pubCRSInOutDatum = enumCRSdatum.CRSwgs84
                 pubCRSInOutProj = 1
                 If geographic Then
-                    pubCRSInOutTyp = 2
+                    pubCRSInOutTyp = enumCRStyp.CRStGeographic
                     pubCRSInOutL0 = 0
                 Else
-                    pubCRSInOutTyp = 1
+                    pubCRSInOutTyp = enumCRStyp.CRStProjected
                     optL0 = -1
                     Do While optL0 < -180 Or optL0 > 180 Or ((optL0 + 3) Mod 6 <> 0)
                         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
@@ -283,7 +283,7 @@ importAbort:
                 txt = "Reference System: "
             End If
             txt = txt & pubCRStyp(pubCRSMainTyp) & ", " & pubCRSdatum(pubCRSMainDatum)
-            If pubCRSMainTyp = 1 Then txt = txt & ", " & pubCRSproj(pubCRSMainProj)
+            If pubCRSMainTyp = enumCRStyp.CRStProjected Then txt = txt & ", " & pubCRSproj(pubCRSMainProj)
             PrintLine(fileNr, txt & ", " & pubCRSunit(pubCRSMainUnit) & ", L0 = " & pubCRSMainL0)
             PrintLine(fileNr, "Extent: x " & pubMAT.xmin & " .. " & pubMAT.xmax & ", y " & pubMAT.ymin & " .. " & pubMAT.ymax)
             PrintLine(fileNr, "")

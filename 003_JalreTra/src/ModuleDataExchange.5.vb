@@ -427,7 +427,7 @@ Partial Module ModuleDataExchange
                     End If
                     If (IDc = 0) Then
                         anz4 += 1
-                        pubImpAreaPoints(1).ID = saveText("T-DXF#" & erg, Pdxf(1).x, Pdxf(1).y, value, pubActiveColor, pubActivePSize, 1, 1, 0, cADR, True, 0, 300000000)
+                        pubImpAreaPoints(1).ID = saveText("T-DXF#" & erg, Pdxf(1).x, Pdxf(1).y, value, pubActiveColor, pubActivePSize, 1, 1, 0, cADR, True, 0, pubTextSclNivAll)
                         pubImpAreaPoints(1).old = False
                         If pubStopImport Then GoTo anfang
                     Else

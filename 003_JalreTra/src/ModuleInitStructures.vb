@@ -969,9 +969,9 @@ Module ModuleInitStructures
         ' The unit codes follow pubCRSunit: 1 Deg, 2 Meter, 3 Feet. Degrees and metres both give
         ' "m", and any other code leaves the unit empty. With code 2 the traverse labels read
         ' "[m]" and "[cm]"; with an empty unit they read "[]" and "[c]".
-        If (pubCRSMainUnit = 2 Or pubCRSMainUnit = 1) Then
+        If (pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg) Then
             faktorlen = "m"
-        ElseIf (pubCRSMainUnit = 3) Then
+        ElseIf (pubCRSMainUnit = enumCRSunit.CRSfeet) Then
             faktorlen = "ft"
         End If
 
@@ -2115,34 +2115,34 @@ Module ModuleInitStructures
         ' last one found can be restored by popActiveTask. For example, with pubActiveDigitzer = 3
         ' and pubActiveQuery = 2, both become 0, the parked task is DATAQUERY with state 2, and
         ' the result is 2.
-        If (Not (pubActiveData = 0)) Then
+        If (Not (pubActiveData = enumDATA.AttrOff)) Then
             pubActiveTaskType = enumTASK.DATAEDIT
             pubActiveTaskState = pubActiveData
-            pubActiveData = 0
+            pubActiveData = enumDATA.AttrOff
             Result += 1
         End If
-        If (Not (pubActiveDigitzer = 0)) Then
+        If (Not (pubActiveDigitzer = enumDIGITIZER.Off)) Then
             pubActiveTaskType = enumTASK.DIGITIZER
             pubActiveTaskState = pubActiveDigitzer
-            pubActiveDigitzer = 0
+            pubActiveDigitzer = enumDIGITIZER.Off
             Result += 1
         End If
-        If (Not (pubActiveQuery = 0)) Then
+        If (Not (pubActiveQuery = enumQUERYTYPE.QUERYoff)) Then
             pubActiveTaskType = enumTASK.DATAQUERY
             pubActiveTaskState = pubActiveQuery
-            pubActiveQuery = 0
+            pubActiveQuery = enumQUERYTYPE.QUERYoff
             Result += 1
         End If
-        If (Not (pubActiveVK = 0)) Then
+        If (Not (pubActiveVK = enumVK.VKoff)) Then
             pubActiveTaskType = enumTASK.GEODCALC
             pubActiveTaskState = pubActiveVK
-            pubActiveVK = 0
+            pubActiveVK = enumVK.VKoff
             Result += 1
         End If
-        If (Not (pubActiveTopo = 0)) Then
+        If (Not (pubActiveTopo = enumTOPO.TOPOOff)) Then
             pubActiveTaskType = enumTASK.TOPOANAL
             pubActiveTaskState = pubActiveTopo
-            pubActiveTopo = 0
+            pubActiveTopo = enumTOPO.TOPOOff
             Result += 1
         End If
         Return Result

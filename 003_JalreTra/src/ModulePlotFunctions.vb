@@ -1149,9 +1149,9 @@ exitPlotPointIcon:
             text = distGrid
         Else
             text = distGrid
-            If pubCRSMainUnit = 2 Then
+            If pubCRSMainUnit = enumCRSunit.CRSmeter Then
                 text = distGrid & " m"
-            ElseIf pubCRSMainUnit = 3 Then
+            ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
                 text = distGrid & " ft"
             End If
         End If
@@ -1569,11 +1569,11 @@ errExit:
         Next i
 
         ' uyf is the padding per map unit. pubCRSMainUnit 1 is metres, 2 degrees and 3 feet here.
-        If pubCRSMainUnit = 1 Then ' m
+        If pubCRSMainUnit = enumCRSunit.CRSdeg Then ' m
             uyf = 1.0
-        ElseIf pubCRSMainUnit = 2 Then ' deg
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSmeter Then ' deg
             uyf = 111194.92664455873#
-        ElseIf pubCRSMainUnit = 3 Then ' ft
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then ' ft
             uyf = 364812.75145852595
         End If
 

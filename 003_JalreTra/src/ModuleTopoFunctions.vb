@@ -767,12 +767,12 @@ Module ModuleTopoFunctions
         ' Vorbereitungen zum Routing innerhalb Topologien
         ' In dieser Version nur temporär vereinbart: Höchstgeschwindigkeiten in km/h
         Startbedingung.K = New Double(pubCONNBclasses) {}
-        Startbedingung.K(1) = 50
-        Startbedingung.K(2) = 70
-        Startbedingung.K(3) = 90
-        Startbedingung.K(4) = 100
+        Startbedingung.K(1) = enumCONNCFG.v1
+        Startbedingung.K(2) = enumCONNCFG.v2
+        Startbedingung.K(3) = enumCONNCFG.v3
+        Startbedingung.K(4) = enumCONNCFG.v4
         ' L scales every reported route distance, and 1 leaves distances as computed.
-        Startbedingung.L = 1 'Korrekturfaktor für Wegstrecke
+        Startbedingung.L = enumCONNCFG.cf 'Korrekturfaktor für Wegstrecke
 
 
         ' The order matters. Orte must be filled before x is scaled, and links need Orte.num.
@@ -793,7 +793,7 @@ Module ModuleTopoFunctions
         ' With pubActiveTopo = 1 only active, visible points are kept, otherwise all active
         ' points. Entries are numbered in the order the points are kept, so Orte entry o matches
         ' point o only while every earlier point was kept.
-        If pubActiveTopo = 1 Then
+        If pubActiveTopo = enumTOPO.TOPORouting Then
             num = getActivePoints(0)
         Else
             num = pubCountPoint
@@ -806,7 +806,7 @@ Module ModuleTopoFunctions
 
         o = 0
         For point = 1 To pubCountPoint
-            If pubActiveTopo = 1 Then
+            If pubActiveTopo = enumTOPO.TOPORouting Then
                 If pubPlotPoint(point).activ And pubPlotPoint(point).vis Then
                     o = o + 1
                     ' The point ID is appended so that points with the same name still get
@@ -839,7 +839,7 @@ Module ModuleTopoFunctions
             ' xo keeps the unscaled x for the reports. Calling this twice without a new
             ' getTopoLocations would copy an already scaled x into xo.
             Orte.xo(o) = Orte.x(o)
-            If pubCRSMainTyp = 2 Then
+            If pubCRSMainTyp = enumCRStyp.CRStGeographic Then
                 ' For geographic coordinates (type 2), longitude is multiplied by the cosine of
                 ' the latitude, so that x and y differences are in comparable units. At 60°
                 ' latitude, 10° of longitude becomes 5.
@@ -928,7 +928,7 @@ Module ModuleTopoFunctions
         ReDim Verbindungen.W(num, pubSizeIDref2 + 2)
         ' For geographic data kor = 1/111.194444, which is the inverse of the degree factor used
         ' in saveTopoHTML. For other data, the coordinate units are divided by 1000.
-        If pubCRSMainTyp = 2 Then
+        If pubCRSMainTyp = enumCRStyp.CRStGeographic Then
             kor = 0.008993255058705971
         Else
             kor = 1000.0#
@@ -1160,8 +1160,8 @@ Module ModuleTopoFunctions
         '   relation 1: mindestens ein Punkt im Puffer, relation 2: alle Punkte im Puffer
         '   verkOp: -2/-1 neuer Puffer, 1 Verknüpfung UND, 2 Verknüpfung ODER
         '
-        If verkOp = -2 Or verkOp = -1 Then
-            If pubActiveTopo = 1 Then
+        If verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st Then
+            If pubActiveTopo = enumTOPO.TOPORouting Then
                 ReDim Puffer.pIDs(getActivePoints(0))
             Else
                 ReDim Puffer.pIDs(pubCountPoint)
@@ -1174,7 +1174,7 @@ Module ModuleTopoFunctions
 
         ' Puffer1 describes the first buffer and Puffer2 the combined one. Both are used only for
         ' the report headings.
-        If verkOp = -2 Or verkOp = -1 Then
+        If verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st Then
             Puffer1.relation = pubTopoRelation(relationInput)
         Else
             Puffer2.relation = pubTopoRelation(relationInput)
@@ -1198,7 +1198,7 @@ Module ModuleTopoFunctions
                 ' given in those units. Point numbers are used as Orte indices.
                 dist1 = Math.Sqrt((Orte.x(point) - Orte.x(pointN)) ^ 2 + (Orte.y(point) - Orte.y(pointN)) ^ 2)
 
-                If (verkOp = -2 Or verkOp = -1) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
                     If dist1 <= PufferInput.dist Then
                         num = num + 1
                         ' ReDim has already set every flag to False. With verkOp 0 flags are left
@@ -1207,21 +1207,21 @@ Module ModuleTopoFunctions
                     Else
                         Puffer.pIDs(point) = False
                     End If
-                ElseIf (verkOp = 1) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBand) Then
                     If (Puffer.pIDs(point) And (dist1 <= PufferInput.dist)) Then
                         num = num + 1
                         Puffer.pIDs(point) = True
                     Else
                         Puffer.pIDs(point) = False
                     End If
-                ElseIf (verkOp = 2) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBor) Then
                     If (Puffer.pIDs(point) Or (dist1 <= PufferInput.dist)) Then
                         num = num + 1
                         Puffer.pIDs(point) = True
                     Else
                         Puffer.pIDs(point) = False
                     End If
-                ElseIf (verkOp = 0) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBoff) Then
                 End If
             Else
                 Puffer.pIDs(point) = False
@@ -1237,11 +1237,11 @@ Module ModuleTopoFunctions
             If pubPlotLine(line).activ And pubPlotLine(line).vis Then
                 ' lastHit keeps the number of the last line that passed. Because line numbers only
                 ' grow, lastHit = line is true only when this line passed.
-                If relationInput = 1 Then
+                If relationInput = enumPUFFREL.RELmeet Then
                     If (Puffer.pIDs(pubPlotLine(line).aID) Or Puffer.pIDs(pubPlotLine(line).eID)) Then
                         lastHit = line
                     End If
-                ElseIf relationInput = 2 Then
+                ElseIf relationInput = enumPUFFREL.RELcontain Then
                     ' Relation 2 needs both endpoints inside, which is cnt = 2.
                     If (Puffer.pIDs(pubPlotLine(line).aID)) Then
                         cnt = cnt + 1
@@ -1251,37 +1251,37 @@ Module ModuleTopoFunctions
                     End If
                 End If
 
-                If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And lastHit = line) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
+                    If (relationInput = enumPUFFREL.RELmeet And lastHit = line) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
-                    ElseIf (relationInput = 2 And cnt = 2) Then
+                    ElseIf (relationInput = enumPUFFREL.RELcontain And cnt = 2) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
                     End If
-                ElseIf (verkOp = 1) Then
-                    If (Puffer.lIDs(line) And (relationInput = 1 And lastHit = line)) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBand) Then
+                    If (Puffer.lIDs(line) And (relationInput = enumPUFFREL.RELmeet And lastHit = line)) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
-                    ElseIf (Puffer.lIDs(line) And (relationInput = 2 And cnt = 2)) Then
+                    ElseIf (Puffer.lIDs(line) And (relationInput = enumPUFFREL.RELcontain And cnt = 2)) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
                     Else
                         Puffer.lIDs(line) = False
                     End If
-                ElseIf (verkOp = 2) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBor) Then
                     If (Puffer.lIDs(line) Or _
-                        relationInput = 1 And lastHit = line) Then
+                        relationInput = enumPUFFREL.RELmeet And lastHit = line) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
                     ElseIf (Puffer.lIDs(line) Or _
-                        relationInput = 2 And cnt = 2) Then
+                        relationInput = enumPUFFREL.RELcontain And cnt = 2) Then
                         num = num + 1
                         Puffer.lIDs(line) = True
                     Else
                         Puffer.lIDs(line) = False
                     End If
-                ElseIf (verkOp = 0) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBoff) Then
                 End If
             Else
                 Puffer.lIDs(line) = False
@@ -1301,47 +1301,47 @@ Module ModuleTopoFunctions
                 ' For relation 2, an area with no corner points meets cnt = pIDS(0) = 0 and is
                 ' selected.
                 For ai = 1 To pubPlotArea(area).pIDS(0)
-                    If (relationInput = 1) Then
+                    If (relationInput = enumPUFFREL.RELmeet) Then
                         If (Puffer.pIDs(pubPlotArea(area).pIDS(ai))) Then
                             lastHit = area
                             Exit For
                         End If
-                    ElseIf (relationInput = 2) Then
+                    ElseIf (relationInput = enumPUFFREL.RELcontain) Then
                         If (Puffer.pIDs(pubPlotArea(area).pIDS(ai))) Then
                             cnt = cnt + 1
                         End If
                     End If
                 Next ai
 
-                If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And lastHit = area) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
+                    If (relationInput = enumPUFFREL.RELmeet And lastHit = area) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
-                    ElseIf relationInput = 2 And cnt = pubPlotArea(area).pIDS(0) Then
+                    ElseIf relationInput = enumPUFFREL.RELcontain And cnt = pubPlotArea(area).pIDS(0) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
                     End If
-                ElseIf verkOp = 1 Then
-                    If Puffer.aIDs(area) And (relationInput = 1 And lastHit = area) Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBand Then
+                    If Puffer.aIDs(area) And (relationInput = enumPUFFREL.RELmeet And lastHit = area) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
-                    ElseIf Puffer.aIDs(area) And (relationInput = 2 And cnt = pubPlotArea(area).pIDS(0)) Then
+                    ElseIf Puffer.aIDs(area) And (relationInput = enumPUFFREL.RELcontain And cnt = pubPlotArea(area).pIDS(0)) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
                     Else
                         Puffer.aIDs(area) = False
                     End If
-                ElseIf verkOp = 2 Then
-                    If Puffer.aIDs(area) Or (relationInput = 1 And lastHit = area) Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBor Then
+                    If Puffer.aIDs(area) Or (relationInput = enumPUFFREL.RELmeet And lastHit = area) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
-                    ElseIf Puffer.aIDs(area) Or (relationInput = 2 And cnt = pubPlotArea(area).pIDS(0)) Then
+                    ElseIf Puffer.aIDs(area) Or (relationInput = enumPUFFREL.RELcontain And cnt = pubPlotArea(area).pIDS(0)) Then
                         num = num + 1
                         Puffer.aIDs(area) = True
                     Else
                         Puffer.aIDs(area) = False
                     End If
-                ElseIf verkOp = 0 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBoff Then
                 End If
             Else
                 Puffer.aIDs(area) = False
@@ -1356,28 +1356,28 @@ Module ModuleTopoFunctions
             If (pubPlotPoint(point).activ And pubPlotPoint(point).vis) Then
                 dist1 = Math.Sqrt((Orte.x(point) - Orte.x(pointN)) ^ 2 + (Orte.y(point) - Orte.y(pointN)) ^ 2)
 
-                If (verkOp = -2 Or verkOp = -1) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
                     If dist1 <= PufferInput.dist Then
                         num = num + 1
                         Puffer.pIDs(point) = True
                     Else
                         Puffer.pIDs(point) = False
                     End If
-                ElseIf (verkOp = 1) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBand) Then
                     If (Puffer.pIDs(point) And (dist1 <= PufferInput.dist)) Then
                         num = num + 1
                         Puffer.pIDs(point) = True
                     Else
                         Puffer.pIDs(point) = False
                     End If
-                ElseIf (verkOp = 2) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBor) Then
                     If (Puffer.pIDs(point) Or (dist1 <= PufferInput.dist)) Then
                         num = num + 1
                         Puffer.pIDs(point) = True
                     Else
                         Puffer.pIDs(point) = False
                     End If
-                ElseIf (verkOp = 0) Then
+                ElseIf (verkOp = enumQUERYCOMBINE.COMBoff) Then
                 End If
             Else
                 Puffer.pIDs(point) = False
@@ -1414,8 +1414,8 @@ Module ModuleTopoFunctions
         Dim stPoint As mgisOGS
         Dim rc As Boolean
 
-        If verkOp = -2 Or verkOp = -1 Then
-            If pubActiveTopo = 1 Then
+        If verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st Then
+            If pubActiveTopo = enumTOPO.TOPORouting Then
                 ReDim Puffer.pIDs(getActivePoints(0))
             Else
                 ReDim Puffer.pIDs(pubCountPoint)
@@ -1426,7 +1426,7 @@ Module ModuleTopoFunctions
 
         Puffer.relation = pubTopoRelation(relationInput)
 
-        If verkOp = -2 Or verkOp = -1 Then
+        If verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st Then
             Puffer1.relation = pubTopoRelation(relationInput)
         Else
             Puffer2.relation = pubTopoRelation(relationInput)
@@ -1447,7 +1447,7 @@ Module ModuleTopoFunctions
             If pubPlotPoint(point0).activ Then
                 stPoint = orthogs(Orte.x(point1), Orte.y(point1), Orte.x(point2), Orte.y(point2), Orte.x(point0), Orte.y(point0))
 
-                If (verkOp = -2 Or verkOp = -1) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
                     If Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                 stPoint.inAE = True Then
                         num = num + 1
@@ -1455,7 +1455,7 @@ Module ModuleTopoFunctions
                     Else
                         Puffer.pIDs(point0) = False
                     End If
-                ElseIf verkOp = 1 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBand Then
                     If Puffer.pIDs(point0) And _
                             (Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                stPoint.inAE = True) Then
@@ -1464,7 +1464,7 @@ Module ModuleTopoFunctions
                     Else
                         Puffer.pIDs(point0) = False
                     End If
-                ElseIf verkOp = 2 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBor Then
                     If Puffer.pIDs(point0) Or
                             (Math.Abs(stPoint.dist) <= pufferInput.dist And
                                stPoint.inAE = True) Then
@@ -1473,7 +1473,7 @@ Module ModuleTopoFunctions
                     Else
                         Puffer.pIDs(point0) = False
                     End If
-                ElseIf verkOp = 0 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBoff Then
                 End If
             Else
                 Puffer.pIDs(point0) = False 'Flag
@@ -1489,11 +1489,11 @@ Module ModuleTopoFunctions
             If (pubPlotLine(line1).activ And pubPlotLine(line1).vis) Then
                 ' lastHit works as a marker in the same way as in calPointBuffer: the last
                 ' line that passed.
-                If relationInput = 1 Then
+                If relationInput = enumPUFFREL.RELmeet Then
                     If (Puffer.pIDs(pubPlotLine(line1).aID) Or Puffer.pIDs(pubPlotLine(line1).eID)) Then
                         lastHit = line1
                     End If
-                ElseIf relationInput = 2 Then
+                ElseIf relationInput = enumPUFFREL.RELcontain Then
                     If (Puffer.pIDs(pubPlotLine(line1).aID)) Then
                         cnt = cnt + 1
                     End If
@@ -1502,37 +1502,37 @@ Module ModuleTopoFunctions
                     End If
                 End If
 
-                If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And lastHit = line1) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
+                    If (relationInput = enumPUFFREL.RELmeet And lastHit = line1) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
-                    ElseIf (relationInput = 2 And cnt = 2) Then
+                    ElseIf (relationInput = enumPUFFREL.RELcontain And cnt = 2) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     End If
-                ElseIf verkOp = 1 Then
-                    If (Puffer.lIDs(line1) And (relationInput = 1 And lastHit = line1)) Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBand Then
+                    If (Puffer.lIDs(line1) And (relationInput = enumPUFFREL.RELmeet And lastHit = line1)) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     ElseIf (Puffer.lIDs(line1) And _
-                        relationInput = 2 And cnt = 2) Then
+                        relationInput = enumPUFFREL.RELcontain And cnt = 2) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     Else
                         Puffer.lIDs(line1) = False
                     End If
-                ElseIf verkOp = 2 Then
-                    If (Puffer.lIDs(line1) Or relationInput = 1 And lastHit = line1) Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBor Then
+                    If (Puffer.lIDs(line1) Or relationInput = enumPUFFREL.RELmeet And lastHit = line1) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     ElseIf (Puffer.lIDs(line1) Or
-                        relationInput = 2 And cnt = 2) Then
+                        relationInput = enumPUFFREL.RELcontain And cnt = 2) Then
                         num = num + 1
                         Puffer.lIDs(line1) = True
                     Else
                         Puffer.lIDs(line1) = False
                     End If
-                ElseIf verkOp = 0 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBoff Then
                 End If
             Else
                 Puffer.lIDs(line1) = False
@@ -1549,12 +1549,12 @@ Module ModuleTopoFunctions
             cnt = 0
             If (pubPlotArea(area1).activ And pubPlotArea(area1).vis) Then
                 For pointX = 1 To pubPlotArea(area1).pIDS(0)
-                    If (relationInput = 1) Then
+                    If (relationInput = enumPUFFREL.RELmeet) Then
                         If (Puffer.pIDs(pubPlotArea(area1).pIDS(pointX))) Then
                             lastHit = area1
                             Exit For
                         End If
-                    ElseIf (relationInput = 2) Then
+                    ElseIf (relationInput = enumPUFFREL.RELcontain) Then
                         If (Puffer.pIDs(pubPlotArea(area1).pIDS(pointX))) Then
                             cnt = cnt + 1
                         End If
@@ -1562,37 +1562,37 @@ Module ModuleTopoFunctions
                 Next pointX
 
 
-                If (verkOp = -2 Or verkOp = -1) Then
-                    If (relationInput = 1 And lastHit = area1) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
+                    If (relationInput = enumPUFFREL.RELmeet And lastHit = area1) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
-                    ElseIf (relationInput = 2 And cnt = pubPlotArea(area1).pIDS(0)) Then
+                    ElseIf (relationInput = enumPUFFREL.RELcontain And cnt = pubPlotArea(area1).pIDS(0)) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     End If
-                ElseIf verkOp = 1 Then
-                    If (Puffer.aIDs(area1) And (relationInput = 1 And lastHit = area1)) Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBand Then
+                    If (Puffer.aIDs(area1) And (relationInput = enumPUFFREL.RELmeet And lastHit = area1)) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     ElseIf (Puffer.aIDs(area1) And
-                        (relationInput = 2 And cnt = pubPlotArea(area1).pIDS(0))) Then
+                        (relationInput = enumPUFFREL.RELcontain And cnt = pubPlotArea(area1).pIDS(0))) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     Else
                         Puffer.aIDs(area1) = False
                     End If
-                ElseIf verkOp = 2 Then
-                    If (Puffer.aIDs(area1) Or (relationInput = 1 And lastHit = area1)) Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBor Then
+                    If (Puffer.aIDs(area1) Or (relationInput = enumPUFFREL.RELmeet And lastHit = area1)) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     ElseIf (Puffer.aIDs(area1) _
-                        Or (relationInput = 2 And cnt = pubPlotArea(area1).pIDS(0))) Then
+                        Or (relationInput = enumPUFFREL.RELcontain And cnt = pubPlotArea(area1).pIDS(0))) Then
                         num = num + 1
                         Puffer.aIDs(area1) = True
                     Else
                         Puffer.aIDs(area1) = False
                     End If
-                ElseIf verkOp = 0 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBoff Then
                 End If
             Else
                 Puffer.aIDs(area1) = False ' Flag
@@ -1608,7 +1608,7 @@ Module ModuleTopoFunctions
             If pubPlotPoint(point0).activ And pubPlotPoint(point0).vis Then
                 stPoint = orthogs(Orte.x(point1), Orte.y(point1), Orte.x(point2), Orte.y(point2), Orte.x(point0), Orte.y(point0))
 
-                If (verkOp = -2 Or verkOp = -1) Then
+                If (verkOp = enumQUERYCOMBINE.COMBsingle Or verkOp = enumQUERYCOMBINE.COMB1st) Then
                     If Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                 stPoint.inAE = True Then
                         num = num + 1
@@ -1616,7 +1616,7 @@ Module ModuleTopoFunctions
                     Else
                         Puffer.pIDs(point0) = False
                     End If
-                ElseIf verkOp = 1 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBand Then
                     If Puffer.pIDs(point0) And _
                             (Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                stPoint.inAE = True) Then
@@ -1625,7 +1625,7 @@ Module ModuleTopoFunctions
                     Else
                         Puffer.pIDs(point0) = False
                     End If
-                ElseIf verkOp = 2 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBor Then
                     If Puffer.pIDs(point0) Or _
                             (Math.Abs(stPoint.dist) <= pufferInput.dist And _
                                stPoint.inAE = True) Then
@@ -1634,7 +1634,7 @@ Module ModuleTopoFunctions
                     Else
                         Puffer.pIDs(point0) = False
                     End If
-                ElseIf verkOp = 0 Then
+                ElseIf verkOp = enumQUERYCOMBINE.COMBoff Then
                 End If
             Else
                 Puffer.pIDs(point0) = False 'Flag
@@ -1661,7 +1661,7 @@ Module ModuleTopoFunctions
             Return ok
         End If
         'Routing
-        If topoAnalyse = 1 Then
+        If topoAnalyse = enumTOPO.TOPORouting Then
             ' Oi entries are used directly as point numbers, both for highlighting and for
             ' matching line endpoints.
             For i = 1 To Dijkstra.Oi(0)
@@ -1681,12 +1681,12 @@ Module ModuleTopoFunctions
                     highlightLine(pidREF1, True, 1.0)
                 End If
             Next i
-        ElseIf topoAnalyse = 2 Then
+        ElseIf topoAnalyse = enumTOPO.TOPOSpreading Then
             ' S(0) is the node count that calTopoDIJKSTRA stores for spreading.
             For p = 1 To CLng(Dijkstra.S(0))
                 If Dijkstra.S(p) <= Startbedingung.Costs Then highlightPoint(p, True)
             Next p
-        ElseIf topoAnalyse = 3 Or topoAnalyse = 4 Then
+        ElseIf topoAnalyse = enumTOPO.TOPOPntBuffer Or topoAnalyse = enumTOPO.TOPOLinBuffer Then
             For p = 1 To pubCountPoint
                 If Puffer.pIDs(p) Then highlightPoint(p, True)
             Next p
@@ -1743,13 +1743,13 @@ Module ModuleTopoFunctions
         datei = Application.StartupPath & "\Topo.html"
         valueStr = ""
         'Einheit der Ausgabe
-        If pubCRSMainUnit = 2 Or pubCRSMainUnit = 1 Then
+        If pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg Then
             valueStr = "km"
-        ElseIf pubCRSMainUnit = 3 Then
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then
             valueStr = "kft"
         End If
         'Ausgabe Routing
-        If topoAnalyse = 1 Then
+        If topoAnalyse = enumTOPO.TOPORouting Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 vlabel1(1) = "Standardstrasse"
                 vlabel1(2) = "Hauptstrasse"
@@ -1796,7 +1796,7 @@ Module ModuleTopoFunctions
                 nr2 = Dijkstra.Oi(nr1)
                 nr3 = Dijkstra.Oi(nr1 - 1)
                 'Entfernung zwischen den Punkten
-                If pubCRSMainTyp = 1 Then
+                If pubCRSMainTyp = enumCRStyp.CRStProjected Then
                     fak1 = 1.0
                     fak2 = 0.001
                 Else
@@ -1855,7 +1855,7 @@ Module ModuleTopoFunctions
             FileClose(toplvers)
             result.numpoints = Dijkstra.Oi(0)
             'Ausgabe Spreading
-        ElseIf topoAnalyse = 2 Then
+        ElseIf topoAnalyse = enumTOPO.TOPOSpreading Then
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                 vlabel1(1) = "Standardstrasse"
                 vlabel1(2) = "Hauptstrasse"
@@ -1897,7 +1897,7 @@ Module ModuleTopoFunctions
                     uml1 = uml1 + 1
                     nr2 = Startbedingung.indexA
                     nr3 = p0
-                    If pubCRSMainTyp = 1 Then
+                    If pubCRSMainTyp = enumCRStyp.CRStProjected Then
                         fak1 = 1.0
                         fak2 = 0.001
                     Else
@@ -1922,12 +1922,12 @@ Module ModuleTopoFunctions
             PrintLine(toplvers, "</html>")
             FileClose(toplvers)
             result.numpoints = uml1
-        ElseIf topoAnalyse = 3 Or topoAnalyse = 4 Then
+        ElseIf topoAnalyse = enumTOPO.TOPOPntBuffer Or topoAnalyse = enumTOPO.TOPOLinBuffer Then
             'Ausgabe der Puffer
             pidref1(1) = Puffer1.index
             pidref1(2) = Puffer2.index
             ' A line buffer is measured from the start point of its line.
-            If topoAnalyse = 4 Then
+            If topoAnalyse = enumTOPO.TOPOLinBuffer Then
                 pidref1(1) = pubPlotLine(Puffer1.index).aID
                 pidref1(2) = pubPlotLine(Puffer2.index).aID
             End If
@@ -1941,14 +1941,14 @@ Module ModuleTopoFunctions
             PrintLine(toplvers, "<title>Result Protocol " & shapeString & "</title>")
             PrintLine(toplvers, "</head>")
             PrintLine(toplvers, "<body>")
-            If topoAnalyse = 3 Then
+            If topoAnalyse = enumTOPO.TOPOPntBuffer Then
                 PrintLine(toplvers, "<H1>Point Buffer around Point " & CStr(Puffer1.index) & " with Radius " & CStr(Puffer1.dist) & ", Option " & Puffer1.relation & "</H1>")
                 pufferCount = 1
                 If verkOp > 0 Then
                     PrintLine(toplvers, "<H1>" & pubQueryCombine(verkOp) & " Point Buffer around Point " & CStr(Puffer2.index) & " with Radius " & CStr(Puffer2.dist) & ", Option " & Puffer2.relation & "</H1>")
                     pufferCount = 2
                 End If
-            ElseIf topoAnalyse = 4 Then
+            ElseIf topoAnalyse = enumTOPO.TOPOLinBuffer Then
                 PrintLine(toplvers, "<H1>Line Buffer around Line " & CStr(Puffer1.index) & " with Distance " & CStr(Puffer1.dist) & ", Option " & Puffer1.relation & "</H1>")
                 pufferCount = 1
                 If verkOp > 0 Then
@@ -1965,7 +1965,7 @@ Module ModuleTopoFunctions
                     For p1 = 1 To pufferCount
                         ' For projected data fak2 is 1, so buffer distances stay in coordinate
                         ' units rather than km.
-                        If pubCRSMainTyp = 1 Then
+                        If pubCRSMainTyp = enumCRStyp.CRStProjected Then
                             fak1 = 1.0
                             fak2 = 1.0
                         Else
@@ -1990,7 +1990,7 @@ Module ModuleTopoFunctions
                     cenLine = getCentroid(2, l1)
                     distout(2) = "---"
                     For p1 = 1 To pufferCount
-                        If pubCRSMainTyp = 1 Then
+                        If pubCRSMainTyp = enumCRStyp.CRStProjected Then
                             fak1 = 1.0
                             fak2 = 1.0
                         Else
@@ -2014,7 +2014,7 @@ Module ModuleTopoFunctions
                     cenArea = getCentroid(3, a1)
                     distout(2) = "---"
                     For p1 = 1 To pufferCount
-                        If pubCRSMainTyp = 1 Then
+                        If pubCRSMainTyp = enumCRStyp.CRStProjected Then
                             fak1 = 1.0
                             fak2 = 1.0
                         Else

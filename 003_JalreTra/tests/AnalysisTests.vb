@@ -16,8 +16,8 @@ Public Class AnalysisTests
     <TearDown>
     Public Sub EndMap()
         frmattr.Hide()
-        pubActiveData = 0
-        pubActiveGeoEdit = 0
+        pubActiveData = enumDATA.AttrOff
+        pubActiveGeoEdit = enumEDITgeo.EditOff
         pubLayerOnOff(1) = True
     End Sub
 
@@ -31,8 +31,8 @@ Public Class AnalysisTests
 
     ' A metric map at 10 m a pixel, so round map positions fall on whole pixels.
     Private Shared Sub ProjectedMap()
-        pubCRSMainTyp = 1
-        pubCRSMainUnit = 2
+        pubCRSMainTyp = enumCRStyp.CRStProjected
+        pubCRSMainUnit = enumCRSunit.CRSmeter
         pubMAT.xmin = 0 : pubMAT.xmax = (pubSCR.umax - pubSCR.umin - 2 * pubSCR.rand) * 10
         pubMAT.ymin = 0 : pubMAT.ymax = (pubSCR.vmax - pubSCR.vmin - 2 * pubSCR.rand) * 10
     End Sub
@@ -223,7 +223,7 @@ Public Class AnalysisTests
     <Test>
     Public Sub ChangeContentAndAngleOfAClickedTextThenDeleteIt()
         Dim main = MainWindow()
-        Dim t = saveText("T", 10, 20, "alt", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
+        Dim t = saveText("T", 10, 20, "alt", 1, 3, 1, 1, 0, 1, True, 0, pubTextSclNivAll)
         main.TChangeToolStripMenuItem.PerformClick()
         InputAnswers.Enqueue("neu")
         ClickMap(10, 20)
@@ -382,11 +382,11 @@ Public Class AnalysisTests
 
     <Test>
     Public Sub DistanceAndAreaProjectedAndGeographic()
-        pubCRSMainTyp = 1
+        pubCRSMainTyp = enumCRStyp.CRStProjected
         Assert.AreEqual(5.0, calDistInKM(0, 0, 3000, 4000), 0.000001)
         Dim square = Area({0, 0, 2000, 0, 2000, 3000, 0, 3000}, 2)
         Assert.AreEqual(6.0, calAreaPolygon(square), 0.000001)
-        pubCRSMainTyp = 2
+        pubCRSMainTyp = enumCRStyp.CRStGeographic
         Assert.AreEqual(111.19444 / 2, calDistInKM(10, 60, 11, 60), 0.001)
         Assert.AreEqual(111.19444, calDistInKM(10, 59.5, 10, 60.5), 0.001)
         Dim cell = Area({10, 59.5, 11, 59.5, 11, 60.5, 10, 60.5}, 2)
@@ -395,7 +395,7 @@ Public Class AnalysisTests
 
     <Test>
     Public Sub LengthCentroidAndBoxOfObjects()
-        pubCRSMainTyp = 1
+        pubCRSMainTyp = enumCRStyp.CRStProjected
         Dim multi = Polyline(0, 0, 3000, 4000, 3000, 0)
         Assert.AreEqual(9.0, calLengthPolyline(multi), 0.000001)
         Dim box = getMBR(2, LinesOf(multi)(1))

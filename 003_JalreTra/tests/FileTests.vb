@@ -62,7 +62,7 @@ Public Class FileTests
         pubCountMultiArea += 1 : pubCountMultiArea2 += 1
         saveData(3, Area({12.0, 48.0, 12.5, 48.0, 12.25, 48.5}, 5, multi:=pubCountMultiArea), lakes, {"2", "Chiemsee", "80"})
         pubActiveClass = 0
-        saveText("T_1", 11.6, 48.3, "Lake", 1, 3, 1, 1, 0, 1, True, 0, 300000000)
+        saveText("T_1", 11.6, 48.3, "Lake", 1, 3, 1, 1, 0, 1, True, 0, pubTextSclNivAll)
     End Sub
 
     Private Const MapRecords = "Well spring 12|Well well 40|Road B13 2|Road B13 2|Lake Chiemsee 80"

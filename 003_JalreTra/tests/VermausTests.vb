@@ -61,7 +61,7 @@ Public Class VermausTests
         main.NetworkAdjustmentToolStripMenuItem.PerformClick()
         Dim frm = frmnetzaus
         Assert.IsTrue(frm.Visible)
-        Assert.AreEqual(41, pubActiveVK)
+        Assert.AreEqual(CInt(enumVK.NetworkAdjustment), pubActiveVK)
 
         ' 2D net: 2 known and 2 new points, distances (sigma in mm) and directions (in mgon)
         FileAnswers.Enqueue(Path.Combine(dir, "net2d.kin"))

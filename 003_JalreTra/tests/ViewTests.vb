@@ -20,8 +20,8 @@ Public Class ViewTests
     ''' <summary>Sets the map window and clears every pick mode, as after a fresh start.</summary>
     Private Shared Sub Window(ByVal xmin As Double, ByVal ymin As Double, ByVal xmax As Double, ByVal ymax As Double)
         pubMAT.xmin = xmin : pubMAT.ymin = ymin : pubMAT.xmax = xmax : pubMAT.ymax = ymax
-        pubActiveDigitzer = 0 : pubActiveData = 0 : pubActiveQuery = 0 : pubActiveVK = 0
-        pubActiveTopo = 0 : pubActiveGeoEdit = 0 : pubZoomState = 0 : pubCursorMenuActive = False
+        pubActiveDigitzer = enumDIGITIZER.Off : pubActiveData = enumDATA.AttrOff : pubActiveQuery = enumQUERYTYPE.QUERYoff : pubActiveVK = enumVK.VKoff
+        pubActiveTopo = enumTOPO.TOPOOff : pubActiveGeoEdit = enumEDITgeo.EditOff : pubZoomState = enumZOOM.ZoomOff : pubCursorMenuActive = False
     End Sub
 
     ''' <summary>Number of non-white pixels within r pixels of the map point (x, y).</summary>
@@ -193,7 +193,7 @@ Public Class ViewTests
         Finally
             ' Redimensioning the layers clears their names and switches them off.
             pubLayer(1) = "1" : pubLayerOnOff(1) = True
-            pubZoomState = 0
+            pubZoomState = enumZOOM.ZoomOff
         End Try
     End Sub
 
@@ -339,7 +339,7 @@ Public Class ViewTests
             Assert.AreEqual(48.0, pubMAT.ymax, 0.000001)
         Finally
             form.Close()
-            pubZoomState = 0
+            pubZoomState = enumZOOM.ZoomOff
         End Try
     End Sub
 
@@ -370,7 +370,7 @@ Public Class ViewTests
             Assert.AreEqual(2 * radius, pubMAT.xmax - pubMAT.xmin, 0.001)
         Finally
             form.Close()
-            pubZoomState = 0
+            pubZoomState = enumZOOM.ZoomOff
         End Try
     End Sub
 
@@ -526,10 +526,10 @@ Public Class ViewTests
     Public Sub TextPropertiesChangeByLayer()
         NewProject()
         Dim main = MainWindow()
-        Dim other = saveText("T", 1, 1, "one", 1, 3, 0, 0, 0, 1, True, 0, 300000000)
+        Dim other = saveText("T", 1, 1, "one", 1, 3, 0, 0, 0, 1, True, 0, pubTextSclNivAll)
         saveLayer("2")
-        Dim t1 = saveText("T", 2, 2, "two", 1, 3, 0, 0, 0, 2, True, 0, 300000000)
-        Dim t2 = saveText("T", 3, 3, "three", 1, 3, 0, 0, 0, 2, True, 0, 300000000)
+        Dim t1 = saveText("T", 2, 2, "two", 1, 3, 0, 0, 0, 2, True, 0, pubTextSclNivAll)
+        Dim t2 = saveText("T", 3, 3, "three", 1, 3, 0, 0, 0, 2, True, 0, pubTextSclNivAll)
         main.ComboBoxColor.SelectedIndex = 4
         main.ComboBoxPSize.SelectedIndex = 7
 
