@@ -59,7 +59,7 @@ Partial Module ModuleDataExchange
         Dim multiAreaFirst As Boolean
 
         Dim saveOKarea As Long
-        Dim areafname1, GMLstringX As String
+        Dim extTag, GMLstringX As String
 
         ' This stays False during the import and is set True only on normal completion. Every
         ' early exit leaves it False.
@@ -142,9 +142,9 @@ Partial Module ModuleDataExchange
                 ' or when interpretation fails.
                 If pubCountImportExtents < pubSizeImportExtents Then
                     pubCountImportExtents = pubCountImportExtents + 1
-                    areafname1 = pubCountImportExtents.ToString
+                    extTag = pubCountImportExtents.ToString
                 Else
-                    areafname1 = "x"
+                    extTag = "x"
                 End If
 
                 ' An empty list skips the loop, so no points are created and the reserved extent
@@ -248,10 +248,10 @@ Partial Module ModuleDataExchange
 
                                         If testPointId = 0 Then
                                             countpoints = countpoints + 1
-                                            ' The "P-GML#" & areafname1 prefix is what
+                                            ' The "P-GML#" & extTag prefix is what
                                             ' getImportExtent looks for at the end, so all points
                                             ' of this import must keep this name format.
-                                            pubImpAreaPoints(1).ID = savePoint("P-GML#" & areafname1 & "_" & countpoints, aPoint(1).x, aPoint(1).y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
+                                            pubImpAreaPoints(1).ID = savePoint("P-GML#" & extTag & "_" & countpoints, aPoint(1).x, aPoint(1).y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
                                             pubImpAreaPoints(1).old = False
                                             ' A stop request leaves through label 1 with False.
                                             ' This skips fitToExtent, the summary and the release
@@ -364,7 +364,7 @@ Partial Module ModuleDataExchange
 
                                             If testPointId = 0 Then
                                                 countpoints = countpoints + 1
-                                                pubImpAreaPoints(2).ID = savePoint("P-GML#" & areafname1 & "_" & countpoints, aPoint(2).x, aPoint(2).y, pubActiveColor, pubActivePSize, pubActiveLayer, False, 0)
+                                                pubImpAreaPoints(2).ID = savePoint("P-GML#" & extTag & "_" & countpoints, aPoint(2).x, aPoint(2).y, pubActiveColor, pubActivePSize, pubActiveLayer, False, 0)
                                                 pubImpAreaPoints(2).old = False
                                                 If pubStopImport = True Then
                                                     GoTo 1
@@ -525,7 +525,7 @@ Partial Module ModuleDataExchange
 
                                             If testPointId = 0 Then
                                                 countpoints = countpoints + 1
-                                                pubImpAreaPoints(2).ID = savePoint("P-GML#" & areafname1 & "_" & countpoints, aPoint(2).x, aPoint(2).y, pubActiveColor, pubActivePSize, pubActiveLayer, False, 0)
+                                                pubImpAreaPoints(2).ID = savePoint("P-GML#" & extTag & "_" & countpoints, aPoint(2).x, aPoint(2).y, pubActiveColor, pubActivePSize, pubActiveLayer, False, 0)
                                                 pubImpAreaPoints(2).old = False
                                                 If pubStopImport = True Then
                                                     GoTo 1
@@ -668,13 +668,13 @@ Partial Module ModuleDataExchange
 
                 ' The extent and the file name (text after the last path separator) are stored only if
                 ' this file created new points and a slot was reserved.
-                If countpoints > 0 And Not areafname1 = "x" Then
+                If countpoints > 0 And Not extTag = "x" Then
                     'Import_Layer_Names
                     pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     'Import_Layer_Extents
-                    pubImportExtents(pubCountImportExtents) = getImportExtent("P-GML#" & areafname1)
+                    pubImportExtents(pubCountImportExtents) = getImportExtent("P-GML#" & extTag)
                 Else
-                    If areafname1 = "x" Then
+                    If extTag = "x" Then
                     Else
                         pubCountImportExtents -= 1
                     End If

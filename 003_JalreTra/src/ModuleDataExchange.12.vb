@@ -42,7 +42,7 @@ Partial Module ModuleDataExchange
         Dim iAttC As Integer
         Dim iAttID As Long
         Dim iPropCountN As Integer 'number of property from found properties
-        Dim inQuotes As Boolean
+        Dim rowOpened As Boolean
 
         Dim i As Long
         Dim iObjC As Integer
@@ -98,7 +98,7 @@ Partial Module ModuleDataExchange
                 NodeAttr = SchemaElemC.Item(i - 1).ChildNodes
                 iAttrCount = 0
                 iAttC = NodeAttr.Count
-                inQuotes = False
+                rowOpened = False
                 For iAttID = 1 To iAttC
                     'attributes quotes
                     '<xsd:element name="aProp" maxOccurs="unbounded" minOccurs="0">
@@ -110,8 +110,8 @@ Partial Module ModuleDataExchange
 
                                 ' The first typed element in a sequence opens a new row, so rows
                                 ' start at 1 and row 0 stays unused.
-                                If inQuotes = False And iAttrCount > 0 Then
-                                    inQuotes = True
+                                If rowOpened = False And iAttrCount > 0 Then
+                                    rowOpened = True
                                     iPropC = iPropC + 1
                                 End If
                                 'attributes names

@@ -14,14 +14,14 @@ Partial Module ModuleDataExchange
 
 
         Dim exName, multiID, klassID, PAttr, AAttr2, zc, m2, m3, max2Out As Long
-        Dim zeilenCount, Cperim, arID, ML, layerCLS As Long
+        Dim zeilenCount, Cperim, arID, ML, multiSegCount As Long
         Dim DOutput, DEingabe, DHeute As String
 
         Dim ierr As Boolean
         Dim acsMATH As mgisCSMATH
         Dim FOut, FNr As Integer
 
-        Dim isInBetween As Boolean
+        Dim startsFeature As Boolean
         Dim XOut(2) As mgisPOINTXY
         ' Sized to the largest of the four counts so that one array can hold the group sizes of
         ' any geometry type.
@@ -145,7 +145,7 @@ Partial Module ModuleDataExchange
         arID = 0                    ' ArID = aktuelle Fläche
         zc = 0                      ' zc = Punktzähler auf einer Fläche
         zeilenCount = 0
-        layerCLS = 0
+        multiSegCount = 0
         Cperim = 0
         ML = 0
         For exName = 1 To pubCountLine
@@ -154,25 +154,25 @@ Partial Module ModuleDataExchange
                 PAttr = pubPlotLine(exName).attr
                 multiID = pubPlotData(PAttr).multi
                 If pubPlotData(PAttr).multi <> 0 And pubPlotLine(exName).activ = True Then   ' Multilinien!
-                    ' layerCLS counts the multiline members seen so far. When it passes
+                    ' multiSegCount counts the multiline members seen so far. When it passes
                     ' zeilenCount, the members of all earlier groups are used up and the next
                     ' group begins.
-                    layerCLS = layerCLS + 1
+                    multiSegCount = multiSegCount + 1
 
                     ' Neuen Multiline - Anfang: Host - Linie gefunden
                     ' Dazu die Folge - Punktid und Daten der Linie
-                    If layerCLS > zeilenCount And arID < max2Out Then
+                    If multiSegCount > zeilenCount And arID < max2Out Then
                         arID = arID + 1
                         ' zc is the point count of the new multiline, i.e. its line count plus
                         ' one, so it is never 1 here. For groups of sizes 3 and 2: the first line
                         ' sets zc=4 and zeilenCount=3, and writes two points with lK=2. The next
                         ' two lines raise lK to 3 and 4, and lK=zc closes the feature. At
-                        ' layerCLS=4 the second group starts with zc=3.
+                        ' multiSegCount=4 the second group starts with zc=3.
                         zc = pMulti(arID) + 1               ' Punkte der neuen Fläche
                         zeilenCount = zeilenCount + pMulti(arID)    ' erledichte Punkte der Multilinien
-                        isInBetween = True
+                        startsFeature = True
                     Else
-                        isInBetween = False
+                        startsFeature = False
                     End If
                     ' EINDEUTIGER und VORHERIGER MULTILINIEN PUNKT: 
                 Else
@@ -210,7 +210,7 @@ Partial Module ModuleDataExchange
                     PrintLine(FOut, "        </gml2:" & pubDataSchema(klassID).name & ">")
                     PrintLine(FOut, "    </gml:featureMember>")
                 Else
-                    If isInBetween = True Then
+                    If startsFeature = True Then
                         ' Cperim counts every exported line, including multiline members. ML
                         ' counts only multilines. The summary shows both as "Cperim (ML)".
                         Cperim = Cperim + 1
@@ -285,7 +285,7 @@ Partial Module ModuleDataExchange
                 ' polygon is closed after this ring.
                 If exName > 1 And multiID = mxm Then
                     zc = zc + 1
-                    isInBetween = False
+                    startsFeature = False
                     If multiID = m3 Then
                         swarning = False
                     Else
@@ -294,7 +294,7 @@ Partial Module ModuleDataExchange
 
                 Else
                     zc = 1
-                    isInBetween = True
+                    startsFeature = True
                     If multiID = m3 Then
                         swarning = False
                     Else
@@ -311,7 +311,7 @@ Partial Module ModuleDataExchange
                     DAttr = "inner"
                 End If
                 ' EINDEUTIGER und VORHERIGER MULTILINIEN PUNKT: 
-                If isInBetween = True Then
+                If startsFeature = True Then
                     PrintLine(FOut, "    <gml:featureMember>")
                     PrintLine(FOut, "        <gml2:" & pubDataSchema(klassID).name & " ID='" & frid & "'>")
                     For j = 1 To CLng(pubDataSchema(klassID).aNames(0))

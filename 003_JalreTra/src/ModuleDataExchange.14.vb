@@ -93,7 +93,7 @@ Partial Module ModuleDataExchange
 
         Dim kat1, kat2, datKat As String
         Dim lineStr As String
-        Dim attstr As String
+        Dim extTag As String
 
         Dim attNr As Long
         Dim newClass As Boolean
@@ -110,7 +110,7 @@ Partial Module ModuleDataExchange
         Dim ifile As Integer = FreeFile()
         FileOpen(ifile, filename, OpenMode.Input)
 
-        Dim importAct As Integer = 1
+        Dim graphTyp As Integer = 1
 
         ' Takes the file name without folder and extension, e.g. "C:\data\pts.csv" gives "pts". It
         ' needs a "." after the last path separator; otherwise the length is negative and Substring throws.
@@ -120,13 +120,12 @@ Partial Module ModuleDataExchange
         n = locAnames(0)
         If classID = -1 Then
             newClass = True
-            action = saveSchema(importAct, 0, filNam, locAnames, locBounded, locBounds)
+            action = saveSchema(graphTyp, 0, filNam, locAnames, locBounded, locBounds)
             classID = action.classID
             attNr = pubCountPoint + 1
             CSVval(0) = n
         Else
             newClass = False
-            classID = classID
             attNr = pubCountPoint + 1
             CSVval(0) = pubDataSchema(classID).aNames(0)
         End If
@@ -145,9 +144,9 @@ Partial Module ModuleDataExchange
         ' This reserves an import-extent slot. When all slots are used, "x" means no extent is
         ' recorded for this file.
         If pubCountImportExtents < pubSizeImportExtents Then : pubCountImportExtents = pubCountImportExtents + 1
-            attstr = pubCountImportExtents.ToString
+            extTag = pubCountImportExtents.ToString
         Else
-            attstr = "x"
+            extTag = "x"
         End If
 
         Do Until EOF(ifile)
@@ -204,14 +203,14 @@ Partial Module ModuleDataExchange
                     importPSaved = importPSaved + 1
                     ' The name pattern "P-CSV#<slot>_<count>", e.g. "P-CSV#3_17", shares the
                     ' prefix that getImportExtent uses below.
-                    pubImpAreaPoints(1).ID = savePoint("P-CSV#" & attstr & "_" & importPSaved, objPunkt(1).x, objPunkt(1).y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
+                    pubImpAreaPoints(1).ID = savePoint("P-CSV#" & extTag & "_" & importPSaved, objPunkt(1).x, objPunkt(1).y, pubActiveColor, pubActivePSize, pubActiveLayer, True, 0)
                     pubImpAreaPoints(1).old = False
 
                     ' The stop button is checked after the point is saved but before its data.
                     ' Points saved so far stay in the map.
                     If pubStopImport Then GoTo stopImport
                     attNr = attNr + 1
-                    done = saveData(importAct, pubCountPoint, classID, CSVval)
+                    done = saveData(graphTyp, pubCountPoint, classID, CSVval)
 
                     ' output progress in status line
                     If pubShowImportElements And importPSaved Mod 100 = 0 Then
@@ -238,10 +237,10 @@ Partial Module ModuleDataExchange
         Loop
         FileClose(ifile)
 
-        If importPSaved > 0 And attstr <> "x" Then
+        If importPSaved > 0 And extTag <> "x" Then
             pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-            pubImportExtents(pubCountImportExtents) = getImportExtent("P-CSV#" & attstr)
-        ElseIf attstr <> "x" Then
+            pubImportExtents(pubCountImportExtents) = getImportExtent("P-CSV#" & extTag)
+        ElseIf extTag <> "x" Then
             ' No new points were saved, so the reserved slot is released.
             pubCountImportExtents = pubCountImportExtents - 1
         End If

@@ -66,7 +66,6 @@ Partial Module ModuleDataExchange
 
         Dim objname As String
 
-        Dim result As Boolean
         Dim rec As Integer
         Dim outRec As Integer
 
@@ -661,9 +660,7 @@ Partial Module ModuleDataExchange
             MsgBox("Points: " & pAnz & vbNewLine & "Lines: " & lAnz & " (" & mlAnz & ")" & vbNewLine & "Areas: " & fAnz & vbNewLine & "Texts: " & txtAnz, MsgBoxStyle.Information, "Export Result")
         End If
 
-        result = True
-
-        saveSVG = result
+        saveSVG = True
 
     End Function
 

@@ -30,8 +30,8 @@ Partial Module ModuleDataExchange
         Dim spaltenNam(), spaltenDat() As String
         Dim spaltenAuth() As Boolean
         Dim attrAuth(,) As String
-        Dim COMM As String
-        Dim maxindex As Integer
+        Dim extTag As String
+        Dim eleIndex As Integer
         Dim pdar() As Long
         Dim pdarold() As Long
         Dim pidsav, cpsav As Long
@@ -45,7 +45,7 @@ Partial Module ModuleDataExchange
         readGPXdata = False
         Dim schid, POKID As Long
         Dim wert As String
-        Dim luref As Integer
+        Dim graphTyp As Integer
 
         dateiname = filename
         ' Keeps the file name between the last path separator and the first dot after it, e.g.
@@ -65,16 +65,16 @@ Partial Module ModuleDataExchange
             attrAuth(i, 1) = ""
             attrAuth(i, 2) = ""
         Next
-        luref = 1
+        graphTyp = 1
         ' One schema serves all points and lines of this file. Every saveData call below uses
         ' schid.
-        addattr = saveSchema(luref, 0, ablageName, spaltenNam, spaltenAuth, attrAuth)
+        addattr = saveSchema(graphTyp, 0, ablageName, spaltenNam, spaltenAuth, attrAuth)
         schid = addattr.classID
 
         cpsav = pubCountPoint + 1
         spaltenDat(0) = n
         wert = ""
-        COMM = ""
+        extTag = ""
 
         Try
             ' With no resolver, Load does not fetch external resources such as DTDs named in the
@@ -160,9 +160,9 @@ Partial Module ModuleDataExchange
             ' names use "x" and no extent is recorded.
             If pubCountImportExtents < pubSizeImportExtents Then
                 pubCountImportExtents = pubCountImportExtents + 1
-                COMM = pubCountImportExtents.ToString
+                extTag = pubCountImportExtents.ToString
             Else
-                COMM = "x"
+                extTag = "x"
             End If
 
             jAnz = geoList.Count
@@ -201,13 +201,13 @@ Partial Module ModuleDataExchange
 
                         For b = 1 To trKseg.Count 'Durchlauf der Punkte eines Segments
                             Zeile = Zeile + 1
-                            zeitIndex = -1 : maxindex = -1
+                            zeitIndex = -1 : eleIndex = -1
                             For k = 1 To trKseg(b - 1).ChildNodes.Count
                                 If trKseg(b - 1).ChildNodes(k - 1).Name = "time" Then
                                     zeitIndex = k - 1
                                 End If
                                 If trKseg(b - 1).ChildNodes(k - 1).Name = "ele" Then
-                                    maxindex = k - 1
+                                    eleIndex = k - 1
                                 End If
                             Next
 
@@ -224,10 +224,10 @@ Partial Module ModuleDataExchange
                             End If
                             ' A point without ele gets height 0, so a missing height cannot be
                             ' told from a real height of 0.
-                            If maxindex = -1 Then
+                            If eleIndex = -1 Then
                                 pubImpAreaPoints(2).z = 0.0
                             Else
-                                pubImpAreaPoints(2).z = Val(trKseg(b - 1).ChildNodes(maxindex).InnerText)
+                                pubImpAreaPoints(2).z = Val(trKseg(b - 1).ChildNodes(eleIndex).InnerText)
                             End If
                             spaltenDat(3) = pubImpAreaPoints(2).z
 
@@ -249,7 +249,7 @@ Partial Module ModuleDataExchange
                                 ' "P-GPXT#3_17". j is never reset, so numbering continues through
                                 ' routes and waypoints. getImportExtent later finds this section's
                                 ' points by the "P-GPXT#3" part.
-                                pubImpAreaPoints(2).ID = savePoint("P-GPXT#" & COMM & "_" & j, pnts(2).x, pnts(2).y, pubActiveColor, 2, pubActiveLayer, False, 0)
+                                pubImpAreaPoints(2).ID = savePoint("P-GPXT#" & extTag & "_" & j, pnts(2).x, pnts(2).y, pubActiveColor, 2, pubActiveLayer, False, 0)
                                 pubImpAreaPoints(2).old = False
                                 ' Stopping returns False at once. Everything saved so far stays in
                                 ' the drawing, and the reserved extent slot is not released.
@@ -281,17 +281,17 @@ Partial Module ModuleDataExchange
                                     f2 = pubImpAreaPoints(2).ID
                                     ' Line names carry the line counter and the point's position
                                     ' in the segment, e.g. "L-GPXT#3_5/2".
-                                    defindx = saveLine("L-GPXT#" & COMM & "_" & l1 & "/" & Zeile, f1, f2, pnts(1).x, pnts(1).y, pnts(2).x, pnts(2).y, pubActiveColor, pubActiveLinTyp, pubActiveLayer, True, pubCountMultiLine, pubCountMultiLine2)
+                                    defindx = saveLine("L-GPXT#" & extTag & "_" & l1 & "/" & Zeile, f1, f2, pnts(1).x, pnts(1).y, pnts(2).x, pnts(2).y, pubActiveColor, pubActiveLinTyp, pubActiveLayer, True, pubCountMultiLine, pubCountMultiLine2)
                                     pubImpAreaLines(1).ID = defindx.line
                                     If pubStopImport Then 'wenn abbruchflag gesetzt
                                         readGPXdata = False
                                         Exit Function
                                     End If
-                                    luref = 2
+                                    graphTyp = 2
                                     ' A line gets the attribute row of its end point, so it
                                     ' carries that point's time and height. The Name column is the
                                     ' track or route name for all of them.
-                                    result = saveData(luref, pubCountLine, schid, spaltenDat)
+                                    result = saveData(graphTyp, pubCountLine, schid, spaltenDat)
                                     cpsav = cpsav + 1
 
                                     ' Labels, memory check and DoEvents run only when a line is
@@ -337,11 +337,11 @@ Partial Module ModuleDataExchange
 
             ' The slot is kept only if points were read, and then gets the file name and the
             ' extent of the points with this section's prefix. Otherwise it is given back.
-            If j > 0 And COMM <> "x" Then
+            If j > 0 And extTag <> "x" Then
                 pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-                pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXT#" & COMM)
+                pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXT#" & extTag)
             Else
-                If COMM <> "x" Then
+                If extTag <> "x" Then
                     pubCountImportExtents = pubCountImportExtents - 1
                 End If
             End If
@@ -379,9 +379,9 @@ Partial Module ModuleDataExchange
         Try
             If pubCountImportExtents < pubSizeImportExtents Then
                 pubCountImportExtents = pubCountImportExtents + 1
-                COMM = pubCountImportExtents.ToString
+                extTag = pubCountImportExtents.ToString
             Else
-                COMM = "x"
+                extTag = "x"
             End If
             jAnz = geoList.Count
             For i = 1 To jAnz 'Zählervariable über die Routenliste
@@ -416,13 +416,13 @@ Partial Module ModuleDataExchange
                         Dim trKseg As XmlNodeList = trkList
                         b = a
 
-                        zeitIndex = -1 : maxindex = -1
+                        zeitIndex = -1 : eleIndex = -1
                         For k = 1 To trKseg(b - 1).ChildNodes.Count
                             If trKseg(b - 1).ChildNodes(k - 1).Name = "time" Then
                                 zeitIndex = k - 1
                             End If
                             If trKseg(b - 1).ChildNodes(k - 1).Name = "ele" Then
-                                maxindex = k - 1
+                                eleIndex = k - 1
                             End If
                         Next
 
@@ -436,10 +436,10 @@ Partial Module ModuleDataExchange
                         Else
                             spaltenDat(2) = trKseg(b - 1).ChildNodes(zeitIndex).InnerText
                         End If
-                        If maxindex = -1 Then
+                        If eleIndex = -1 Then
                             pubImpAreaPoints(1).z = 0.0
                         Else
-                            pubImpAreaPoints(1).z = Val(trKseg(b - 1).ChildNodes(maxindex).InnerText)
+                            pubImpAreaPoints(1).z = Val(trKseg(b - 1).ChildNodes(eleIndex).InnerText)
                         End If
                         spaltenDat(3) = pubImpAreaPoints(1).z
 
@@ -456,7 +456,7 @@ Partial Module ModuleDataExchange
 
                         If POKID = 0 Then 'Ja neuer Punkt
                             j = j + 1
-                            pubImpAreaPoints(1).ID = savePoint("P-GPXR#" & COMM & "_" & j, pnts(1).x, pnts(1).y, pubActiveColor, 2, pubActiveLayer, False, 0)
+                            pubImpAreaPoints(1).ID = savePoint("P-GPXR#" & extTag & "_" & j, pnts(1).x, pnts(1).y, pubActiveColor, 2, pubActiveLayer, False, 0)
                             pubImpAreaPoints(1).old = False
                             If pubStopImport Then
                                 readGPXdata = False
@@ -481,15 +481,15 @@ Partial Module ModuleDataExchange
                                 f1 = pubImpAreaPoints(1).ID
                                 f2 = pubImpAreaPoints(2).ID
 
-                                defindx = saveLine("L-GPXR#" & COMM & "_" & l1 & "/" & Zeile, f1, f2, pnts(1).x, pnts(1).y, pnts(2).x, pnts(2).y, pubActiveColor, pubActiveLinTyp, pubActiveLayer, True, pubCountMultiLine, pubCountMultiLine2)
+                                defindx = saveLine("L-GPXR#" & extTag & "_" & l1 & "/" & Zeile, f1, f2, pnts(1).x, pnts(1).y, pnts(2).x, pnts(2).y, pubActiveColor, pubActiveLinTyp, pubActiveLayer, True, pubCountMultiLine, pubCountMultiLine2)
                                 pubImpAreaLines(1).ID = defindx.line
                                 If pubStopImport Then 'wenn abbruchflag gesetzt
                                     readGPXdata = False
                                     Exit Function
                                 End If
 
-                                luref = 2
-                                result = saveData(luref, pubCountLine, schid, spaltenDat)
+                                graphTyp = 2
+                                result = saveData(graphTyp, pubCountLine, schid, spaltenDat)
                                 cpsav = cpsav + 1
 
                                 If pubShowImportElements And j Mod 100 = 0 Then
@@ -525,11 +525,11 @@ Partial Module ModuleDataExchange
                 Next
             Next
 
-            If j > pidsav And COMM <> "x" Then
+            If j > pidsav And extTag <> "x" Then
                 pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-                pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXR#" & COMM)
+                pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXR#" & extTag)
             Else
-                If COMM <> "x" Then
+                If extTag <> "x" Then
                     pubCountImportExtents = pubCountImportExtents - 1
                 End If
             End If
@@ -563,15 +563,15 @@ Partial Module ModuleDataExchange
         Try
             If pubCountImportExtents < pubSizeImportExtents Then
                 pubCountImportExtents = pubCountImportExtents + 1
-                COMM = pubCountImportExtents.ToString
+                extTag = pubCountImportExtents.ToString
             Else
-                COMM = "x"
+                extTag = "x"
             End If
             jAnz = geoList.Count
             For i = 1 To jAnz 'Zählervariable über die Wegpunktliste
                 ' Every waypoint counts as a multipoint, even when an existing point is reused.
                 pubCountMultiPoint = pubCountMultiPoint + 1
-                zaehl = -1 : zeitIndex = -1 : maxindex = -1
+                zaehl = -1 : zeitIndex = -1 : eleIndex = -1
                 For k = 1 To geoList(i - 1).ChildNodes.Count
                     If geoList(i - 1).ChildNodes(k - 1).Name = "name" Then
                         zaehl = k - 1
@@ -580,7 +580,7 @@ Partial Module ModuleDataExchange
                         zeitIndex = k - 1
                     End If
                     If geoList(i - 1).ChildNodes(k - 1).Name = "ele" Then
-                        maxindex = k - 1
+                        eleIndex = k - 1
                     End If
                 Next
 
@@ -603,10 +603,10 @@ Partial Module ModuleDataExchange
                 Else
                     spaltenDat(2) = geoList(i - 1).ChildNodes(zeitIndex).InnerText
                 End If
-                If maxindex = -1 Then
+                If eleIndex = -1 Then
                     pubImpAreaPoints(1).z = 0.0
                 Else
-                    pubImpAreaPoints(1).z = Val(geoList(i - 1).ChildNodes(maxindex).InnerText)
+                    pubImpAreaPoints(1).z = Val(geoList(i - 1).ChildNodes(eleIndex).InnerText)
                 End If
                 spaltenDat(3) = pubImpAreaPoints(1).z
 
@@ -622,15 +622,15 @@ Partial Module ModuleDataExchange
                 ' this loop.
                 If POKID = 0 Then
                     j = j + 1
-                    pubImpAreaPoints(1).ID = savePoint("P-GPXW#" & COMM & "_" & j, pnts(1).x, pnts(1).y, pubActiveColor, 2, pubActiveLayer, True, 0)
+                    pubImpAreaPoints(1).ID = savePoint("P-GPXW#" & extTag & "_" & j, pnts(1).x, pnts(1).y, pubActiveColor, 2, pubActiveLayer, True, 0)
                     pubImpAreaPoints(1).old = False
                     If pubStopImport Then
                         readGPXdata = False
                         Exit Function 'wenn abbruchflag gesetzt
                     End If
-                    luref = 1
+                    graphTyp = 1
                     cpsav = cpsav + 1
-                    result = saveData(luref, pubCountPoint, schid, spaltenDat)
+                    result = saveData(graphTyp, pubCountPoint, schid, spaltenDat)
                 Else
                     j = j + 1
                     pubImpAreaPoints(1).ID = POKID
@@ -638,11 +638,11 @@ Partial Module ModuleDataExchange
                 End If
             Next
 
-            If j > pidsav And COMM <> "x" Then
+            If j > pidsav And extTag <> "x" Then
                 pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-                pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXW#" & COMM)
+                pubImportExtents(pubCountImportExtents) = getImportExtent("P-GPXW#" & extTag)
             Else
-                If COMM <> "x" Then
+                If extTag <> "x" Then
                     pubCountImportExtents = pubCountImportExtents - 1
                 End If
             End If

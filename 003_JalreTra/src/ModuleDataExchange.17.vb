@@ -54,7 +54,7 @@ Partial Module ModuleDataExchange
 
         ' Drops the extension and the three characters before the last dot of cfgFile. For
         ' example, "abcxyz.cfg" gives "abc". With no dot at index 3 or later, Substring throws.
-        PrintLine(file1, "<!-- created by JalreTra  at " & CStr(cDat) & " at " & CStr(cDatgpx) & " from Data Set " & _
+        PrintLine(file1, "<!-- created by JalreTra  at " & cDat & " at " & cDatgpx & " from Data Set " & _
                   cfgFile.Substring(0, cfgFile.LastIndexOf(".") - 3) & " -->")
 
         PrintLine(file1, "<gpx version='1.1' creator='JalreTra GPX export' " & _

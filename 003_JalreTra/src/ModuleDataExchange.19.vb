@@ -8,7 +8,7 @@ Partial Module ModuleDataExchange
     Public Function saveOpenCartoDBxml(ByVal filename As String, ByVal geoOrPrj As Integer, ByVal utmL0 As Integer) As Boolean
         Dim datum1 As System.DateTime
         Dim nrP As Long
-        Dim plotTyp As Long
+        Dim dataIdx As Long
         Dim multiLineTyp As Long
         Dim scaleX As Double
         Dim scaleY As Double
@@ -19,7 +19,7 @@ Partial Module ModuleDataExchange
         Dim covar12 As Double
 
         Dim lineNr As Long
-        Dim pntNr As Long
+        Dim multiLineNr As Long
         Dim areaNr As Long
         Dim fileNr As Integer
         Dim fileNrTmp As Integer
@@ -117,8 +117,8 @@ Partial Module ModuleDataExchange
             PrintLine(fileNr, "    </metadata>")
             nrP = 0
             For poi = 1 To pubCountPoint
-                plotTyp = pubPlotPoint(poi).attr
-                tmpA = pubPlotData(plotTyp).cls
+                dataIdx = pubPlotPoint(poi).attr
+                tmpA = pubPlotData(dataIdx).cls
                 ' The element name is the schema name from its sixth character on, so "OCDB_Tree"
                 ' becomes <Tree>. A schema name shorter than four characters throws here.
                 If pubPlotPoint(poi).activ And pubPlotPoint(poi).vis And pubDataSchema(tmpA).name.Substring(0, 4) = "OCDB" Then
@@ -128,7 +128,7 @@ Partial Module ModuleDataExchange
                     ' are written before the coordinates, and attribute aNames(0) is written after
                     ' them.
                     For aP = 1 To pubDataSchema(tmpA).aNames(0) - 1
-                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & pubPlotData(plotTyp).attr(aP) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
+                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & pubPlotData(dataIdx).attr(aP) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
                     Next aP
                     'geom coordinates
                     pX(1) = trafoOut(pubPlotPoint(poi).x, pubPlotPoint(poi).y)
@@ -140,7 +140,7 @@ Partial Module ModuleDataExchange
                         PrintLine(fileNr, "            <northing>" & Format(pX(1).y, "0.000000") & "</northing>")
                     End If
                     aP = pubDataSchema(tmpA).aNames(0)
-                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & pubPlotData(plotTyp).attr(aP) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
+                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & pubPlotData(dataIdx).attr(aP) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
                     PrintLine(fileNr, "    </" & pubDataSchema(tmpA).name.Substring(5) & ">")
                 End If
             Next poi
@@ -218,7 +218,7 @@ Partial Module ModuleDataExchange
 
             oLe = -1 : oA = 0 : oB = 0 : cPnt = 0
             tl2 = 0 : tl1 = 0
-            lineNr = 0 : pntNr = 0
+            lineNr = 0 : multiLineNr = 0
             tmpS = "" : tmp2 = ""
 
             For li = 1 To pubCountLine
@@ -278,7 +278,7 @@ Partial Module ModuleDataExchange
                     Else
                         If lineStart Then
                             lineNr = lineNr + 1
-                            pntNr = pntNr + 1
+                            multiLineNr = multiLineNr + 1
                             d1 = 2
                             tmpA = pubPlotLine(li).attr
                             tmpE = pubPlotData(tmpA).cls
@@ -383,13 +383,13 @@ Partial Module ModuleDataExchange
             PrintLine(fileNr, "    </metadata>")
             areaNr = 0
             For iR = 1 To pubCountArea
-                plotTyp = pubPlotArea(iR).attr
-                tmpA = pubPlotData(plotTyp).cls
+                dataIdx = pubPlotArea(iR).attr
+                tmpA = pubPlotData(dataIdx).cls
                 If pubPlotArea(iR).activ And pubPlotArea(iR).vis And pubDataSchema(tmpA).name.Substring(0, 4) = "OCDB" Then
                     areaNr = areaNr + 1
                     PrintLine(fileNr, "    <" & pubDataSchema(tmpA).name.Substring(5) & ">")
                     For aA = 1 To pubDataSchema(tmpA).aNames(0) - 1
-                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & pubPlotData(plotTyp).attr(aA) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
+                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & pubPlotData(dataIdx).attr(aA) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
                     Next aA
                     'geom
                     tmpid = pubPlotArea(iR).pIDS(1)
@@ -430,7 +430,7 @@ Partial Module ModuleDataExchange
                         PrintLine(fileNr, "            <northing>" & tmp2 & "</northing>")
                     End If
                     aA = pubDataSchema(tmpA).aNames(0)
-                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & pubPlotData(plotTyp).attr(aA) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
+                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & pubPlotData(dataIdx).attr(aA) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
                     PrintLine(fileNr, "    </" & pubDataSchema(tmpA).name.Substring(5) & ">")
                 End If
             Next iR
@@ -452,12 +452,12 @@ Partial Module ModuleDataExchange
             FileClose(fileNrTmp)
         End If
 
-        ' lineNr counts every segment written, including each part of a multiline. pntNr, shown in
+        ' lineNr counts every segment written, including each part of a multiline. multiLineNr, shown in
         ' brackets, counts multiline elements.
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
-            MsgBox("Punkte: " & nrP & vbCrLf & "Linien: " & lineNr & " " & "(" & pntNr & ")" & vbCrLf & "Flächen: " & areaNr & vbCrLf, MsgBoxStyle.Information, "Export-Ergebnis")
+            MsgBox("Punkte: " & nrP & vbCrLf & "Linien: " & lineNr & " " & "(" & multiLineNr & ")" & vbCrLf & "Flächen: " & areaNr & vbCrLf, MsgBoxStyle.Information, "Export-Ergebnis")
         Else
-            MsgBox("Points: " & nrP & vbCrLf & "Lines: " & lineNr & " " & "(" & pntNr & ")" & vbCrLf & "Areas: " & areaNr & vbCrLf, MsgBoxStyle.Information, "Export Result")
+            MsgBox("Points: " & nrP & vbCrLf & "Lines: " & lineNr & " " & "(" & multiLineNr & ")" & vbCrLf & "Areas: " & areaNr & vbCrLf, MsgBoxStyle.Information, "Export Result")
         End If
         ' Returns True whenever it returns. File errors are not caught here and pass to the
         ' caller.

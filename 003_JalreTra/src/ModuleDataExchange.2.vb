@@ -177,7 +177,7 @@ Partial Module ModuleDataExchange
 
         'XML-Daten auf dem Datenträger lesen
 
-        If pointFile <> "*****" Then
+        If pointFile <> noFILE Then
             frmplot.LabelFileStatus.Text = pointFile
             loaderror = False
             Try
@@ -256,7 +256,7 @@ Partial Module ModuleDataExchange
         'eingelesene Daten auswerten: Linien
         'XML-Daten auf dem Datentraeger lesen
 
-        If lineFile <> "*****" Then
+        If lineFile <> noFILE Then
             frmplot.LabelFileStatus.Text = lineFile
             loaderror = False
             Try
@@ -326,7 +326,7 @@ Partial Module ModuleDataExchange
         'eingelesene Datein auswerten: Flaechen
         'XML-Daten auf dem Datentraeger lesen
 
-        If areaFile <> "*****" Then
+        If areaFile <> noFILE Then
             frmplot.LabelFileStatus.Text = areaFile
             loaderror = False
             Try
@@ -410,7 +410,7 @@ Partial Module ModuleDataExchange
         'eingelesene Datein auswerten: Texte
         'XML-Daten auf dem Datentraeger lesen
 
-        If textFile <> "*****" Then
+        If textFile <> noFILE Then
             frmplot.LabelFileStatus.Text = textFile
             loaderror = False
             Try
@@ -701,7 +701,7 @@ Partial Module ModuleDataExchange
 
         'eingelesene Datein auswerten: Schema-Datei
 
-        If schemaFile <> "*****" Then
+        If schemaFile <> noFILE Then
             frmplot.LabelFileStatus.Text = schemaFile
             schemaresult = readSchema(schemaFile)
             If schemaresult = -1 Then
@@ -713,7 +713,7 @@ Partial Module ModuleDataExchange
 
 
         'eingelesene Datein auswerten: Datendatei
-        If dataFile <> "*****" Then
+        If dataFile <> noFILE Then
             frmplot.LabelFileStatus.Text = dataFile
             loaderror = False
             Try

@@ -16,7 +16,6 @@ Partial Module ModuleDataExchange
     ''' </summary>
     Public Function formatDEGdec2DEGhex(ByVal degree As Double) As String
         Dim d, m, sig As Integer
-        Dim degreeStr As String
         Dim degreeAbso As Double
 
         degreeAbso = Abs(degree)
@@ -28,9 +27,7 @@ Partial Module ModuleDataExchange
 
         ' The part after the dot is whole minutes padded to two digits, not a decimal fraction.
         ' For example 12.5 gives "12.30", -7.25 gives "-7.15", -0.5 gives "-0.30" and 3.0833 gives "3.05".
-        degreeStr = IIf(sig < 0, "-", "") + CStr(d) + "." + Format(m, "00")
-
-        formatDEGdec2DEGhex = degreeStr
+        formatDEGdec2DEGhex = IIf(sig < 0, "-", "") + CStr(d) + "." + Format(m, "00")
     End Function
     ''' <summary>
     ''' Replaces flagged characters in attribute names, attribute values and text labels. Returns

@@ -8,24 +8,24 @@ Partial Module ModuleDataExchange
     '-------------------------------------------------------------------------------
 
     Public Function getWeatherData(ByVal maxNumber As Integer) As Boolean
-        Dim intPointsAir(7), values(3), assValues(7), valuesArray(4) As String
+        Dim airportFields(7), values(3), assValues(7), valuesArray(4) As String
         Dim textstring As String
-        Dim filenr, hdrNr, weatherNr, airNr, schemaNr As Integer
-        Dim readstring, headerstring As String
+        Dim filenr, hdrNr, weatherNr, airNr, graphTyp As Integer
+        Dim readstring, separator As String
         Dim dataOk As Boolean
         Dim pos, posEnd, posEastN, posEastS, posNorthN, posNorthS As Integer
         Dim lineread As String
         Dim helpL2, signEast, helpL3, signNorth As Integer
-        Dim foundErr As Boolean
+        Dim positionFound As Boolean
         Dim xy1 As ModuleBaseGeom.mgisPOINTXY
         Dim airNames(10) As String
-        Dim abc(10) As Boolean
+        Dim bounded(10) As Boolean
         Dim helpm(10, 2) As String
         Dim textvalues(10) As String
         Dim schemaID, newID As Long
         Dim objectDataCount As Long
         Dim k As Integer
-        Dim htmlPath, tmwsl As String
+        Dim htmlPath, downloadResult As String
         Dim mySave As ModuleBaseData.mgisSAVESCH
 
         mySave = New ModuleBaseData.mgisSAVESCH
@@ -56,14 +56,14 @@ Partial Module ModuleDataExchange
 
         ' Index 0 is left out because it holds the count, not a field.
         For i As Integer = 1 To airNr
-            abc(i) = False
+            bounded(i) = False
             helpm(i, 1) = ""
             helpm(i, 2) = ""
         Next i
 
         'Save SketchObjects Geometrie
-        schemaNr = 1
-        mySave = saveSchema(schemaNr, 0, vectorType, airNames, abc, helpm)
+        graphTyp = 1
+        mySave = saveSchema(graphTyp, 0, vectorType, airNames, bounded, helpm)
         schemaID = mySave.classID
         objectDataCount = ModuleBaseGeom.pubCountPoint + 1
 
@@ -73,7 +73,7 @@ Partial Module ModuleDataExchange
         If metarServer = "" Then metarServer = "ftp://tgftp.nws.noaa.gov"
 
         textstring = pubDataDir & "\ICAObiggest.txt"
-        headerstring = ";"
+        separator = ";"
 
         filenr = FreeFile()
         FileOpen(filenr, textstring, OpenMode.Input)
@@ -86,10 +86,10 @@ Partial Module ModuleDataExchange
             k = k + 1
             readstring = LineInput(filenr)
             ' Only the first three fields are used: City, Country and ICAO code.
-            intPointsAir = readstring.Split(headerstring)
-            values(1) = intPointsAir(0).Trim
-            values(2) = intPointsAir(1).Trim
-            values(3) = intPointsAir(2).Trim
+            airportFields = readstring.Split(separator)
+            values(1) = airportFields(0).Trim
+            values(2) = airportFields(1).Trim
+            values(3) = airportFields(2).Trim
 
             ' The server is the NOAA one unless the setting JALRETRA_METAR_SERVER (environment
             ' variable) names another, e.g. ftp://127.0.0.1:2121 for stubs/metar-ftp.
@@ -99,12 +99,12 @@ Partial Module ModuleDataExchange
 
             ' Lets the form handle pending messages before the blocking download.
             System.Windows.Forms.Application.DoEvents()
-            tmwsl = downloadEle(htmlPath, htmlFile)
+            downloadResult = downloadEle(htmlPath, htmlFile)
 
             ' downloadEle returns the local file name on success, "none" for an empty download, or
             ' an exception message. Success is recognised only by the lowercase ".txt" of the
             ' local name, because InStr compares case-sensitively here.
-            If InStr(tmwsl, ".txt") > 0 Then
+            If InStr(downloadResult, ".txt") > 0 Then
                 dataOk = True
             Else
                 If File.Exists(htmlFile) Then
@@ -112,9 +112,9 @@ Partial Module ModuleDataExchange
                 End If
                 dataOk = False
                 If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
-                    MsgBox("Herunterladen von " & htmlPath & " fehlgeschlagen!" & vbCrLf & "Fehler: " & tmwsl, MsgBoxStyle.Information, "Web-Fehler")
+                    MsgBox("Herunterladen von " & htmlPath & " fehlgeschlagen!" & vbCrLf & "Fehler: " & downloadResult, MsgBoxStyle.Information, "Web-Fehler")
                 Else
-                    MsgBox("Download of " & htmlPath & " failed!" & vbCrLf & "Error: " & tmwsl, MsgBoxStyle.Information, "Web-Error")
+                    MsgBox("Download of " & htmlPath & " failed!" & vbCrLf & "Error: " & downloadResult, MsgBoxStyle.Information, "Web-Error")
                 End If
             End If
 
@@ -154,9 +154,9 @@ Partial Module ModuleDataExchange
 
                 If Not posEnd = -1 Then
                     assValues(1) = lineread.Substring(pos + 1, posEnd - pos).Trim
-                    foundErr = True
+                    positionFound = True
                 Else
-                    foundErr = False
+                    positionFound = False
                 End If
 
                 ' The longitude starts right after the latitude letter. "E" is checked before "W".
@@ -175,16 +175,16 @@ Partial Module ModuleDataExchange
                     End If
                 End If
 
-                ' Only this result decides foundErr, because it overwrites the latitude result.
-                ' foundErr is True when a longitude letter was found.
+                ' Only this result decides positionFound, because it overwrites the latitude result.
+                ' positionFound is True when a longitude letter was found.
                 If Not posEnd = -1 Then
                     assValues(2) = lineread.Substring(pos + 1, posEnd - pos).Trim
-                    foundErr = True
+                    positionFound = True
                 Else
-                    foundErr = False
+                    positionFound = False
                 End If
 
-                If foundErr Then
+                If positionFound Then
 
                     pos = 0
                     helpL2 = assValues(1).IndexOf("-")
@@ -227,14 +227,14 @@ Partial Module ModuleDataExchange
                             pos = lineread.IndexOf("(")
                             posEnd = lineread.IndexOf("C")
                             ' Takes the text between "(" and "C", e.g. "(18.3 C)" gives "18.3C".
-                            assValues(3) = CStr(lineread.Substring(pos + 1, posEnd - pos - 1)).Trim + "C"
+                            assValues(3) = lineread.Substring(pos + 1, posEnd - pos - 1).Trim + "C"
 
 
                         Else
                             If lineread.StartsWith("Relative Humidity") Then
                                 pos = lineread.IndexOf(":")
                                 posEnd = lineread.IndexOf("%")
-                                assValues(4) = CStr(lineread.Substring(pos + 1, posEnd - pos - 1)).Trim + "%"
+                                assValues(4) = lineread.Substring(pos + 1, posEnd - pos - 1).Trim + "%"
                             Else
                                 If lineread.StartsWith("Pressure (altimeter)") Then
                                     ' LastIndexOf is needed because the label "(altimeter)"
@@ -242,7 +242,7 @@ Partial Module ModuleDataExchange
                                     ' bracket before "hPa".
                                     pos = lineread.LastIndexOf("(")
                                     posEnd = lineread.IndexOf("hPa")
-                                    assValues(5) = CStr(lineread.Substring(pos + 1, posEnd - pos - 1)).Trim + "hPa"
+                                    assValues(5) = lineread.Substring(pos + 1, posEnd - pos - 1).Trim + "hPa"
                                 Else
                                     ' "Wind:", as "Wind" alone also takes the later "Windchill:" line.
                                     If lineread.StartsWith("Wind:") Then
@@ -256,12 +256,12 @@ Partial Module ModuleDataExchange
                                         Else
                                             posEnd = posEastS
                                         End If
-                                        assValues(6) = CStr(lineread.Substring(pos + 1, posEnd - pos - 1)).Trim + "MPH"
+                                        assValues(6) = lineread.Substring(pos + 1, posEnd - pos - 1).Trim + "MPH"
                                     Else
                                         If lineread.StartsWith("Sky conditions") Then
                                             pos = lineread.IndexOf(":")
                                             posEnd = lineread.Length - 1
-                                            assValues(7) = CStr(lineread.Substring(pos + 1, posEnd - pos)).Trim
+                                            assValues(7) = lineread.Substring(pos + 1, posEnd - pos).Trim
                                         End If
                                     End If
                                 End If
@@ -334,7 +334,7 @@ Partial Module ModuleDataExchange
                     textvalues(10) = assValues(7)
 
                     objectDataCount = objectDataCount + 1
-                    dataOk = saveData(schemaNr, pubImpAreaPoints(2).ID, schemaID, textvalues)
+                    dataOk = saveData(graphTyp, pubImpAreaPoints(2).ID, schemaID, textvalues)
 
                 Else
                     If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
@@ -377,35 +377,35 @@ errLine:
     End Function
 
     ' Downnload einer Datei von Address via ftp
-    Private Function downloadEle(ByVal site As String, ByVal text As String) As String
+    Private Function downloadEle(ByVal site As String, ByVal localFile As String) As String
         ' The return value is the local file name on success, "none" when nothing was received, or
         ' the exception message.
         Try
             Dim ftp As System.Net.FtpWebRequest = System.Net.WebRequest.Create(site)
             ftp.Method = System.Net.WebRequestMethods.Ftp.DownloadFile
-            Dim dir As System.Net.FtpWebResponse = ftp.GetResponse()
-            Dim file As System.IO.Stream = dir.GetResponseStream()
+            Dim response As System.Net.FtpWebResponse = ftp.GetResponse()
+            Dim ftpStream As System.IO.Stream = response.GetResponseStream()
             ' VB bounds are inclusive, so the buffer holds 100001 bytes. A longer file is cut at
             ' that size.
-            Dim capacity(100000) As Byte
+            Dim buffer(100000) As Byte
             Dim readed As Integer
-            Dim offset As Integer = capacity.Length
+            Dim remaining As Integer = buffer.Length
             Dim position As Integer = 0
             ' Read may return fewer bytes than asked, so it loops until the stream ends or the
             ' buffer is full.
-            Do While offset > 0
-                readed = file.Read(capacity, position, offset)
+            Do While remaining > 0
+                readed = ftpStream.Read(buffer, position, remaining)
                 If readed = 0 Then Exit Do
                 position += readed
-                offset -= readed
+                remaining -= readed
             Loop
             ' FileMode.Create overwrites the previous airport's file, so every report uses the
             ' same local name.
-            Dim fn As New System.IO.FileStream(text, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-            fn.Write(capacity, 0, position)
-            file.Close()
+            Dim fn As New System.IO.FileStream(localFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+            fn.Write(buffer, 0, position)
+            ftpStream.Close()
             fn.Close()
-            If position > 0 Then Return text Else Return "none"
+            If position > 0 Then Return localFile Else Return "none"
         Catch ex As Exception
             Return ex.Message
         End Try

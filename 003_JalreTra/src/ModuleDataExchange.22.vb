@@ -42,7 +42,7 @@ Partial Module ModuleDataExchange
         Dim klass As String, geomtyp, multiTyp As Integer
         Dim hatched, saveState As Boolean
         Dim klassenID(3) As Long
-        Dim impColNames(5) As String
+        Dim impColValues(5) As String
 
         readKML = False
         strName = filename
@@ -82,9 +82,9 @@ Partial Module ModuleDataExchange
             ' later picks the class.
             klassenID(i) = savesch.classID
             grx = pubCountPoint + 1
-            impColNames(0) = CStr(countps)
+            impColValues(0) = CStr(countps)
             ' No placemark part fills "Any"; its value is an empty text.
-            impColNames(3) = ""
+            impColValues(3) = ""
         Next i
 
         klass = ""
@@ -169,10 +169,10 @@ Partial Module ModuleDataExchange
         For j = 1 To pcount
             ' Cleared for each placemark so a missing name does not inherit the previous
             ' placemark's name.
-            impColNames(1) = ""
+            impColValues(1) = ""
             For i = 1 To nodelist.Item(j - 1).ChildNodes.Count
                 If nodelist.Item(j - 1).ChildNodes.Item(i - 1).Name.CompareTo("name") = 0 Then
-                    impColNames(1) = nodelist.Item(j - 1).ChildNodes.Item(i - 1).InnerText
+                    impColValues(1) = nodelist.Item(j - 1).ChildNodes.Item(i - 1).InnerText
                     Exit For
                 End If
             Next i
@@ -211,7 +211,7 @@ Partial Module ModuleDataExchange
                         pubImpAreaPoints(1).y = Val(auxstring(1))
                         pubImpAreaPoints(1).z = Val(auxstring(2))
                         ' The raw height text is stored as the Height attribute.
-                        impColNames(2) = CStr(auxstring(2))
+                        impColValues(2) = auxstring(2)
                     End If
                     normPoi(1) = trafoIn(pubImpAreaPoints(1).x, pubImpAreaPoints(1).y)
                     If testident = True Then
@@ -235,7 +235,7 @@ Partial Module ModuleDataExchange
                         grx = grx + 1
                         ' Attributes go to the object at pubCountPoint, read after savePoint, so
                         ' this call must stay after the save.
-                        saveState = saveData(geomtyp, pubCountPoint, klassenID(geomtyp), impColNames)
+                        saveState = saveData(geomtyp, pubCountPoint, klassenID(geomtyp), impColValues)
                     Else
                         pubImpAreaPoints(1).ID = isIn
                         pubImpAreaPoints(1).old = True
@@ -269,7 +269,7 @@ Partial Module ModuleDataExchange
                                 pubImpAreaPoints(li).x = Val(auxstring(0))
                                 pubImpAreaPoints(li).y = Val(auxstring(1))
                                 pubImpAreaPoints(li).z = Val(auxstring(2))
-                                impColNames(2) = CStr(auxstring(2))
+                                impColValues(2) = auxstring(2)
                             End If
                         End If
                     Next k
@@ -316,7 +316,7 @@ Partial Module ModuleDataExchange
                             End If
                             geomtyp = 2
                             grx = grx + 1
-                            saveState = saveData(geomtyp, pubCountLine, klassenID(geomtyp), impColNames)
+                            saveState = saveData(geomtyp, pubCountLine, klassenID(geomtyp), impColValues)
                         Else
                             pubImpAreaLines(l).ID = isIn
                         End If 'isin
@@ -362,7 +362,7 @@ Partial Module ModuleDataExchange
                                     pubImpAreaPoints(li).x = Val(auxstring(0))
                                     pubImpAreaPoints(li).y = Val(auxstring(1))
                                     pubImpAreaPoints(li).z = Val(auxstring(2))
-                                    impColNames(2) = CStr(auxstring(2))
+                                    impColValues(2) = auxstring(2)
                                 End If
                             End If
                         Next l
@@ -438,7 +438,7 @@ Partial Module ModuleDataExchange
                         End If
                         geomtyp = 3
                         grx = grx + 1
-                        saveState = saveData(geomtyp, pubCountArea, klassenID(geomtyp), impColNames)
+                        saveState = saveData(geomtyp, pubCountArea, klassenID(geomtyp), impColValues)
                     Next k 'innerboundary
                 End If 'point or area
             Next i 'geometries

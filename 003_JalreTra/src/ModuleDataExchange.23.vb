@@ -8,11 +8,10 @@ Partial Module ModuleDataExchange
     Function saveKML(ByVal filename As String) As Boolean
         ' Coordinates are first written with "*" between x, y and altitude. This lets the second
         ' pass turn decimal commas into points without touching the separators.
-        Dim i, j, k, l, m, n, iLast, iNext, iArcOld, iArcNew, pCla, pAtts, vCla, vAttI, IDarc, IDarcN As Long
+        Dim i, j, k, l, m, n, iLast, iNext, iArcOld, iArcNew, pCla, pIDe, vCla, vAttI, IDarc, IDarcN As Long
         Dim fname, fid, fOID, altTag, sLine As String
         Dim pArcs() As Long
         Dim tmp As Boolean
-        Dim exportOK As Boolean
         Dim e2e As New mgisCSMATH, a2e As New mgisCSMATH
         Dim xy(2) As mgisPOINTXY
         Dim fnum, fnum3 As Integer
@@ -27,7 +26,6 @@ Partial Module ModuleDataExchange
         If tmp = True Then
             MsgBox("Warning: Some Attribute Names/Values contain non-compatible Characters!", vbOKOnly + vbExclamation, "Check Umlaute")
         End If
-        exportOK = False
         fname = filename
         ' The intermediate file is in the current directory. It is deleted after the second pass.
         fid = "tmp.gml"
@@ -149,9 +147,9 @@ Partial Module ModuleDataExchange
                         End If
                     Next vAttI
                     vCla = pubPlotLine(i).aID
-                    pAtts = pubPlotLine(i).eID
+                    pIDe = pubPlotLine(i).eID
                     xy(1) = trafoOut(pubPlotPoint(vCla).x, pubPlotPoint(vCla).y)
-                    xy(2) = trafoOut(pubPlotPoint(pAtts).x, pubPlotPoint(pAtts).y)
+                    xy(2) = trafoOut(pubPlotPoint(pIDe).x, pubPlotPoint(pIDe).y)
                     PrintLine(fnum, "            <LineString>")
                     PrintLine(fnum, "                    <coordinates>" & xy(1).x & "*" & xy(1).y & "*" & altTag & vbCrLf & xy(2).x & "*" & xy(2).y & "*" & altTag & "</coordinates>")
                     PrintLine(fnum, "            </LineString>")
@@ -182,9 +180,9 @@ Partial Module ModuleDataExchange
                             End If
                         Next vAttI
                         vCla = pubPlotLine(i).aID
-                        pAtts = pubPlotLine(i).eID
+                        pIDe = pubPlotLine(i).eID
                         xy(1) = trafoOut(pubPlotPoint(vCla).x, pubPlotPoint(vCla).y)
-                        xy(2) = trafoOut(pubPlotPoint(pAtts).x, pubPlotPoint(pAtts).y)
+                        xy(2) = trafoOut(pubPlotPoint(pIDe).x, pubPlotPoint(pIDe).y)
                         PrintLine(fnum, "            <LineString>")
                         PrintLine(fnum, "                    <coordinates>")
                         PrintLine(fnum, "                        " & xy(1).x & "*" & xy(1).y & "*" & altTag)
@@ -194,9 +192,9 @@ Partial Module ModuleDataExchange
                         iLast = iLast + 1
                         ' Continuation segments add only their end point, so each must start where
                         ' the previous one ended.
-                        pAtts = pubPlotLine(i).eID
+                        pIDe = pubPlotLine(i).eID
                         altTag = "0"
-                        xy(1) = trafoOut(pubPlotPoint(pAtts).x, pubPlotPoint(pAtts).y)
+                        xy(1) = trafoOut(pubPlotPoint(pIDe).x, pubPlotPoint(pIDe).y)
                         PrintLine(fnum, "                        " & xy(1).x & "*" & xy(1).y & "*" & altTag)
                     End If
                     ' Close the Placemark once segments + 1 vertices are written, e.g. 4 vertices
@@ -322,7 +320,6 @@ Partial Module ModuleDataExchange
             "Areas: " & pocountArea & vbCrLf, vbInformation + vbOKOnly, "Export Result")
         End If
         ' This is reached only if no file operation threw. The function never returns False.
-        exportOK = True
-        Return exportOK
+        Return True
     End Function
 End Module

@@ -32,18 +32,18 @@ Partial Module ModuleDataExchange
         ' "mapcfg.xml". A name without a dot makes LastIndexOf return -1 and Substring throw,
         ' before any file is written.
         cfgFile = filename.Substring(0, filename.LastIndexOf(".")) & "cfg.xml"
-        If pubCountPoint > 0 Then pointFile = filename.Substring(0, filename.LastIndexOf(".")) & "pnt.xml" Else pointFile = "*****"
-        If pubCountLine > 0 Then lineFile = filename.Substring(0, filename.LastIndexOf(".")) & "lin.xml" Else lineFile = "*****"
-        If pubCountArea > 0 Then areaFile = filename.Substring(0, filename.LastIndexOf(".")) & "are.xml" Else areaFile = "*****"
-        If pubCountText > 0 Then textFile = filename.Substring(0, filename.LastIndexOf(".")) & "txt.xml" Else textFile = "*****"
+        If pubCountPoint > 0 Then pointFile = filename.Substring(0, filename.LastIndexOf(".")) & "pnt.xml" Else pointFile = noFILE
+        If pubCountLine > 0 Then lineFile = filename.Substring(0, filename.LastIndexOf(".")) & "lin.xml" Else lineFile = noFILE
+        If pubCountArea > 0 Then areaFile = filename.Substring(0, filename.LastIndexOf(".")) & "are.xml" Else areaFile = noFILE
+        If pubCountText > 0 Then textFile = filename.Substring(0, filename.LastIndexOf(".")) & "txt.xml" Else textFile = noFILE
         ' Both the attribute values and the schema depend on pubCountData, not on pubCountSchema.
         ' Schema classes with no attribute records are therefore not saved.
         If pubCountData > 0 Then
             dataFile = filename.Substring(0, filename.LastIndexOf(".")) & "att.xml"
             schemaFile = filename.Substring(0, filename.LastIndexOf(".")) & "sch.xml"
         Else
-            dataFile = "*****"
-            schemaFile = "*****"
+            dataFile = noFILE
+            schemaFile = noFILE
         End If
 
         ' The index always gets seven lines in this fixed order, cfg first. An absent part keeps
@@ -194,7 +194,7 @@ Partial Module ModuleDataExchange
         m = Nothing
         ' A section with count 0 is still built but not saved. A file left under that name by an
         ' earlier save is neither overwritten nor removed.
-        If pointFile = "*****" Then
+        If pointFile = noFILE Then
         Else
             sDoku.Save(pointFile)
         End If
@@ -310,7 +310,7 @@ Partial Module ModuleDataExchange
         NR = Nothing
         ENT = Nothing
         p = Nothing
-        If lineFile = "*****" Then
+        If lineFile = noFILE Then
         Else
             sDoku1.Save(lineFile)
         End If
@@ -449,7 +449,7 @@ Partial Module ModuleDataExchange
         NR = Nothing
         ENT = Nothing
         q = Nothing
-        If areaFile = "*****" Then
+        If areaFile = noFILE Then
         Else
             sDoku2.Save(areaFile)
         End If
@@ -594,7 +594,7 @@ Partial Module ModuleDataExchange
         NR = Nothing
         ENT = Nothing
         m = Nothing
-        If textFile = "*****" Then
+        If textFile = noFILE Then
         Else
             sDoku3.Save(textFile)
         End If
@@ -900,7 +900,7 @@ Partial Module ModuleDataExchange
         NR = Nothing
         ENT = Nothing
         u = Nothing
-        If schemaFile = "*****" Then
+        If schemaFile = noFILE Then
         Else
             sDoku4.Save(schemaFile)
         End If
@@ -989,7 +989,7 @@ Partial Module ModuleDataExchange
         NR = Nothing
         ENT = Nothing
         t2 = Nothing
-        If dataFile = "*****" Then
+        If dataFile = noFILE Then
         Else
             sDoku5.Save(dataFile)
         End If

@@ -8,18 +8,18 @@ Partial Module ModuleDataExchange
 
         Dim ioBin As BinaryReader
         Dim ioStru As FileStream
-        Dim ioFile, ioDBF, shapeRec, objectID As Long
+        Dim shpFileCode, shpVersion, shapeRec, recShapeType As Long
         Dim lineID, ptID, areaID, sid As Long
         Dim countPoints, countLines, countAreas As Long
-        Dim countLinesArea, loop_while As Long
+        Dim countLinesArea, startIndex As Long
 
         Dim locPt(5) As mgisPOINTXY
         Dim areaData, locExtent As mgisCSMATH
 
-        Dim int32bit, activeLayer, numParts As Integer
+        Dim int32bit, graphTyp, numParts As Integer
         Dim filelength, k, defaultType, numPoints As Long
         Dim loopParts, k1, locLoop As Long
-        Dim posibEndian As Boolean
+        Dim littleEndian As Boolean
         Dim recParts(pubSHPdimParts + 1) As Integer
         Dim recPoints(pubSHPdimPoints + 1) As Long
         Dim shapeRecordLength As Long
@@ -29,7 +29,7 @@ Partial Module ModuleDataExchange
         Dim valueZM(12) As Double
         Dim ID As mgisINDICES
         Dim partsLoop As Long
-        Dim error_kind As String
+        Dim extTag As String
         Dim idRef() As Long, idRefLin() As Long
         Dim showImportElements As String
         Dim zPube As String
@@ -64,40 +64,40 @@ Partial Module ModuleDataExchange
         appendToMultiArea = 0
 
         '/*** defaults ***/
-        posibEndian = False
+        littleEndian = False
         '/*** defaults ***/
 
-        ioFile = readBytesToLng(ioBin, 4, 1, posibEndian)
+        shpFileCode = readBytesToLng(ioBin, 4, 1, littleEndian)
         ' Bytes 4-23 of the header are not used.
         ioStru.Seek(24, SeekOrigin.Begin)
-        filelength = readBytesToLng(ioBin, 4, 1, posibEndian)
+        filelength = readBytesToLng(ioBin, 4, 1, littleEndian)
         ' we know that position 24-27 is in Big-Endian format
 
-        posibEndian = True
+        littleEndian = True
         ' Bytes 28-31 hold the format version. It is read only to advance to the shape type.
-        ioDBF = readBytesToLng(ioBin, 4, 1, posibEndian)
+        shpVersion = readBytesToLng(ioBin, 4, 1, littleEndian)
         ' Bytes 32-35 hold the shape type that decides how every record below is read.
-        defaultType = readBytesToLng(ioBin, 4, 1, posibEndian)
+        defaultType = readBytesToLng(ioBin, 4, 1, littleEndian)
         If defaultType = pubSHPpoint Then
             ' Taken before any record is saved, so it reflects the counts before this import. It
             ' is passed to the attribute table read.
-            loop_while = pubCountPoint + 1
+            startIndex = pubCountPoint + 1
         ElseIf defaultType = pubSHPpolyline Then
-            loop_while = pubCountLine + 1
+            startIndex = pubCountLine + 1
         ElseIf defaultType = pubSHPpolygon Then
-            loop_while = pubCountArea + 1
+            startIndex = pubCountArea + 1
         End If
 
         'Get extents
-        areaData.xmin = readBytesToDbl(ioBin, 8, 2, posibEndian)
-        areaData.ymin = readBytesToDbl(ioBin, 8, 2, posibEndian)
-        areaData.xmax = readBytesToDbl(ioBin, 8, 2, posibEndian)
-        areaData.ymax = readBytesToDbl(ioBin, 8, 2, posibEndian)
-        areaData.zmin = readBytesToDbl(ioBin, 8, 2, posibEndian)
-        areaData.zmax = readBytesToDbl(ioBin, 8, 2, posibEndian)
+        areaData.xmin = readBytesToDbl(ioBin, 8, 2, littleEndian)
+        areaData.ymin = readBytesToDbl(ioBin, 8, 2, littleEndian)
+        areaData.xmax = readBytesToDbl(ioBin, 8, 2, littleEndian)
+        areaData.ymax = readBytesToDbl(ioBin, 8, 2, littleEndian)
+        areaData.zmin = readBytesToDbl(ioBin, 8, 2, littleEndian)
+        areaData.zmax = readBytesToDbl(ioBin, 8, 2, littleEndian)
         ' do nothing with M's
-        valueZM(1) = readBytesToDbl(ioBin, 8, 2, posibEndian)
-        valueZM(2) = readBytesToDbl(ioBin, 8, 2, posibEndian)
+        valueZM(1) = readBytesToDbl(ioBin, 8, 2, littleEndian)
+        valueZM(2) = readBytesToDbl(ioBin, 8, 2, littleEndian)
 
         locPt(1) = trafoIn(areaData.xmin, areaData.ymin)
         locPt(2) = trafoIn(areaData.xmax, areaData.ymax)
@@ -114,9 +114,9 @@ Partial Module ModuleDataExchange
         ' marks a full table.
         If pubCountImportExtents < pubSizeImportExtents Then
             pubCountImportExtents += 1
-            error_kind = pubCountImportExtents.ToString
+            extTag = pubCountImportExtents.ToString
         Else
-            error_kind = "x"
+            extTag = "x"
         End If
 
         'Two loops until end of file
@@ -124,23 +124,23 @@ Partial Module ModuleDataExchange
             ((filelength * 2)) And Not pubStopImport)
 
             'Get next record entry
-            posibEndian = False
+            littleEndian = False
             ' Record headers are big-endian even though record contents are little-endian, so the
             ' byte order is switched back for every record.
-            shapeRec = readBytesToLng(ioBin, 4, 1, posibEndian)
+            shapeRec = readBytesToLng(ioBin, 4, 1, littleEndian)
             'read for the length of record
-            shapeRecordLength = readBytesToLng(ioBin, 4, 1, posibEndian)
+            shapeRecordLength = readBytesToLng(ioBin, 4, 1, littleEndian)
             'read for record's shapetype
-            posibEndian = True
+            littleEndian = True
 
             If defaultType = pubSHPpoint Then
                 pubCountMultiPoint = pubCountMultiPoint + 1L
-                activeLayer = 1
+                graphTyp = 1
                 ' The first field of a record's contents is the record's own shape type. Every
                 ' record is parsed by the header type in defaultType.
-                objectID = readBytesToLng(ioBin, 4, 1, posibEndian)
-                pubImpAreaPoints(1).x = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                pubImpAreaPoints(1).y = readBytesToDbl(ioBin, 8, 2, posibEndian)
+                recShapeType = readBytesToLng(ioBin, 4, 1, littleEndian)
+                pubImpAreaPoints(1).x = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                pubImpAreaPoints(1).y = readBytesToDbl(ioBin, 8, 2, littleEndian)
 
                 int32bit = pubActiveLayer ' relict from cad format
                 locPt(1) = trafoIn(pubImpAreaPoints(1).x, pubImpAreaPoints(1).y)
@@ -156,7 +156,7 @@ Partial Module ModuleDataExchange
                     countPoints += 1L ' counter for points
                     ' Names start with "P-SHP#<slot>_" so getImportExtent can later collect this
                     ' import's points by prefix. Example: slot 3, point 17 gives "P-SHP#3_17".
-                    pubImpAreaPoints(1).ID = savePoint("P-SHP#" & error_kind & "_" & pubCountMultiPoint, _
+                    pubImpAreaPoints(1).ID = savePoint("P-SHP#" & extTag & "_" & pubCountMultiPoint, _
                                 locPt(1).x, locPt(1).y, _
                                 pubActiveColor, pubActivePSize, int32bit, True, _
                                 pubCountMultiPoint)
@@ -182,15 +182,15 @@ Partial Module ModuleDataExchange
                 End If
 
             ElseIf defaultType = pubSHPpolyline Then
-                activeLayer = 2
+                graphTyp = 2
                 countLinesArea = countLinesArea + 1
-                objectID = readBytesToLng(ioBin, 4, 1, posibEndian)
-                locExtent.xmin = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                locExtent.ymin = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                locExtent.xmax = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                locExtent.ymax = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                numParts = readBytesToLng(ioBin, 4, 1, posibEndian)
-                numPoints = readBytesToLng(ioBin, 4, 1, posibEndian)
+                recShapeType = readBytesToLng(ioBin, 4, 1, littleEndian)
+                locExtent.xmin = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                locExtent.ymin = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                locExtent.xmax = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                locExtent.ymax = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                numParts = readBytesToLng(ioBin, 4, 1, littleEndian)
+                numPoints = readBytesToLng(ioBin, 4, 1, littleEndian)
 
                 k = 0
                 For k1 = 1 To numParts
@@ -198,7 +198,7 @@ Partial Module ModuleDataExchange
                         k = k1 'set k to value of the last array entry
                         ' Part starts in the file are 0-based, and the +1 makes them match the
                         ' 1-based point loop.
-                        recParts(k1) = readBytesToLng(ioBin, 4, 1, posibEndian) + 1
+                        recParts(k1) = readBytesToLng(ioBin, 4, 1, littleEndian) + 1
                     Else
                         MsgBox("Dimensioning of recParts not sufficient", _
                                         MsgBoxStyle.Information, "SHP in")
@@ -232,8 +232,8 @@ Partial Module ModuleDataExchange
                         lineID = 0
                         For locLoop = recParts(partsLoop) To recParts(partsLoop + 1) - 1
                             lineID = lineID + 1
-                            pubImpAreaPoints(2).x = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                            pubImpAreaPoints(2).y = readBytesToDbl(ioBin, 8, 2, posibEndian)
+                            pubImpAreaPoints(2).x = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                            pubImpAreaPoints(2).y = readBytesToDbl(ioBin, 8, 2, littleEndian)
 
                             int32bit = pubActiveLayer ' relict from cad format
                             locPt(2) = trafoIn(pubImpAreaPoints(2).x, pubImpAreaPoints(2).y)
@@ -245,7 +245,7 @@ Partial Module ModuleDataExchange
 
                             If ptID = 0 Then
                                 countPoints += 1L ' counter for points
-                                pubImpAreaPoints(2).ID = savePoint("P-SHP#" & error_kind & "_" & pubCountMultiLine & "/" & partsLoop, _
+                                pubImpAreaPoints(2).ID = savePoint("P-SHP#" & extTag & "_" & pubCountMultiLine & "/" & partsLoop, _
                                  locPt(2).x, locPt(2).y, pubActiveColor, pubActivePSize, _
                                  int32bit, False, pubCountMultiPoint)
                                 pubImpAreaPoints(2).old = False
@@ -266,7 +266,7 @@ Partial Module ModuleDataExchange
                                 End If
                                 If sid = 0 Then
                                     countLines += 1
-                                    ID = saveLine("L-SHP#" & error_kind & "_" & pubCountMultiLine & "/" & partsLoop, _
+                                    ID = saveLine("L-SHP#" & extTag & "_" & pubCountMultiLine & "/" & partsLoop, _
                                       pubImpAreaPoints(1).ID, pubImpAreaPoints(2).ID, _
                                       locPt(1).x, locPt(1).y, locPt(2).x, locPt(2).y, _
                                       pubActiveColor, pubActiveLinTyp, pubActiveLayer, _
@@ -301,24 +301,24 @@ Partial Module ModuleDataExchange
                     End If
                 Next partsLoop
             ElseIf defaultType = pubSHPpolygon Then
-                activeLayer = 3
+                graphTyp = 3
 
                 loopParts = loopParts + 1
 
-                objectID = readBytesToLng(ioBin, 4, 1, posibEndian)
-                locExtent.xmin = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                locExtent.ymin = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                locExtent.xmax = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                locExtent.ymax = readBytesToDbl(ioBin, 8, 2, posibEndian)
+                recShapeType = readBytesToLng(ioBin, 4, 1, littleEndian)
+                locExtent.xmin = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                locExtent.ymin = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                locExtent.xmax = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                locExtent.ymax = readBytesToDbl(ioBin, 8, 2, littleEndian)
 
-                numParts = readBytesToLng(ioBin, 4, 1, posibEndian)
-                numPoints = readBytesToLng(ioBin, 4, 1, posibEndian)
+                numParts = readBytesToLng(ioBin, 4, 1, littleEndian)
+                numPoints = readBytesToLng(ioBin, 4, 1, littleEndian)
 
                 k = 0
                 For k1 = 1 To numParts
                     If k1 <= pubSHPdimParts Then
                         k = k1
-                        recParts(k1) = readBytesToLng(ioBin, 4, 1, posibEndian) + 1
+                        recParts(k1) = readBytesToLng(ioBin, 4, 1, littleEndian) + 1
                     Else
                         MsgBox("Dimensioning of recParts not sufficient", _
                                MsgBoxStyle.Information, "SHP in")
@@ -350,8 +350,8 @@ Partial Module ModuleDataExchange
                             If locLoop = recParts(partsLoop + 1) - 1 Then testIdent = True
                             lineID += 1
 
-                            pubImpAreaPoints(2).x = readBytesToDbl(ioBin, 8, 2, posibEndian)
-                            pubImpAreaPoints(2).y = readBytesToDbl(ioBin, 8, 2, posibEndian)
+                            pubImpAreaPoints(2).x = readBytesToDbl(ioBin, 8, 2, littleEndian)
+                            pubImpAreaPoints(2).y = readBytesToDbl(ioBin, 8, 2, littleEndian)
 
                             int32bit = pubActiveLayer
                             locPt(2) = trafoIn(pubImpAreaPoints(2).x, pubImpAreaPoints(2).y)
@@ -362,7 +362,7 @@ Partial Module ModuleDataExchange
                             End If
                             If ptID = 0 Then
                                 countPoints += 1L ' count for all points
-                                pubImpAreaPoints(2).ID = savePoint("P-SHP#" & error_kind & "_" & pubCountMultiArea & "/" & partsLoop, _
+                                pubImpAreaPoints(2).ID = savePoint("P-SHP#" & extTag & "_" & pubCountMultiArea & "/" & partsLoop, _
                                     locPt(2).x, locPt(2).y, _
                                     pubActiveColor, pubActivePSize, _
                                     int32bit, False, pubCountMultiPoint)
@@ -383,7 +383,7 @@ Partial Module ModuleDataExchange
                                 End If
                                 If sid = 0 Then
                                     countLines += 1
-                                    ID = saveLine("L-SHP#" & error_kind & "_" & pubCountMultiArea & "/" & partsLoop, _
+                                    ID = saveLine("L-SHP#" & extTag & "_" & pubCountMultiArea & "/" & partsLoop, _
                                       pubImpAreaPoints(1).ID, pubImpAreaPoints(2).ID, _
                                         locPt(1).x, locPt(1).y, locPt(2).x, locPt(2).y, _
                                         pubActiveColor, pubActiveLinTyp, pubActiveLayer, _
@@ -444,13 +444,13 @@ Partial Module ModuleDataExchange
                     ' Later parts pass 0 and share pubCountMultiArea2 with it.
                     If partsLoop = 1 Then ' new area
                         done = True
-                        areaID = saveArea("A-SHP#" & error_kind & "_" & pubCountMultiArea & "/" & partsLoop, _
+                        areaID = saveArea("A-SHP#" & extTag & "_" & pubCountMultiArea & "/" & partsLoop, _
                             idRef, idRefLin, _
                             pubActiveColor, pubActiveAreaHatch, _
                             int32bit, True, pubCountMultiArea, pubCountMultiArea2)
                     Else
                         done = False
-                        areaID = saveArea("A-SHP#" & error_kind & "_" & pubCountMultiArea & "/" & partsLoop, _
+                        areaID = saveArea("A-SHP#" & extTag & "_" & pubCountMultiArea & "/" & partsLoop, _
                             idRef, idRefLin, _
                             0, _
                             pubActiveAreaHatch, _
@@ -474,11 +474,11 @@ Partial Module ModuleDataExchange
         ioStru.Close()
 
         'force recognised imported points to extent
-        If countPoints > 0 And Not error_kind = "x" Then
+        If countPoints > 0 And Not extTag = "x" Then
             ' With no path separator in the name, LastIndexOf gives -1 and the whole name is kept.
             pubImportNames(pubCountImportExtents) = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-            pubImportExtents(pubCountImportExtents) = getImportExtent("P-SHP#" & error_kind)
-        ElseIf error_kind = "x" Then
+            pubImportExtents(pubCountImportExtents) = getImportExtent("P-SHP#" & extTag)
+        ElseIf extTag = "x" Then
             ' leave pubCountImportExtents as is
         Else
             pubCountImportExtents -= 1
@@ -500,7 +500,7 @@ Partial Module ModuleDataExchange
         ' Set back to True only on this path. Stopped or low-memory imports leave it False and
         ' skip the summary and table read.
         pubGetActiveML = True
-        readDBaseUsingDataReader(activeLayer, pathDBF, loop_while)
+        readDBaseUsingDataReader(graphTyp, pathDBF, startIndex)
 
         readShape = True
         GoTo normalizeData

@@ -18,7 +18,7 @@ Partial Module ModuleDataExchange
         Dim bwShape As BinaryWriter
         Dim fsIndex As FileStream
         Dim bwIndex As BinaryWriter
-        Dim byteOrderBig As Boolean
+        Dim littleEndian As Boolean
         Dim lngFileLen As Long
         Dim lngFileLenShape As Long
         Dim lngFileLenIndex As Long
@@ -158,28 +158,28 @@ Partial Module ModuleDataExchange
         ' The shape file header needs file code, five unused integers and file length in
         ' big-endian order, which is what the False path produces. Lengths are counted in 16-bit
         ' words, and the 100-byte header is 50 words.
-        byteOrderBig = False
-        blnWrite = writeBytesFromLng(bwShape, pubSHPfilecode, 4, 1, byteOrderBig)
-        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwShape, lngFileLen, 4, 1, byteOrderBig)
+        littleEndian = False
+        blnWrite = writeBytesFromLng(bwShape, pubSHPfilecode, 4, 1, littleEndian)
+        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwShape, lngFileLen, 4, 1, littleEndian)
 
-        blnWrite = writeBytesFromLng(bwIndex, pubSHPfilecode, 4, 1, byteOrderBig)
-        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, byteOrderBig) 'unused, on instantiation, expand as apps req
-        blnWrite = writeBytesFromLng(bwIndex, lngFileLenIndex, 4, 1, byteOrderBig)
+        blnWrite = writeBytesFromLng(bwIndex, pubSHPfilecode, 4, 1, littleEndian)
+        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwIndex, 0, 4, 1, littleEndian) 'unused, on instantiation, expand as apps req
+        blnWrite = writeBytesFromLng(bwIndex, lngFileLenIndex, 4, 1, littleEndian)
 
         ' From here on, version, shape type and all doubles are little-endian, so the flag flips
         ' to True.
-        byteOrderBig = True
-        blnWrite = writeBytesFromLng(bwShape, pubSHPfilevers, 4, 1, byteOrderBig)
-        blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, byteOrderBig)
+        littleEndian = True
+        blnWrite = writeBytesFromLng(bwShape, pubSHPfilevers, 4, 1, littleEndian)
+        blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, littleEndian)
         udtMBR.xmin = pubMAT.xmin
         udtMBR.ymin = pubMAT.ymin
         udtMBR.xmax = pubMAT.xmax
@@ -187,28 +187,28 @@ Partial Module ModuleDataExchange
         'Projektion
         udtWGS(1) = trafoOut(udtMBR.xmin, udtMBR.ymin)
         udtWGS(2) = trafoOut(udtMBR.xmax, udtMBR.ymax)
-        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, byteOrderBig)
+        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, littleEndian)
         ' The Z range comes straight from pubMAT without passing through trafoOut.
-        blnWrite = writeBytesFromDbl(bwShape, pubMAT.zmin, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwShape, pubMAT.zmax, 8, 2, byteOrderBig)
+        blnWrite = writeBytesFromDbl(bwShape, pubMAT.zmin, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwShape, pubMAT.zmax, 8, 2, littleEndian)
         ' The M range is written as zero.
-        blnWrite = writeBytesFromDbl(bwShape, 0, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwShape, 0, 8, 2, byteOrderBig)
+        blnWrite = writeBytesFromDbl(bwShape, 0, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwShape, 0, 8, 2, littleEndian)
 
-        blnWrite = writeBytesFromLng(bwIndex, pubSHPfilevers, 4, 1, byteOrderBig)
-        blnWrite = writeBytesFromLng(bwIndex, FeatType, 4, 1, byteOrderBig)
+        blnWrite = writeBytesFromLng(bwIndex, pubSHPfilevers, 4, 1, littleEndian)
+        blnWrite = writeBytesFromLng(bwIndex, FeatType, 4, 1, littleEndian)
         'Projektion
-        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(1).x, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(1).y, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(2).x, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(2).y, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwIndex, pubMAT.zmin, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwIndex, pubMAT.zmax, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwIndex, 0, 8, 2, byteOrderBig)
-        blnWrite = writeBytesFromDbl(bwIndex, 0, 8, 2, byteOrderBig)
+        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(1).x, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(1).y, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(2).x, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwIndex, udtWGS(2).y, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwIndex, pubMAT.zmin, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwIndex, pubMAT.zmax, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwIndex, 0, 8, 2, littleEndian)
+        blnWrite = writeBytesFromDbl(bwIndex, 0, 8, 2, littleEndian)
 
         If FeatType = pubSHPpoint Then
             For ii = 1 To pubCountPoint
@@ -219,21 +219,21 @@ Partial Module ModuleDataExchange
 
                 If pubPlotData(X).cls = cls And pubPlotPoint(ii).activ = True Then 'Klassenselektion und Aktivst
                     'Header
-                    byteOrderBig = False
+                    littleEndian = False
                     ' The offset, in 16-bit words like all lengths, is taken before the record
                     ' header, so the index points at the header, not the content.
                     lngFileLenShape = fsShape.Position \ 2
-                    blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, byteOrderBig)
-                    blnWrite = writeBytesFromLng(bwShape, recordLenPT, 4, 1, byteOrderBig)
+                    blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, littleEndian)
+                    blnWrite = writeBytesFromLng(bwShape, recordLenPT, 4, 1, littleEndian)
                     'Index
-                    blnWrite = writeBytesFromLng(bwIndex, lngFileLenShape, 4, 1, byteOrderBig)
-                    blnWrite = writeBytesFromLng(bwIndex, recordLenPT, 4, 1, byteOrderBig)
+                    blnWrite = writeBytesFromLng(bwIndex, lngFileLenShape, 4, 1, littleEndian)
+                    blnWrite = writeBytesFromLng(bwIndex, recordLenPT, 4, 1, littleEndian)
                     'Record
-                    byteOrderBig = True
+                    littleEndian = True
                     udtWGS(1) = trafoOut(pubPlotPoint(ii).x, pubPlotPoint(ii).y)
-                    blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, byteOrderBig)
-                    blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, byteOrderBig)
-                    blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, byteOrderBig)
+                    blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, littleEndian)
+                    blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, littleEndian)
+                    blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, littleEndian)
                 End If
                 lngAnlClassOld = lngAnlClass
             Next ii
@@ -293,41 +293,41 @@ Partial Module ModuleDataExchange
                 If pubPlotData(X).cls = cls And pubPlotLine(ii).activ = True Then 'Klassenselektion und Aktivst
                     If validMBR Then
                         'Header
-                        byteOrderBig = False
+                        littleEndian = False
                         lngFileLenShape = fsShape.Position \ 2
-                        blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwShape, recordLenPL, 4, 1, byteOrderBig)
+                        blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromLng(bwShape, recordLenPL, 4, 1, littleEndian)
                         'Index
-                        blnWrite = writeBytesFromLng(bwIndex, lngFileLenShape, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwIndex, recordLenPL, 4, 1, byteOrderBig)
+                        blnWrite = writeBytesFromLng(bwIndex, lngFileLenShape, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromLng(bwIndex, recordLenPL, 4, 1, littleEndian)
                         'Record
-                        byteOrderBig = True
+                        littleEndian = True
                         udtMBRpt = getMBR(lngGeomType, ii)
                         udtWGS(1) = trafoOut(udtMBRpt.xmin, udtMBRpt.ymin)
                         udtWGS(2) = trafoOut(udtMBRpt.xmax, udtMBRpt.ymax)
-                        blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, byteOrderBig)
+                        blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, littleEndian)
                         ' A single part whose point list starts at index 0. lngCountParts is the
                         ' number of points.
-                        blnWrite = writeBytesFromLng(bwShape, 1, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwShape, lngCountParts, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, byteOrderBig)
+                        blnWrite = writeBytesFromLng(bwShape, 1, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromLng(bwShape, lngCountParts, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromLng(bwShape, 0, 4, 1, littleEndian)
                         ' The first segment contributes both endpoints. Every following segment
                         ' adds only its end point, so segments must be chained end to start.
                         udtWGS(1) = trafoOut(pubPlotPoint(pubPlotLine(ii).aID).x, pubPlotPoint(pubPlotLine(ii).aID).y)
                         udtWGS(2) = trafoOut(pubPlotPoint(pubPlotLine(ii).eID).x, pubPlotPoint(pubPlotLine(ii).eID).y)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, byteOrderBig)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, littleEndian)
                     Else
                         'Record
                         udtWGS(2) = trafoOut(pubPlotPoint(pubPlotLine(ii).eID).x, pubPlotPoint(pubPlotLine(ii).eID).y)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, byteOrderBig)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, littleEndian)
                     End If
                 End If
             Next ii
@@ -371,7 +371,7 @@ Partial Module ModuleDataExchange
             For ii = 1 To pubCountArea 'Flächenverarbeitung
                 X = pubPlotArea(ii).attr
                 If pubPlotData(X).cls = cls And pubPlotArea(ii).activ = True Then 'Klassenselektion und Aktivst
-                    byteOrderBig = False
+                    littleEndian = False
                     ' 1 marks a single outer ring, more than 1 an outer ring followed by its inner
                     ' rings, and 0 an inner ring.
                     If lngFIDStartAtPart(ii) = 1 Then 'Kennzeichen Innen- oder Schlaufenpolygonliniendaten
@@ -398,38 +398,38 @@ Partial Module ModuleDataExchange
                     recordLenPA = 22 + 2 * intCountParts + lngCountXY * 8 'XY-Koordinaten
                     If intCountParts = 1 Or intCountParts > 1 Then 'Außenpolygon
                         lngFileLenShape = fsShape.Position \ 2
-                        blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwShape, recordLenPA, 4, 1, byteOrderBig)
+                        blnWrite = writeBytesFromLng(bwShape, ii, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromLng(bwShape, recordLenPA, 4, 1, littleEndian)
                         'Index
-                        blnWrite = writeBytesFromLng(bwIndex, lngFileLenShape, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwIndex, recordLenPA, 4, 1, byteOrderBig)
+                        blnWrite = writeBytesFromLng(bwIndex, lngFileLenShape, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromLng(bwIndex, recordLenPA, 4, 1, littleEndian)
                         'Record
-                        byteOrderBig = True
+                        littleEndian = True
                         udtMBRpt = getMBR(lngGeomType, ii)
                         udtWGS(1) = trafoOut(udtMBRpt.xmin, udtMBRpt.ymin)
                         udtWGS(2) = trafoOut(udtMBRpt.xmax, udtMBRpt.ymax)
-                        blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwShape, intCountParts, 4, 1, byteOrderBig)
-                        blnWrite = writeBytesFromLng(bwShape, lngCountXY, 4, 1, byteOrderBig)
+                        blnWrite = writeBytesFromLng(bwShape, FeatType, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(2).y, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromLng(bwShape, intCountParts, 4, 1, littleEndian)
+                        blnWrite = writeBytesFromLng(bwShape, lngCountXY, 4, 1, littleEndian)
                         For kk = 0 To intCountParts - 1
-                            blnWrite = writeBytesFromLng(bwShape, lngPointsArray(ii + kk), 4, 1, byteOrderBig) 'Zeiger auf Punkt des Polygonanfangs
+                            blnWrite = writeBytesFromLng(bwShape, lngPointsArray(ii + kk), 4, 1, littleEndian) 'Zeiger auf Punkt des Polygonanfangs
                         Next kk
                     Else
                         ' Restores little-endian output, because the flag was set to False above
                         ' for every area.
-                        byteOrderBig = True
+                        littleEndian = True
                     End If
                     ' Ring points in stored order, then the first again to close the ring. The part
                     ' offsets assume the same order.
                     For kk = 1 To pubPlotArea(ii).pIDS(0) + 1
                         X = pubPlotArea(ii).pIDS(If(kk > pubPlotArea(ii).pIDS(0), 1, kk))
                         udtWGS(1) = trafoOut(pubPlotPoint(X).x, pubPlotPoint(X).y) 'Record
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, byteOrderBig)
-                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, byteOrderBig)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).x, 8, 2, littleEndian)
+                        blnWrite = writeBytesFromDbl(bwShape, udtWGS(1).y, 8, 2, littleEndian)
                     Next kk
                 End If
             Next ii
@@ -485,7 +485,7 @@ Partial Module ModuleDataExchange
         Dim min As Integer
 
         Select Case byteOrder
-            Case True 'Big Endian
+            Case True 'Little Endian
                 If type = 1 Then
                     If numBytes = 2 Then
                         bw.Write(Convert.ToInt16(valueLng))
@@ -496,7 +496,7 @@ Partial Module ModuleDataExchange
                         bw.Write(Convert.ToInt32(valueLng))
                         writeBytesFromLng = True
                     ElseIf numBytes = 8 Then
-                        bw.Write(Convert.ToInt64(valueLng))
+                        bw.Write(valueLng)
                         writeBytesFromLng = True
                     Else
                         writeBytesFromLng = False
@@ -506,7 +506,7 @@ Partial Module ModuleDataExchange
                 End If
             ' BitConverter follows the host byte order, so this reversal gives big-endian output
             ' only when BitConverter.IsLittleEndian is True.
-            Case False 'Little Endian, reverse order
+            Case False 'Big Endian, reverse order
                 If type = 1 Then
                     If numBytes = 2 Then
                         bytesOrderSmall = BitConverter.GetBytes(Convert.ToInt16(valueLng))
@@ -527,7 +527,7 @@ Partial Module ModuleDataExchange
                         Next min
                         writeBytesFromLng = True
                     ElseIf numBytes = 8 Then
-                        bytesOrderSmall = BitConverter.GetBytes(Convert.ToInt64(valueLng))
+                        bytesOrderSmall = BitConverter.GetBytes(valueLng)
                         For min = 0 To numBytes - 1
                             bytesOrderBig(numBytes - 1 - min) = bytesOrderSmall(min)
                         Next min
@@ -558,13 +558,13 @@ Partial Module ModuleDataExchange
         Dim min As Integer
 
         Select Case byteOrder
-            Case True 'Big Endian
+            Case True 'Little Endian
                 If type = 2 Then
                     If numBytes = 4 Then
                         bw.Write(Convert.ToSingle(valueDbl))
                         writeBytesFromDbl = True
                     ElseIf numBytes = 8 Then
-                        bw.Write(Convert.ToDouble(valueDbl))
+                        bw.Write(valueDbl)
                         writeBytesFromDbl = True
                     Else
                         writeBytesFromDbl = False
@@ -572,7 +572,7 @@ Partial Module ModuleDataExchange
                 Else
                     writeBytesFromDbl = False
                 End If
-            Case False 'Little Endian, reverse order
+            Case False 'Big Endian, reverse order
                 If type = 2 Then
                     If numBytes = 4 Then
                         bytesSmall = BitConverter.GetBytes(Convert.ToSingle(valueDbl))
@@ -584,7 +584,7 @@ Partial Module ModuleDataExchange
                         Next min
                         writeBytesFromDbl = True
                     ElseIf numBytes = 8 Then
-                        bytesSmall = BitConverter.GetBytes(Convert.ToDouble(valueDbl))
+                        bytesSmall = BitConverter.GetBytes(valueDbl)
                         For min = 0 To numBytes - 1
                             bytesBig(numBytes - 1 - min) = bytesSmall(min)
                         Next min
