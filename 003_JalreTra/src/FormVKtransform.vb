@@ -87,7 +87,7 @@ Public Class FormVKtransform
     End Sub
 
     Private Sub ButtonIdPntPick_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonIdPntPick.Click
-        ' The next map clicks fill the GIS boxes of the identical point (FormJalreTra.8.vb).
+        ' The next map clicks fill the GIS boxes of the identical point (FormJalreTra.MouseUp.vb).
         pubActiveVK = CInt(Me.Tag)
         pubActiveData = enumDATA.AttrOff : pubFirst = True : pubMean = False
     End Sub
@@ -145,7 +145,7 @@ Public Class FormVKtransform
         Dim dlg As New OpenFileDialog
 
         If CInt(Me.Tag) = enumVK.StationingStakeOut Then
-            ' The next map clicks fill the new point boxes (FormJalreTra.8.vb).
+            ' The next map clicks fill the new point boxes (FormJalreTra.MouseUp.vb).
             pubActiveVK = CInt(Me.Tag)
             pubActiveData = enumDATA.AttrOff : pubFirst = False : pubMean = True
             Exit Sub

@@ -1,6 +1,6 @@
 #!/usr/bin/python3
 """Stand-in for the NOAA weather-report server (ftp://tgftp.nws.noaa.gov) that
-Cartography > Weather Viewer (getWeatherData, ModuleDataExchange.21.vb) downloads the decoded
+Cartography > Weather Viewer (getWeatherData, ModuleDataExchange.WeatherData.vb) downloads the decoded
 METAR reports from. It serves a folder read-only to anonymous FTP on 127.0.0.1 with Debian's
 python3-pyftpdlib; the folder holds the reports in the server's layout,
 data/observations/metar/decoded/<ICAO>.TXT (by default the data folder beside this script,

@@ -2,8 +2,8 @@
  * Replacement for the Windows ODBC driver "Microsoft dBASE Driver (*.dbf)", for unixODBC.
  *
  * JalreTra keeps the attributes of its shapefiles in dBASE III tables (.dbf) and reaches them
- * through that Windows driver (ModuleDataExchange.8.vb readDBaseUsingDataReader_old,
- * ModuleDataExchange.10.vb saveDBaseUsingNonQuery_old). This driver does the same work on Linux:
+ * through that Windows driver (ModuleDataExchange.ReadDBase.vb readDBaseUsingDataReader_old,
+ * ModuleDataExchange.SaveDBase.vb saveDBaseUsingNonQuery_old). This driver does the same work on Linux:
  * it connects with the program's connection strings (the folder is the Dbq= value), runs the
  * statements the program issues
  *     CREATE TABLE <file> (<name> char(<n>), ...)
