@@ -4,9 +4,9 @@ set -eu
 cd "$(dirname "$0")"
 make -s -C stubs/odbc-dbase
 export ODBCSYSINI="$PWD/stubs/odbc-dbase"
-dotnet build 003_JalreTra/tests/JalreTra.Tests.vbproj -nologo -v q
+dotnet build JalreTra/tests/JalreTra.Tests.vbproj -nologo -v q
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
-cd 003_JalreTra/tests/bin/Debug/net48
+cd JalreTra/tests/bin/Debug/net48
 # --inprocess: under Mono the separate test agent can exit before it answers the runner's
 # stop call ("RemotingException: Connection closed"), and the runner then drops the results.
 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \

@@ -4,7 +4,7 @@ Cartography > Weather Viewer (getWeatherData, ModuleDataExchange.WeatherData.vb)
 METAR reports from. It serves a folder read-only to anonymous FTP on 127.0.0.1 with Debian's
 python3-pyftpdlib; the folder holds the reports in the server's layout,
 data/observations/metar/decoded/<ICAO>.TXT (by default the data folder beside this script,
-one report per airport of 003_JalreTra/src/Data/ICAObiggest.txt).
+one report per airport of JalreTra/src/Data/ICAObiggest.txt).
 
     stubs/metar-ftp/metar_ftp.py [--port 2121] [--root FOLDER]
 
