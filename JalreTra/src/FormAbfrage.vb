@@ -166,7 +166,7 @@ Public Class FormAbfrage
             End If
             ' The second attribute is only required once a combination is chosen, and its operator
             ' and value only once an attribute past "-----" is picked.
-            If ComboBoxVerknuepf.SelectedIndex > 0 And ComboBoxAttrName2.SelectedIndex = -1 Then
+            If ComboBoxVerknuepf.SelectedIndex > 0 And ComboBoxAttrName2.SelectedIndex < 1 Then
                 MsgBox("Please enter all input values!", vbInformation, "Query")
                 Exit Sub
             End If
