@@ -80,6 +80,7 @@ Public Class FormGetCSV
             Dim rowAttr As String()
 
             FileOpen(filenum, pubCSVfilename, OpenMode.Input)
+            Try
 
             ' The fields of the first line become the selectable column entries.
             currentRow = LineInput(filenum)
@@ -118,6 +119,12 @@ Public Class FormGetCSV
                 End If
 
             Loop
+            Catch ex As Exception
+                FileClose(filenum)
+                ListBoxCSVdaten.Items.Clear()
+                ListBoxIndexCSV.Items.Clear()
+                Exit Sub
+            End Try
 
             FileClose(filenum)
             'Prescan - End
@@ -267,7 +274,8 @@ Public Class FormGetCSV
 
         ' An X or Y entry still left in the list means that coordinate has not been paired yet.
         For i As Integer = 0 To ListBoxAttribute.Items.Count - 1
-            If ListBoxAttribute.Items(i).ToString.Substring(0, 1) = "X" Or ListBoxAttribute.Items(i).ToString.Substring(0, 1) = "Y" Then
+            Dim itemText As String = ListBoxAttribute.Items(i).ToString
+            If itemText = "X (L/Rechts)" Or itemText = "X (Long/Easting)" Or itemText = "Y (B/Hoch)" Or itemText = "Y (Lat/Northing)" Then
                 If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
                     MsgBox("Die Koordinaten X und Y müssen zugeordnet werden!", MsgBoxStyle.Information, "Koordinaten")
                 Else
