@@ -361,7 +361,7 @@ Partial Public Class FormJalreTra
             ' Val reads only the leading numeric part and always uses a period as the decimal
             ' point: "45abc" gives 45, "12,5" gives 12, and text with no number gives 0, which is
             ' accepted. CInt then rounds half to even, so 12.5 becomes 12 and 13.5 becomes 14.
-            orientation = CInt(Val(orientationIN))
+            orientation = CInt(Math.Max(-999, Math.Min(999, Val(orientationIN))))
         Loop
         ' The stored angle changes only after an in-range value has been entered.
         pubActiveTextOrientAng = orientation
