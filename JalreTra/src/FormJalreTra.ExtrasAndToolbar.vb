@@ -709,9 +709,9 @@ Partial Public Class FormJalreTra
         If pubActiveDigitzer = enumDIGITIZER.Off And (e.Button = MouseButtons.Right) Then
             pubCursorMenuActive = True
 
-            ' The position is the form's Left and Top plus the picture box offset plus the click
-            ' point inside the picture box.
-            ContextMenuStrip1.Show(Left + PicturePlot.Left + e.X, Top + PicturePlot.Top + e.Y)
+            ' The position is the click point inside the picture box, given relative to the
+            ' picture box.
+            ContextMenuStrip1.Show(PicturePlot, e.X, e.Y)
         End If
     End Sub
 #End Region
