@@ -102,9 +102,9 @@ Public Class FormRefSystem
         '
         If pubActiveCRS = enumCRS.CRSmain Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
+                Me.ComboBoxProjektion.SelectedIndex = pubCRSMainProj - 1
                 Me.TextBoxMeridian.Text = pubCRSMainL0
                 Me.TextBoxMeridian.Enabled = True
-                Me.ComboBoxProjektion.SelectedIndex = pubCRSMainProj - 1
                 Me.ComboBoxProjektion.Enabled = True
                 Me.ComboBoxUnit.SelectedIndex = 1
                 Me.ComboBoxUnit.Enabled = True
@@ -118,9 +118,9 @@ Public Class FormRefSystem
             End If
         ElseIf pubActiveCRS = enumCRS.CRSinout Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
+                Me.ComboBoxProjektion.SelectedIndex = pubCRSInOutProj - 1
                 Me.TextBoxMeridian.Text = pubCRSInOutL0
                 Me.TextBoxMeridian.Enabled = True
-                Me.ComboBoxProjektion.SelectedIndex = pubCRSInOutProj - 1
                 Me.ComboBoxProjektion.Enabled = True
                 Me.ComboBoxUnit.SelectedIndex = 1
                 Me.ComboBoxUnit.Enabled = True
@@ -179,20 +179,21 @@ Public Class FormRefSystem
         'save MainCRS
         If pubActiveCRS = enumCRS.CRSmain Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
-                pubCRSMainProj = Me.ComboBoxProjektion.SelectedIndex + 1 '0=pseudo, 1=UTM, TM 3deg, BB, ICODE
-                ' SelectedIndex is -1 when nothing is chosen, so a stored value of 0 means no
+                Dim l0 As Double
+                Dim proj As Integer = Me.ComboBoxProjektion.SelectedIndex + 1 '0=pseudo, 1=UTM, TM 3deg, BB, ICODE
+                ' SelectedIndex is -1 when nothing is chosen, so a value of 0 means no
                 ' projection.
-                If pubCRSMainProj = 0 Then
+                If proj = 0 Then
                     MsgBox("Please select Projection!")
                     Exit Sub
                 End If
                 If Me.ComboBoxProjektion.SelectedIndex = 2 Then
-                    pubCRSMainL0 = -2
+                    l0 = -2
                 ElseIf Me.ComboBoxProjektion.SelectedIndex = 3 Then
                     ' Val reads only a leading number, and non-numeric text gives 0. Either way
                     ' the result is refused unless it lies in 101..5401, bounds included.
-                    pubCRSMainL0 = Val(Me.TextBoxMeridian.Text.Trim)
-                    If pubCRSMainL0 < 101 Or pubCRSMainL0 > 5401 Then
+                    l0 = Val(Me.TextBoxMeridian.Text.Trim)
+                    If l0 < 101 Or l0 > 5401 Then
                         MsgBox("Enter ICODE between 101 and 5401!")
                         Exit Sub
                     End If
@@ -200,8 +201,8 @@ Public Class FormRefSystem
                     ' Val accepts only a period as the decimal separator, so a comma is replaced
                     ' first. For example, "12,5" gives 12.5, while Val("12,5") alone would give
                     ' 12.
-                    pubCRSMainL0 = Val(Me.TextBoxMeridian.Text.Replace(",", "."))
-                    If pubCRSMainL0 < -180 Or pubCRSMainL0 > 180 Then
+                    l0 = Val(Me.TextBoxMeridian.Text.Replace(",", "."))
+                    If l0 < -180 Or l0 > 180 Then
                         MsgBox("Enter Meridian between -180 and +180!")
                         Exit Sub
                     End If
@@ -212,6 +213,8 @@ Public Class FormRefSystem
                     MsgBox("Select a metric Unit!")
                     Exit Sub
                 End If
+                pubCRSMainProj = proj
+                pubCRSMainL0 = l0
             End If
             ' Type, datum and unit are stored for both types. For the non-projected type, Proj and
             ' L0 keep their earlier values.
@@ -221,22 +224,23 @@ Public Class FormRefSystem
                                                                           ' save InOutCRS
         ElseIf pubActiveCRS = enumCRS.CRSinout Then
             If Me.ComboBoxTyp.SelectedIndex = 0 Then
-                pubCRSInOutProj = Me.ComboBoxProjektion.SelectedIndex + 1 '0=pseudo, 1=UTM, TM 3deg, BB, ICODE
-                If pubCRSInOutProj = 0 Then
+                Dim l0 As Double
+                Dim proj As Integer = Me.ComboBoxProjektion.SelectedIndex + 1 '0=pseudo, 1=UTM, TM 3deg, BB, ICODE
+                If proj = 0 Then
                     MsgBox("Please select Projection!")
                     Exit Sub
                 End If
                 If Me.ComboBoxProjektion.SelectedIndex = 2 Then
-                    pubCRSInOutL0 = -2
+                    l0 = -2
                 ElseIf Me.ComboBoxProjektion.SelectedIndex = 3 Then
-                    pubCRSInOutL0 = Val(Me.TextBoxMeridian.Text.Trim)
-                    If pubCRSInOutL0 < 101 Or pubCRSInOutL0 > 5401 Then
+                    l0 = Val(Me.TextBoxMeridian.Text.Trim)
+                    If l0 < 101 Or l0 > 5401 Then
                         MsgBox("Enter ICODE between 101 and 5401!")
                         Exit Sub
                     End If
                 Else
-                    pubCRSInOutL0 = Val(Me.TextBoxMeridian.Text.Replace(",", "."))
-                    If pubCRSInOutL0 < -180 Or pubCRSInOutL0 > 180 Then
+                    l0 = Val(Me.TextBoxMeridian.Text.Replace(",", "."))
+                    If l0 < -180 Or l0 > 180 Then
                         MsgBox("Enter Meridian between -180 and +180!")
                         Exit Sub
                     End If
@@ -245,6 +249,8 @@ Public Class FormRefSystem
                     MsgBox("Select a metric Unit!")
                     Exit Sub
                 End If
+                pubCRSInOutProj = proj
+                pubCRSInOutL0 = l0
             End If
             pubCRSInOutTyp = Me.ComboBoxTyp.SelectedIndex + 1                '1=pseudo, 2=global
             pubCRSInOutDatum = Me.ComboBoxDatum.SelectedIndex + 1            '0=--, 1=WGS84, 2=Krass
