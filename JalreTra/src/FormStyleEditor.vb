@@ -291,9 +291,8 @@ Public Class FormStyleEditor
         Dim attrIndex, lty, sz, col, lyr, areatyp As Integer
 
         'check whether all entries have been done in the form
-        If ComboBoxGraphTyp.SelectedIndex = -1 Or ComboBoxGraphStyle.SelectedIndex = -1 Or ComboBoxTarget.SelectedIndex = -1 Then
-            ' The type, style and target must be chosen before anything is changed. The colour is
-            ' not checked here.
+        If ComboBoxGraphTyp.SelectedIndex = -1 Or ComboBoxGraphStyle.SelectedIndex = -1 Or ComboBoxTarget.SelectedIndex = -1 Or ComboBoxGraphColor.SelectedIndex = -1 Then
+            ' The type, style, target and colour must be chosen before anything is changed.
             MsgBox("Please make all Selections!", MsgBoxStyle.Information, "Input")
             Exit Sub
         End If
@@ -748,6 +747,9 @@ Public Class FormStyleEditor
             locgr.FillRectangle(br, rec1)
             ' The outline is drawn after the fill so that it stays visible on top.
             locgr.DrawRectangle(penType, rec1)
+            If br IsNot Nothing Then CType(br, IDisposable).Dispose()
+            If penType IsNot Nothing Then CType(penType, IDisposable).Dispose()
+            If im IsNot Nothing Then im.Dispose()
             Application.DoEvents()
         End If
 
