@@ -103,6 +103,7 @@ Public Class FormVKroute
     ''' </summary>
     Private Sub FormVKroute_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Instanz der FormVKroute entfernen
+        locgr.Dispose()
         frmvkroute = New FormVKroute
 
     End Sub
@@ -355,14 +356,13 @@ Public Class FormVKroute
             'Element-Code aus erstem Zeichen des Typ-Textes
             routeCodeType(countElements - k + 1) = Val(DataGridViewElements.Item(0, k).Value.ToString.Substring(0, 1))
             'Parameter1 anpassen
-            EleLn(countElements - k + 1) = Val(DataGridViewElements.Item(1, k).Value.ToString.Replace(",", "."))
+            EleLn(countElements - k + 1) = CDbl(DataGridViewElements.Item(1, k).Value.ToString)
             'Parameter2 nur bei Kreiselementen
             If (routeCodeType(countElements - k + 1)) > 0 Then
                 ' The type code comes from the first character of the "index#text" cell, which
-                ' holds only while type indices stay single digits. Commas become periods because
-                ' Val reads only a period as decimal separator, while IsNumeric accepted the local
-                ' format at input.
-                EleCd(countElements - k + 1) = Val(DataGridViewElements.Item(2, k).Value.ToString.Replace(",", "."))
+                ' holds only while type indices stay single digits. CDbl reads the local format
+                ' that IsNumeric accepted at input, thousands separators included.
+                EleCd(countElements - k + 1) = CDbl(DataGridViewElements.Item(2, k).Value.ToString)
             Else
                 EleCd(countElements - k + 1) = 0
             End If
@@ -784,6 +784,17 @@ Public Class FormVKroute
             If RoutePntsCoord(i, 2).y < xmin.y Then xmin.y = RoutePntsCoord(i, 2).y
             If RoutePntsCoord(i, 2).x > xmax.x Then xmax.x = RoutePntsCoord(i, 2).x
             If RoutePntsCoord(i, 2).y > xmax.y Then xmax.y = RoutePntsCoord(i, 2).y
+
+            If RoutePntsCode(i, 2) = 2 Then
+                ' The inner chord points of an arc, as plotRouteCircle draws them, count too.
+                For j As Integer = 1 To 9
+                    pnt0 = VKpolaran(RoutePntsCoord(i - 1, 1).x, RoutePntsCoord(i - 1, 1).y, RoutePntsCoord(i, 2).x, RoutePntsCoord(i, 2).y, RoutePntsEle(i, 1), j * ((RoutePntsEle(i, 2) / 10) * If((RoutePntsCode(i, 1) = 2) Or (RoutePntsCode(i, 1) = 4), -1, 1)))
+                    If pnt0.x < xmin.x Then xmin.x = pnt0.x
+                    If pnt0.y < xmin.y Then xmin.y = pnt0.y
+                    If pnt0.x > xmax.x Then xmax.x = pnt0.x
+                    If pnt0.y > xmax.y Then xmax.y = pnt0.y
+                Next
+            End If
         Next
         ' A route of only straights lies on x = 0, which would give zero width and stop
         ' math2preview, so the x range becomes plus or minus ymax / 2. Example: one straight of
@@ -917,6 +928,8 @@ Public Class FormVKroute
 
         'Punktnummer zeichnen
         locgr.DrawString(text, DrawfontString, locSolidBrush, scaleP.u, scaleP.v)
+        locSolidBrush.Dispose()
+        DrawfontString.Dispose()
 
         plotRoutePoint = True
 
@@ -936,6 +949,7 @@ Public Class FormVKroute
         locPen = New Pen(System.Drawing.Color.FromArgb(locColor.red, locColor.grn, locColor.blu))
         locPen.Width = Width
         locgr.DrawLine(locPen, scaleP(1).u, scaleP(1).v, scaleP(2).u, scaleP(2).v)
+        locPen.Dispose()
 
         plotRouteLine = True
 
@@ -976,6 +990,7 @@ Public Class FormVKroute
         For i = 1 To icountMaxArcPoints
             locgr.DrawLine(locPen, scaleLinePoints(i - 1).u, scaleLinePoints(i - 1).v, scaleLinePoints(i).u, scaleLinePoints(i).v)
         Next
+        locPen.Dispose()
 
         plotRouteCircle = True
 
