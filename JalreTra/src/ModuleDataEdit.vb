@@ -793,12 +793,12 @@ Module ModuleDataEdit
         ' showAttributes.
         If graphTyp = 1 Then
             pubPlotPoint(index).col = frmattr.ComboBoxColor.SelectedIndex + 1
-            pubPlotPoint(index).size = frmattr.ComboBoxLtypPsize.SelectedIndex + 1
+            If frmattr.ComboBoxLtypPsize.SelectedIndex >= 0 Then pubPlotPoint(index).size = frmattr.ComboBoxLtypPsize.SelectedIndex + 1
             pubPlotPoint(index).layer = frmattr.ComboBoxLayer.SelectedIndex + 1
             indAttribute = pubPlotPoint(index).attr
         ElseIf graphTyp = 2 Then
             pubPlotLine(index).col = frmattr.ComboBoxColor.SelectedIndex + 1
-            pubPlotLine(index).ltyp = frmattr.ComboBoxLtypPsize.SelectedIndex + 1
+            If frmattr.ComboBoxLtypPsize.SelectedIndex >= 0 Then pubPlotLine(index).ltyp = frmattr.ComboBoxLtypPsize.SelectedIndex + 1
             pubPlotLine(index).layer = frmattr.ComboBoxLayer.SelectedIndex + 1
             indAttribute = pubPlotLine(index).attr
         ElseIf graphTyp = 3 Then
@@ -914,12 +914,12 @@ Module ModuleDataEdit
         indexOfML = -1
         n4 = 0
         countD = 0
-        ' First pass: counts consecutive active lines sharing a multi id, so the lines of one
+        ' First pass: counts consecutive active, visible lines sharing a multi id, so the lines of one
         ' polyline must be contiguous in pubPlotLine. Example: ids 5,5,5,7,7 give count(1) = 3 and
         ' count(2) = 2. Multi id 0 always starts a new group.
         For indML = 1 To pubCountLine
             attMultiLine = pubPlotLine(indML).attr
-            If pubPlotLine(indML).activ Then
+            If pubPlotLine(indML).activ And pubPlotLine(indML).vis Then
                 attMultiLine = pubPlotLine(indML).attr
                 multiID = pubPlotData(attMultiLine).multi
                 If multiID <> indexOfML Or multiID = 0 Then
@@ -1128,6 +1128,7 @@ Module ModuleDataEdit
             If multiID = indML And pubPlotLine(indLine).activ And pubPlotLine(indLine).vis Then
                 indA = pubPlotLine(indLine).aID
                 indE = pubPlotLine(indLine).eID
+                col = pubPlotLine(indLine).col : ltyp = pubPlotLine(indLine).ltyp : layer = pubPlotLine(indLine).layer
                 newP(0).ID = pubPlotLine(indLine).aID
                 newP(0).x = pubPlotPoint(newP(0).ID).x
                 newP(0).y = pubPlotPoint(newP(0).ID).y
@@ -1173,7 +1174,7 @@ Module ModuleDataEdit
         Next indLine
 
         ' Closes the result from the last R to the original end point E.
-        arrayMLineI(2) = saveLine("L-LLODp", newP(4).ID, newP(2).ID, newP(4).x, newP(4).y, newP(2).x, newP(2).y, pubPlotLine(indLine).col, pubPlotLine(indLine).ltyp, pubPlotLine(indLine).layer, True, pubCountMultiLine, pubCountMultiLine2)
+        arrayMLineI(2) = saveLine("L-LLODp", newP(4).ID, newP(2).ID, newP(4).x, newP(4).y, newP(2).x, newP(2).y, col, ltyp, layer, True, pubCountMultiLine, pubCountMultiLine2)
         objgr.Clear(Color.White)
         plotall(0)
         Return True
