@@ -43,6 +43,7 @@ Partial Module ModuleDataExchange
                     sep = ","
                 End If
                 attrName = getAttrNameMaxLen(graphTyp, cls, i, 10)
+                attrName = uniqueAttrName(attrName, insertAttrNames, i, 10)
                 attrLen = getMaxLenAttrValue(graphTyp, cls, i) + 1
                 cr = cr & sep & attrName & " char(" & attrLen & ")"
                 insertAttrNames = insertAttrNames & sep & attrName
@@ -180,6 +181,7 @@ Partial Module ModuleDataExchange
         Dim connstring As String = "Provider=VFPOLEDB;Data Source=" & folder & ";Exclusive=Yes;"
 
         Dim conn As OleDbConnection = Nothing
+        Dim tableCreated As Boolean = False
 
         Try
 
@@ -201,8 +203,9 @@ Partial Module ModuleDataExchange
                     sep = ","
                 End If
                 ' Column names are cut to 10 characters, the dBase field name limit. Two schema
-                ' names sharing their first 10 characters produce the same column name.
+                ' names sharing their first 10 characters are told apart by a numeric suffix.
                 attrName = getAttrNameMaxLen(graphTyp, cls, i, 10)
+                attrName = uniqueAttrName(attrName, insertAttrNames, i, 10)
                 ' Each column is one wider than the longest value among active features of the
                 ' class. A longest value of "Oak" (3) gives char(4); with no such value it is
                 ' char(1).
@@ -213,6 +216,7 @@ Partial Module ModuleDataExchange
             command = New OleDbCommand("CREATE TABLE " & fileNameOnly & "(" & cr & ")")
             command.Connection = conn
             command.ExecuteNonQuery()
+            tableCreated = True
 
             'insert data
             Dim attrValue As String
@@ -320,6 +324,8 @@ Partial Module ModuleDataExchange
             MsgBox("Error: " + ex.ToString(), MsgBoxStyle.Exclamation, "DBF out")
             ' The ODBC path shows its own error box if it also fails, so the user can see two
             ' messages.
+            If conn IsNot Nothing Then conn.Close()
+            If tableCreated AndAlso System.IO.File.Exists(filename) Then System.IO.File.Delete(filename)
             saveDBaseUsingNonQuery = saveDBaseUsingNonQuery_old(graphTyp, cls, filename)
 
         Finally
@@ -417,6 +423,18 @@ Partial Module ModuleDataExchange
             Next
         End If
         getAttrNameMaxLen = ret
+    End Function
+
+    Private Function uniqueAttrName(ByVal attrName As String, ByVal usedNames As String, ByVal attrIndex As Integer, ByVal maxLen As Integer) As String
+        If usedNames = "" Then Return attrName
+        Dim used As String = "," & usedNames.ToUpper() & ","
+        Dim ret As String = attrName
+        Dim n As Integer = attrIndex
+        While used.Contains("," & ret.ToUpper() & ",")
+            ret = attrName.Substring(0, Math.Max(0, Math.Min(attrName.Length, maxLen - CStr(n).Length))) & CStr(n)
+            n = n + 1
+        End While
+        Return ret
     End Function
 
 #End Region

@@ -130,6 +130,20 @@ Public Class DbaseTests
     End Sub
 
     <Test>
+    Public Sub ExportTellsApartNamesSharingTheirFirstTenCharacters()
+        NewProject()
+        ImportShape(DataFile("parcels.shp"))
+        Dim cls = ClassNamed("parcels")
+        pubDataSchema(cls).aNames(1) = "owner_of_the_house"
+        pubDataSchema(cls).aNames(2) = "owner_of_the_parcel"
+        FileAnswers.Enqueue(Path.Combine(folder, "twins.shp"))
+        MainWindow().SHPoutToolStripMenuItem.PerformClick()
+        NewProject()
+        ImportShape(Path.Combine(folder, "twins.shp"))
+        CollectionAssert.AreEqual({"owner_of_t", "owner_of_2"}, pubDataSchema(ClassNamed("twins")).aNames.Skip(1).Take(2))
+    End Sub
+
+    <Test>
     Public Sub ImportOfAShapefileWithoutItsDbf()
         NewProject()
         ' The geometry comes in, the driver's diagnostic is shown.
