@@ -476,16 +476,16 @@ Partial Module ModuleDataExchange
 
                                         'Feststellen, ob das Polygon mit einem äußeren Ring beginnt
                                         If InStr(GMLelement, pubGMLmultiPolygonProp) > 0 Or InStr(GMLproperty, pubGMLmultiPolygon) > 0 Then
-                                            ' Only a node name containing "outer" counts as an
-                                            ' outer ring. Any other ring is saved with color 0.
-                                            If InStr(pchildnode.ChildNodes.Item(jmais).ChildNodes.Item(0).ChildNodes.Item(0).Name, "outer") > 0 Then
+                                            ' Only a node name containing "outer" or "exterior"
+                                            ' counts as an outer ring. Any other ring is saved with color 0.
+                                            If InStr(pchildnode.ChildNodes.Item(jmais).ChildNodes.Item(0).ChildNodes.Item(0).Name, "outer") > 0 Or InStr(pchildnode.ChildNodes.Item(jmais).ChildNodes.Item(0).ChildNodes.Item(0).Name, "exterior") > 0 Then
                                                 'multipolygon beginnt mit outside
                                                 multiAreaFirst = True
                                             Else
                                                 multiAreaFirst = False
                                             End If
                                         Else
-                                            If InStr(pchildnode.ChildNodes.Item(jmais).Name, "outer") > 0 Then
+                                            If InStr(pchildnode.ChildNodes.Item(jmais).Name, "outer") > 0 Or InStr(pchildnode.ChildNodes.Item(jmais).Name, "exterior") > 0 Then
                                                 'polygon beginnt mit outside
                                                 multiAreaFirst = True
                                             Else
@@ -577,6 +577,7 @@ Partial Module ModuleDataExchange
                                                 idref(iVertex) = pubImpAreaLines(2).ID
                                             Else
                                                 MsgBox("Dimensioning of locVec not sufficient", MsgBoxStyle.Information, "SHP in")
+                                                If Not extTag = "x" Then pubCountImportExtents -= 1
                                                 readGML = False
                                                 Exit Function
                                             End If
@@ -687,7 +688,7 @@ Partial Module ModuleDataExchange
                 Else
                     MsgBox("GML Data could not be interpreted: " & vbNewLine & ex.ToString, MsgBoxStyle.Critical, "GML In")
                 End If
-                pubCountImportExtents -= 1
+                If Not extTag = "x" Then pubCountImportExtents -= 1
 
             End Try
             ' This runs even after an interpretation error, so whatever was imported so far is
