@@ -124,7 +124,7 @@ Partial Module ModuleDataExchange
                         End Select
                     Next iAttr
                 Next iAttID
-                aSchema(iPropC, 0) = iAttrCount
+                If rowOpened Then aSchema(iPropC, 0) = iAttrCount
             Next i
         Catch ex As Exception
             If pubLanguage = eLanguage.LANGUAGE_GERMAN Then

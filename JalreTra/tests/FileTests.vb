@@ -208,6 +208,17 @@ Public Class FileTests
         Assert.AreEqual(MapRecords, Records())
     End Sub
 
+    <Test>
+    Public Sub Gml2KeepsAngleBracketsAndTheAttributesBeforeAClassWithout()
+        BuildMap()
+        pubPlotData(pubPlotArea(1).attr).attr(1) = "Chiemsee <Inn>"
+        NewClass(1, "Marker")
+        Menu(main.GML2outToolStripMenuItem, FileIn("marks.gml"))
+        NewProject()
+        Menu(main.GML2inToolStripMenuItem, FileIn("marks.gml"))
+        Assert.AreEqual(MapRecords.Replace("Chiemsee", "Chiemsee <Inn>"), Records())
+    End Sub
+
     ''' <summary>File > Import > CSV opens FormGetCSV; the form's prescan reads the columns.</summary>
     Private Function CsvForm(ByVal file As String, ByVal identity As DialogResult) As FormGetCSV
         Menu(main.CSVinToolStripMenuItem, file, identity)
