@@ -41,6 +41,7 @@ Partial Module ModuleDataExchange
         ' The temp file is relative to the current directory and is deleted after the copy.
         tmpFile = "tmp.gpx"
         file1 = FreeFile()
+        Try
         FileOpen(file1, tmpFile, OpenMode.Output)
 
         trans.xmin = pubMAT.xmin : trans.ymin = pubMAT.ymin
@@ -65,8 +66,8 @@ Partial Module ModuleDataExchange
 
         PrintLine(file1, "    <metadata>")
 
-        PrintLine(file1, "        <bounds minlat='" & trans.ymin & "' minlon='" & trans.xmin & _
-                  "' maxlat='" & trans.ymax & "' maxlon='" & trans.xmax & "' />")
+        PrintLine(file1, "        <bounds minlat='" & geoP(1).y & "' minlon='" & geoP(1).x & _
+                  "' maxlat='" & geoP(2).y & "' maxlon='" & geoP(2).x & "' />")
 
         PrintLine(file1, "    </metadata>")
 
@@ -84,8 +85,8 @@ Partial Module ModuleDataExchange
         If trkOrRteOrWpt = 3 Then 'Wegpunkte
             ctpt = 0
             ' Only points that are both active and visible are exported; attr(3), attr(1) and
-            ' attr(2) of the attached record are written as elevation, name and time exactly as
-            ' stored.
+            ' attr(2) of the attached record are written as elevation, name and time, the name
+            ' escaped for XML.
             For k = 1 To pubCountPoint
                 If pubPlotPoint(k).activ And pubPlotPoint(k).vis Then
                     ctpt += 1
@@ -95,7 +96,7 @@ Partial Module ModuleDataExchange
                     PrintLine(file1, "    <" & buff & " lat='" & geoP(1).y & _
                               "' lon='" & geoP(1).x & "'>")
                     PrintLine(file1, "        <ele>" & pubPlotData(attrInd).attr(3) & "</ele>")
-                    PrintLine(file1, "        <name>" & pubPlotData(attrInd).attr(1) & "</name>")
+                    PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
                     PrintLine(file1, "        <time>" & pubPlotData(attrInd).attr(2) & "</time>")
                     PrintLine(file1, "    </" & buff & ">")
                 End If
@@ -107,7 +108,7 @@ Partial Module ModuleDataExchange
             code = -1 : succ = 0 : cta = 0
             For i = 1 To pubCountLine
                 attrInd = pubPlotLine(i).attr
-                If Not (pubPlotData(attrInd).multi = 0) And pubPlotLine(i).activ Then
+                If Not (pubPlotData(attrInd).multi = 0) And pubPlotLine(i).activ And pubPlotLine(i).vis Then
                     m = pubPlotData(attrInd).multi
                     If Not (m = code) Or m = 0 Then
                         ' A new code closes the previous group, so its count is stored before cta
@@ -151,7 +152,7 @@ Partial Module ModuleDataExchange
                         attrInd = pubPlotLine(i).attr
                         cls = pubPlotData(attrInd).cls
                         PrintLine(file1, "    <" & buff & ">")
-                        PrintLine(file1, "        <name>" & pubPlotData(attrInd).attr(1) & "</name>")
+                        PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
                         ' Only tracks wrap their points in trkseg; routes hold rtept directly.
                         If trkOrRteOrWpt = 1 Then
                             PrintLine(file1, "        <trkseg>")
@@ -192,7 +193,7 @@ Partial Module ModuleDataExchange
                             attrInd = pubPlotLine(i).attr
                             cls = pubPlotData(attrInd).cls
                             PrintLine(file1, "    <" & buff & ">")
-                            PrintLine(file1, "        <name>" & pubPlotData(attrInd).attr(1) & "</name>")
+                            PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
                             If trkOrRteOrWpt = 1 Then
                                 PrintLine(file1, "        <trkseg>")
                             End If
@@ -255,7 +256,7 @@ Partial Module ModuleDataExchange
                     attrInd = pubPlotArea(k).attr
                     cls = pubPlotData(attrInd).cls
                     PrintLine(file1, "    <" & buff & ">")
-                    PrintLine(file1, "        <name>" & pubPlotData(attrInd).attr(1) & "</name>")
+                    PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
                     If trkOrRteOrWpt = 1 Then
                         PrintLine(file1, "        <trkseg>")
                     End If
@@ -319,6 +320,12 @@ Partial Module ModuleDataExchange
         FileClose(file1)
         Kill(tmpFile)
         FileClose(file2)
+        Catch
+            FileClose(file1)
+            If file2 > 0 Then FileClose(file2)
+            System.IO.File.Delete(tmpFile)
+            Throw
+        End Try
 
         ' pct counts every exported line element or segment, lpt counts the multi-line groups, and
         ' pcta counts the areas.

@@ -275,6 +275,16 @@ Public Class FileTests
     End Sub
 
     <Test>
+    Public Sub GpxTrackLeavesOutAHiddenSegment()
+        BuildMap()
+        pubPlotLine(2).vis = False
+        Menu(main.GPXoutToolStripMenuItem, FileIn("half.gpx"), "1")
+        NewProject()
+        Menu(main.GPXinToolStripMenuItem, FileIn("half.gpx"), DialogResult.No)
+        Assert.AreEqual("11 48-11.25 48.1;12 48-12.25 48.5;12 48-12.5 48;12.25 48.5-12.5 48", Lines(True))
+    End Sub
+
+    <Test>
     Public Sub GpxWaypointsExportedAndImportedAgain()
         BuildMap()
         Menu(main.GPXoutToolStripMenuItem, FileIn("points.gpx"), "3")
