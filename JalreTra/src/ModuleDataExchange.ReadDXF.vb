@@ -478,7 +478,7 @@ Partial Module ModuleDataExchange
             ' Reached on any read or conversion error, including a read past the end of the file.
             ' The last token read is shown to help locate the problem.
             MsgBox("Format weicht vom Standard ab (Input: " & inpStr & ").", MsgBoxStyle.Information, "DXF Import")
-            pubCountImportExtents -= 1
+            If erg <> "x" Then pubCountImportExtents -= 1
             ' Goes on to the normal end, so the counts imported so far are shown and the function
             ' returns True.
             GoTo ende
