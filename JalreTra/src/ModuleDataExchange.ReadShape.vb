@@ -203,7 +203,8 @@ Partial Module ModuleDataExchange
                         MsgBox("Dimensioning of recParts not sufficient", _
                                         MsgBoxStyle.Information, "SHP in")
                         readShape = False
-                        Exit Function
+                        If Not extTag = "x" Then pubCountImportExtents -= 1
+                        GoTo exitImp
                     End If
                 Next k1
 
@@ -228,7 +229,7 @@ Partial Module ModuleDataExchange
                         Application.DoEvents()
                     End If
 
-                    If partsLoop < pubSHPdimParts Then
+                    If partsLoop <= pubSHPdimParts Then
                         lineID = 0
                         For locLoop = recParts(partsLoop) To recParts(partsLoop + 1) - 1
                             lineID = lineID + 1
@@ -323,7 +324,8 @@ Partial Module ModuleDataExchange
                         MsgBox("Dimensioning of recParts not sufficient", _
                                MsgBoxStyle.Information, "SHP in")
                         readShape = False
-                        Exit Function
+                        If Not extTag = "x" Then pubCountImportExtents -= 1
+                        GoTo exitImp
                     End If
                 Next k1
 
@@ -340,7 +342,7 @@ Partial Module ModuleDataExchange
                     testIdent = testeIdent
                     pubCountMultiArea += 1
 
-                    If partsLoop < pubSHPdimParts Then
+                    If partsLoop <= pubSHPdimParts Then
                         lineID = 0
                         For locLoop = recParts(partsLoop) To recParts(partsLoop + 1) - 1
                             ' The shapefile repeats a ring's first vertex as its last, so the last
@@ -400,14 +402,15 @@ Partial Module ModuleDataExchange
                             ' idRef(n) is the point ID of vertex n and idRefLin(n - 1) is the
                             ' segment ending at it. Past pubSizeIDref the import stops and returns
                             ' False.
-                            If lineID < pubSizeIDref Then
+                            If lineID <= pubSizeIDref Then
                                 idRef(lineID) = pubImpAreaPoints(2).ID
                                 If lineID > 1 Then idRefLin(lineID - 1) = pubImpAreaLines(2).ID
                             Else
                                 MsgBox("Dimensioning of locVec not sufficient", _
                                     MsgBoxStyle.Information, "SHP in")
                                 readShape = False
-                                Exit Function
+                                If Not extTag = "x" Then pubCountImportExtents -= 1
+                                GoTo exitImp
                             End If
 
                             '//// special part for multipolygons here start
@@ -466,6 +469,8 @@ Partial Module ModuleDataExchange
                     MsgBox("This Shape Data Model is not supported.", _
           MsgBoxStyle.Information, "Shape in")
                 End If
+                If Not extTag = "x" Then pubCountImportExtents -= 1
+                GoTo exitImp
             End If
 
         End While
@@ -504,7 +509,8 @@ Partial Module ModuleDataExchange
 
         readShape = True
         GoTo normalizeData
-' Reached when pubStopImport is set after a save.
+' Reached when pubStopImport is set after a save, when a record exceeds the part or vertex
+' limits, or when the shape type is not supported.
 exitImp:
         readShape = False
         GoTo normalizeData
@@ -514,6 +520,8 @@ lowMemory:
             "MB) in critical area. Import stopped!", MsgBoxStyle.Critical, "Import Stopped")
         readShape = False
 normalizeData:
+        ioBin.Close()
+        ioStru.Close()
     End Function
 
 

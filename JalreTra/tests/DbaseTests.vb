@@ -143,6 +143,29 @@ Public Class DbaseTests
         CollectionAssert.AreEqual({"owner_of_t", "owner_of_2"}, pubDataSchema(ClassNamed("twins")).aNames.Skip(1).Take(2))
     End Sub
 
+    ''' <summary>A pond with an island (two rings of one record) and a second pond, read with the part
+    ''' limit set to the first record's two rings.</summary>
+    <Test>
+    Public Sub ImportReadsTheRingsOfARecordThatFillsThePartLimit()
+        NewProject()
+        Dim ponds = NewClass(3, "ponds", "name")
+        saveData(3, Area({8.0, 47.0, 9.0, 47.0, 9.0, 48.0}, multi:=1), ponds, {"1", "Mill"})
+        saveData(3, Area({8.75, 47.25, 8.875, 47.25, 8.875, 47.5}, multi:=1), ponds, {"1", "Mill"})
+        saveData(3, Area({10.0, 47.0, 10.5, 47.0, 10.5, 47.5}, multi:=2), ponds, {"1", "Weir"})
+        Dim before = ObjectsOf(ponds)
+        FileAnswers.Enqueue(Path.Combine(folder, "ponds.shp"))
+        MainWindow().SHPoutToolStripMenuItem.PerformClick()
+        NewProject()
+        Dim limit = pubSHPdimParts
+        pubSHPdimParts = 2
+        Try
+            ImportShape(Path.Combine(folder, "ponds.shp"))
+        Finally
+            pubSHPdimParts = limit
+        End Try
+        CollectionAssert.AreEqual(before, ObjectsOf(ClassNamed("ponds")))
+    End Sub
+
     <Test>
     Public Sub ImportOfAShapefileWithoutItsDbf()
         NewProject()
