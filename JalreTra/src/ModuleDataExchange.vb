@@ -266,7 +266,7 @@ Partial Module ModuleDataExchange
         pubCountText = pubCountText + 1
         tset.activ = True
         tset.vis = visible
-        tset.ID = pubCountText + 1
+        tset.ID = pubCountText
         tset.name = name
         tset.x = X
         tset.y = y
@@ -319,7 +319,6 @@ Partial Module ModuleDataExchange
 
         ' The layer count label is updated whether or not a layer was added.
         frmplot.LabelNumLayer.Text = CStr(pubCountLayer)
-        saveLayer = True
     End Function
 
     Public Function getVisiblePoints(ByVal arg As Integer) As Long

@@ -432,6 +432,11 @@ Public Class ViewTests
 
         main.LayerNewToolStripMenuItem.PerformClick()
         Assert.AreEqual(count + 1, pubCountLayer, "Cancel adds no layer")
+
+        Answer("Roads")
+        main.LayerNewToolStripMenuItem.PerformClick()
+        Assert.AreEqual(count + 1, pubCountLayer, "an existing name adds no layer")
+        Assert.IsNotNull(LastMessage("Layer Roads exists already!"))
     End Sub
 
     <Test>
