@@ -216,7 +216,7 @@ errExit:
         q = 0.5 * Math.PI - Math.Abs(el)
 
         If proj = 1 Then ' Stereographic
-            m = (1.0 + Math.Sin(phi) / (1.0 - Math.Sin(phi))) ^ 0.25
+            m = ((1.0 + Math.Sin(phi)) / (1.0 - Math.Sin(phi))) ^ 0.25
             xx = (m + 1.0 / m) / 2 + Math.Cos(lambda / 2)
             erg.x = 2 * Math.Sin(lambda / 2) / xx
             erg.y = (m - 1.0 / m) / xx
@@ -1026,7 +1026,7 @@ exitPlotText:
             ElseIf psize > 100 And psize <= 199 Then ' von Anderen
                 ' pubIconName(0, 0) holds the number of icons as text. Icon numbers above it leave
                 ' without drawing.
-                If psize > 100 + CDbl(pubIconName(0, 0)) Then Exit Sub
+                If psize > 100 + CDbl(pubIconName(0, 0)) Then brush.Dispose() : pen.Dispose() : Exit Sub
                 ' Icon n = psize - 100. Column 1 holds the file name in pubIconDir, and column 0 =
                 ' "1" makes white transparent.
                 Try
@@ -1307,7 +1307,8 @@ errExit:
         context.MaximumBuffer = New Size(frmplot.PicturePlot.Width + 1, _
                                          frmplot.PicturePlot.Height + 1)
 
-        Dim buffer As BufferedGraphics = context.Allocate(frmplot.PicturePlot.CreateGraphics(), _
+        Dim plotGraphics As Graphics = frmplot.PicturePlot.CreateGraphics()
+        Dim buffer As BufferedGraphics = context.Allocate(plotGraphics, _
                                                           New Rectangle(0, 0, frmplot.PicturePlot.Width, frmplot.PicturePlot.Height))
 
         brush = New SolidBrush(Color.Black)
@@ -1325,6 +1326,10 @@ errExit:
 
         ' Rendering must happen before areas are drawn, or the shading would cover them.
         buffer.Render(objgr)
+
+        brush.Dispose()
+        buffer.Dispose()
+        plotGraphics.Dispose()
 
     End Sub
 
@@ -1433,7 +1438,7 @@ errExit:
             p1 = math2scrn(pubPlotPoint(aID).x, pubPlotPoint(aID).y)
             p2 = math2scrn(pubPlotPoint(eID).x, pubPlotPoint(eID).y)
 
-            Call plotLine(l, p1.u, p1.v, p2.u, p2.v, col, 3)
+            Call plotLine(pID, p1.u, p1.v, p2.u, p2.v, col, 3)
 
         Next l
 
@@ -1469,18 +1474,18 @@ errExit:
 
         ' Punkte
         For i As Long = 1 To pubCountPoint
-            If pubPlotPoint(i).selected = True Then highlightPoint(i, True)
+            If pubPlotPoint(i).selected = True Then highlightPoint(i, light)
         Next i
 
         ' Linien
         For i As Long = 1 To pubCountLine
             ' Passing 1 makes highlightLine redraw the whole line rather than circle its midpoint.
-            If pubPlotLine(i).selected = True Then highlightLine(i, True, 1)
+            If pubPlotLine(i).selected = True Then highlightLine(i, light, 1)
         Next i
 
         ' Flächen
         For i As Long = 1 To pubCountArea
-            If pubPlotArea(i).selected = True Then highlightArea(i, True)
+            If pubPlotArea(i).selected = True Then highlightArea(i, light)
         Next i
 
     End Sub
@@ -1516,6 +1521,8 @@ errExit:
         pen.DashStyle = Drawing2D.DashStyle.Solid
 
         objgr.DrawLine(pen, u1, v1, u2, v2)
+
+        pen.Dispose()
 
     End Sub
 
@@ -2190,6 +2197,8 @@ exitPrintText:
                 gfx.TranslateTransform(sf * ww, sf * hh)
                 gfx.ScaleTransform(1 / sf, 1 / sf)
                 gfx.TranslateTransform(-u, -v)
+
+                bmp.Dispose()
 
             Else
                 If pubLanguage = eLanguage.LANGUAGE_GERMAN Then MsgBox("Punkt: size nicht definiert!", MsgBoxStyle.Critical, "PrintPoint") Else MsgBox("Point: size not defined!", MsgBoxStyle.Critical, "PrintPoint")

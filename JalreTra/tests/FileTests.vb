@@ -332,6 +332,15 @@ Public Class FileTests
         StringAssert.Contains(vbLf & "Lake" & vbCrLf & "</text>", svg)
     End Sub
 
+    ''' <summary>The SVG export's "Polykon Lambert-Lagrange" (code 1): on the central meridian
+    ''' y = (v - 1/v) / ((v + 1/v) / 2 + 1) with v = ((1 + sin 30°) / (1 - sin 30°))^(1/4).</summary>
+    <Test>
+    Public Sub LagrangeProjectionOfThirtyDegreesNorth()
+        Dim p = math2proj(1, 0, 30)
+        Assert.AreEqual(0.0, p.x, 0.000001)
+        Assert.AreEqual(0.272939, p.y, 0.000001)
+    End Sub
+
     ''' <summary>
     ''' Portrait and landscape: the lake (filled in its colour), the two road segments, the point,
     ''' the point icon (an image) and the two texts are drawn; landscape turns the map, so the road's
