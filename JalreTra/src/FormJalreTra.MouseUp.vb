@@ -1274,7 +1274,7 @@ Partial Public Class FormJalreTra
                             If ParTxt = "" Then
                                 Exit Sub 'cancel
                             End If
-                            nval = CInt(Val(ParTxt))
+                            nval = CInt(Math.Max(-999, Math.Min(999, Val(ParTxt))))
                         Loop
                         ' The new angle also becomes the active orientation for later texts.
                         ModuleGlobal.pubActiveTextOrientAng = nval
