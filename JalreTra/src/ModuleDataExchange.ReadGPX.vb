@@ -354,7 +354,7 @@ Partial Module ModuleDataExchange
             End If
             ' After an error the reserved slot is given back and the next section still runs, so
             ' the function can return True with only part of the file imported.
-            pubCountImportExtents = pubCountImportExtents - 1
+            If extTag <> "x" Then pubCountImportExtents = pubCountImportExtents - 1
         End Try
 
 
@@ -540,7 +540,7 @@ Partial Module ModuleDataExchange
             Else
                 MsgBox("GPX Data could not be interpreted: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Routes)")
             End If
-            pubCountImportExtents = pubCountImportExtents - 1
+            If extTag <> "x" Then pubCountImportExtents = pubCountImportExtents - 1
         End Try
 
         'Waypoints
@@ -653,7 +653,7 @@ Partial Module ModuleDataExchange
             Else
                 MsgBox("GPX Data could not be interpreted: " & vbNewLine & ex.ToString, vbOKOnly + vbCritical, "GPX In (Waypoints)")
             End If
-            pubCountImportExtents = pubCountImportExtents - 1
+            If extTag <> "x" Then pubCountImportExtents = pubCountImportExtents - 1
         End Try
 
         ' Fits the view again so that it includes everything imported.
