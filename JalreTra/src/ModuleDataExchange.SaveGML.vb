@@ -79,9 +79,9 @@ Partial Module ModuleDataExchange
         PrintLine(FOut, "<gml2:FeatureCollection xmlns:gml2='http://www.geodata.example/gml2' xmlns:gml='http://www.opengis.net/gml' xmlns:xsi='http://www.w3.org/2001/XMLSchema-instance' xsi:schemaLocation='http://www.geodata.example/gml2 " & DOutput & "'>")
         ' Feld für die Blattbegrenzung
         PrintLine(FOut, "    <gml:boundedBy>")
-        ' The bounding box writes the pubMAT values directly, not the trafoOut results.
-        PrintLine(FOut, "        <gml:Box srsName='" & DEingabe2 & "'><gml:coordinates>" & acsMATH.xmin _
-                  & "*" & acsMATH.ymin & " " & acsMATH.xmax & "*" & acsMATH.ymax & "</gml:coordinates></gml:Box>")
+        ' The bounding box writes the trafoOut corners, in the output system like the features.
+        PrintLine(FOut, "        <gml:Box srsName='" & DEingabe2 & "'><gml:coordinates>" & XOut(1).x _
+                  & "*" & XOut(1).y & " " & XOut(2).x & "*" & XOut(2).y & "</gml:coordinates></gml:Box>")
         PrintLine(FOut, "    </gml:boundedBy>")
 
 
@@ -97,7 +97,7 @@ Partial Module ModuleDataExchange
                 ' aNames(0) holds the attribute count as text. Values in attr(j) are matched to
                 ' aNames(j) by position.
                 For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                    PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & pubPlotData(PAttr).attr(j) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                    PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                 Next
                 XOut(1) = trafoOut(pubPlotPoint(exName).x, pubPlotPoint(exName).y)
                 ' geometrische Koordinatenloesung: EPSG Code ist unabhängig vom Maßstab
@@ -189,7 +189,7 @@ Partial Module ModuleDataExchange
                     ' restart per geometry type and can repeat within one file.
                     PrintLine(FOut, "        <gml2:" & pubDataSchema(klassID).name & " ID='" & Cperim & "'>")
                     For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & pubPlotData(PAttr).attr(j) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                     Next
 
                     x1 = pubPlotLine(exName).aID
@@ -221,7 +221,7 @@ Partial Module ModuleDataExchange
                         PrintLine(FOut, "    <gml:featureMember>")
                         PrintLine(FOut, "        <gml2:" & pubDataSchema(klassID).name & " ID='" & ML & "'>")
                         For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                            PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & pubPlotData(PAttr).attr(j) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                            PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                         Next
 
                         x1 = pubPlotLine(exName).aID
@@ -315,7 +315,7 @@ Partial Module ModuleDataExchange
                     PrintLine(FOut, "    <gml:featureMember>")
                     PrintLine(FOut, "        <gml2:" & pubDataSchema(klassID).name & " ID='" & frid & "'>")
                     For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & pubPlotData(PAttr).attr(j) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                     Next
                     PrintLine(FOut, "            <gml:polygonProperty>")
                     PrintLine(FOut, "                <gml:Polygon srsName='" & DEingabe2 & "'>")
