@@ -48,8 +48,8 @@ Partial Module ModuleDataExchange
                 ' is found, each other attribute resets the altitude to "0". After it is found,
                 ' the value is kept.
                 For l = 1 To pubDataSchema(pCla).aNames(0)
-                    ' Attribute names become element names, and values are written unchanged.
-                    PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(l) & ">" & pubPlotData(j).attr(l) & "</" & pubDataSchema(pCla).aNames(l) & ">")
+                    ' Attribute names become element names, and values are escaped for XML.
+                    PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(l) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(l)) & "</" & pubDataSchema(pCla).aNames(l) & ">")
                     If headi = False Then
                         If pubDataSchema(pCla).aNames(l).ToLower.CompareTo("height") = 0 Then
                             altTag = pubPlotData(j).attr(l)
@@ -135,7 +135,7 @@ Partial Module ModuleDataExchange
                     headi = False
                     altTag = "0"
                     For vAttI = 1 To pubDataSchema(pCla).aNames(0)
-                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & pubPlotData(j).attr(vAttI) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
+                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
                         If headi = False Then
                             If pubDataSchema(pCla).aNames(vAttI).ToLower.CompareTo("height") = 0 Then
                                 altTag = pubPlotData(j).attr(vAttI)
@@ -168,7 +168,7 @@ Partial Module ModuleDataExchange
                         headi = False
                         altTag = "0"
                         For vAttI = 1 To pubDataSchema(pCla).aNames(0)
-                            PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & pubPlotData(j).attr(vAttI) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
+                            PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
                             If headi = False Then
                                 If pubDataSchema(pCla).aNames(vAttI).ToLower.CompareTo("height") = 0 Then
                                     altTag = pubPlotData(j).attr(vAttI)
@@ -258,7 +258,7 @@ Partial Module ModuleDataExchange
                     PrintLine(fnum, "            <description>" & "KML-Export JalreTra" & "</description>")
                     headi = False
                     For vAttI = 1 To pubDataSchema(pCla).aNames(0)
-                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & pubPlotData(j).attr(vAttI) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
+                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
                         If headi = False Then
                             If pubDataSchema(pCla).aNames(vAttI).ToLower.CompareTo("height") = 0 Then
                                 altTag = pubPlotData(j).attr(vAttI)
