@@ -606,7 +606,7 @@ Partial Module ModuleDataExchange
                         col = "black"
                 End Select
 
-                objname = pubPlotText(pIndex).inhalt
+                objname = System.Security.SecurityElement.Escape(pubPlotText(pIndex).inhalt)
                 PrintLine(rec, "<text x='" & mgisPlotPoint_svg.u & "' y='" & mgisPlotPoint_svg.v & "' fill='" & col & "' font-size='" & fontsize & "' font-family='Arial' text-anchor='middle'>")
                 PrintLine(rec, objname)
                 PrintLine(rec, "</text>")
