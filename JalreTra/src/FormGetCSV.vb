@@ -82,43 +82,43 @@ Public Class FormGetCSV
             FileOpen(filenum, pubCSVfilename, OpenMode.Input)
             Try
 
-            ' The fields of the first line become the selectable column entries.
-            currentRow = LineInput(filenum)
-            ' Split breaks on every occurrence of the separator, including any inside quoted
-            ' fields.
-            rowAttr = currentRow.Split(separator)
-            ListBoxCSVdaten.Items.Clear()
-            ListBoxIndexCSV.Items.Clear()
-
-
-            For c As Integer = 0 To rowAttr.Count - 1
-                countAttr = countAttr + 1
-                ListBoxCSVdaten.Items.Add(rowAttr(c))
-                ListBoxIndexCSV.Items.Add(c + 1)
-            Next
-
-
-            Do While Not EOF(filenum)
-                'Open and read
-
+                ' The fields of the first line become the selectable column entries.
                 currentRow = LineInput(filenum)
+                ' Split breaks on every occurrence of the separator, including any inside quoted
+                ' fields.
                 rowAttr = currentRow.Split(separator)
+                ListBoxCSVdaten.Items.Clear()
+                ListBoxIndexCSV.Items.Clear()
 
-                'Determine number of columns
-                If rowAttr.Count <> countAttr Then
-                    If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
-                        MsgBox("Nicht alle Zeilen haben die gleiche Anzahl Spalten!", MsgBoxStyle.Information, "CSV Daten")
-                    Else
-                        MsgBox("Not all Rows have the same Number of Columns!", MsgBoxStyle.Information, "CSV Data")
+
+                For c As Integer = 0 To rowAttr.Count - 1
+                    countAttr = countAttr + 1
+                    ListBoxCSVdaten.Items.Add(rowAttr(c))
+                    ListBoxIndexCSV.Items.Add(c + 1)
+                Next
+
+
+                Do While Not EOF(filenum)
+                    'Open and read
+
+                    currentRow = LineInput(filenum)
+                    rowAttr = currentRow.Split(separator)
+
+                    'Determine number of columns
+                    If rowAttr.Count <> countAttr Then
+                        If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
+                            MsgBox("Nicht alle Zeilen haben die gleiche Anzahl Spalten!", MsgBoxStyle.Information, "CSV Daten")
+                        Else
+                            MsgBox("Not all Rows have the same Number of Columns!", MsgBoxStyle.Information, "CSV Data")
+                        End If
+                        FileClose(filenum)
+                        ListBoxCSVdaten.Items.Clear()
+                        ListBoxIndexCSV.Items.Clear()
+                        Exit Sub
+
                     End If
-                    FileClose(filenum)
-                    ListBoxCSVdaten.Items.Clear()
-                    ListBoxIndexCSV.Items.Clear()
-                    Exit Sub
 
-                End If
-
-            Loop
+                Loop
             Catch ex As Exception
                 FileClose(filenum)
                 ListBoxCSVdaten.Items.Clear()
