@@ -914,9 +914,9 @@ Module ModuleDataEdit
         indexOfML = -1
         n4 = 0
         countD = 0
-        ' First pass: counts consecutive active, visible lines sharing a multi id, so the lines of one
-        ' polyline must be contiguous in pubPlotLine. Example: ids 5,5,5,7,7 give count(1) = 3 and
-        ' count(2) = 2. Multi id 0 always starts a new group.
+        ' First pass: counts consecutive active, visible lines sharing a multi id, so the lines of
+        ' one polyline must be contiguous in pubPlotLine. Example: ids 5,5,5,7,7 give count(1) = 3
+        ' and count(2) = 2. Multi id 0 always starts a new group.
         For indML = 1 To pubCountLine
             attMultiLine = pubPlotLine(indML).attr
             If pubPlotLine(indML).activ And pubPlotLine(indML).vis Then

@@ -477,7 +477,8 @@ Partial Module ModuleDataExchange
                                         'Feststellen, ob das Polygon mit einem äußeren Ring beginnt
                                         If InStr(GMLelement, pubGMLmultiPolygonProp) > 0 Or InStr(GMLproperty, pubGMLmultiPolygon) > 0 Then
                                             ' Only a node name containing "outer" or "exterior"
-                                            ' counts as an outer ring. Any other ring is saved with color 0.
+                                            ' counts as an outer ring. Any other ring is saved
+                                            ' with color 0.
                                             If InStr(pchildnode.ChildNodes.Item(jmais).ChildNodes.Item(0).ChildNodes.Item(0).Name, "outer") > 0 Or InStr(pchildnode.ChildNodes.Item(jmais).ChildNodes.Item(0).ChildNodes.Item(0).Name, "exterior") > 0 Then
                                                 'multipolygon beginnt mit outside
                                                 multiAreaFirst = True
