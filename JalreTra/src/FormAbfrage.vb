@@ -158,7 +158,7 @@ Public Class FormAbfrage
                 Exit Sub
             End If
         ElseIf pubActiveQuery = enumQUERYTYPE.QUERYattr Then
-            If ComboBoxAttrNameSel.SelectedIndex = -1 Or ComboBoxClass.SelectedIndex = -1 Or ComboBoxAttrName.SelectedIndex = -1 _
+            If ComboBoxAttrNameSel.SelectedIndex = -1 Or ComboBoxClass.SelectedIndex = -1 Or ComboBoxAttrName.SelectedIndex < 1 _
                     Or ComboBoxOperator.SelectedIndex = -1 Or TextBoxAttrValue.Text = "" Then
 
                 MsgBox("Please enter all input values!", vbInformation, "Query")
