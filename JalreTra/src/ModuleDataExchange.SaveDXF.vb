@@ -226,7 +226,7 @@ Partial Module ModuleDataExchange
         akMultiFLat = 0
         For Lauf = 1 To pubCountLine
             d = pubPlotLine(Lauf).attr
-            If Not pubPlotData(d).multi = 0 And pubPlotLine(Lauf).activ Then
+            If Not pubPlotData(d).multi = 0 And pubPlotLine(Lauf).activ And pubPlotLine(Lauf).vis Then
                 nPolicheck = pubPlotData(d).multi
                 If (Not (nPolicheck = akRing)) Or nPolicheck = 0 Then
                     'neuer multipol
@@ -253,12 +253,13 @@ Partial Module ModuleDataExchange
         PunktzahlLin = 0
         PunktLin = 0
 
-        ' Second pass. It must see the lines in the same order and with the same activ/multi
-        ' filter as the first pass, or the run boundaries will not line up.
+        ' Second pass. It must see the lines in the same order and with the same activ/vis/multi
+        ' filter as the first pass, or the run boundaries will not line up. A hidden line is passed
+        ' over without ending the run it stands in.
         For Lauf = 1 To pubCountLine
             d = pubPlotLine(Lauf).attr
             nPolicheck = pubPlotData(d).multi
-            If (Not pubPlotData(d).multi = 0) And pubPlotLine(Lauf).activ Then
+            If (Not pubPlotData(d).multi = 0) And pubPlotLine(Lauf).activ And pubPlotLine(Lauf).vis Then
                 akAnzPkt = akAnzPkt + 1
                 ' akAnzPkt counts multi lines seen so far. sumMultiPkt is the total length of the
                 ' runs already started, so exceeding it means this line opens the next run.
@@ -273,7 +274,7 @@ Partial Module ModuleDataExchange
                 Else
                     obRing = False
                 End If
-            Else
+            ElseIf pubPlotLine(Lauf).vis Then
                 ' akMultiFLat = 1 marks a stand-alone line. Runs always give at least 2, so the
                 ' value cannot be confused with a run.
                 akMultiFLat = 1

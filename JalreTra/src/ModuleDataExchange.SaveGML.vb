@@ -124,7 +124,7 @@ Partial Module ModuleDataExchange
         zc = 0                      ' zc = Punktzähler auf einer Fläche
         For i = 1 To pubCountLine
             PAttr = pubPlotLine(i).attr
-            If pubPlotData(PAttr).multi <> 0 And pubPlotLine(i).activ = True Then   ' Multilinien!
+            If pubPlotData(PAttr).multi <> 0 And pubPlotLine(i).activ = True And pubPlotLine(i).vis Then   ' Multilinien!
                 multiID = pubPlotData(PAttr).multi
                 If multiID <> mxm Or multiID = 0 Then
                     If i <> 1 Then pMulti(arID) = zc 'END OF AREA

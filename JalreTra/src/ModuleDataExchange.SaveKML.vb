@@ -71,12 +71,12 @@ Partial Module ModuleDataExchange
         iArcOld = -1
         IDarc = 0
         IDarcN = 0
-        ' First pass: count the consecutive active segments that share a non-zero multi id,
-        ' whether visible or not. pArcs(g) holds the segment count of group g. Segments of one
-        ' multi-line must be adjacent in pubPlotLine.
+        ' First pass: count the consecutive active, visible segments that share a non-zero multi
+        ' id, as the second pass writes them. pArcs(g) holds the segment count of group g.
+        ' Segments of one multi-line must be adjacent in pubPlotLine.
         For i = 1 To pubCountLine
             j = pubPlotLine(i).attr
-            If (pubPlotData(j).multi <> 0) And pubPlotLine(i).activ Then
+            If (pubPlotData(j).multi <> 0) And pubPlotLine(i).activ And pubPlotLine(i).vis Then
                 iArcNew = pubPlotData(j).multi
                 If (iArcNew <> iArcOld) Or (iArcNew = 0) Then
                     ' A new group starts, so store the previous group's count. At i = 1 there is

@@ -201,7 +201,7 @@ Partial Module ModuleDataExchange
             oLe = -1 : oA = 0 : oB = 0
             For li = 1 To pubCountLine
                 tmpA = pubPlotLine(li).attr
-                If (pubPlotData(tmpA).multi <> 0) And pubPlotLine(li).activ Then
+                If (pubPlotData(tmpA).multi <> 0) And pubPlotLine(li).activ And pubPlotLine(li).vis Then
                     ovTyp = pubPlotData(tmpA).multi
                     If (ovTyp <> oLe) Or (ovTyp = 0) Then
                         If (li <> 1) Then lineContMult(oA) = oB

@@ -267,7 +267,7 @@ Partial Module ModuleDataExchange
 
         For lIndex = 1 To pubCountLine
             linClass = pubPlotLine(lIndex).attr
-            If (pubPlotData(linClass).multi <> 0) And pubPlotLine(lIndex).activ Then
+            If (pubPlotData(linClass).multi <> 0) And pubPlotLine(lIndex).activ And pubPlotLine(lIndex).vis And pubLayerOnOff(pubPlotLine(lIndex).layer) Then
                 linMulti = pubPlotData(linClass).multi   ' 0 = Multi ist aus ; anderenfalls Linie gehört zu Multi-Line-Id
                 If linMulti <> linClPre Or linMulti = 0 Then
                     If Not (lIndex = 1) Then pArr(linieAux) = lineCount

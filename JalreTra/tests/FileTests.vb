@@ -284,6 +284,18 @@ Public Class FileTests
         Assert.AreEqual("11 48-11.25 48.1;12 48-12.25 48.5;12 48-12.5 48;12.25 48.5-12.5 48", Lines(True))
     End Sub
 
+    ''' <summary>The road's second segment hidden: the XML exports close the road after its first.</summary>
+    <TestCase("KML", "half.kml", "")>
+    <TestCase("GML2", "half.gml", "")>
+    <TestCase("SVG", "half.svg", "12")>
+    Public Sub XmlExportClosesAPolylineWithAHiddenSegment(ByVal format As String, ByVal name As String, ByVal answer As String)
+        BuildMap()
+        pubPlotLine(2).vis = False
+        Dim item = If(format = "KML", main.KMLoutToolStripMenuItem, If(format = "GML2", main.GML2outToolStripMenuItem, main.SVGoutToolStripMenuItem))
+        If answer = "" Then Menu(item, FileIn(name)) Else Menu(item, FileIn(name), answer)
+        Assert.DoesNotThrow(Sub() Call New Xml.XmlDocument().Load(FileIn(name)))
+    End Sub
+
     <Test>
     Public Sub GpxWaypointsExportedAndImportedAgain()
         BuildMap()
