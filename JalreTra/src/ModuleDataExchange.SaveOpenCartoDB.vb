@@ -112,7 +112,7 @@ Partial Module ModuleDataExchange
 
             PrintLine(fileNr, "<Points xmlns:ns1='http://www.mapdata.example'>")
             PrintLine(fileNr, "    <metadata>")
-            PrintLine(fileNr, "        <bounds minlat='" & tmpMat.ymin & "' minlon='" & tmpMat.xmin & "' maxlat='" & tmpMat.ymax & "' maxlon='" & tmpMat.xmax & "' />")
+            PrintLine(fileNr, "        <bounds minlat='" & pX(1).y & "' minlon='" & pX(1).x & "' maxlat='" & pX(2).y & "' maxlon='" & pX(2).x & "' />")
             PrintLine(fileNr, "        <system datum='WGS84' proj='UTM' />")
             PrintLine(fileNr, "    </metadata>")
             nrP = 0
@@ -194,7 +194,7 @@ Partial Module ModuleDataExchange
 
             PrintLine(fileNr, "<Lines xmlns:ns1='http://www.mapdata.example'>")
             PrintLine(fileNr, "    <metadata>")
-            PrintLine(fileNr, "        <bounds minlat='" & tmpMat.ymin & "' minlon='" & tmpMat.xmin & "' maxlat='" & tmpMat.ymax & "' maxlon='" & tmpMat.xmax & "' />")
+            PrintLine(fileNr, "        <bounds minlat='" & pX(1).y & "' minlon='" & pX(1).x & "' maxlat='" & pX(2).y & "' maxlon='" & pX(2).x & "' />")
             PrintLine(fileNr, "        <system datum='WGS84' proj='UTM' />")
             PrintLine(fileNr, "    </metadata>")
             'calc length of multilines
@@ -378,7 +378,7 @@ Partial Module ModuleDataExchange
 
             PrintLine(fileNr, "<Areas xmlns:ns1='http://www.mapdata.example'>")
             PrintLine(fileNr, "    <metadata>")
-            PrintLine(fileNr, "        <bounds minlat='" & tmpMat.ymin & "' minlon='" & tmpMat.xmin & "' maxlat='" & tmpMat.ymax & "' maxlon='" & tmpMat.xmax & "' />")
+            PrintLine(fileNr, "        <bounds minlat='" & pX(1).y & "' minlon='" & pX(1).x & "' maxlat='" & pX(2).y & "' maxlon='" & pX(2).x & "' />")
             PrintLine(fileNr, "        <system datum='WGS84' proj='UTM' />")
             PrintLine(fileNr, "    </metadata>")
             areaNr = 0
