@@ -614,8 +614,8 @@ Partial Public Class FormJalreTra
                     ' The screen position of vertex 1 is kept, because the closing segment must
                     ' return to it.
                     If pubDigAreaCount = 1 Then
-                        pubFirstPoint.u = e.X
-                        pubFirstPoint.v = e.Y
+                        pubFirstPoint.u = mPS.u
+                        pubFirstPoint.v = mPS.v
                     End If
                     If pubDigAreaCount >= 2 Then
                         'create line and plot
