@@ -552,33 +552,39 @@ Partial Public Class FormJalreTra
 
     Private Sub DataDirToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataDirToolStripMenuItem.Click
         '  Define a new data directory
+        Dim dirIn As String
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
             ' The current folder is offered as the default, and the returned text is stored
-            ' unchanged.
-            pubDataDir = InputBox("Bitte Daten-Verzeichnis eintragen: ", "Daten-Verzeichnis festlegen", pubDataDir)
+            ' unchanged. Cancel returns "", which keeps the folder.
+            dirIn = InputBox("Bitte Daten-Verzeichnis eintragen: ", "Daten-Verzeichnis festlegen", pubDataDir)
         Else
-            pubDataDir = InputBox("Please type in Data Directory: ", "Define Data Directory", pubDataDir)
+            dirIn = InputBox("Please type in Data Directory: ", "Define Data Directory", pubDataDir)
         End If
+        If dirIn <> "" Then pubDataDir = dirIn
 
     End Sub
 
     Private Sub NetDataDirToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NetDataDirToolStripMenuItem.Click
         '  Define a new net data directory
+        Dim dirIn As String
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
-            pubNetzDir = InputBox("Bitte Netzdaten-Verzeichnis eintragen: ", "Netzdaten-Verzeichnis festlegen", pubNetzDir)
+            dirIn = InputBox("Bitte Netzdaten-Verzeichnis eintragen: ", "Netzdaten-Verzeichnis festlegen", pubNetzDir)
         Else
-            pubNetzDir = InputBox("Please type in Net Data Directory: ", "Define Net Data Directory", pubNetzDir)
+            dirIn = InputBox("Please type in Net Data Directory: ", "Define Net Data Directory", pubNetzDir)
         End If
+        If dirIn <> "" Then pubNetzDir = dirIn
 
     End Sub
 
     Private Sub IconDirToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles IconDirToolStripMenuItem.Click
         '  Define a new Icon directory
+        Dim dirIn As String
         If pubLanguage = eLanguage.LANGUAGE_GERMAN Then
-            pubIconDir = InputBox("Bitte Icon-Verzeichnis eintragen: ", "Icon-Verzeichnis festlegen", pubIconDir)
+            dirIn = InputBox("Bitte Icon-Verzeichnis eintragen: ", "Icon-Verzeichnis festlegen", pubIconDir)
         Else
-            pubIconDir = InputBox("Please type in Icon Directory: ", "Define con Directory", pubIconDir)
+            dirIn = InputBox("Please type in Icon Directory: ", "Define con Directory", pubIconDir)
         End If
+        If dirIn <> "" Then pubIconDir = dirIn
 
     End Sub
 

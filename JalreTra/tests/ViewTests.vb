@@ -133,6 +133,11 @@ Public Class ViewTests
             Assert.AreEqual("/maps/data", pubDataDir)
             Assert.AreEqual("/maps/net", pubNetzDir)
             Assert.AreEqual("/maps/icons", pubIconDir)
+            ' Cancel keeps each folder
+            main.DataDirToolStripMenuItem.PerformClick()
+            main.NetDataDirToolStripMenuItem.PerformClick()
+            main.IconDirToolStripMenuItem.PerformClick()
+            Assert.AreEqual("/maps/data /maps/net /maps/icons", pubDataDir & " " & pubNetzDir & " " & pubIconDir)
         Finally
             pubDataDir = data : pubNetzDir = net : pubIconDir = icons
         End Try
