@@ -346,15 +346,15 @@ Module ModuleGlobal
     Private Structure MEMORYSTATUS
         Dim dwLength As Integer
         Dim dwMemoryLoad As Integer
-        Dim dwTotalPhys As Integer
-        Dim dwAvailPhys As Integer
-        Dim dwTotalPageFile As Integer
-        Dim dwAvailPageFile As Integer
-        Dim dwTotalVirtual As Integer
-        Dim dwAvailVirtual As Integer
+        Dim dwTotalPhys As UIntPtr
+        Dim dwAvailPhys As UIntPtr
+        Dim dwTotalPageFile As UIntPtr
+        Dim dwAvailPageFile As UIntPtr
+        Dim dwTotalVirtual As UIntPtr
+        Dim dwAvailVirtual As UIntPtr
     End Structure
     ''' <summary>
-    ''' Module-level buffer that every getAvailPhysMemory call reuses.
+    ''' Module-level buffer for GlobalMemoryStatus.
     ''' </summary>
     Dim m_ms As MEMORYSTATUS
 
