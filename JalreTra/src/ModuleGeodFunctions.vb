@@ -579,10 +579,9 @@ Module ModuleGeodFunctions
         ' Starting with NorthSouth = 0 makes the first step measure the whole northing from PhiO.
         NorthSouth = 0
 
-        ' The test is one-sided. The loop repeats while the northing not yet covered by the arc is
-        ' at least 0.00001 m, and stops as soon as that remainder drops below it, including when
-        ' it turns negative.
-        While ((X0 - FnOSGB - NorthSouth) >= 0.00001)
+        ' The loop repeats while the northing not yet covered by the arc is at least 0.00001 m
+        ' either way, so a northing south of the origin or a step that overshoots is iterated too.
+        While (Abs(X0 - FnOSGB - NorthSouth) >= 0.00001)
             ' Each pass moves the latitude by the remaining northing divided by a·F0, then
             ' recomputes the arc from PhiO.
             phiR = (X0 - FnOSGB - NorthSouth) / (CONSTell.A * F0OSGB) + phiR
@@ -4008,8 +4007,9 @@ Module ModuleGeodFunctions
         ' the x1 coefficients (a2, b2). VKaffin2Dtrafo rebuilds them in that pairing.
         scx = Sqrt(a1 ^ 2 + b1 ^ 2)
         scy = Sqrt(a2 ^ 2 + b2 ^ 2)
-        rotx = Atan(-b2 / a2) / (PI / 200)
-        roty = Atan(a1 / b1) / (PI / 200)
+        ' Atan2 keeps the quadrant, so the signs of a2 and b1 come back in VKaffin2Dtrafo.
+        rotx = Atan2(-b2, a2) / (PI / 200)
+        roty = Atan2(a1, b1) / (PI / 200)
         For i = 1 To N
             ' Residuals use the same 1/100 scaling as in VKhelmert2Dpar and include unused points.
             x2T(i) = a0 + a1 * y1K(i) + a2 * x1K(i)

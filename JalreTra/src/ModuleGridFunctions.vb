@@ -564,7 +564,9 @@ Module ModuleGridFunctions
 
         scaleFac = 300 / Math.Max(locMat.xmax - locMat.xmin, locMat.ymax - locMat.ymin)
 
-        ContourLines = searchContourLines(gridwx, gridwy, scaleFac, nl, locMat.xmin, locMat.xmax, locMat.ymin, locMat.ymax, cl, xyz)
+        ' The last node sampled lies at a whole number of steps from the minimum, which may fall
+        ' short of the maximum; the nodes are spread up to it.
+        ContourLines = searchContourLines(gridwx, gridwy, scaleFac, nl, locMat.xmin, locMat.xmin + (gridwx - 1) * groundStep, locMat.ymin, locMat.ymin + (gridwy - 1) * groundStep, cl, xyz)
 
         '------------------------------------------------------------
         'Set Convex Hulls of Height Measuring Point
@@ -626,7 +628,7 @@ Module ModuleGridFunctions
                 End If
             End If
             hullPIDs(j) = pubImpAreaPoints(2).ID
-            hullLIDs(j) = pubImpAreaLines(2).ID
+            If j > 1 Then hullLIDs(j - 1) = pubImpAreaLines(1).ID
             pubImpAreaPoints(1).x = pubImpAreaPoints(2).x
             pubImpAreaPoints(1).y = pubImpAreaPoints(2).y
             pubImpAreaPoints(1).ID = pubImpAreaPoints(2).ID
@@ -635,10 +637,11 @@ Module ModuleGridFunctions
             ThPnt(1).y = ThPnt(2).y
         Next ptr
 
-        ' Index 0 of hullPIDs and hullLIDs holds the vertex count; entries 1..j hold the IDs handed to
-        ' saveArea.
+        ' Index 0 of hullPIDs holds the vertex count and index 0 of hullLIDs the edge count, one
+        ' less, since the hull's last vertex repeats its first; the entries after it hold the IDs
+        ' handed to saveArea.
         hullPIDs(0) = j
-        hullLIDs(0) = j
+        hullLIDs(0) = j - 1
 
         ' IDa is used below to test each contour point against the hull.
         pubCountMultiArea += 1

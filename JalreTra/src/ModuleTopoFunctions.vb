@@ -293,10 +293,12 @@ Module ModuleTopoFunctions
                     If pubPlotArea(area).activ And pubPlotArea(area).vis Then
                         k = 0
                         For area1 = 1 To pubCountArea
-                            If pubPlotArea(area1).activ And pubPlotArea(area1).vis Then
-                                For point = 1 To pubPlotArea(area1).lIDS(0)
-                                    If pubPlotArea(area1).pIDS(point) = _
-                                            pubPlotArea(area).pIDS(area1) Then
+                            ' Another area is a neighbour when one of its corner points is a
+                            ' corner point of this area.
+                            If area1 <> area And pubPlotArea(area1).activ And pubPlotArea(area1).vis Then
+                                For point = 1 To pubPlotArea(area1).pIDS(0)
+                                    If Array.IndexOf(pubPlotArea(area).pIDS, pubPlotArea(area1).pIDS(point), _
+                                            1, CInt(pubPlotArea(area).pIDS(0))) > 0 Then
                                         Result(6) = Result(6) + 1 'Anzahl der Anschlüsse (Flächen)
                                         k = k + 1 'Zählvariable
                                         pubTopoArea(area).aIDs(k) = area1 'TOPO-Flächen-ID
@@ -406,14 +408,14 @@ Module ModuleTopoFunctions
         ' Incremental Delaunay triangulation of pubVertex(1..nvert). The triangles go to
         ' pubTriangle(1..result) as vertex indices. The result is 0 when InCircle reports a
         ' degenerate triangle or pubTriangle overflows.
-        Dim xmin As Long
-        Dim xmax As Long
-        Dim ymin As Long
-        Dim ymax As Long
+        Dim xmin As Double
+        Dim xmax As Double
+        Dim ymin As Double
+        Dim ymax As Double
         Dim dx As Double
         Dim dy As Double
-        Dim dxmid As Long
-        Dim dymid As Long
+        Dim dxmid As Double
+        Dim dymid As Double
         Dim dmid As Double
         Dim ntrisum As Long
         Dim nc As Long
@@ -438,15 +440,15 @@ Module ModuleTopoFunctions
         ' vertex list. The supertriangle is the first triangle in
         ' the triangle list.
         '
-        xmin = CLng(pubVertex(1).x)
-        ymin = CLng(pubVertex(1).y)
+        xmin = pubVertex(1).x
+        ymin = pubVertex(1).y
         xmax = xmin
         ymax = ymin
         For vert = 2 To nvert
-            If (pubVertex(vert).x < xmin) Then xmin = CLng(pubVertex(vert).x)
-            If (pubVertex(vert).x > xmax) Then xmax = CLng(pubVertex(vert).x)
-            If (pubVertex(vert).y < ymin) Then ymin = CLng(pubVertex(vert).y)
-            If (pubVertex(vert).y > ymax) Then ymax = CLng(pubVertex(vert).y)
+            If (pubVertex(vert).x < xmin) Then xmin = pubVertex(vert).x
+            If (pubVertex(vert).x > xmax) Then xmax = pubVertex(vert).x
+            If (pubVertex(vert).y < ymin) Then ymin = pubVertex(vert).y
+            If (pubVertex(vert).y > ymax) Then ymax = pubVertex(vert).y
         Next vert
         dx = xmax - xmin
         dy = ymax - ymin
@@ -457,8 +459,8 @@ Module ModuleTopoFunctions
         Else
             dmid = dy
         End If                      'wenn dx>dy, dann dmid=dx, sonst dmid=dy
-        dxmid = CLng((xmax + xmin) / 2)
-        dymid = CLng((ymax + ymin) / 2)
+        dxmid = (xmax + xmin) / 2
+        dymid = (ymax + ymin) / 2
         pubVertex(nvert + 1).x = dxmid - 2 * dmid
         pubVertex(nvert + 1).y = dymid - dmid
         pubVertex(nvert + 2).x = dxmid

@@ -398,6 +398,24 @@ Public Class FileTests
         Assert.AreEqual(48.25, pubPlotPoint(1).y, 0.0000001)
     End Sub
 
+    ''' <summary>Map in degrees, files in the British grid (Airy): a point on Shetland comes back.</summary>
+    <Test>
+    Public Sub BritishGridOnExportAndImport()
+        Dim grid = Sub()
+                       pubCRSInOutTyp = enumCRStyp.CRStProjected : pubCRSInOutProj = enumCRSprojection.CRSossi
+                       pubCRSInOutDatum = enumCRSdatum.CRSairy : pubCRSInOutUnit = enumCRSunit.CRSmeter
+                   End Sub
+        savePoint("P_1", -1.3, 60.8, 2, 3, 1, True, 0)
+        main.LimFitToolStripMenuItem.PerformClick()
+        grid()
+        Menu(main.DXFoutToolStripMenuItem, FileIn("osgb.dxf"))
+        NewProject()
+        grid()
+        Menu(main.DXFinToolStripMenuItem, FileIn("osgb.dxf"))
+        Assert.AreEqual(-1.3, pubPlotPoint(1).x, 0.000001)
+        Assert.AreEqual(60.8, pubPlotPoint(1).y, 0.000001)
+    End Sub
+
     ''' <summary>Map in UTM, files in degrees: trafoOut unprojects on export, trafoIn projects again.</summary>
     <Test>
     Public Sub GeographicInOutSystemOnExportAndImport()

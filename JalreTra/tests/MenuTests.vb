@@ -55,11 +55,15 @@ Public Class MenuTests
     Public Sub CreateTopologyRelatesPointsAndLines()
         Dim main = RoadNetwork()
         pubTopoCreated = False
+        ' the triangles A-B-C and A-C-D share the diagonal's corners
+        Dim abc = saveArea("A", {3, 1, 2, 3}, {3, 1, 2, 5}, 1, 0, 1, True, 0, 0)
+        Dim acd = saveArea("A", {3, 1, 3, 4}, {3, 5, 3, 4}, 1, 0, 1, True, 0, 0)
         main.TopoCreateToolStripMenuItem.PerformClick()
         Assert.IsTrue(pubTopoCreated)
         Assert.IsNotNull(LastMessage("10 Point-Point"))
         Assert.AreEqual(3, pubTopoPoint(1).pIDs(0))
         Assert.AreEqual(2, pubTopoPoint(2).lIDs(0))
+        Assert.AreEqual({1L, acd}, pubTopoArea(abc).aIDs.Take(2))
     End Sub
 
     ' The item opens the analysis form in its mode and title; picks from A (0,0) (routing: to C
@@ -280,13 +284,15 @@ Public Class MenuTests
         Assert.AreEqual(Color.LightSalmon, main.LabelQuickInfo.BackColor)
     End Sub
 
-    <Test>
-    Public Sub TriangulationJoinsTheClassPointsByLines()
+    ''' <summary>The class's points on a square of 100 and, as geographic points, of 0.2 degrees.</summary>
+    <TestCase(0.0, 1.0)>
+    <TestCase(11.1, 0.002)>
+    Public Sub TriangulationJoinsTheClassPointsByLines(ByVal origin As Double, ByVal unit As Double)
         Dim main = TownsProject()
         Dim other = savePoint("X", 500, 500, 1, 1, 1, True, 0)
         pubPlotData(pubPlotPoint(other).attr).cls = 2
         For Each xy In {({0, 0}), ({100, 0}), ({100, 100}), ({0, 100}), ({50, 50})}
-            Town("T", xy(0), xy(1))
+            Town("T", origin + xy(0) * unit, origin + xy(1) * unit)
         Next
         main.TriangulationToolStripMenuItem.PerformClick()
         Assert.AreEqual(4, pubCountTriangles)
@@ -418,18 +424,21 @@ Public Class MenuTests
     <Test>
     Public Sub ContourLinesAreComputedIntoALineClass()
         Dim main = TownsProject()
-        ' heights rising eastwards by 1 in 10 on a grid of 400 x 400
-        For x = 0 To 400 Step 100
+        ' heights rising eastwards by 1 in 10 on a grid of 400 x 400 and a column of 39 at 445,
+        ' which makes the extent no whole number of the raster steps of 10 m chosen below
+        For Each x In {0, 100, 200, 300, 400, 445}
             For y = 1000 To 1400 Step 100
                 Dim t = Town("H", x, y)
-                pubPlotData(pubPlotPoint(t).attr).attr(2) = (x / 10).ToString
+                pubPlotData(pubPlotPoint(t).attr).attr(2) = If(x > 400, 39, x / 10).ToString
             Next
         Next
+        pubCRSMainTyp = enumCRStyp.CRStProjected : pubCRSMainUnit = enumCRSunit.CRSmeter
         main.ContourLinesCalcToolStripMenuItem.PerformClick()
         Assert.IsTrue(frmcontlin.Visible)
         With frmcontlin
             .ComboBoxFromClass.SelectedIndex = 1 : .ComboBoxToClass.SelectedIndex = 2
             .ComboBoxMethode.SelectedIndex = 1                    ' inverse distance
+            .ComboBoxRaster.SelectedIndex = 1
             ' the height attribute, then the destination attribute left unchosen
             .ButtonCalculate.PerformClick()
             Assert.IsNotNull(LastMessage("Height Information | Please choose Object Class and then Attribute"))
@@ -443,18 +452,24 @@ Public Class MenuTests
             Assert.GreaterOrEqual(Val(.LabelResult.Text), 3)
             .Close()
         End With
-        ' the saved contour segments run north-south at their height
-        Dim heights As New HashSet(Of String)
+        ' the saved contour segments run north-south at their height, through the measured points
+        Dim heights As New Dictionary(Of String, Double)
         For l = 1 To pubCountLine
             Dim ln = pubPlotLine(l)
             If ln.name.StartsWith("L-CONTOUR") And ln.vis Then
                 Dim h = pubPlotData(ln.attr).attr(1)
-                heights.Add(h)
+                heights(h) = Math.Min(pubPlotPoint(ln.aID).x, If(heights.ContainsKey(h), heights(h), Double.MaxValue))
                 Assert.AreEqual(2, pubPlotData(ln.attr).cls)
                 Assert.AreEqual(Val(h) * 10, pubPlotPoint(ln.aID).x, 10.0)
             End If
         Next
-        Assert.That(heights, [Is].SupersetOf({"10", "20", "30"}))
+        Assert.That(heights.Keys, [Is].SupersetOf({"10", "20", "30"}))
+        For Each h In heights.Keys
+            Assert.AreEqual(Val(h) * 10, heights(h), 0.5, "westernmost point of " & h)
+        Next
+        ' the convex hull, a hidden area, is bounded by its own hull lines
+        Dim hull = pubPlotArea.Skip(1).First(Function(a) a.name.StartsWith("A-CHULL"))
+        Assert.That(hull.lIDS.Skip(1).Take(CInt(hull.lIDS(0))).Select(Function(l) pubPlotLine(CInt(l)).name), Has.All.StartsWith("L-CHULL"))
     End Sub
 
 End Class
