@@ -30,6 +30,14 @@ Partial Module ModuleDataExchange
         formatDEGdec2DEGhex = IIf(sig < 0, "-", "") + CStr(d) + "." + Format(m, "00")
     End Function
     ''' <summary>
+    ''' A value as XML text for the exports whose temporary file is copied with "," turned into
+    ''' "." and "*" into ",": both are written as character references, which the copy leaves as
+    ''' they are and XML readers turn back into the characters.
+    ''' </summary>
+    Public Function xmlValue(ByVal value As String) As String
+        Return System.Security.SecurityElement.Escape(value & "").Replace(",", "&#44;").Replace("*", "&#42;")
+    End Function
+    ''' <summary>
     ''' Replaces flagged characters in attribute names, attribute values and text labels. Returns
     ''' True if at least one string was changed.
     ''' </summary>

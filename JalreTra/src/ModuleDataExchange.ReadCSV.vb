@@ -34,7 +34,7 @@ Partial Module ModuleDataExchange
         ElseIf pubCRSInOutTyp = enumCRStyp.CRStProjected Then
             If pubCRSInOutDatum = enumCRSdatum.CRSwgs84 Then
                 strZone = ""
-                If hemi = 1 Then : strZone = "6" : ElseIf hemi = 1 Then : strZone = "7" : End If
+                If hemi = 1 Then : strZone = "6" : Else : strZone = "7" : End If
                 ' Zone number from the central meridian, e.g. L0 = 9 gives (9 + 183) / 6 = 32,
                 ' which is appended after the hemisphere digit.
                 strL0 = (pubCRSInOutL0 + 183) / 6
@@ -49,7 +49,7 @@ Partial Module ModuleDataExchange
                 strEPSG = "EPSG:" & pubGMLepsg(6) & strL0
             ElseIf pubCRSInOutDatum = enumCRSdatum.CRSint1980 Then
                 strZone = ""
-                If hemi = 1 Then : strZone = "6" : ElseIf hemi = 1 Then : strZone = "7" : End If
+                If hemi = 1 Then : strZone = "6" : Else : strZone = "7" : End If
                 strL0 = (pubCRSInOutL0 + 183) / 6
                 strEPSG = "EPSG:" & pubGMLepsg(8) & strZone & strL0
             ElseIf pubCRSInOutDatum = enumCRSdatum.CRSkrass Then

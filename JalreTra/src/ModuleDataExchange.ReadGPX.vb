@@ -108,13 +108,13 @@ Partial Module ModuleDataExchange
         End Try
 
         Try
-            ' This takes the first child of metadata as the bounds element, with attributes in the
-            ' order minlat, minlon, maxlat, maxlon. Longitude goes to x and latitude to y, and both
-            ' corners are taken into the main system like the track points.
-            pnts(1).x = geoList.Item(0).ChildNodes.Item(0).Attributes(1).InnerText
-            pnts(1).y = geoList.Item(0).ChildNodes.Item(0).Attributes(0).InnerText
-            pnts(2).x = geoList.Item(0).ChildNodes.Item(0).Attributes(3).InnerText
-            pnts(2).y = geoList.Item(0).ChildNodes.Item(0).Attributes(2).InnerText
+            ' This takes the bounds element of metadata, with attributes in the order minlat,
+            ' minlon, maxlat, maxlon. Longitude goes to x and latitude to y, and both corners are
+            ' taken into the main system like the track points.
+            pnts(1).x = geoList.Item(0).Item("bounds").Attributes(1).InnerText
+            pnts(1).y = geoList.Item(0).Item("bounds").Attributes(0).InnerText
+            pnts(2).x = geoList.Item(0).Item("bounds").Attributes(3).InnerText
+            pnts(2).y = geoList.Item(0).Item("bounds").Attributes(2).InnerText
             pnts(1) = trafoIn(pnts(1).x, pnts(1).y)
             pnts(2) = trafoIn(pnts(2).x, pnts(2).y)
             If pnts(1).x < pubMAT.xmin Then

@@ -440,6 +440,9 @@ Partial Module ModuleDataExchange
                         grx = grx + 1
                         saveState = saveData(geomtyp, pubCountArea, klassenID(geomtyp), impColValues)
                     Next k 'innerboundary
+                    ' The last ring's closing vertex forced testident to True; the placemarks that
+                    ' follow take the caller's setting again.
+                    testident = testidentIn
                 End If 'point or area
             Next i 'geometries
         Next j 'placemarks

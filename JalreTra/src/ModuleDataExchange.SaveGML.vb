@@ -31,7 +31,7 @@ Partial Module ModuleDataExchange
 
         Dim Df, DAttr, DEingabe2 As String
         Dim dn, datum As Date
-        Dim i, j, lK, zc2, frid As Long
+        Dim i, j, lK, zc2, frid, nx As Long
         Dim x1, x2 As Long
         Dim swarning As Boolean
 
@@ -97,7 +97,7 @@ Partial Module ModuleDataExchange
                 ' aNames(0) holds the attribute count as text. Values in attr(j) are matched to
                 ' aNames(j) by position.
                 For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                    PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                    PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & xmlValue(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                 Next
                 XOut(1) = trafoOut(pubPlotPoint(exName).x, pubPlotPoint(exName).y)
                 ' geometrische Koordinatenloesung: EPSG Code ist unabhängig vom Maßstab
@@ -189,7 +189,7 @@ Partial Module ModuleDataExchange
                     ' restart per geometry type and can repeat within one file.
                     PrintLine(FOut, "        <gml2:" & pubDataSchema(klassID).name & " ID='" & Cperim & "'>")
                     For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & xmlValue(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                     Next
 
                     x1 = pubPlotLine(exName).aID
@@ -221,7 +221,7 @@ Partial Module ModuleDataExchange
                         PrintLine(FOut, "    <gml:featureMember>")
                         PrintLine(FOut, "        <gml2:" & pubDataSchema(klassID).name & " ID='" & ML & "'>")
                         For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                            PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                            PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & xmlValue(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                         Next
 
                         x1 = pubPlotLine(exName).aID
@@ -269,9 +269,13 @@ Partial Module ModuleDataExchange
                 klassID = pubPlotData(PAttr).cls             ' aktuelle Klasse
                 multiID = pubPlotData(PAttr).multi2
                 ' Check multi1
-                If exName < pubCountArea Then
-                    ' The lookahead reads the next area regardless of its activ and vis flags.
-                    AAttr2 = pubPlotArea(exName + 1).attr
+                ' The lookahead reads the next area that is written, skipping inactive or hidden ones.
+                nx = exName + 1
+                Do While nx <= pubCountArea AndAlso Not (pubPlotArea(nx).activ And pubPlotArea(nx).vis)
+                    nx = nx + 1
+                Loop
+                If nx <= pubCountArea Then
+                    AAttr2 = pubPlotArea(nx).attr
                     m2 = pubPlotData(AAttr2).cls
                     m3 = pubPlotData(AAttr2).multi2
                 Else
@@ -315,7 +319,7 @@ Partial Module ModuleDataExchange
                     PrintLine(FOut, "    <gml:featureMember>")
                     PrintLine(FOut, "        <gml2:" & pubDataSchema(klassID).name & " ID='" & frid & "'>")
                     For j = 1 To CLng(pubDataSchema(klassID).aNames(0))
-                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & System.Security.SecurityElement.Escape(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
+                        PrintLine(FOut, "            <gml2:" & pubDataSchema(klassID).aNames(j) & ">" & xmlValue(pubPlotData(PAttr).attr(j)) & "</gml2:" & pubDataSchema(klassID).aNames(j) & ">")
                     Next
                     PrintLine(FOut, "            <gml:polygonProperty>")
                     PrintLine(FOut, "                <gml:Polygon srsName='" & DEingabe2 & "'>")
@@ -367,8 +371,8 @@ Partial Module ModuleDataExchange
             DEingabe2 = LineInput(FOut)        ' Zeile einlesen.
             ' Decimal commas from the number formatting become dots first, and only then does each
             ' "*" placeholder become the GML coordinate comma. Swapping the two steps would turn
-            ' every separator into a dot. Both swaps apply to every line, attribute values
-            ' included.
+            ' every separator into a dot. Attribute values were written by xmlValue and hold
+            ' neither character.
             DEingabe2 = DEingabe2.Replace(",", ".")
             PrintLine(FNr, DEingabe2.Replace("*", ","))   ' Zeile ausgeben.
         Loop
@@ -412,7 +416,7 @@ Partial Module ModuleDataExchange
             PrintLine(FOut, "            <sequence>")
             For j = 1 To CLng(pubDataSchema(exName).aNames(0))
                 ' Every attribute is declared as a string, whatever its content.
-                PrintLine(FOut, "                <element name='" & pubDataSchema(exName).aNames(j) & "' type='xsd:String'/>")
+                PrintLine(FOut, "                <element name='" & pubDataSchema(exName).aNames(j) & "' type='string'/>")
             Next
 
             PrintLine(FOut, "                <choice>")

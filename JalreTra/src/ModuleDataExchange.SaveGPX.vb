@@ -96,7 +96,7 @@ Partial Module ModuleDataExchange
                         PrintLine(file1, "    <" & buff & " lat='" & geoP(1).y & _
                                   "' lon='" & geoP(1).x & "'>")
                         PrintLine(file1, "        <ele>" & pubPlotData(attrInd).attr(3) & "</ele>")
-                        PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
+                        PrintLine(file1, "        <name>" & xmlValue(pubPlotData(attrInd).attr(1)) & "</name>")
                         PrintLine(file1, "        <time>" & pubPlotData(attrInd).attr(2) & "</time>")
                         PrintLine(file1, "    </" & buff & ">")
                     End If
@@ -152,7 +152,7 @@ Partial Module ModuleDataExchange
                             attrInd = pubPlotLine(i).attr
                             cls = pubPlotData(attrInd).cls
                             PrintLine(file1, "    <" & buff & ">")
-                            PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
+                            PrintLine(file1, "        <name>" & xmlValue(pubPlotData(attrInd).attr(1)) & "</name>")
                             ' Only tracks wrap their points in trkseg; routes hold rtept directly.
                             If trkOrRteOrWpt = 1 Then
                                 PrintLine(file1, "        <trkseg>")
@@ -193,7 +193,7 @@ Partial Module ModuleDataExchange
                                 attrInd = pubPlotLine(i).attr
                                 cls = pubPlotData(attrInd).cls
                                 PrintLine(file1, "    <" & buff & ">")
-                                PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
+                                PrintLine(file1, "        <name>" & xmlValue(pubPlotData(attrInd).attr(1)) & "</name>")
                                 If trkOrRteOrWpt = 1 Then
                                     PrintLine(file1, "        <trkseg>")
                                 End If
@@ -256,7 +256,7 @@ Partial Module ModuleDataExchange
                         attrInd = pubPlotArea(k).attr
                         cls = pubPlotData(attrInd).cls
                         PrintLine(file1, "    <" & buff & ">")
-                        PrintLine(file1, "        <name>" & System.Security.SecurityElement.Escape(pubPlotData(attrInd).attr(1)) & "</name>")
+                        PrintLine(file1, "        <name>" & xmlValue(pubPlotData(attrInd).attr(1)) & "</name>")
                         If trkOrRteOrWpt = 1 Then
                             PrintLine(file1, "        <trkseg>")
                         End If

@@ -8,7 +8,7 @@ Partial Module ModuleDataExchange
     Function saveKML(ByVal filename As String) As Boolean
         ' Coordinates are first written with "*" between x, y and altitude. This lets the second
         ' pass turn decimal commas into points without touching the separators.
-        Dim i, j, k, l, m, n, iLast, iNext, iArcOld, iArcNew, pCla, pIDe, vCla, vAttI, IDarc, IDarcN As Long
+        Dim i, j, k, l, m, n, iLast, iNext, iArcOld, iArcNew, pCla, pIDe, vCla, vAttI, IDarc, IDarcN, nx As Long
         Dim fname, fid, fOID, altTag, sLine As String
         Dim pArcs() As Long
         Dim tmp As Boolean
@@ -49,7 +49,7 @@ Partial Module ModuleDataExchange
                 ' the value is kept.
                 For l = 1 To pubDataSchema(pCla).aNames(0)
                     ' Attribute names become element names, and values are escaped for XML.
-                    PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(l) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(l)) & "</" & pubDataSchema(pCla).aNames(l) & ">")
+                    PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(l) & ">" & xmlValue(pubPlotData(j).attr(l)) & "</" & pubDataSchema(pCla).aNames(l) & ">")
                     If headi = False Then
                         If pubDataSchema(pCla).aNames(l).ToLower.CompareTo("height") = 0 Then
                             altTag = pubPlotData(j).attr(l)
@@ -135,7 +135,7 @@ Partial Module ModuleDataExchange
                     headi = False
                     altTag = "0"
                     For vAttI = 1 To pubDataSchema(pCla).aNames(0)
-                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
+                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & xmlValue(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
                         If headi = False Then
                             If pubDataSchema(pCla).aNames(vAttI).ToLower.CompareTo("height") = 0 Then
                                 altTag = pubPlotData(j).attr(vAttI)
@@ -168,7 +168,7 @@ Partial Module ModuleDataExchange
                         headi = False
                         altTag = "0"
                         For vAttI = 1 To pubDataSchema(pCla).aNames(0)
-                            PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
+                            PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & xmlValue(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
                             If headi = False Then
                                 If pubDataSchema(pCla).aNames(vAttI).ToLower.CompareTo("height") = 0 Then
                                     altTag = pubPlotData(j).attr(vAttI)
@@ -216,10 +216,15 @@ Partial Module ModuleDataExchange
                 ' Consecutive areas with the same multi2 form one Placemark. The first ring is
                 ' outer and the following ones inner, each in its own Polygon.
                 iArcNew = pubPlotData(j).multi2
-                ' Look ahead at the next area to know whether this ring is the last of its group.
-                ' The last area has no successor, so -1 is used.
-                If i < pubCountArea Then
-                    vAttI = pubPlotArea(i + 1).attr
+                ' Look ahead at the next written area, skipping inactive or hidden ones, to know
+                ' whether this ring is the last of its group. The last area has no successor, so
+                ' -1 is used.
+                nx = i + 1
+                Do While nx <= pubCountArea AndAlso Not (pubPlotArea(nx).activ And pubPlotArea(nx).vis)
+                    nx = nx + 1
+                Loop
+                If nx <= pubCountArea Then
+                    vAttI = pubPlotArea(nx).attr
                     vCla = pubPlotData(vAttI).cls
                     iNext = pubPlotData(vAttI).multi2
                 Else
@@ -258,7 +263,7 @@ Partial Module ModuleDataExchange
                     PrintLine(fnum, "            <description>" & "KML-Export JalreTra" & "</description>")
                     headi = False
                     For vAttI = 1 To pubDataSchema(pCla).aNames(0)
-                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & System.Security.SecurityElement.Escape(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
+                        PrintLine(fnum, "            <" & pubDataSchema(pCla).aNames(vAttI) & ">" & xmlValue(pubPlotData(j).attr(vAttI)) & "</" & pubDataSchema(pCla).aNames(vAttI) & ">")
                         If headi = False Then
                             If pubDataSchema(pCla).aNames(vAttI).ToLower.CompareTo("height") = 0 Then
                                 altTag = pubPlotData(j).attr(vAttI)
@@ -300,8 +305,8 @@ Partial Module ModuleDataExchange
         FileOpen(fnum3, filename, OpenMode.Output)
         Do While Not EOF(fnum)
             sLine = LineInput(fnum)
-            ' Every comma becomes a point, including commas in attribute values. Then "*" becomes
-            ' the coordinate comma, including any "*" in attributes.
+            ' Every comma becomes a point, then "*" becomes the coordinate comma. Attribute values
+            ' were written by xmlValue and hold neither character.
             sLine = sLine.Replace(",", ".")
             PrintLine(fnum3, sLine.Replace("*", ","))
         Loop

@@ -128,7 +128,7 @@ Partial Module ModuleDataExchange
                     ' are written before the coordinates, and attribute aNames(0) is written after
                     ' them.
                     For aP = 1 To pubDataSchema(tmpA).aNames(0) - 1
-                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & System.Security.SecurityElement.Escape(pubPlotData(dataIdx).attr(aP)) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
+                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & xmlValue(pubPlotData(dataIdx).attr(aP)) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
                     Next aP
                     'geom coordinates
                     pX(1) = trafoOut(pubPlotPoint(poi).x, pubPlotPoint(poi).y)
@@ -140,7 +140,7 @@ Partial Module ModuleDataExchange
                         PrintLine(fileNr, "            <northing>" & Format(pX(1).y, "0.000000") & "</northing>")
                     End If
                     aP = pubDataSchema(tmpA).aNames(0)
-                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & System.Security.SecurityElement.Escape(pubPlotData(dataIdx).attr(aP)) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
+                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aP) & ">" & xmlValue(pubPlotData(dataIdx).attr(aP)) & "</" & pubDataSchema(tmpA).aNames(aP) & ">")
                     PrintLine(fileNr, "    </" & pubDataSchema(tmpA).name.Substring(5) & ">")
                 End If
             Next poi
@@ -156,10 +156,9 @@ Partial Module ModuleDataExchange
             FileOpen(fileNrTmp, filename.Substring(0, filename.Length - 4) & "Pnt.xml", OpenMode.Output)
             Do While Not EOF(fileNr)
                 tmpS = LineInput(fileNr)
-                ' This turns commas from a locale decimal separator into dots, and it also turns
-                ' any comma inside attribute text into a dot. After that, every "*" becomes a
-                ' comma, so the header lines "<!-- * positions ..." come out as "<!-- , positions
-                ' ...".
+                ' This turns commas from a locale decimal separator into dots; attribute text
+                ' was written by xmlValue and holds none. After that, every "*" becomes a comma,
+                ' so the header lines "<!-- * positions ..." come out as "<!-- , positions ...".
                 tmpS = tmpS.Replace(",", ".")
                 PrintLine(fileNrTmp, tmpS.Replace("*", ","))
             Loop
@@ -257,7 +256,7 @@ Partial Module ModuleDataExchange
                         'attributes
                         PrintLine(fileNr, "    <" & pubDataSchema(tmpE).name.Substring(5) & ">")
                         For aL = 1 To pubDataSchema(tmpE).aNames(0) - 1
-                            PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & System.Security.SecurityElement.Escape(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
+                            PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & xmlValue(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
                         Next aL
                         'geom
                         tmpid = pubPlotLine(li).aID : tmpDE = pubPlotLine(li).eID
@@ -273,7 +272,7 @@ Partial Module ModuleDataExchange
                             PrintLine(fileNr, "            <northing>" & Format(pX(1).y, "0.000000") & "#" & Format(pX(2).y, "0.000000") & "</northing>")
                         End If
                         aL = pubDataSchema(tmpE).aNames(0)
-                        PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & System.Security.SecurityElement.Escape(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
+                        PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & xmlValue(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
                         PrintLine(fileNr, "    </" & pubDataSchema(tmpE).name.Substring(5) & ">")
                     Else
                         If lineStart Then
@@ -284,7 +283,7 @@ Partial Module ModuleDataExchange
                             tmpE = pubPlotData(tmpA).cls
                             PrintLine(fileNr, "    <" & pubDataSchema(tmpE).name.Substring(5) & ">")
                             For aL = 1 To pubDataSchema(tmpE).aNames(0) - 1
-                                PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & System.Security.SecurityElement.Escape(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
+                                PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & xmlValue(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
                             Next aL
                             'geom
                             tmpid = pubPlotLine(li).aID : tmpDE = pubPlotLine(li).eID
@@ -327,7 +326,7 @@ Partial Module ModuleDataExchange
                             ' while this trailing attribute and the closing tag come from the last
                             ' one.
                             aL = pubDataSchema(tmpE).aNames(0)
-                            PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & System.Security.SecurityElement.Escape(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
+                            PrintLine(fileNr, "            <" & pubDataSchema(tmpE).aNames(aL) & ">" & xmlValue(pubPlotData(tmpA).attr(aL)) & "</" & pubDataSchema(tmpE).aNames(aL) & ">")
                             PrintLine(fileNr, "    </" & pubDataSchema(tmpE).name.Substring(5) & ">")
                             tmpS = "" : tmp2 = ""
                         End If
@@ -389,7 +388,7 @@ Partial Module ModuleDataExchange
                     areaNr = areaNr + 1
                     PrintLine(fileNr, "    <" & pubDataSchema(tmpA).name.Substring(5) & ">")
                     For aA = 1 To pubDataSchema(tmpA).aNames(0) - 1
-                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & System.Security.SecurityElement.Escape(pubPlotData(dataIdx).attr(aA)) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
+                        PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & xmlValue(pubPlotData(dataIdx).attr(aA)) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
                     Next aA
                     'geom
                     tmpid = pubPlotArea(iR).pIDS(1)
@@ -430,7 +429,7 @@ Partial Module ModuleDataExchange
                         PrintLine(fileNr, "            <northing>" & tmp2 & "</northing>")
                     End If
                     aA = pubDataSchema(tmpA).aNames(0)
-                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & System.Security.SecurityElement.Escape(pubPlotData(dataIdx).attr(aA)) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
+                    PrintLine(fileNr, "            <" & pubDataSchema(tmpA).aNames(aA) & ">" & xmlValue(pubPlotData(dataIdx).attr(aA)) & "</" & pubDataSchema(tmpA).aNames(aA) & ">")
                     PrintLine(fileNr, "    </" & pubDataSchema(tmpA).name.Substring(5) & ">")
                 End If
             Next iR

@@ -231,7 +231,7 @@ Partial Module ModuleDataExchange
                         col = "black"
                 End Select
 
-                objname = pubPlotArea(lIndex).name
+                objname = xmlValue(pubPlotArea(lIndex).name)
 
                 Print(rec, "<polygon points=' ")
                 ' pIDS(0) holds the point count and pIDS(1..count) the point indices.
@@ -358,7 +358,7 @@ Partial Module ModuleDataExchange
                             col = "black"
                     End Select
 
-                    objname = pubPlotLine(lIndex).name
+                    objname = xmlValue(pubPlotLine(lIndex).name)
 
                     PrintLine(rec, "<line x1='" & mgisPlotPoint_svg.u & "' y1='" & mgisPlotPoint_svg.v & "' x2='" & mgisPlotPoint_svg2.u & "' y2='" & mgisPlotPoint_svg2.v & "' style='stroke:" & col & "; stroke-width:1'>")
                     PrintLine(rec, "<title>" & objname & "</title>")
@@ -468,7 +468,7 @@ Partial Module ModuleDataExchange
                     If polAnz = lineCount Then
                         Print(rec, vbNewLine)
 
-                        objname = pubPlotLine(lIndex).name
+                        objname = xmlValue(pubPlotLine(lIndex).name)
                         ' The fill with the background colour keeps the open polyline from being
                         ' filled with the SVG default colour.
                         Print(rec, "' style='stroke:" & col & "; fill:" & pubSVGback & "; stroke-width:1'>")
@@ -539,7 +539,7 @@ Partial Module ModuleDataExchange
                         col = "black"
                 End Select
 
-                objname = pubPlotPoint(pIndex).name
+                objname = xmlValue(pubPlotPoint(pIndex).name)
 
                 PrintLine(rec, "<circle cx='" & mgisPlotPoint_svg.u & "' cy='" & mgisPlotPoint_svg.v & "' r='" & pointsize & "' style='fill:" & col & ";stroke:black'>")
                 PrintLine(rec, "<title>" & objname & "</title>")
@@ -606,7 +606,7 @@ Partial Module ModuleDataExchange
                         col = "black"
                 End Select
 
-                objname = System.Security.SecurityElement.Escape(pubPlotText(pIndex).inhalt)
+                objname = xmlValue(pubPlotText(pIndex).inhalt)
                 PrintLine(rec, "<text x='" & mgisPlotPoint_svg.u & "' y='" & mgisPlotPoint_svg.v & "' fill='" & col & "' font-size='" & fontsize & "' font-family='Arial' text-anchor='middle'>")
                 PrintLine(rec, objname)
                 PrintLine(rec, "</text>")
@@ -632,8 +632,8 @@ Partial Module ModuleDataExchange
 
             ' Numbers were formatted with the current culture and may carry a decimal comma, so x
             ' and y were separated by "*". This pass turns commas into points and "*" into the
-            ' coordinate comma. It touches every line, so commas in names and label texts also
-            ' become points, and any "*" in them becomes a comma.
+            ' coordinate comma. Names and label texts were written by xmlValue, so they hold
+            ' neither character.
             textAux = textAux.Replace(",", ".")
             PrintLine(outRec, textAux.Replace("*", ","))
 

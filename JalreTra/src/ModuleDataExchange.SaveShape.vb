@@ -38,7 +38,7 @@ Partial Module ModuleDataExchange
         Dim lngCountXY As Long
         Dim lngAnlClass As Long
         Dim lngAnlClassOld As Long
-        Dim lngAnlClassP As Long
+        Dim lngAnlClassP, lngAnlClassPOld As Long
         Dim lngAnlClassPNext As Long
         Dim lngFlaeIDPNext As Long
         Dim lngFIDmax As Long
@@ -335,7 +335,7 @@ Partial Module ModuleDataExchange
             lngFIDmax = 0
             lngFIDlast = 0
             ' This pass runs over all areas, not only the selected class. It groups consecutive
-            ' areas with equal multi2 into one feature.
+            ' areas with equal multi2 and class into one feature.
             For ii = 1 To pubCountArea 'Ermittlung Part-Anzahl
                 lngFIDmax = lngFIDmax + 1
                 lngAttrP = pubPlotArea(ii).attr
@@ -353,7 +353,7 @@ Partial Module ModuleDataExchange
                 End If
                 ' For a ring that continues the previous feature, its own slot becomes 0 and the
                 ' first ring's slot holds the ring count so far.
-                If ii > 1 And lngAnlClass = lngAnlClassOld Then
+                If ii > 1 And lngAnlClass = lngAnlClassOld And lngAnlClassP = lngAnlClassPOld Then
                     lngCountParts = lngCountParts + 1
                     lngFIDStartAtPart(lngFIDmax) = 0
                     lngFIDStartAtPart(lngFIDlast) = lngCountParts
@@ -367,6 +367,7 @@ Partial Module ModuleDataExchange
                     lngPointsArray(lngFIDmax) = 0
                 End If
                 lngAnlClassOld = lngAnlClass
+                lngAnlClassPOld = lngAnlClassP
             Next ii
             For ii = 1 To pubCountArea 'Flächenverarbeitung
                 X = pubPlotArea(ii).attr

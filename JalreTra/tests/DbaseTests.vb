@@ -166,6 +166,24 @@ Public Class DbaseTests
         CollectionAssert.AreEqual(before, ObjectsOf(ClassNamed("ponds")))
     End Sub
 
+    ''' <summary>A pond followed by a field that shares its multi-area number: the pond's record
+    ''' holds its own ring only.</summary>
+    <Test>
+    Public Sub ExportLeavesTheNextAreaOfAnotherClassOutOfARecord()
+        NewProject()
+        Dim fields = NewClass(3, "fields", "name")
+        Dim ponds = NewClass(3, "ponds", "name")
+        saveData(3, Area({8.0, 47.0, 9.0, 47.0, 9.0, 48.0}, multi:=1), ponds, {"1", "Mill"})
+        saveData(3, Area({9.0, 47.0, 10.0, 47.0, 9.0, 48.0}, multi:=1), fields, {"1", "Acre"})
+        Dim before = ObjectsOf(ponds)
+        FileAnswers.Enqueue(Path.Combine(folder, "pond.shp"))
+        MainWindow().SHPoutToolStripMenuItem.PerformClick()
+        AssertIndexFitsTheRecords(Path.Combine(folder, "pond.shp"))
+        NewProject()
+        ImportShape(Path.Combine(folder, "pond.shp"))
+        CollectionAssert.AreEqual(before, ObjectsOf(ClassNamed("pond")))
+    End Sub
+
     <Test>
     Public Sub ImportOfAShapefileWithoutItsDbf()
         NewProject()

@@ -200,7 +200,7 @@ Public Class FileTests
         BuildMap()
         Dim before = Shapes()
         Menu(main.GML2outToolStripMenuItem, FileIn("map.gml"))
-        Assert.IsTrue(File.Exists(FileIn("map.xsd")))
+        StringAssert.DoesNotContain("xsd:", File.ReadAllText(FileIn("map.xsd")))
         NewProject()
         Menu(main.GML2inToolStripMenuItem, FileIn("map.gml"))
         StringAssert.StartsWith("3 Object Classes", LastMessage("GML Import").Split("|"c)(1).Trim())
@@ -211,12 +211,12 @@ Public Class FileTests
     <Test>
     Public Sub Gml2KeepsAngleBracketsAndTheAttributesBeforeAClassWithout()
         BuildMap()
-        pubPlotData(pubPlotArea(1).attr).attr(1) = "Chiemsee <Inn>"
+        pubPlotData(pubPlotArea(1).attr).attr(1) = "Chiemsee <Inn>, Alz*"
         NewClass(1, "Marker")
         Menu(main.GML2outToolStripMenuItem, FileIn("marks.gml"))
         NewProject()
         Menu(main.GML2inToolStripMenuItem, FileIn("marks.gml"))
-        Assert.AreEqual(MapRecords.Replace("Chiemsee", "Chiemsee <Inn>"), Records())
+        Assert.AreEqual(MapRecords.Replace("Chiemsee", "Chiemsee <Inn>, Alz*"), Records())
     End Sub
 
     ''' <summary>File > Import > CSV opens FormGetCSV; the form's prescan reads the columns.</summary>
@@ -284,13 +284,15 @@ Public Class FileTests
         Assert.AreEqual("11 48-11.25 48.1;12 48-12.25 48.5;12 48-12.5 48;12.25 48.5-12.5 48", Lines(True))
     End Sub
 
-    ''' <summary>The road's second segment hidden: the XML exports close the road after its first.</summary>
+    ''' <summary>The road's second segment and the lake's island hidden: the XML exports close the
+    ''' road after its first segment and the lake after its outer ring.</summary>
     <TestCase("KML", "half.kml", "")>
     <TestCase("GML2", "half.gml", "")>
     <TestCase("SVG", "half.svg", "12")>
     Public Sub XmlExportClosesAPolylineWithAHiddenSegment(ByVal format As String, ByVal name As String, ByVal answer As String)
         BuildMap()
         pubPlotLine(2).vis = False
+        pubPlotArea(Area({12.2, 48.1, 12.3, 48.1, 12.25, 48.2}, multi:=pubCountMultiArea)).vis = False
         Dim item = If(format = "KML", main.KMLoutToolStripMenuItem, If(format = "GML2", main.GML2outToolStripMenuItem, main.SVGoutToolStripMenuItem))
         If answer = "" Then Menu(item, FileIn(name)) Else Menu(item, FileIn(name), answer)
         Assert.DoesNotThrow(Sub() Call New Xml.XmlDocument().Load(FileIn(name)))
@@ -299,11 +301,15 @@ Public Class FileTests
     <Test>
     Public Sub GpxWaypointsExportedAndImportedAgain()
         BuildMap()
+        pubPlotData(pubPlotPoint(1).attr).attr(1) = "spring, old"
         Menu(main.GPXoutToolStripMenuItem, FileIn("points.gpx"), "3")
+        ' the metadata name comes before the bounds, as the GPX schema orders them
+        File.WriteAllText(FileIn("points.gpx"), File.ReadAllText(FileIn("points.gpx")).Replace("<metadata>", "<metadata><name>points</name>"))
         NewProject()
         Menu(main.GPXinToolStripMenuItem, FileIn("points.gpx"), DialogResult.No)
+        Assert.IsNull(LastMessage("GPX Metadata could not be interpreted"))
         Assert.AreEqual("P 11.5 48.25;P 11.75 48.5;", Shapes())
-        Assert.AreEqual("points spring 12 0|points well 40 0", Records())
+        Assert.AreEqual("points spring, old 12 0|points well 40 0", Records())
     End Sub
 
     <Test>
@@ -332,11 +338,23 @@ Public Class FileTests
         Assert.AreEqual(counts, pubCountPoint & " " & pubCountLine)
     End Sub
 
+    ''' <summary>Identity check off: a point after a polygon at one of its corners is a point of its own.</summary>
+    <Test>
+    Public Sub KmlPointAfterAPolygonKeepsTheIdentityCheckOff()
+        File.WriteAllText(FileIn("after.kml"), "<kml xmlns='http://www.opengis.net/kml/2.2'><Document>" &
+            "<Placemark><Polygon><outerBoundaryIs><LinearRing><coordinates>12,48,0 12.5,48,0 12.25,48.5,0 12,48,0</coordinates></LinearRing></outerBoundaryIs></Polygon></Placemark>" &
+            "<Placemark><Point><coordinates>12,48,0</coordinates></Point></Placemark></Document></kml>")
+        Menu(main.KMLinToolStripMenuItem, FileIn("after.kml"), DialogResult.No)
+        StringAssert.Contains("Points: 4", LastMessage("Import Result"))
+    End Sub
+
     <Test>
     Public Sub SvgMapExported()
         BuildMap()
+        pubPlotPoint(1).name = "Well <1>"
         Menu(main.SVGoutToolStripMenuItem, FileIn("map.svg"), "12")
         Dim svg = File.ReadAllText(FileIn("map.svg"))
+        StringAssert.Contains("<title>Well &lt;1&gt;</title>", svg)
         StringAssert.Contains("Projection: Cylinder - Lambert", svg)
         StringAssert.Contains("<polygon points=' 683,261 999,261 841,50 '", svg)
         StringAssert.Contains("<polyline points='50,261 208,218 366,261", svg)
