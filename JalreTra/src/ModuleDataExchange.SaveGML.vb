@@ -269,7 +269,8 @@ Partial Module ModuleDataExchange
                 klassID = pubPlotData(PAttr).cls             ' aktuelle Klasse
                 multiID = pubPlotData(PAttr).multi2
                 ' Check multi1
-                ' The lookahead reads the next area that is written, skipping inactive or hidden ones.
+                ' The lookahead reads the next area that is written, skipping inactive or hidden
+                ' ones.
                 nx = exName + 1
                 Do While nx <= pubCountArea AndAlso Not (pubPlotArea(nx).activ And pubPlotArea(nx).vis)
                     nx = nx + 1

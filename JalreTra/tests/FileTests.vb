@@ -338,7 +338,8 @@ Public Class FileTests
         Assert.AreEqual(counts, pubCountPoint & " " & pubCountLine)
     End Sub
 
-    ''' <summary>Identity check off: a point after a polygon at one of its corners is a point of its own.</summary>
+    ''' <summary>Identity check off: a point after a polygon at one of its corners is a point of
+    ''' its own.</summary>
     <Test>
     Public Sub KmlPointAfterAPolygonKeepsTheIdentityCheckOff()
         File.WriteAllText(FileIn("after.kml"), "<kml xmlns='http://www.opengis.net/kml/2.2'><Document>" &
@@ -416,7 +417,8 @@ Public Class FileTests
         Assert.AreEqual(48.25, pubPlotPoint(1).y, 0.0000001)
     End Sub
 
-    ''' <summary>Map in degrees, files in the British grid (Airy): a point on Shetland comes back.</summary>
+    ''' <summary>Map in degrees, files in the British grid (Airy): a point on Shetland comes
+    ''' back.</summary>
     <Test>
     Public Sub BritishGridOnExportAndImport()
         Dim grid = Sub()

@@ -284,7 +284,8 @@ Public Class MenuTests
         Assert.AreEqual(Color.LightSalmon, main.LabelQuickInfo.BackColor)
     End Sub
 
-    ''' <summary>The class's points on a square of 100 and, as geographic points, of 0.2 degrees.</summary>
+    ''' <summary>The class's points on a square of 100 and, as geographic points, of 0.2
+    ''' degrees.</summary>
     <TestCase(0.0, 1.0)>
     <TestCase(11.1, 0.002)>
     Public Sub TriangulationJoinsTheClassPointsByLines(ByVal origin As Double, ByVal unit As Double)
