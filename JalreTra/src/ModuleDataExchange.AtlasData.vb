@@ -38,6 +38,16 @@ Partial Module ModuleDataExchange
         Return System.Security.SecurityElement.Escape(value & "").Replace(",", "&#44;").Replace("*", "&#42;")
     End Function
     ''' <summary>
+    ''' The index of the first active and visible area after area i, the next one an export
+    ''' writes, or pubCountArea + 1 when none follows.
+    ''' </summary>
+    Public Function nextWrittenArea(ByVal i As Long) As Long
+        nextWrittenArea = i + 1
+        Do While nextWrittenArea <= pubCountArea AndAlso Not (pubPlotArea(nextWrittenArea).activ And pubPlotArea(nextWrittenArea).vis)
+            nextWrittenArea = nextWrittenArea + 1
+        Loop
+    End Function
+    ''' <summary>
     ''' Replaces flagged characters in attribute names, attribute values and text labels. Returns
     ''' True if at least one string was changed.
     ''' </summary>

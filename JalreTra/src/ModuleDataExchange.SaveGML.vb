@@ -271,10 +271,7 @@ Partial Module ModuleDataExchange
                 ' Check multi1
                 ' The lookahead reads the next area that is written, skipping inactive or hidden
                 ' ones.
-                nx = exName + 1
-                Do While nx <= pubCountArea AndAlso Not (pubPlotArea(nx).activ And pubPlotArea(nx).vis)
-                    nx = nx + 1
-                Loop
+                nx = nextWrittenArea(exName)
                 If nx <= pubCountArea Then
                     AAttr2 = pubPlotArea(nx).attr
                     m2 = pubPlotData(AAttr2).cls

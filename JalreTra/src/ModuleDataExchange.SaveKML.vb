@@ -219,10 +219,7 @@ Partial Module ModuleDataExchange
                 ' Look ahead at the next written area, skipping inactive or hidden ones, to know
                 ' whether this ring is the last of its group. The last area has no successor, so
                 ' -1 is used.
-                nx = i + 1
-                Do While nx <= pubCountArea AndAlso Not (pubPlotArea(nx).activ And pubPlotArea(nx).vis)
-                    nx = nx + 1
-                Loop
+                nx = nextWrittenArea(i)
                 If nx <= pubCountArea Then
                     vAttI = pubPlotArea(nx).attr
                     vCla = pubPlotData(vAttI).cls
