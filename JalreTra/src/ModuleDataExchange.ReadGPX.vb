@@ -108,13 +108,13 @@ Partial Module ModuleDataExchange
         End Try
 
         Try
-            ' This takes the bounds element of metadata, with attributes in the order minlat,
-            ' minlon, maxlat, maxlon. Longitude goes to x and latitude to y, and both corners are
-            ' taken into the main system like the track points.
-            pnts(1).x = geoList.Item(0).Item("bounds").Attributes(1).InnerText
-            pnts(1).y = geoList.Item(0).Item("bounds").Attributes(0).InnerText
-            pnts(2).x = geoList.Item(0).Item("bounds").Attributes(3).InnerText
-            pnts(2).y = geoList.Item(0).Item("bounds").Attributes(2).InnerText
+            ' This takes the bounds element of metadata, its attributes by name. Longitude goes to
+            ' x and latitude to y, and both corners are taken into the main system like the track
+            ' points.
+            pnts(1).x = geoList.Item(0).Item("bounds").Attributes("minlon").InnerText
+            pnts(1).y = geoList.Item(0).Item("bounds").Attributes("minlat").InnerText
+            pnts(2).x = geoList.Item(0).Item("bounds").Attributes("maxlon").InnerText
+            pnts(2).y = geoList.Item(0).Item("bounds").Attributes("maxlat").InnerText
             pnts(1) = trafoIn(pnts(1).x, pnts(1).y)
             pnts(2) = trafoIn(pnts(2).x, pnts(2).y)
             If pnts(1).x < pubMAT.xmin Then
@@ -214,12 +214,11 @@ Partial Module ModuleDataExchange
                                 End If
                             Next
 
-                            ' Attribute 0 is taken as latitude (y) and attribute 1 as longitude
-                            ' (x), so this relies on lat coming before lon on the element. Val
-                            ' always reads a dot as the decimal point and yields 0 for empty or
-                            ' non-numeric text.
-                            pubImpAreaPoints(2).x = Val(trKseg(b - 1).Attributes(1).InnerText)
-                            pubImpAreaPoints(2).y = Val(trKseg(b - 1).Attributes(0).InnerText)
+                            ' The lat attribute is taken as y and lon as x, in either order on
+                            ' the element. Val always reads a dot as the decimal point and yields
+                            ' 0 for empty or non-numeric text.
+                            pubImpAreaPoints(2).x = Val(trKseg(b - 1).Attributes("lon").InnerText)
+                            pubImpAreaPoints(2).y = Val(trKseg(b - 1).Attributes("lat").InnerText)
                             If zeitIndex = -1 Then
                                 spaltenDat(2) = ""
                             Else
@@ -432,8 +431,8 @@ Partial Module ModuleDataExchange
                         ' In routes slot 1 holds the current point and slot 2 the previous one,
                         ' the reverse of tracks. So f1 is the later point and route lines run from
                         ' the later point back to the earlier one.
-                        pubImpAreaPoints(1).x = Val(trKseg(b - 1).Attributes(1).InnerText)
-                        pubImpAreaPoints(1).y = Val(trKseg(b - 1).Attributes(0).InnerText)
+                        pubImpAreaPoints(1).x = Val(trKseg(b - 1).Attributes("lon").InnerText)
+                        pubImpAreaPoints(1).y = Val(trKseg(b - 1).Attributes("lat").InnerText)
                         If zeitIndex = -1 Then
                             spaltenDat(2) = ""
                         Else
@@ -599,8 +598,8 @@ Partial Module ModuleDataExchange
                 End If
                 spaltenDat(1) = wert
 
-                pubImpAreaPoints(1).x = Val(geoList(i - 1).Attributes(1).InnerText)
-                pubImpAreaPoints(1).y = Val(geoList(i - 1).Attributes(0).InnerText)
+                pubImpAreaPoints(1).x = Val(geoList(i - 1).Attributes("lon").InnerText)
+                pubImpAreaPoints(1).y = Val(geoList(i - 1).Attributes("lat").InnerText)
                 If zeitIndex = -1 Then
                     spaltenDat(2) = ""
                 Else

@@ -36,7 +36,8 @@ Partial Module ModuleDataExchange
         Dim pcount As Long
         Dim indices As New mgisINDICES
         Dim li, y As Long
-        Dim normPoi(pubSizeIDref) As mgisPOINTXY
+        ' One slot more than a ring's vertices, for the closing copy of its first vertex.
+        Dim normPoi(pubSizeIDref + 1) As mgisPOINTXY
         Dim normString As String
         Dim auxstring() As String, intext() As String
         Dim klass As String, geomtyp, multiTyp As Integer

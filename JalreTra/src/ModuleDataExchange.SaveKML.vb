@@ -214,7 +214,7 @@ Partial Module ModuleDataExchange
                 j = pubPlotArea(i).attr
                 pCla = pubPlotData(j).cls
                 ' Consecutive areas with the same multi2 form one Placemark. The first ring is
-                ' outer and the following ones inner, each in its own Polygon.
+                ' outer and the following ones inner, all in one Polygon.
                 iArcNew = pubPlotData(j).multi2
                 ' Look ahead at the next written area, skipping inactive or hidden ones, to know
                 ' whether this ring is the last of its group. The last area has no successor, so
@@ -274,7 +274,7 @@ Partial Module ModuleDataExchange
                 End If
                 vCla = pubPlotArea(i).pIDS(1)
                 xy(1) = trafoOut(pubPlotPoint(vCla).x, pubPlotPoint(vCla).y)
-                PrintLine(fnum, "            <Polygon>")
+                If imark Then PrintLine(fnum, "            <Polygon>")
                 PrintLine(fnum, "                <" & fOID & "BoundaryIs>")
                 PrintLine(fnum, "                    <LinearRing>")
                 PrintLine(fnum, "                        <coordinates>")
@@ -286,9 +286,9 @@ Partial Module ModuleDataExchange
                 PrintLine(fnum, "                        </coordinates>")
                 PrintLine(fnum, "                    </LinearRing>")
                 PrintLine(fnum, "                </" & fOID & "BoundaryIs>")
-                PrintLine(fnum, "            </Polygon>")
-                ' Close the Placemark only after the group's last ring.
+                ' Close the Polygon and the Placemark only after the group's last ring.
                 If iNxtmrk Then
+                    PrintLine(fnum, "            </Polygon>")
                     PrintLine(fnum, "    </Placemark>")
                 End If
             End If

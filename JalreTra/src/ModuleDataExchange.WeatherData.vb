@@ -78,6 +78,8 @@ Partial Module ModuleDataExchange
         filenr = FreeFile()
         FileOpen(filenr, textstring, OpenMode.Input)
         k = 0
+        ' Sky conditions start empty, so a first report without them gets symbol 2.
+        assValues(7) = ""
 
         '  Reihenfolge der Felder in ICAO-Quelldatei:
         '  City,Country,ICAO,IATA?,Latitude,Longitude,Altitude

@@ -21,15 +21,10 @@ Module ModuleGeodFunctions
         ' Feet -> Meter
         If pubCRSInOutTyp = enumCRStyp.CRStProjected Then  'projekt. Koordinaten ?
             ' Units are changed only when the in/out system is projected; geographic degrees are
-            ' never scaled. UNtMeter and UNtStreckenMeter both count as meters on the main side.
-            ' The pair reaches the main unit before any projection step.
-            If (pubCRSInOutUnit = enumCRSunit.CRSfeet And (pubCRSMainUnit = enumCRSunit.CRSmeter Or pubCRSMainUnit = enumCRSunit.CRSdeg)) Then
+            ' never scaled. The projection formulas work in meters, so feet become meters here,
+            ' and a main system in feet gets its unit back at the end.
+            If pubCRSInOutUnit = enumCRSunit.CRSfeet Then
                 locPout = convFeet2Meter(koord1, koord2)
-                koord1 = locPout.x
-                koord2 = locPout.y
-                'Meter -> Feet
-            ElseIf (pubCRSInOutUnit = enumCRSunit.CRSmeter Or pubCRSInOutUnit = enumCRSunit.CRSdeg) And pubCRSMainUnit = enumCRSunit.CRSfeet Then
-                locPout = convMeter2Feet(koord1, koord2)
                 koord1 = locPout.x
                 koord2 = locPout.y
             End If
@@ -41,7 +36,7 @@ Module ModuleGeodFunctions
         ' used.
         If pubCRSInOutDatum <> pubCRSMainDatum Then
             If pubCRSInOutTyp = enumCRStyp.CRStProjected Then ' Projektiv ?
-                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSInOutProj, pubCRSInOutDatum)
+                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSInOutL0, pubCRSInOutProj, pubCRSInOutDatum)
             Else
                 locPLB.lambda = koord1
                 locPLB.phi = koord2
@@ -56,14 +51,16 @@ Module ModuleGeodFunctions
                 ' central meridian needs the round trip through latitude and longitude. Otherwise
                 ' the unit-converted input is returned directly.
                 If (pubCRSInOutProj <> pubCRSMainProj Or pubCRSInOutL0 <> pubCRSMainL0) Then
-                    locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSInOutProj, pubCRSInOutDatum)
+                    locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSInOutL0, pubCRSInOutProj, pubCRSInOutDatum)
                 Else
                     locPout.x = koord1
                     locPout.y = koord2
+                    'Meter -> Feet
+                    If pubCRSMainUnit = enumCRSunit.CRSfeet Then locPout = convMeter2Feet(koord1, koord2)
                     Return locPout
                 End If
             ElseIf pubCRSInOutTyp = enumCRStyp.CRStProjected And pubCRSMainTyp = enumCRStyp.CRStGeographic Then
-                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSInOutProj, pubCRSInOutDatum)
+                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSInOutL0, pubCRSInOutProj, pubCRSInOutDatum)
             ElseIf pubCRSInOutTyp = enumCRStyp.CRStGeographic Then
                 ' Geographic input is taken as longitude and latitude in degrees, as given.
                 locPLB.lambda = koord1
@@ -71,11 +68,13 @@ Module ModuleGeodFunctions
             End If
         End If
 
-        ' For UTM and GK, pubCRSMainL0 is the central meridian in degrees. For state plane, the
-        ' zone code is read from pubCRSInOutL0 inside trafoLatLon2EastingNorthing.
+        ' For UTM and GK, pubCRSMainL0 is the central meridian in degrees, and for state plane
+        ' the zone code.
         If pubCRSMainTyp = enumCRStyp.CRStProjected Then ' Projektiv ?
             ' Wegrechnen auf das vorliegende Main-Koordinatensystem
             outlin = trafoLatLon2EastingNorthing(locPLB.lambda, locPLB.phi, pubCRSMainL0, pubCRSMainProj, pubCRSMainDatum)
+            'Meter -> Feet
+            If pubCRSMainUnit = enumCRSunit.CRSfeet Then outlin = convMeter2Feet(outlin.x, outlin.y)
         Else
             ' geographische Koordinaten
             outlin.x = locPLB.lambda
@@ -109,16 +108,11 @@ Module ModuleGeodFunctions
         '       Achtung: CRSoutTyp.ifBogen <=> GK/UTM!
 
         ' Feet -> Meter
-        If pubCRSInOutTyp = enumCRStyp.CRStProjected Then  'projekt. Koordinaten ?
-            ' Only UNtMeter is matched here. UNtStreckenMeter on either side does not trigger a
-            ' conversion in this direction.
-            If (pubCRSMainUnit = enumCRSunit.CRSfeet And pubCRSInOutUnit = enumCRSunit.CRSmeter) Then
+        If pubCRSMainTyp = enumCRStyp.CRStProjected Then  'projekt. Koordinaten ?
+            ' As in trafoIn, the projection formulas work in meters, and an in/out system in feet
+            ' gets its unit back at the end.
+            If pubCRSMainUnit = enumCRSunit.CRSfeet Then
                 locPout = convFeet2Meter(koord1, koord2)
-                koord1 = locPout.x
-                koord2 = locPout.y
-                'Meter -> Feet
-            ElseIf pubCRSMainUnit = enumCRSunit.CRSmeter And pubCRSInOutUnit = enumCRSunit.CRSfeet Then
-                locPout = convMeter2Feet(koord1, koord2)
                 koord1 = locPout.x
                 koord2 = locPout.y
             End If
@@ -128,7 +122,7 @@ Module ModuleGeodFunctions
         ' are fixed at 0.
         If pubCRSMainDatum <> pubCRSInOutDatum Then     ' Ellipsoidwechsel?
             If pubCRSMainTyp = enumCRStyp.CRStProjected Then    ' Projektiv ?
-                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSMainProj, pubCRSMainDatum)
+                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSMainL0, pubCRSMainProj, pubCRSMainDatum)
             Else
                 locPLB.lambda = koord1
                 locPLB.phi = koord2
@@ -140,14 +134,16 @@ Module ModuleGeodFunctions
                 ' Identical projection and central meridian return the unit-converted point
                 ' without any projection math.
                 If (pubCRSMainProj <> pubCRSInOutProj Or pubCRSMainL0 <> pubCRSInOutL0) Then
-                    locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSMainProj, pubCRSMainDatum)
+                    locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSMainL0, pubCRSMainProj, pubCRSMainDatum)
                 Else
                     locPout.x = koord1
                     locPout.y = koord2
+                    'Meter -> Feet
+                    If pubCRSInOutUnit = enumCRSunit.CRSfeet Then locPout = convMeter2Feet(koord1, koord2)
                     Return locPout
                 End If
             ElseIf pubCRSMainTyp = enumCRStyp.CRStProjected And pubCRSInOutTyp = enumCRStyp.CRStGeographic Then
-                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSMainProj, pubCRSMainDatum)
+                locPLB = trafoEastingNorthing2LatLon(koord1, koord2, pubCRSMainL0, pubCRSMainProj, pubCRSMainDatum)
             ElseIf pubCRSMainTyp = enumCRStyp.CRStGeographic Then
                 locPLB.lambda = koord1
                 locPLB.phi = koord2
@@ -158,6 +154,8 @@ Module ModuleGeodFunctions
         If pubCRSInOutTyp = enumCRStyp.CRStProjected Then    ' Projektiv ?
             ' Wegrechnen auf das vorliegende InOut-Koordinatensystem
             outlin = trafoLatLon2EastingNorthing(locPLB.lambda, locPLB.phi, pubCRSInOutL0, pubCRSInOutProj, pubCRSInOutDatum)
+            'Meter -> Feet
+            If pubCRSInOutUnit = enumCRSunit.CRSfeet Then outlin = convMeter2Feet(outlin.x, outlin.y)
         Else
             ' geographische Koordinaten
             outlin.x = locPLB.lambda
@@ -208,15 +206,14 @@ Module ModuleGeodFunctions
             Return trafoLonLat2OSGB(Lin, Bin, EllNr)
 
         ElseIf Proj = enumCRSprojection.CRScssi Then
-            ' For state plane, lo is ignored and the zone code comes from pubCRSInOutL0, whichever
-            ' system the caller is projecting into.
-            Return trafoLonLat2StPl(Lin, Bin, pubCRSInOutL0, EllNr)
+            ' For state plane, lo is the zone code of the system the caller is projecting into.
+            Return trafoLonLat2StPl(Lin, Bin, lo, EllNr)
         End If
     End Function
 
 
     'Rechts-/Hochwert in geodät. Breite/Länge umrechnen
-    Function trafoEastingNorthing2LatLon(ByVal Y As Double, ByVal X As Double, ByVal Proj As Integer, ByVal EllNr As Integer) As mgisPOINTLB
+    Function trafoEastingNorthing2LatLon(ByVal Y As Double, ByVal X As Double, ByVal lo As Double, ByVal Proj As Integer, ByVal EllNr As Integer) As mgisPOINTLB
         ' Eingabewerte in trafoEastingNorthing2LatLon:
         '           - Rechtswert und Hochwert (in m)
         '           - EllNr gemäß Datum
@@ -231,8 +228,8 @@ Module ModuleGeodFunctions
             trafoEastingNorthing2LatLon = trafoOSGB2LonLat(Y, X, EllNr)
 
         ElseIf Proj = enumCRSprojection.CRScssi Then
-            ' As in the forward direction, the state plane zone code is taken from pubCRSInOutL0.
-            Return trafoStPl2LonLat(Y, X, pubCRSInOutL0, EllNr)
+            ' As in the forward direction, lo is the state plane zone code.
+            Return trafoStPl2LonLat(Y, X, lo, EllNr)
         Else
             ' ungueltiger Zustand: keine Berechnung
         End If

@@ -149,12 +149,13 @@ Module ModuleGlobal
 
     Public pubFirstPoint As mgisPOINTUV
     ''' <summary>
-    ''' With pubSizeIDref at 10000 these arrays have 10001 entries each. Reassigning pubSizeIDref
-    ''' later leaves them at that size.
+    ''' With pubSizeIDref at 10000 these arrays have 10001 entries each, and pubImpAreaPoints one
+    ''' more for the closing copy of a ring's first vertex. Reassigning pubSizeIDref later leaves
+    ''' them at that size.
     ''' </summary>
     Public pubDigAreaPoints(pubSizeIDref) As mgisPOINTUV
     Public pubDigAreaLines(pubSizeIDref) As mgisPOINTUV
-    Public pubImpAreaPoints(pubSizeIDref) As mgisPOINTXY
+    Public pubImpAreaPoints(pubSizeIDref + 1) As mgisPOINTXY
     Public pubImpAreaLines(pubSizeIDref) As mgisPOINTXY
     Public pubDigitizer(9) As String
 

@@ -111,9 +111,9 @@ Module ModuleGridFunctions
 
         Hgt(1) = 9999
         Hgt(2) = -9999
-        ' Hgt(1) and Hgt(2) collect the lowest and highest valid heights at line end points only.
-        ' They keep 9999 and -9999 if no end point gives a height within hmin..hmax, and they set
-        ' the vertical scale and the base of the profile.
+        ' Hgt(1) and Hgt(2) collect the lowest and highest valid heights at line end points and at
+        ' the samples between them. They keep 9999 and -9999 if no point gives a height within
+        ' hmin..hmax, and they set the vertical scale and the base of the profile.
         For locID = 1 To pubCountLine
             locAttr = pubPlotLine(locID).attr
             If pubPlotData(locAttr).multi = polyIndex And pubPlotLine(locID).activ = True _
@@ -153,6 +153,20 @@ Module ModuleGridFunctions
                         Hgt(2) = Hgt(0)
                     End If
                 End If
+
+                ' The inner points are the samples that the curve below is drawn through.
+                distLine = calDistInKM(posMathA.x, posMathA.y, posMathB.x, posMathB.y) * 1000
+                If ModuleBaseGeod.pubCRSMainUnit = 1 Then distLine = distLine / 40030173.59204114 * 360
+                For r = linResolution To distLine Step linResolution
+                    HullPoint.x = posMathA.x + (posMathB.x - posMathA.x) * (r / distLine)
+                    HullPoint.y = posMathA.y + (posMathB.y - posMathA.y) * (r / distLine)
+                    locNextPnts = getNextPoints(selClass, selAttr, HullPoint, method)
+                    Hgt(0) = calInterpolPoints(locNextPnts, HeightLimit.hmin, HeightLimit.hmax, method)
+                    If Hgt(0) >= HeightLimit.hmin And Hgt(0) <= HeightLimit.hmax Then
+                        Hgt(1) = Min(Hgt(1), Hgt(0))
+                        Hgt(2) = Max(Hgt(2), Hgt(0))
+                    End If
+                Next r
 
             End If
         Next locID
@@ -884,9 +898,10 @@ Module ModuleGridFunctions
                         If (test1 >= 0 And test2 < 0) Or (test1 < 0 And test2 >= 0) Then
                             'add contor segment
                             counter = counter + 1
-                            'overflow?
+                            'overflow? The search ends with the lines of the levels before.
                             If counter >= number Then
                                 MsgBox("*** Error: ncmax too small in contr!", MsgBoxStyle.Critical, "searchContourLines")
+                                Return HeightLine
                             End If
 
                             xyz2(counter, 1, k) = xv(i)
@@ -922,6 +937,10 @@ Module ModuleGridFunctions
                         If (test1 >= 0 And test3 < 0) Or (test1 < 0 And test3 >= 0) Then
                             'add contor segment
                             counter = counter + 1
+                            If counter >= number Then
+                                MsgBox("*** Error: ncmax too small in contr!", MsgBoxStyle.Critical, "searchContourLines")
+                                Return HeightLine
+                            End If
 
                             xyz2(counter, 1, k) = (test1 * xv(i + 1) - test3 * xv(i)) / (test1 - test3)
                             xyz2(counter, 2, k) = yv(j)

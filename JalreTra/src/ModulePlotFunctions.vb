@@ -1575,10 +1575,11 @@ errExit:
             End If
         Next i
 
-        ' uyf is the padding per map unit. pubCRSMainUnit 1 is metres, 2 degrees and 3 feet here.
-        If pubCRSMainUnit = enumCRSunit.CRSdeg Then ' m
+        ' uyf is one degree in the map unit: 1 in degrees, about 111195 in metres and 364813 in
+        ' feet, so the padding is the same on the ground.
+        If pubCRSMainUnit = enumCRSunit.CRSdeg Then ' deg
             uyf = 1.0
-        ElseIf pubCRSMainUnit = enumCRSunit.CRSmeter Then ' deg
+        ElseIf pubCRSMainUnit = enumCRSunit.CRSmeter Then ' m
             uyf = 111194.92664455873#
         ElseIf pubCRSMainUnit = enumCRSunit.CRSfeet Then ' ft
             uyf = 364812.75145852595

@@ -793,13 +793,9 @@ Module ModuleTopoFunctions
         Dim point As Long
 
         ' With pubActiveTopo = 1 only active, visible points are kept, otherwise all active
-        ' points. Entries are numbered in the order the points are kept, so Orte entry o matches
-        ' point o only while every earlier point was kept.
-        If pubActiveTopo = enumTOPO.TOPORouting Then
-            num = getActivePoints(0)
-        Else
-            num = pubCountPoint
-        End If
+        ' points. Orte entry o is point o, as the routing and buffers index it by point number;
+        ' a point that is left out keeps an empty entry.
+        num = pubCountPoint
 
         ReDim Orte.name(num)
         ReDim Orte.x(num)
@@ -810,7 +806,7 @@ Module ModuleTopoFunctions
         For point = 1 To pubCountPoint
             If pubActiveTopo = enumTOPO.TOPORouting Then
                 If pubPlotPoint(point).activ And pubPlotPoint(point).vis Then
-                    o = o + 1
+                    o = point
                     ' The point ID is appended so that points with the same name still get
                     ' distinct labels in the reports.
                     Orte.name(o) = pubPlotPoint(point).name & "_ID" & CStr(pubPlotPoint(point).ID)
@@ -819,7 +815,7 @@ Module ModuleTopoFunctions
                 End If
             Else
                 If pubPlotPoint(point).activ Then
-                    o = o + 1
+                    o = point
                     Orte.name(o) = pubPlotPoint(point).name & "_ID" & CStr(pubPlotPoint(point).ID)
                     Orte.x(o) = pubPlotPoint(point).x
                     Orte.y(o) = pubPlotPoint(point).y
@@ -864,7 +860,8 @@ Module ModuleTopoFunctions
         Dim num As Long
 
         num = Orte.num
-        ' Each row has column 1 for the point number, column 2 for the neighbour count and columns
+        ' Row i, like Orte entry i, is point i, and stays empty for a point that is left out. Each
+        ' row has column 1 for the point number, column 2 for the neighbour count and columns
         ' 3.. for the neighbours. C holds neighbour point numbers, and B holds the road class of
         ' each link in the same column.
         ReDim Verbindungen.B(num, pubSizeIDref2 + 2)
@@ -875,7 +872,7 @@ Module ModuleTopoFunctions
         i = 0
         For point = 1 To pubCountPoint
             If pubPlotPoint(point).activ And pubPlotPoint(point).vis Then
-                i = i + 1
+                i = point
                 Verbindungen.B(i, 1) = CInt(point)
                 Verbindungen.B(i, 2) = CInt(pubTopoPoint(point).pIDs(0))
                 Verbindungen.C(i, 1) = point

@@ -1,4 +1,5 @@
 Imports System.Text
+Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' The File menu's jobs (project files, exchange formats, PDF print) through the handlers the
@@ -254,6 +255,11 @@ Public Class FileTests
         Assert.AreEqual(0, form.ListBoxCSVdaten.Items.Count)
     End Sub
 
+    ''' <summary>A GPX file with each lon attribute before its lat, the bounds' too.</summary>
+    Private Shared Function LonFirst(ByVal gpx As String) As String
+        Return Regex.Replace(gpx, "(min|max)?lat='([^']*)' (min|max)?lon='([^']*)'", "$3lon='$4' $1lat='$2'")
+    End Function
+
     <TestCase("1", "trk")>
     <TestCase("2", "rte")>
     Public Sub GpxTrackOrRouteExportedAndImportedAgain(ByVal kind As String, ByVal tag As String)
@@ -262,6 +268,7 @@ Public Class FileTests
         Dim before = Lines(False)
         Menu(main.GPXoutToolStripMenuItem, FileIn("way.gpx"), kind)
         StringAssert.Contains("<" & tag & ">", File.ReadAllText(FileIn("way.gpx")))
+        File.WriteAllText(FileIn("way.gpx"), LonFirst(File.ReadAllText(FileIn("way.gpx"))))
         NewProject()
         Menu(main.GPXinToolStripMenuItem, FileIn("way.gpx"), DialogResult.No)
         Assert.AreEqual(before, Lines(True))
@@ -303,8 +310,8 @@ Public Class FileTests
         BuildMap()
         pubPlotData(pubPlotPoint(1).attr).attr(1) = "spring, old"
         Menu(main.GPXoutToolStripMenuItem, FileIn("points.gpx"), "3")
-        ' the metadata name comes before the bounds, as the GPX schema orders them
-        File.WriteAllText(FileIn("points.gpx"), File.ReadAllText(FileIn("points.gpx")).Replace("<metadata>", "<metadata><name>points</name>"))
+        ' the metadata name comes before the bounds, as the GPX schema orders them; lon before lat
+        File.WriteAllText(FileIn("points.gpx"), LonFirst(File.ReadAllText(FileIn("points.gpx")).Replace("<metadata>", "<metadata><name>points</name>")))
         NewProject()
         Menu(main.GPXinToolStripMenuItem, FileIn("points.gpx"), DialogResult.No)
         Assert.IsNull(LastMessage("GPX Metadata could not be interpreted"))
@@ -315,14 +322,18 @@ Public Class FileTests
     <Test>
     Public Sub KmlExportedAndImportedAgain()
         BuildMap()
+        ' an island in the lake: its outer and inner boundary in one Polygon
+        Area({12.2, 48.1, 12.3, 48.1, 12.25, 48.2}, multi:=pubCountMultiArea)
         Dim before = Shapes()
         Dim ways = Lines(True)
         Menu(main.KMLoutToolStripMenuItem, FileIn("map.kml"))
+        Assert.AreEqual(1, Regex.Matches(File.ReadAllText(FileIn("map.kml")), "<Polygon>").Count)
         NewProject()
         Menu(main.KMLinToolStripMenuItem, FileIn("map.kml"), DialogResult.No)
+        Assert.AreEqual(pubPlotData(pubPlotArea(1).attr).multi2, pubPlotData(pubPlotArea(2).attr).multi2)
         Assert.AreEqual(before.Replace("T Lake 11.6 48.3;", ""), Shapes())
         Assert.AreEqual(ways, Lines(True))
-        Assert.AreEqual("mapPoint Well/Object 1 0 |mapPoint Well/Object 2 0 |mapLine Road/Object 1 0 |mapLine Road/Object 1 0 |mapPoly Lake/Object 1 0 ", Records())
+        Assert.AreEqual("mapPoint Well/Object 1 0 |mapPoint Well/Object 2 0 |mapLine Road/Object 1 0 |mapLine Road/Object 1 0 |mapPoly Lake/Object 1 0 |mapPoly Lake/Object 1 0 ", Records())
         ' the imported objects' third value "Any" is empty text: the SVG export checks every value
         Menu(main.SVGoutToolStripMenuItem, FileIn("kml.svg"), "12")
         Assert.IsTrue(File.Exists(FileIn("kml.svg")))
@@ -347,6 +358,21 @@ Public Class FileTests
             "<Placemark><Point><coordinates>12,48,0</coordinates></Point></Placemark></Document></kml>")
         Menu(main.KMLinToolStripMenuItem, FileIn("after.kml"), DialogResult.No)
         StringAssert.Contains("Points: 4", LastMessage("Import Result"))
+    End Sub
+
+    ''' <summary>A ring with as many vertices as an area takes is refused with a message.</summary>
+    <Test>
+    Public Sub KmlRingLongerThanAnAreaTakesIsRefused()
+        File.WriteAllText(FileIn("ring.kml"), "<kml xmlns='http://www.opengis.net/kml/2.2'><Document>" &
+            "<Placemark><Polygon><outerBoundaryIs><LinearRing><coordinates>12,48,0 12.5,48,0 12.5,48.5,0 12,48.5,0 12,48,0</coordinates></LinearRing></outerBoundaryIs></Polygon></Placemark></Document></kml>")
+        pubSizeIDref = 4
+        Try
+            Menu(main.KMLinToolStripMenuItem, FileIn("ring.kml"), DialogResult.No)
+        Finally
+            pubSizeIDref = 10000
+        End Try
+        Assert.IsNotNull(LastMessage("Dimensioning of locVec not sufficient"))
+        Assert.AreEqual(0, pubCountArea)
     End Sub
 
     <Test>
@@ -436,21 +462,41 @@ Public Class FileTests
         Assert.AreEqual(60.8, pubPlotPoint(1).y, 0.000001)
     End Sub
 
-    ''' <summary>Map in UTM, files in degrees: trafoOut unprojects on export, trafoIn projects again.</summary>
-    <Test>
-    Public Sub GeographicInOutSystemOnExportAndImport()
-        Utm32(True)
-        savePoint("P_1", 32685579.37, 5347108.78, 2, 3, 1, True, 0)
+    ''' <summary>Map in UTM, in metres or feet, files in degrees: trafoOut unprojects on export,
+    ''' trafoIn projects again.</summary>
+    <TestCase(enumCRSunit.CRSmeter, 1.0)>
+    <TestCase(enumCRSunit.CRSfeet, m2feet)>
+    Public Sub GeographicInOutSystemOnExportAndImport(ByVal unit As Integer, ByVal f As Double)
+        Utm32(True) : pubCRSMainUnit = unit
+        savePoint("P_1", 32685579.37 * f, 5347108.78 * f, 2, 3, 1, True, 0)
         main.LimFitToolStripMenuItem.PerformClick()
         Menu(main.KMLoutToolStripMenuItem, FileIn("geo.kml"))
         Dim coords = XDocument.Load(FileIn("geo.kml")).Descendants("{http://www.opengis.net/kml/2.2}coordinates").First().Value.Split(","c)
         Assert.AreEqual(11.5, Val(coords(0)), 0.000001)
         Assert.AreEqual(48.25, Val(coords(1)), 0.000001)
         NewProject()
-        Utm32(True)
+        Utm32(True) : pubCRSMainUnit = unit
         Menu(main.KMLinToolStripMenuItem, FileIn("geo.kml"), DialogResult.No)
-        Assert.AreEqual(32685579.37, pubPlotPoint(1).x, 0.01)
-        Assert.AreEqual(5347108.78, pubPlotPoint(1).y, 0.01)
+        Assert.AreEqual(32685579.37 * f, pubPlotPoint(1).x, 0.01)
+        Assert.AreEqual(5347108.78 * f, pubPlotPoint(1).y, 0.01)
+    End Sub
+
+    ''' <summary>Map in the state plane zone 3104 (New York Long Island), files in degrees: the
+    ''' map's zone is used both ways.</summary>
+    <Test>
+    Public Sub StatePlaneMainSystemOnImportAndExport()
+        pubCRSMainTyp = enumCRStyp.CRStProjected : pubCRSMainProj = enumCRSprojection.CRScssi
+        pubCRSMainL0 = 3104 : pubCRSMainUnit = enumCRSunit.CRSmeter
+        File.WriteAllText(FileIn("li.kml"), "<kml xmlns='http://www.opengis.net/kml/2.2'><Document>" &
+            "<Placemark><Point><coordinates>-73.5,40.75,0</coordinates></Point></Placemark></Document></kml>")
+        Menu(main.KMLinToolStripMenuItem, FileIn("li.kml"), DialogResult.No)
+        Assert.AreEqual(342225.76, pubPlotPoint(1).x, 0.01)
+        Assert.AreEqual(64897.31, pubPlotPoint(1).y, 0.01)
+        main.LimFitToolStripMenuItem.PerformClick()
+        Menu(main.KMLoutToolStripMenuItem, FileIn("li2.kml"))
+        Dim coords = XDocument.Load(FileIn("li2.kml")).Descendants("{http://www.opengis.net/kml/2.2}coordinates").First().Value.Split(","c)
+        Assert.AreEqual(-73.5, Val(coords(0)), 0.000001)
+        Assert.AreEqual(40.75, Val(coords(1)), 0.000001)
     End Sub
 
     ''' <summary>A DXF coordinate that is no number ends the read there; what came before stays.</summary>

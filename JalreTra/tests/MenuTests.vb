@@ -106,6 +106,28 @@ Public Class MenuTests
         IO.File.Delete(file)
     End Sub
 
+    ' A hidden town A before the others: the route from B to D runs through C, and the report lists
+    ' C and D.
+    <Test>
+    Public Sub RoutingLeavesOutAHiddenPoint()
+        Dim main = RoadNetwork()
+        main.TopoCreateToolStripMenuItem.PerformClick()
+        pubPlotPoint(1).vis = False
+        main.RoutingToolStripMenuItem.PerformClick()
+        With frmtopo
+            .ButtonElem1.PerformClick() : ClickMap(1000, 0)
+            .ButtonElem2.PerformClick() : ClickMap(0, 1000)
+            .ButtonBerechne.PerformClick()
+            Assert.AreEqual("3|2.000", .LabelPunkte2.Text & "|" & .LabelLinien2.Text)
+            .Close()
+        End With
+        main.TopoEndToolStripMenuItem.PerformClick()
+        Dim html = IO.File.ReadAllText(Path.Combine(Application.StartupPath, "Routing.html"))
+        StringAssert.Contains("<th>C_ID3</th>", html)
+        StringAssert.Contains("<th>D_ID4</th>", html)
+        IO.File.Delete(Path.Combine(Application.StartupPath, "Routing.html"))
+    End Sub
+
     ' In degrees and after a routing run (no buffer run yet, as after the start): Line Buffer
     ' opens without drawing another analysis's result, and the buffer of 0.6 around the road
     ' (2, 0.4)-(3, 0.4) takes its ends and P 0.55 away, not Q 0.7 and R 0.65 away; the report
@@ -471,6 +493,21 @@ Public Class MenuTests
         ' the convex hull, a hidden area, is bounded by its own hull lines
         Dim hull = pubPlotArea.Skip(1).First(Function(a) a.name.StartsWith("A-CHULL"))
         Assert.That(hull.lIDS.Skip(1).Take(CInt(hull.lIDS(0))).Select(Function(l) pubPlotLine(CInt(l)).name), Has.All.StartsWith("L-CHULL"))
+        ' a level with more crossings than the search holds ends it with a message
+        pubNumContLinePnts = 20
+        Try
+            main.ContourLinesCalcToolStripMenuItem.PerformClick()
+            With frmcontlin
+                .ComboBoxFromClass.SelectedIndex = 1 : .ComboBoxToClass.SelectedIndex = 2
+                .ComboBoxMethode.SelectedIndex = 1 : .ComboBoxRaster.SelectedIndex = 1
+                .ComboBoxFromAttrName.SelectedIndex = 2 : .ComboBoxToAttrName.SelectedIndex = 1
+                .ButtonCalculate.PerformClick()
+                Assert.IsNotNull(LastMessage("ncmax too small"))
+                .Close()
+            End With
+        Finally
+            pubNumContLinePnts = 10000
+        End Try
     End Sub
 
 End Class

@@ -810,6 +810,10 @@ Public Class ViewTests
             Assert.Greater(Enumerable.Range(0, bmp.Height).Count(Function(v) bmp.GetPixel(edge, v).ToArgb() <> Color.White.ToArgb()), 50)
             Assert.AreEqual(100.0, pubProfileMAT.ymin, "nearest height at the start")
             Assert.AreEqual(150.0, pubProfileMAT.ymax)
+            ' a height of 300 nearest to the second sample only, not to a vertex
+            SetAttributes(1, savePoint("P", 32, 18, 1, 3, 1, True, 0), heights, "300")
+            form.ButtonBerechne.PerformClick()
+            Assert.AreEqual(300.0, pubProfileMAT.ymax)
 
             form.ButtonPickLine.PerformClick()
             ClickPixel(5, 5)

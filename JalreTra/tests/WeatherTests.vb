@@ -101,7 +101,8 @@ Public Class WeatherTests
         pubDataDir = root
         File.WriteAllLines(Path.Combine(root, "ICAObiggest.txt"), {"Nowhere;Test;XXXX;;;;", "Southwest;Test;SWXX;;;;"})
         File.WriteAllLines(Report("XXXX"), {"Nowhere Field, Test (XXXX) 52-18 004-46 10M", "Sky conditions: clear"})
-        File.WriteAllLines(Report("SWXX"), {"South West Field, Test (SWXX) 12-45-50S 077-06-59W 10M", "Sky conditions: clear"})
+        ' the first report read has no sky conditions: its airport gets symbol 2
+        File.WriteAllLines(Report("SWXX"), {"South West Field, Test (SWXX) 12-45-50S 077-06-59W 10M"})
         StartServer()
 
         Assert.IsTrue(getWeatherData(2))
@@ -111,5 +112,6 @@ Public Class WeatherTests
         Assert.IsNull(Airport(1))
         Assert.AreEqual(-(77 + 6 / 60), Airport(2).x, 0.000001)
         Assert.AreEqual(-(12 + 45 / 60), Airport(2).y, 0.000001)
+        Assert.AreEqual(2, Airport(2).col)
     End Sub
 End Class
