@@ -360,9 +360,10 @@ Public Class FileTests
         StringAssert.Contains("Points: 4", LastMessage("Import Result"))
     End Sub
 
-    ''' <summary>A ring with as many vertices as an area takes is refused with a message.</summary>
+    ''' <summary>A ring with as many vertices as an area's references hold, or more, is refused with a
+    ''' message.</summary>
     <Test>
-    Public Sub KmlRingLongerThanAnAreaTakesIsRefused()
+    Public Sub KmlRingTooLongForAnAreaIsRefused()
         File.WriteAllText(FileIn("ring.kml"), "<kml xmlns='http://www.opengis.net/kml/2.2'><Document>" &
             "<Placemark><Polygon><outerBoundaryIs><LinearRing><coordinates>12,48,0 12.5,48,0 12.5,48.5,0 12,48.5,0 12,48,0</coordinates></LinearRing></outerBoundaryIs></Polygon></Placemark></Document></kml>")
         pubSizeIDref = 4
